@@ -1,0 +1,390 @@
+Option Compare Text
+
+Partial Public Class SAP2005Calculations
+
+    Inherits SQLInterface
+
+
+
+#Region "Functions"
+    ''' <summary>
+    ''' Copies the reader's current row into Energy, one field per column of the same name. The
+    ''' caller must already have called Read and got True; otherwise Item throws. This method never
+    ''' advances, closes or disposes the reader, so the caller still owns it. It also makes no check
+    ''' that the row has data.
+    ''' </summary>
+    Public Sub ReadReducedEnergyData(ByVal drEnergy As Data.SqlClient.SqlDataReader, ByRef Energy As SAP2005DataReduced)
+        ' Every read is by column name, not by position, so the order of columns in the query does
+        ' not matter. Each name used in this method must be present in the result set, or Item
+        ' throws IndexOutOfRangeException and the method stops at that column. The exception is if
+        ' the command was run with CommandBehavior.SequentialAccess: columns must then be read in
+        ' the order they appear, and this method reads them in the order listed here.
+        Energy.TERValue = drEnergy.Item("TERValue")
+        Energy.TERRating = drEnergy.Item("TERRating")
+        Energy.DERValue = drEnergy.Item("DERValue")
+        Energy.DERrating = drEnergy.Item("DERrating")
+        Energy.EIValue = drEnergy.Item("EIValue")
+        Energy.EIRating = drEnergy.Item("EIRating")
+        Energy.EIBand = drEnergy.Item("EIBand")
+        Energy.SAPValue = drEnergy.Item("SAPValue")
+        Energy.SAPrating = drEnergy.Item("SAPrating")
+        Energy.SAPBand = drEnergy.Item("SAPBand")
+        Energy.CO2Emissions = drEnergy.Item("CO2Emissions")
+        Energy.PrimaryEnergy = drEnergy.Item("PrimaryEnergy")
+        Energy.PrimaryEnergyM2 = drEnergy.Item("PrimaryEnergyM2")
+        Energy.EnergyCost = drEnergy.Item("EnergyCost")
+        Energy.SAPversion = drEnergy.Item("SAPversion")
+        Energy.SAPSystem = drEnergy.Item("SAPSystem")
+        Energy.SurveyDate = drEnergy.Item("SurveyDate")
+        Energy.Competency = drEnergy.Item("Competency")
+        Energy.DwellingType1 = drEnergy.Item("DwellingType1")
+        Energy.DwellingType2 = drEnergy.Item("DwellingType2")
+        Energy.Region = drEnergy.Item("Region")
+        Energy.AgeBandMain = drEnergy.Item("AgeBandMain")
+        Energy.AgeBandExtension = drEnergy.Item("AgeBandExtension")
+        Energy.AgeBandExtension2 = drEnergy.Item("AgeBandExtension2")
+        Energy.AgeBandRoof = drEnergy.Item("AgeBandRoof")
+        Energy.NoOfStoreys = drEnergy.Item("NoOfStoreys")
+        Energy.NoOfOpenChimneys = drEnergy.Item("NoOfOpenChimneys")
+        Energy.NoOfRooms = drEnergy.Item("NoOfRooms")
+        Energy.NoOfStoreysExtension = drEnergy.Item("NoOfStoreysExtension")
+        Energy.NoOfStoreysExtension2 = drEnergy.Item("NoOfStoreysExtension2")
+        Energy.BasementPresent = drEnergy.Item("BasementPresent")
+        Energy.ConservatoryPresent = drEnergy.Item("ConservatoryPresent")
+        Energy.VentilationType = drEnergy.Item("VentilationType")
+        Energy.LELPercentage = drEnergy.Item("LELPercentage")
+        Energy.PVPresent = drEnergy.Item("PVPresent")
+        Energy.PVPercentage = drEnergy.Item("PVPercentage")
+        ' Each wall, window, roof and floor field is fed by the column spelled the same way.
+        ' Renaming either side, including the Main, Extension and Extension2 suffixes, must be
+        ' done on both sides or the lookup fails at run time.
+        Energy.WallConstructionMain = drEnergy.Item("WallConstructionMain")
+        Energy.WallInsulationMain = drEnergy.Item("WallInsulationMain")
+        Energy.WallConstructionExtension = drEnergy.Item("WallConstructionExtension")
+        Energy.WallInsulationExtension = drEnergy.Item("WallInsulationExtension")
+        Energy.WallConstructionExtension2 = drEnergy.Item("WallConstructionExtension2")
+        Energy.WallInsulationExtension2 = drEnergy.Item("WallInsulationExtension2")
+        Energy.WallLocationAlt = drEnergy.Item("WallLocationAlt")
+        Energy.WallConstructionAlt = drEnergy.Item("WallConstructionAlt")
+        Energy.WallInsulationAlt = drEnergy.Item("WallInsulationAlt")
+        Energy.WallAreaAlt = drEnergy.Item("WallAreaAlt")
+        Energy.WindowAreaMain = drEnergy.Item("WindowAreaMain")
+        Energy.DoubleGlazingPercentageMain = drEnergy.Item("DoubleGlazingPercentageMain")
+        Energy.DoubleGlazingInstalledMain = drEnergy.Item("DoubleGlazingInstalledMain")
+        ' WindowLocation, WindowType, WindowArea and Rooflight each run from 1 to 12 with matching
+        ' suffixes. Adding or removing a slot means changing the columns and fields in all four
+        ' groups together.
+        Energy.WindowLocation1 = drEnergy.Item("WindowLocation1")
+        Energy.WindowLocation2 = drEnergy.Item("WindowLocation2")
+        Energy.WindowLocation3 = drEnergy.Item("WindowLocation3")
+        Energy.WindowLocation4 = drEnergy.Item("WindowLocation4")
+        Energy.WindowLocation5 = drEnergy.Item("WindowLocation5")
+        Energy.WindowLocation6 = drEnergy.Item("WindowLocation6")
+        Energy.WindowLocation7 = drEnergy.Item("WindowLocation7")
+        Energy.WindowLocation8 = drEnergy.Item("WindowLocation8")
+        Energy.WindowLocation9 = drEnergy.Item("WindowLocation9")
+        Energy.WindowLocation10 = drEnergy.Item("WindowLocation10")
+        Energy.WindowLocation11 = drEnergy.Item("WindowLocation11")
+        Energy.WindowLocation12 = drEnergy.Item("WindowLocation12")
+        Energy.WindowType1 = drEnergy.Item("WindowType1")
+        Energy.WindowType2 = drEnergy.Item("WindowType2")
+        Energy.WindowType3 = drEnergy.Item("WindowType3")
+        Energy.WindowType4 = drEnergy.Item("WindowType4")
+        Energy.WindowType5 = drEnergy.Item("WindowType5")
+        Energy.WindowType6 = drEnergy.Item("WindowType6")
+        Energy.WindowType7 = drEnergy.Item("WindowType7")
+        Energy.WindowType8 = drEnergy.Item("WindowType8")
+        Energy.WindowType9 = drEnergy.Item("WindowType9")
+        Energy.WindowType10 = drEnergy.Item("WindowType10")
+        Energy.WindowType11 = drEnergy.Item("WindowType11")
+        Energy.WindowType12 = drEnergy.Item("WindowType12")
+        ' Window areas are read exactly as stored; nothing here adds them up or compares them with
+        ' WindowAreaMain.
+        Energy.WindowArea1 = drEnergy.Item("WindowArea1")
+        Energy.WindowArea2 = drEnergy.Item("WindowArea2")
+        Energy.WindowArea3 = drEnergy.Item("WindowArea3")
+        Energy.WindowArea4 = drEnergy.Item("WindowArea4")
+        Energy.WindowArea5 = drEnergy.Item("WindowArea5")
+        Energy.WindowArea6 = drEnergy.Item("WindowArea6")
+        Energy.WindowArea7 = drEnergy.Item("WindowArea7")
+        Energy.WindowArea8 = drEnergy.Item("WindowArea8")
+        Energy.WindowArea9 = drEnergy.Item("WindowArea9")
+        Energy.WindowArea10 = drEnergy.Item("WindowArea10")
+        Energy.WindowArea11 = drEnergy.Item("WindowArea11")
+        Energy.WindowArea12 = drEnergy.Item("WindowArea12")
+        Energy.Rooflight1 = drEnergy.Item("Rooflight1")
+        Energy.Rooflight2 = drEnergy.Item("Rooflight2")
+        Energy.Rooflight3 = drEnergy.Item("Rooflight3")
+        Energy.Rooflight4 = drEnergy.Item("Rooflight4")
+        Energy.Rooflight5 = drEnergy.Item("Rooflight5")
+        Energy.Rooflight6 = drEnergy.Item("Rooflight6")
+        Energy.Rooflight7 = drEnergy.Item("Rooflight7")
+        Energy.Rooflight8 = drEnergy.Item("Rooflight8")
+        Energy.Rooflight9 = drEnergy.Item("Rooflight9")
+        Energy.Rooflight10 = drEnergy.Item("Rooflight10")
+        Energy.Rooflight11 = drEnergy.Item("Rooflight11")
+        Energy.Rooflight12 = drEnergy.Item("Rooflight12")
+        ' The main roof, the first extension and the second extension each read the same three
+        ' columns: construction, insulation type and insulation thickness.
+        Energy.RoofConstructionMain = drEnergy.Item("RoofConstructionMain")
+        Energy.RoofInsulationTypeMain = drEnergy.Item("RoofInsulationTypeMain")
+        Energy.RoofInsulationThicknessMain = drEnergy.Item("RoofInsulationThicknessMain")
+        Energy.RoofConstructionExtension = drEnergy.Item("RoofConstructionExtension")
+        Energy.RoofInsulationTypeExtension = drEnergy.Item("RoofInsulationTypeExtension")
+        Energy.RoofInsulationThicknessExtension = drEnergy.Item("RoofInsulationThicknessExtension")
+        Energy.RoofConstructionExtension2 = drEnergy.Item("RoofConstructionExtension2")
+        Energy.RoofInsulationTypeExtension2 = drEnergy.Item("RoofInsulationTypeExtension2")
+        Energy.RoofInsulationThicknessExtension2 = drEnergy.Item("RoofInsulationThicknessExtension2")
+
+        'Floor Dimension Type
+        Energy.DimensionType = drEnergy.Item("DimensionType")
+        'Floor Dimension Data
+        Energy.BasementFloorArea = drEnergy.Item("BasementFloorArea")
+        Energy.BasementFloorHeight = drEnergy.Item("BasementFloorHeight")
+        Energy.BasementFloorPerimeter = drEnergy.Item("BasementFloorPerimeter")
+        ' The main building reads a basement row, then ground through seventh floor, each as area,
+        ' height and perimeter. RoofFloorArea follows as a single value with no height or
+        ' perimeter.
+        Energy.GroundFloorArea = drEnergy.Item("GroundFloorArea")
+        Energy.GroundFloorHeight = drEnergy.Item("GroundFloorHeight")
+        Energy.GroundFloorPerimeter = drEnergy.Item("GroundFloorPerimeter")
+        Energy.FirstFloorArea = drEnergy.Item("FirstFloorArea")
+        Energy.FirstFloorHeight = drEnergy.Item("FirstFloorHeight")
+        Energy.FirstFloorPerimeter = drEnergy.Item("FirstFloorPerimeter")
+        Energy.SecondFloorArea = drEnergy.Item("SecondFloorArea")
+        Energy.SecondFloorHeight = drEnergy.Item("SecondFloorHeight")
+        Energy.SecondFloorPerimeter = drEnergy.Item("SecondFloorPerimeter")
+        Energy.ThirdFloorArea = drEnergy.Item("ThirdFloorArea")
+        Energy.ThirdFloorHeight = drEnergy.Item("ThirdFloorHeight")
+        Energy.ThirdFloorPerimeter = drEnergy.Item("ThirdFloorPerimeter")
+        Energy.FourthFloorArea = drEnergy.Item("FourthFloorArea")
+        Energy.FourthFloorHeight = drEnergy.Item("FourthFloorHeight")
+        Energy.FourthFloorPerimeter = drEnergy.Item("FourthFloorPerimeter")
+        Energy.FifthFloorArea = drEnergy.Item("FifthFloorArea")
+        Energy.FifthFloorHeight = drEnergy.Item("FifthFloorHeight")
+        Energy.FifthFloorPerimeter = drEnergy.Item("FifthFloorPerimeter")
+        Energy.SixthFloorArea = drEnergy.Item("SixthFloorArea")
+        Energy.SixthFloorHeight = drEnergy.Item("SixthFloorHeight")
+        Energy.SixthFloorPerimeter = drEnergy.Item("SixthFloorPerimeter")
+        Energy.SeventhFloorArea = drEnergy.Item("SeventhFloorArea")
+        Energy.SeventhFloorHeight = drEnergy.Item("SeventhFloorHeight")
+        Energy.SeventhFloorPerimeter = drEnergy.Item("SeventhFloorPerimeter")
+        Energy.RoofFloorArea = drEnergy.Item("RoofFloorArea")
+
+        ' The extension floor blocks start at the ground floor; no basement columns are read for
+        ' either extension. The roof floor areas for the two extensions are not part of these
+        ' blocks; they are read later, next to the extension roof age bands.
+        Energy.GroundFloorAreaExtension = drEnergy.Item("GroundFloorAreaExtension")
+        Energy.GroundFloorHeightExtension = drEnergy.Item("GroundFloorHeightExtension")
+        Energy.GroundFloorPerimeterExtension = drEnergy.Item("GroundFloorPerimeterExtension")
+        Energy.FirstFloorAreaExtension = drEnergy.Item("FirstFloorAreaExtension")
+        Energy.FirstFloorHeightExtension = drEnergy.Item("FirstFloorHeightExtension")
+        Energy.FirstFloorPerimeterExtension = drEnergy.Item("FirstFloorPerimeterExtension")
+        Energy.SecondFloorAreaExtension = drEnergy.Item("SecondFloorAreaExtension")
+        Energy.SecondFloorHeightExtension = drEnergy.Item("SecondFloorHeightExtension")
+        Energy.SecondFloorPerimeterExtension = drEnergy.Item("SecondFloorPerimeterExtension")
+        Energy.ThirdFloorAreaExtension = drEnergy.Item("ThirdFloorAreaExtension")
+        Energy.ThirdFloorHeightExtension = drEnergy.Item("ThirdFloorHeightExtension")
+        Energy.ThirdFloorPerimeterExtension = drEnergy.Item("ThirdFloorPerimeterExtension")
+        Energy.FourthFloorAreaExtension = drEnergy.Item("FourthFloorAreaExtension")
+        Energy.FourthFloorHeightExtension = drEnergy.Item("FourthFloorHeightExtension")
+        Energy.FourthFloorPerimeterExtension = drEnergy.Item("FourthFloorPerimeterExtension")
+        Energy.FifthFloorAreaExtension = drEnergy.Item("FifthFloorAreaExtension")
+        Energy.FifthFloorHeightExtension = drEnergy.Item("FifthFloorHeightExtension")
+        Energy.FifthFloorPerimeterExtension = drEnergy.Item("FifthFloorPerimeterExtension")
+        Energy.SixthFloorAreaExtension = drEnergy.Item("SixthFloorAreaExtension")
+        Energy.SixthFloorHeightExtension = drEnergy.Item("SixthFloorHeightExtension")
+        Energy.SixthFloorPerimeterExtension = drEnergy.Item("SixthFloorPerimeterExtension")
+        Energy.SeventhFloorAreaExtension = drEnergy.Item("SeventhFloorAreaExtension")
+        Energy.SeventhFloorHeightExtension = drEnergy.Item("SeventhFloorHeightExtension")
+        Energy.SeventhFloorPerimeterExtension = drEnergy.Item("SeventhFloorPerimeterExtension")
+
+        Energy.GroundFloorAreaExtension2 = drEnergy.Item("GroundFloorAreaExtension2")
+        Energy.GroundFloorHeightExtension2 = drEnergy.Item("GroundFloorHeightExtension2")
+        Energy.GroundFloorPerimeterExtension2 = drEnergy.Item("GroundFloorPerimeterExtension2")
+        Energy.FirstFloorAreaExtension2 = drEnergy.Item("FirstFloorAreaExtension2")
+        Energy.FirstFloorHeightExtension2 = drEnergy.Item("FirstFloorHeightExtension2")
+        Energy.FirstFloorPerimeterExtension2 = drEnergy.Item("FirstFloorPerimeterExtension2")
+        Energy.SecondFloorAreaExtension2 = drEnergy.Item("SecondFloorAreaExtension2")
+        Energy.SecondFloorHeightExtension2 = drEnergy.Item("SecondFloorHeightExtension2")
+        Energy.SecondFloorPerimeterExtension2 = drEnergy.Item("SecondFloorPerimeterExtension2")
+        Energy.ThirdFloorAreaExtension2 = drEnergy.Item("ThirdFloorAreaExtension2")
+        Energy.ThirdFloorHeightExtension2 = drEnergy.Item("ThirdFloorHeightExtension2")
+        Energy.ThirdFloorPerimeterExtension2 = drEnergy.Item("ThirdFloorPerimeterExtension2")
+        Energy.FourthFloorAreaExtension2 = drEnergy.Item("FourthFloorAreaExtension2")
+        Energy.FourthFloorHeightExtension2 = drEnergy.Item("FourthFloorHeightExtension2")
+        Energy.FourthFloorPerimeterExtension2 = drEnergy.Item("FourthFloorPerimeterExtension2")
+        Energy.FifthFloorAreaExtension2 = drEnergy.Item("FifthFloorAreaExtension2")
+        Energy.FifthFloorHeightExtension2 = drEnergy.Item("FifthFloorHeightExtension2")
+        Energy.FifthFloorPerimeterExtension2 = drEnergy.Item("FifthFloorPerimeterExtension2")
+        Energy.SixthFloorAreaExtension2 = drEnergy.Item("SixthFloorAreaExtension2")
+        Energy.SixthFloorHeightExtension2 = drEnergy.Item("SixthFloorHeightExtension2")
+        Energy.SixthFloorPerimeterExtension2 = drEnergy.Item("SixthFloorPerimeterExtension2")
+        Energy.SeventhFloorAreaExtension2 = drEnergy.Item("SeventhFloorAreaExtension2")
+        Energy.SeventhFloorHeightExtension2 = drEnergy.Item("SeventhFloorHeightExtension2")
+        Energy.SeventhFloorPerimeterExtension2 = drEnergy.Item("SeventhFloorPerimeterExtension2")
+
+        ' Conservatory dimensions are read whether or not ConservatoryPresent is set. Any use of
+        ' them depending on that flag happens elsewhere.
+        Energy.ConservatoryArea = drEnergy.Item("ConservatoryArea")
+        Energy.ConservatoryHeight = drEnergy.Item("ConservatoryHeight")
+        Energy.ConservatoryPerimeter = drEnergy.Item("ConservatoryPerimeter")
+        Energy.ConservatoryDoubleGlazed = drEnergy.Item("ConservatoryDoubleGlazed")
+        Energy.BlockCorridorType = drEnergy.Item("BlockCorridorType")
+        Energy.BlockWallLength = drEnergy.Item("BlockWallLength")
+        Energy.BlockFloorLevel = drEnergy.Item("BlockFloorLevel")
+        Energy.BlockNoOfStoreys = drEnergy.Item("BlockNoOfStoreys")
+        Energy.BlockFloorType = drEnergy.Item("BlockFloorType")
+        Energy.PrimaryHeatingType1 = drEnergy.Item("PrimaryHeatingType1")
+        Energy.PrimaryHeatingType2 = drEnergy.Item("PrimaryHeatingType2")
+        Energy.CHPFuel = drEnergy.Item("CHPFuel")
+        Energy.BoilerSelect = drEnergy.Item("BoilerSelect")
+        Energy.BoilerManufacturer = drEnergy.Item("BoilerManufacturer")
+        Energy.BoilerModel = drEnergy.Item("BoilerModel")
+        Energy.BoilerVersion = drEnergy.Item("BoilerVersion")
+        Energy.BoilerEfficiency = drEnergy.Item("BoilerEfficiency")
+        Energy.PrimaryHeatingType3 = drEnergy.Item("PrimaryHeatingType3")
+        Energy.PrimaryHeatingType4 = drEnergy.Item("PrimaryHeatingType4")
+        Energy.PrimaryHeatingEmitterType = drEnergy.Item("PrimaryHeatingEmitterType")
+        Energy.FanAssistedPresent = drEnergy.Item("FanAssistedPresent")
+        Energy.MainsGasAvailable = drEnergy.Item("MainsGasAvailable")
+        Energy.MainsDistributionType = drEnergy.Item("MainsDistributionType")
+        Energy.CHPfraction = drEnergy.Item("CHPfraction")
+        Energy.CHPElectricalEfficiency = drEnergy.Item("CHPElectricalEfficiency")
+        Energy.CHPHeatEfficiency = drEnergy.Item("CHPHeatEfficiency")
+        Energy.PrimaryHeatingControlType = drEnergy.Item("PrimaryHeatingControlType")
+        Energy.SecondaryHeatingType1 = drEnergy.Item("SecondaryHeatingType1")
+        Energy.SecondaryHeatingType2 = drEnergy.Item("SecondaryHeatingType2")
+        Energy.WaterHeatingType = drEnergy.Item("WaterHeatingType")
+        Energy.CylinderSize = drEnergy.Item("CylinderSize")
+        Energy.CylinderInsulationType = drEnergy.Item("CylinderInsulationType")
+        Energy.CylinderInsulationThickness = drEnergy.Item("CylinderInsulationThickness")
+        Energy.CylinderStatPresent = drEnergy.Item("CylinderStatPresent")
+        Energy.SolarHeatingPresent = drEnergy.Item("SolarHeatingPresent")
+        Energy.BoilerDatabaseVersion = drEnergy.Item("BoilerDatabaseVersion")
+        Energy.BoilerDatabaseDate = drEnergy.Item("BoilerDatabaseDate")
+        Energy.BoilerCode = drEnergy.Item("BoilerCode")
+        Energy.AutoFanAssisted = drEnergy.Item("AutoFanAssisted")
+        Energy.NoOfWarmAir = drEnergy.Item("NoOfWarmAir")
+        ' PrimaryHeatingGroup and CondensingBoiler are read through NullToInt and NullToBoolean
+        ' rather than assigned directly. Within this heating block, these are the only two columns
+        ' that go through such a helper.
+        Energy.PrimaryHeatingGroup = NullToInt(drEnergy.Item("PrimaryHeatingGroup"))
+        Energy.CondensingBoiler = NullToBoolean(drEnergy.Item("CondensingBoiler"))
+
+        ' The heating and fuel code columns for the primary, secondary and water systems are each
+        ' read as stored, with no cross-check between a heating code and its fuel code.
+        Energy.HeatingCodePrimary = drEnergy.Item("HeatingCodePrimary")
+        Energy.FuelCodePrimary = drEnergy.Item("FuelCodePrimary")
+        Energy.HeatingCodeControls = drEnergy.Item("HeatingCodeControls")
+        Energy.HeatingCodeSecondary = drEnergy.Item("HeatingCodeSecondary")
+        Energy.FuelCodeSecondary = drEnergy.Item("FuelCodeSecondary")
+        Energy.HeatingCodeWater = drEnergy.Item("HeatingCodeWater")
+        Energy.FuelCodeWater = drEnergy.Item("FuelCodeWater")
+        Energy.WaterHeatingFuel = drEnergy.Item("WaterHeatingFuel")
+
+        ' The leading underscore is part of both the column name and the field name. The query
+        ' must return these columns with the underscore or the lookups fail.
+        Energy._StoreType = drEnergy.Item("_StoreType")
+        Energy._StoreVolume = drEnergy.Item("_StoreVolume")
+        Energy._StoreInsulationType = drEnergy.Item("_StoreInsulationType")
+        Energy._StoreInsulationThickness = drEnergy.Item("_StoreInsulationThickness")
+        Energy._LastYearOfManufacture = drEnergy.Item("_LastYearOfManufacture")
+        Energy._MainType = drEnergy.Item("_MainType")
+        Energy._AutoCombi = drEnergy.Item("_AutoCombi")
+        Energy._StorageCombi = drEnergy.Item("_StorageCombi")
+        Energy._Combi = drEnergy.Item("_Combi")
+        Energy._FlueType = drEnergy.Item("_FlueType")
+        Energy._FanAssisted = drEnergy.Item("_FanAssisted")
+
+
+        Energy.FlueType = drEnergy.Item("FlueType")
+        Energy.MeterType = drEnergy.Item("MeterType")
+        Energy.NoOfHeatedRooms = drEnergy.Item("NoOfHeatedRooms")
+        Energy.AgeBandRoofExtension = drEnergy.Item("AgeBandRoofExtension")
+        Energy.AgeBandRoofExtension2 = drEnergy.Item("AgeBandRoofExtension2")
+        Energy.RoofFloorAreaExtension = drEnergy.Item("RoofFloorAreaExtension")
+        Energy.RoofFloorAreaExtension2 = drEnergy.Item("RoofFloorAreaExtension2")
+
+        ' These transaction, terrain and insulation-evidence columns are read directly like the
+        ' earlier ones, so they carry the same rule: the column must exist, and a NULL must be
+        ' acceptable to the field.
+        Energy.TransactionType = drEnergy.Item("TransactionType")
+        Energy.ConservatoryType = drEnergy.Item("ConservatoryType")
+        Energy.TerrainType = drEnergy.Item("TerrainType")
+        Energy.WTPresent = drEnergy.Item("WTPresent")
+        Energy.BasementFloorInsulation = drEnergy.Item("BasementFloorInsulation")
+        Energy.GroundFloorConstruction = drEnergy.Item("GroundFloorConstruction")
+        Energy.GroundFloorInsulation = drEnergy.Item("GroundFloorInsulation")
+        Energy.FirstFloorInsulation = drEnergy.Item("FirstFloorInsulation")
+        Energy.GroundFloorConstructionExtension = drEnergy.Item("GroundFloorConstructionExtension")
+        Energy.GroundFloorInsulationExtension = drEnergy.Item("GroundFloorInsulationExtension")
+        Energy.GroundFloorConstructionExtension2 = drEnergy.Item("GroundFloorConstructionExtension2")
+        Energy.GroundFloorInsulationExtension2 = drEnergy.Item("GroundFloorInsulationExtension2")
+        Energy.RoomsInRoofInsulationTypeMain = drEnergy.Item("RoomsInRoofInsulationTypeMain")
+        Energy.RoomsInRoofInsulationThicknessMain = drEnergy.Item("RoomsInRoofInsulationThicknessMain")
+        Energy.RoomsInRoofInsulationTypeExtension = drEnergy.Item("RoomsInRoofInsulationTypeExtension")
+        Energy.RoomsInRoofInsulationThicknessExtension = drEnergy.Item("RoomsInRoofInsulationThicknessExtension")
+        Energy.RoomsInRoofInsulationTypeExtension2 = drEnergy.Item("RoomsInRoofInsulationTypeExtension2")
+        Energy.RoomsInRoofInsulationThicknessExtension2 = drEnergy.Item("RoomsInRoofInsulationThicknessExtension2")
+        Energy.DoubleGlazingTypeMain = drEnergy.Item("DoubleGlazingTypeMain")
+        Energy.DoubleGlazingMultipleMain = drEnergy.Item("DoubleGlazingMultipleMain")
+        Energy.RoofAccessMain = drEnergy.Item("RoofAccessMain")
+        Energy.RoofAccessExtension = drEnergy.Item("RoofAccessExtension")
+        Energy.RoofAccessExtension2 = drEnergy.Item("RoofAccessExtension2")
+        Energy.RoofInsulationExtraMain = drEnergy.Item("RoofInsulationExtraMain")
+        Energy.RoofInsulationExtraExtension = drEnergy.Item("RoofInsulationExtraExtension")
+        Energy.RoofInsulationExtraExtension2 = drEnergy.Item("RoofInsulationExtraExtension2")
+        ' WelshEPC, ScotlandCR and ScotlandER are read unconditionally; the Region read earlier
+        ' does not decide whether they are loaded.
+        Energy.WelshEPC = drEnergy.Item("WelshEPC")
+        Energy.ScotlandCR = drEnergy.Item("ScotlandCR")
+        Energy.ScotlandER = drEnergy.Item("ScotlandER")
+        Energy.PrimaryHeatingType2RDSAP = drEnergy.Item("PrimaryHeatingType2RDSAP")
+        Energy.WaterHeatingTypeRDSAP = drEnergy.Item("WaterHeatingTypeRDSAP")
+
+        Energy.WallInsulationEvidenceMain = drEnergy.Item("WallInsulationEvidenceMain")
+        Energy.WallInsulationEvidenceExtension = drEnergy.Item("WallInsulationEvidenceExtension")
+        Energy.WallInsulationEvidenceExtension2 = drEnergy.Item("WallInsulationEvidenceExtension2")
+        Energy.WallInsulationEvidenceAlt = drEnergy.Item("WallInsulationEvidenceAlt")
+        Energy.BasementFloorInsulationEvidence = drEnergy.Item("BasementFloorInsulationEvidence")
+        Energy.GroundFloorInsulationEvidence = drEnergy.Item("GroundFloorInsulationEvidence")
+        Energy.FirstFloorInsulationEvidence = drEnergy.Item("FirstFloorInsulationEvidence")
+        Energy.GroundFloorInsulationEvidenceExtension = drEnergy.Item("GroundFloorInsulationEvidenceExtension")
+        Energy.GroundFloorInsulationEvidenceExtension2 = drEnergy.Item("GroundFloorInsulationEvidenceExtension2")
+        Energy.RoofInsulationEvidenceMain = drEnergy.Item("RoofInsulationEvidenceMain")
+        Energy.RoofInsulationEvidenceExtension = drEnergy.Item("RoofInsulationEvidenceExtension")
+        Energy.RoofInsulationEvidenceExtension2 = drEnergy.Item("RoofInsulationEvidenceExtension2")
+        Energy.RoomsInRoofInsulationEvidenceMain = drEnergy.Item("RoomsInRoofInsulationEvidenceMain")
+        Energy.RoomsInRoofInsulationEvidenceExtension = drEnergy.Item("RoomsInRoofInsulationEvidenceExtension")
+        Energy.RoomsInRoofInsulationEvidenceExtension2 = drEnergy.Item("RoomsInRoofInsulationEvidenceExtension2")
+        ' EDVersion and EDDate are stored as read; this method does not compare them with
+        ' BoilerDatabaseVersion or BoilerDatabaseDate.
+        Energy.EDVersion = drEnergy.Item("EDVersion")
+        Energy.EDDate = drEnergy.Item("EDDate")
+        Energy.RPD = drEnergy.Item("RPD")
+        ' Addenda1 to Addenda10 all go through NullToLong, so these ten slots are read through the
+        ' helper instead of being assigned the raw value. A new slot added to this run should be
+        ' read the same way to stay consistent with the others.
+        Energy.Addenda1 = NullToLong(drEnergy.Item("Addenda1"))
+        Energy.Addenda2 = NullToLong(drEnergy.Item("Addenda2"))
+        Energy.Addenda3 = NullToLong(drEnergy.Item("Addenda3"))
+        Energy.Addenda4 = NullToLong(drEnergy.Item("Addenda4"))
+        Energy.Addenda5 = NullToLong(drEnergy.Item("Addenda5"))
+        Energy.Addenda6 = NullToLong(drEnergy.Item("Addenda6"))
+        Energy.Addenda7 = NullToLong(drEnergy.Item("Addenda7"))
+        Energy.Addenda8 = NullToLong(drEnergy.Item("Addenda8"))
+        Energy.Addenda9 = NullToLong(drEnergy.Item("Addenda9"))
+        Energy.Addenda10 = NullToLong(drEnergy.Item("Addenda10"))
+
+        ' These two boiler columns also carry a leading underscore in both the column and the
+        ' field name. They are read directly, so the same rules on presence and NULL apply.
+        Energy._BoilerECase = drEnergy.Item("_BoilerECase")
+        Energy._BoilerEWater = drEnergy.Item("_BoilerEWater")
+    End Sub
+
+
+#End Region
+
+
+End Class

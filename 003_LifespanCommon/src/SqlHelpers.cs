@@ -1,0 +1,115 @@
+using System;
+
+namespace Lifespan.Common
+{
+	public static class SqlHelpers
+	{
+
+		/// <summary>
+		/// Doubles single quotes for use inside a '...' literal; O'Brien becomes O''Brien. Null
+		/// gives an empty string.
+		/// </summary>
+		public static string SafeSqlLiteral(string inputSQL)
+		{
+            if (inputSQL == null)
+                return "";
+
+            return inputSQL.Replace("'", "''");
+		}
+
+        /// <summary>
+        /// Escapes for a LIKE pattern. "[" must be escaped before "%" and "_", otherwise the
+        /// brackets added for them would be escaped again. For example 50%_a becomes 50[%][_]a.
+        /// </summary>
+        public static string SafeSqlLikeClauseLiteral(string inputSQL)
+        {
+            if (inputSQL == null)
+                return "";
+
+            string outSql = inputSQL;
+
+            outSql = inputSQL.Replace("'", "''"); //Make sure no closing SQL
+            outSql = outSql.Replace("[", "[[]"); //Make escape [ character
+            outSql = outSql.Replace("%", "[%]"); //Make escape % character
+            outSql = outSql.Replace("_", "[_]"); //Make escape _ character
+            return outSql;
+        }
+
+        public static string ConvertDateSqlString(string dateString)
+        {
+            if (dateString == null)
+            {
+                return "NULL";
+            }
+
+            if (dateString.Length == 0)
+            {
+                return "NULL";
+            }
+
+            // Style 103 reads the text as dd/mm/yyyy; empty or null input gives SQL NULL unquoted.
+            return "convert(smalldatetime, '" + SafeSqlLiteral(dateString) + "', 103)";
+        }
+
+        public static string ConvertDateSqlString(DateTime dateIn)
+        {
+            // Uses the current culture's ToString, which must produce dd/mm/yyyy for style 103 to
+            // parse it correctly.
+            return "convert(datetime, '" + SafeSqlLiteral(dateIn.ToString()) + "', 103)";
+        }
+
+        public static string ConvertDateSqlString(DateTime? dateIn)
+        {
+            if (!dateIn.HasValue)
+            {
+                return "NULL";
+            }
+            return ConvertDateSqlString(dateIn.Value);
+        }
+
+        /// <summary>
+        /// DBNull, null and blank all give NULL. Other values go through ConvertAdapter.ToBoolean,
+        /// so "7" gives 1 and "abc" gives 0.
+        /// </summary>
+        public static string ConvertNullableBooleanToBit(object o)
+        {
+            if (o == DBNull.Value)
+            {
+                return "NULL";
+            }
+            if (o == null)
+            {
+                return "NULL";
+            }
+            if (string.IsNullOrEmpty(ConvertAdapter.ToString(o)))
+            {
+                return "NULL";
+            }
+
+            return ConvertBooleanToBit(ConvertAdapter.ToBoolean(o)).ToString();
+        }
+
+        public static int ConvertBooleanToBit(bool boolIn)
+        {
+            if (boolIn)
+            {
+                return 1;
+            }
+            else
+            {
+                return 0;
+            }
+        }
+
+        public static string ConvertNullableBooleanToBit(bool? boolIn)
+        {
+            if (!boolIn.HasValue)
+            {
+                return "NULL";
+            }
+            return ConvertBooleanToBit(boolIn.Value).ToString();
+        }
+
+	}
+
+}

@@ -1,0 +1,6 @@
+namespace Lifespan.Data_Access_Objects
+{
+    public partial class RdSAP983DataReducedDao
+    {
+    }
+}

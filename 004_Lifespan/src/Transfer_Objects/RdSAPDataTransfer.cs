@@ -1,0 +1,10 @@
+namespace Lifespan.Transfer_Objects {
+	public class RdSAPDataTransfer {
+		public RdSAP2009_991.SAP2009Calculations.RdSAP2009Data Data;
+		public RdSAP2009_991.SAP2009Calculations.SAP2009Project Project;
+		public RdSAP2009_991.SAP2009Calculations.SAP2009Improvements Improvements;
+
+		public RdSAPDataTransfer() {
+		}
+	}
+}
