@@ -16,7 +16,7 @@ using Lifespan.Common;
 using Lifespan.Core;
 using Lifespan.Data_Access_Objects;
 using Lifespan.Business_Objects;
-using Lifespan.Business_Objects.DataDictionary;
+using static Lifespan.Business_Objects.DataDictionary;
 using dotnetCHARTING.WinForms;
 
 namespace Lifespan

@@ -1,9 +1,9 @@
 using System;
 using System.Collections.Generic;
 using System.Windows.Forms;
-using Lifespan.Core.Utilities;
+using static Lifespan.Core.Utilities;
 using Lifespan.Business_Objects;
-using Lifespan.Business_Objects.DataDictionary;
+using static Lifespan.Business_Objects.DataDictionary;
 using FormToolsDataTracking;
 using Lifespan.Common;
 

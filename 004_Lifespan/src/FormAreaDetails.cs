@@ -1,8 +1,8 @@
 using System;
 using System.ComponentModel;
 using System.Windows.Forms;
-using Lifespan.Business_Objects.DataDictionary;
-using Lifespan.Core.Utilities;
+using static Lifespan.Business_Objects.DataDictionary;
+using static Lifespan.Core.Utilities;
 using System.Data.SqlServerCe;
 using Lifespan.Transfer_Objects;
 

@@ -1,5 +1,5 @@
 using System.Windows.Forms;
-using Lifespan.Core.Utilities;
+using static Lifespan.Core.Utilities;
 using Lifespan.Custom_Controls;
 
 namespace Lifespan

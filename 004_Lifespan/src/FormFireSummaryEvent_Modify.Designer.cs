@@ -5,7 +5,7 @@ using System.Windows.Forms;
 using Lifespan.Common;
 using Lifespan.Core;
 using Lifespan.Data_Access_Objects;
-using Lifespan.Data_Access_Objects.FireDAO;
+using static Lifespan.Data_Access_Objects.FireDAO;
 using Lifespan.Transfer_Objects;
 
 namespace Lifespan

@@ -2,7 +2,7 @@ using System.Collections;
 using System.ComponentModel;
 using System.Windows.Forms;
 using Lifespan.Business_Objects.RdSAP2005BusObj;
-using Lifespan.Core.Utilities;
+using static Lifespan.Core.Utilities;
 
 namespace Lifespan
 {

@@ -7,7 +7,6 @@ namespace Lifespan
 {
     public partial class FormRdSAP2005_Modify : Form
     {
-        public delegate void UpdateHandler(string TabName);
 
         public event UpdateHandler UpdateParentControl
         {

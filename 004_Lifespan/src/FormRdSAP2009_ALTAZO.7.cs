@@ -78,17 +78,14 @@ namespace Lifespan
         /// </summary>
         private bool fCalculated;
         private bool fCancel;
-        private SAP2009General objGeneral;
         /// <summary>
         /// Holds the calculated totals and per-improvement results that FormatALTAZOFieldValues writes
         /// out.
         /// </summary>
-        private SAP2009Outputs.sCarbonInHomes_Results altazo;
         /// <summary>
         /// Column and control prefix for each of the 22 improvements, indexed 0 to 21. The same
         /// index is used for control names, column names and altazo.SelectedIndex.
         /// </summary>
-        private string[] aPrefix;
 
         #endregion Fields
         #region Form events

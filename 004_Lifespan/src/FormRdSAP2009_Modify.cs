@@ -6,7 +6,7 @@ using System.Data.SqlClient;
 using System.Windows.Forms;
 
 using Lifespan.Core;
-using Lifespan.Core.Utilities;
+using static Lifespan.Core.Utilities;
 using Lifespan.Core.Utilities.Diagnostics;
 
 using Lifespan.Business_Objects.Utilities;

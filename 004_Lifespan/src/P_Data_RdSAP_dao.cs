@@ -10,7 +10,7 @@ namespace Lifespan {
 
     /// <summary>Data Access object for class RdSap2009LhDao</summary>
     /// <remarks>THIS CODE IS GENERATED USING Turbo Sight</remarks>
-    public class RdSap2009LhDao {
+    public partial class RdSap2009LhDao {
         // Methods ======================================
 
         #region DeleteRdSap2009Lh Method

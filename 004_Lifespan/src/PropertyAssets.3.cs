@@ -7,7 +7,7 @@ using System.Data;
 using System.DirectoryServices;
 using System.Security.Principal;
 using Lifespan.Business_Objects;
-using Lifespan.Business_Objects.DataDictionary;
+using static Lifespan.Business_Objects.DataDictionary;
 using Lifespan.Common;
 using Lifespan.Core;
 using static Lifespan.Core.Utilities;

@@ -6,7 +6,7 @@ namespace Lifespan
     /// Static helpers translate a record's clone status between its stored number and its display
     /// label; the nested class holds one assessment's reduced survey and rating data.
     /// </summary>
-    public class SAP2005
+    public partial class SAP2005
     {
         /// <summary>
         /// Maps a stored clone type number to its label. Index 2 has no case of its own, so it

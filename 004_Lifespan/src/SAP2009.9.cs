@@ -5,7 +5,7 @@ using Lifespan.Common;
 
 namespace Lifespan
 {
-    public class SAP2009
+    public partial class SAP2009
     {
         /// <summary>
         /// Converts a stored lodgement state code to its label. Codes 1 to 5 are the only

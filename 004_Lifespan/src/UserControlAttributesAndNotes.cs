@@ -8,7 +8,7 @@ using Lifespan.Data_Access_Objects;
 using Lifespan.Common;
 using Lifespan.Transfer_Objects;
 using Lifespan.Business_Objects;
-using Lifespan.Business_Objects.DataDictionary;
+using static Lifespan.Business_Objects.DataDictionary;
 using Lifespan.Data_Access_Objects.SQL;
 using Lifespan.Properties;
 using Aspose.Cells;

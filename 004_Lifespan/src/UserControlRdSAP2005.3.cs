@@ -10,7 +10,7 @@ using Lifespan_Table_Adapters;
 using Lifespan.Common;
 using Lifespan.Compatibility;
 using Lifespan.Core.Properties;
-using Lifespan.Core.Utilities;
+using static Lifespan.Core.Utilities;
 using RdSAP_WS;
 
 namespace Lifespan

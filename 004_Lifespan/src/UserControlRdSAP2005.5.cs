@@ -158,7 +158,6 @@ namespace Lifespan {
 		/// <summary>
 		/// Delegate to allow the Address list to be refreshed on the Input module
 		/// </summary>
-		public delegate void ReloadAddressListDelegate();
 
 		private delegate void clearCall();
 

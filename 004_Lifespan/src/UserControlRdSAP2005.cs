@@ -5,7 +5,6 @@ namespace Lifespan
 {
 	public partial class UserControlRdSAP2005: System.Windows.Forms.UserControl
 	{
-        public event ReloadAddressListDelegate ReloadAddressList;
 
         /// <summary>
         /// Invoke blocks until the UI thread has loaded the property, so a caller on another thread

@@ -15,7 +15,7 @@ using Lifespan.Core;
 using Lifespan.Core.Framework_Controls;
 using Lifespan.Data_Access_Objects;
 using Lifespan.Business_Objects;
-using Lifespan.Business_Objects.DataDictionary;
+using static Lifespan.Business_Objects.DataDictionary;
 using Lifespan.Transfer_Objects;
 using Lifespan.Common;
 using Aspose.Cells;

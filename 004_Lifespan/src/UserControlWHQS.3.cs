@@ -7,7 +7,7 @@ using Lifespan.Data_Access_Objects;
 using Lifespan.Business_Objects;
 using Lifespan.Core;
 using static Lifespan.Core.Utilities;
-using Lifespan.Business_Objects.DataDictionary;
+using static Lifespan.Business_Objects.DataDictionary;
 using Aspose.Words;
 using Aspose.Words.Reporting;
 

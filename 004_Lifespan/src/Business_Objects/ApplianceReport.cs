@@ -4,7 +4,7 @@ using System.Collections.Generic;
 using System.Data;
 using System.Windows.Forms;
 using dotnetCHARTING.WinForms;
-using Lifespan.Business_Objects.DataDictionary;
+using static Lifespan.Business_Objects.DataDictionary;
 using Lifespan.Common;
 using Lifespan.Core;
 

@@ -6,12 +6,6 @@ namespace Lifespan.Business_Objects
     public partial class DataDictionary
     {
         /// <summary>
-        /// Declared here without an initializer, so it holds the type's default value until
-        /// something assigns it; nothing in this class reads or writes it.
-        /// </summary>
-        public static DataDictionary.FieldValue No;
-
-        /// <summary>
         /// Entry point: picks the label table for the survey module and asks it for the label of
         /// one field. A module with no case here gets the field name back unchanged, so adding a
         /// new LifespanDataSets value without a case gives raw column names, not an error.

@@ -2,7 +2,7 @@ using System;
 using System.Collections;
 using Lifespan.Common;
 using Lifespan.Transfer_Objects;
-using Lifespan.Core.Utilities;
+using static Lifespan.Core.Utilities;
 
 namespace Lifespan.Business_Objects
 {

@@ -6,7 +6,7 @@ using System.IO;
 using System.Windows.Forms;
 using Lifespan.AsbestosModule;
 using Lifespan.Common;
-using Lifespan.Core.Utilities;
+using static Lifespan.Core.Utilities;
 using Lifespan.Data_Access_Objects;
 using Lifespan.Transfer_Objects;
 

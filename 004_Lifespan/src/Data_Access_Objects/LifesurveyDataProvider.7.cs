@@ -7,7 +7,7 @@ using System.Data;
 using System.Data.SqlServerCe;
 using Lifespan.Common;
 using Lifespan.Transfer_Objects;
-using Lifespan.Business_Objects.MaintenanceBusObj;
+using static Lifespan.Business_Objects.MaintenanceBusObj;
 
 namespace Lifespan.Data_Access_Objects
 {

@@ -4,47 +4,11 @@ using Lifespan.Common;
 using Lifespan.Business_Objects;
 namespace Lifespan.Data_Access_Objects
 {
-    public class MaintenanceDao
+    public partial class MaintenanceDao
     {
         #region "CRUD : MaintenanceHeader"
 
-        public void CreateMaintenanceHeader(MaintenanceHeader maintenanceHeader, SQLServer server)
-        {
-            System.Text.StringBuilder query = new System.Text.StringBuilder();
-            query.Append("INSERT INTO [Surveys - Maintenance - Header] (");
-            query.Append("PropertyCode,");
-            query.Append("ActionType,");
-            query.Append("MaintenanceGroupCode,");
-            query.Append("RatesHeaderCode,");
-            query.Append("RatesItemCode,");
-            query.Append("SurveyorName,");
-            query.Append("SurveyDate,");
-            query.Append("Updated,");
-            query.Append("InstallationDate,");
-            query.Append("[Status],");
-            query.Append("[StatusComments]");
-            query.Append(") VALUEs (");
-            query.Append(maintenanceHeader.PropertyCode).Append(",");
-            query.Append(maintenanceHeader.ActionType.SafeSqlLiteral()).Append(",");
-            query.Append(maintenanceHeader.MaintenanceGroupCode).Append(",");
-            query.Append(maintenanceHeader.RatesHeaderCode).Append(",");
-            query.Append(maintenanceHeader.RatesItemCode).Append(",");
-            query.Append(maintenanceHeader.SurveyorName.SafeSqlLiteral()).Append(",");
-            query.Append(maintenanceHeader.SurveyDate).Append(",");
-            query.Append(maintenanceHeader.Updated).Append(",");
-            query.Append(maintenanceHeader.InstallationDate).Append(",");
-            query.Append(maintenanceHeader.Status.SafeSqlLiteral()).Append(",");
-            query.Append(maintenanceHeader.StatusComments.SafeSqlLiteral());
-            query.Append(")");
-            server.ExecuteAndLogError(query.ToString(), SQLServer.ErrorHandlerType.RethrowWithSql);
-        }
 
-        public void DeleteFutureWorks(int maintenanceHeaderCode, SQLServer server)
-        {
-            string query = string.Empty;
-            query = "DELETE FROM [Surveys - Maintenance - Data] WHERE MaintenanceHeaderCode = " + maintenanceHeaderCode + " AND ActionYear > " + DateTime.Today.Year;
-            server.ExecuteAndLogError(query, SQLServer.ErrorHandlerType.RethrowWithSql);
-        }
 
         public void DeleteNotRepairedWorks(int maintenanceHeaderCode, SQLServer server)
         {
@@ -117,62 +81,7 @@ ORDER BY
             return Convert.ToInt32(server.ExecuteAndLogError(query, SQLServer.ErrorHandlerType.RethrowWithSql));
         }
 
-        public void UpdateMaintenanceHeader(MaintenanceHeader maintenanceHeader, SQLServer server)
-        {
-            System.Text.StringBuilder query = new System.Text.StringBuilder();
-            query.Append("UPDATE MH SET");
-            query.Append(" ActionType = '" + maintenanceHeader.ActionType.SafeSqlLiteral() + "'");
-            query.Append(",MaintenanceGroupCode = '" + maintenanceHeader.MaintenanceGroupCode + "'");
-            query.Append(",RatesHeaderCode = '" + maintenanceHeader.RatesHeaderCode + "'");
-            query.Append(",RatesItemCode = '" + maintenanceHeader.RatesItemCode + "'");
-            query.Append(",SurveyorName = '" + maintenanceHeader.SurveyorName.SafeSqlLiteral() + "'");
-            query.Append(",SurveyDate = '" + maintenanceHeader.SurveyDate + "'");
 
-            if (maintenanceHeader.Updated == true) {
-                query.Append(",Updated = 1");
-            } else {
-                query.Append(",Updated = 0");
-            }
-
-            query.Append(",InstallationDate = '" + maintenanceHeader.InstallationDate + "'");
-            query.Append(",[Status] = '" + maintenanceHeader.Status.SafeSqlLiteral() + "'");
-
-            query.Append(" FROM [Surveys - Maintenance - Header] AS MH");
-
-            query.Append(" WHERE 1 = 1");
-            query.Append(" AND MH.MaintenanceHeaderCode = " + maintenanceHeader.MaintenanceHeaderCode);
-
-            server.ExecuteAndLogError(query.ToString(), SQLServer.ErrorHandlerType.RethrowWithSql);
-        }
-
-        public MaintenanceHeader SelectMaintenanceHeader(int propertyCode, int maintenanceGroupCode, int ratesItemCode, SQLServer server)
-        {
-            System.Text.StringBuilder query = new System.Text.StringBuilder();
-            query.Append("SELECT");
-            query.Append(" MH.MaintenanceHeaderCode,");
-            query.Append(" MH.PropertyCode,");
-            query.Append(" MH.ActionType,");
-            query.Append(" MH.MaintenanceGroupCode,");
-            query.Append(" MH.RatesHeaderCode,");
-            query.Append(" MH.RatesItemCode,");
-            query.Append(" MH.SurveyorName,");
-            query.Append(" MH.SurveyDate,");
-            query.Append(" MH.Updated,");
-            query.Append(" MH.InstallationDate,");
-            query.Append(" MH.[Status],");
-            query.Append(" MH.[StatusComments]");
-            query.Append(" FROM [Surveys - Maintenance - Header] AS MH");
-            query.Append(" WHERE PropertyCode = " + propertyCode);
-            query.Append(" AND MaintenanceGroupCode = " + maintenanceGroupCode);
-            query.Append(" AND RatesItemCode = " + ratesItemCode);
-            System.Data.DataRow row = server.GetDataRow(query.ToString());
-
-            if (row == null) {
-                return null;
-            } else {
-                return (MaintenanceHeader)SqlHelpers.CreateItemFromRow<MaintenanceHeader>(row);
-            }
-        }
 
         public MaintenanceData SelectMaintenanceData(int ratesDataCode, int propertyCode, SQLServer server)
         {
@@ -216,23 +125,6 @@ ORDER BY
             }
         }
 
-        public int GetMaintenanceHeaderCode(int propertyCode, int maintenanceGroupCode, int ratesItemCode, SQLServer server)
-        {
-            System.Text.StringBuilder query = new System.Text.StringBuilder();
-            query.Append("SELECT");
-            query.Append(" MH.MaintenanceHeaderCode");
-            query.Append(" FROM [Surveys - Maintenance - Header] AS MH");
-            query.Append(" WHERE PropertyCode = " + propertyCode);
-            query.Append(" AND MaintenanceGroupCode = " + maintenanceGroupCode);
-            query.Append(" AND RatesItemCode = " + ratesItemCode);
-            System.Data.DataRow row = server.GetDataRow(query.ToString());
-
-            if (row == null) {
-                return Convert.ToInt32(null);
-            } else {
-                return (int)SqlHelpers.CreateItemFromRow<MaintenanceHeader>(row).MaintenanceHeaderCode;
-            }
-        }
 
         public System.Data.DataTable SelectMaintenanceHeaders(int propertyCode, SQLServer server)
         {
@@ -255,110 +147,7 @@ WHERE SMH.PropertyCode = " + propertyCode;
             return server.GetDataTable(query);
         }
 
-        public void UpdateMaintenanceData(MaintenanceData maintenanceData, SQLServer server)
-        {
-            System.Text.StringBuilder query = new System.Text.StringBuilder();
-            query.Append("UPDATE SMD SET");
-            query.Append(" [Category1Code] = " + maintenanceData.Category1Code);
-            query.Append(",[Category2Code] = " + maintenanceData.Category2Code);
-            query.Append(",[Category3Code] = " + maintenanceData.Category3Code);
-            query.Append(",[Category4Code] = " + maintenanceData.Category4Code);
-            query.Append(",[MaintenanceGroupCode] = " + maintenanceData.MaintenanceGroupCode);
-            query.Append(",[RatesHeaderCode] = " + maintenanceData.RatesHeaderCode);
-            query.Append(",[RatesItemCode] = " + maintenanceData.RatesItemCode);
-            query.Append(",[RatesDataCode] = " + maintenanceData.RatesDataCode);
-            query.Append(",[ElementCode] = " + maintenanceData.ElementCode);
-            query.Append(",[SubelementCode] = " + maintenanceData.SubelementCode);
-            query.Append(",[ActionType] = '" + maintenanceData.ActionType.SafeSqlLiteral() + "'");
-            query.Append(",[ActionYear] = " + maintenanceData.ActionYear);
-            query.Append(",[RemainingLife] = " + maintenanceData.RemainingLife);
-            query.Append(",[ConditionCode] = " + maintenanceData.ConditionCode);
-            query.Append(",[PriorityCode] = " + maintenanceData.PriorityCode);
-            query.Append(",[Quantity] = " + maintenanceData.Quantity);
-            query.Append(",[Cost] = " + maintenanceData.Cost);
-            query.Append(",[CostOverride] = '" + maintenanceData.CostOverride + "'");
-            query.Append(",[ScaffoldCode] = '" + maintenanceData.ScaffoldCode.SafeSqlLiteral() + "'");
-            query.Append(",[ScaffoldCost] = " + maintenanceData.ScaffoldCost);
-            query.Append(",[ScaffoldQuantity] = " + maintenanceData.ScaffoldQuantity);
-            query.Append(",[Completed] = '" + maintenanceData.Completed + "'");
-            query.Append(",[OriginalActionYear] = " + maintenanceData.OriginalActionYear);
-            query.Append(",[OriginalCompleted] = '" + maintenanceData.OriginalCompleted + "'");
-            query.Append(",[OriginalCost] = " + maintenanceData.OriginalCost);
-            query.Append(",[OriginalScaffoldCost] = " + maintenanceData.OriginalScaffoldCost);
 
-            query.Append(" FROM [Surveys - Maintenance - Data] AS SMD");
-
-            query.Append(" WHERE 1 = 1");
-            query.Append(" AND SMD.MaintenanceHeaderCode = " + maintenanceData.MaintenanceHeaderCode);
-
-            server.Execute(query.ToString());
-        }
-
-        public int CreateMaintenanceData(MaintenanceData maintenanceData, SQLServer server)
-        {
-            System.Text.StringBuilder query = new System.Text.StringBuilder();
-            query.Append("INSERT INTO [Surveys - Maintenance - Data] (");
-            query.Append("PropertyCode");
-            query.Append(",MaintenanceHeaderCode");
-            query.Append(",Category1Code");
-            query.Append(",Category2Code");
-            query.Append(",Category3Code");
-            query.Append(",Category4Code");
-            query.Append(",MaintenanceGroupCode");
-            query.Append(",RatesHeaderCode");
-            query.Append(",RatesItemCode");
-            query.Append(",RatesDataCode");
-            query.Append(",ElementCode");
-            query.Append(",SubelementCode");
-            query.Append(",ActionType");
-            query.Append(",ActionYear");
-            query.Append(",RemainingLife");
-            query.Append(",ConditionCode");
-            query.Append(",PriorityCode");
-            query.Append(",Quantity");
-            query.Append(",Cost");
-            query.Append(",CostOverride");
-            query.Append(",ScaffoldCode");
-            query.Append(",ScaffoldCost");
-            query.Append(",ScaffoldQuantity");
-            query.Append(",Completed");
-            query.Append(",OriginalActionYear");
-            query.Append(",OriginalCompleted");
-            query.Append(",OriginalCost");
-            query.Append(",OriginalScaffoldCost");
-            query.Append(") VALUES(");
-            query.Append(maintenanceData.PropertyCode).Append(",");
-            query.Append(maintenanceData.MaintenanceHeaderCode).Append(",");
-            query.Append(maintenanceData.Category1Code).Append(",");
-            query.Append(maintenanceData.Category2Code).Append(",");
-            query.Append(maintenanceData.Category3Code).Append(",");
-            query.Append(maintenanceData.Category4Code).Append(",");
-            query.Append(maintenanceData.MaintenanceGroupCode).Append(",");
-            query.Append(maintenanceData.RatesHeaderCode).Append(",");
-            query.Append(maintenanceData.RatesItemCode).Append(",");
-            query.Append(maintenanceData.RatesDataCode).Append(",");
-            query.Append(maintenanceData.ElementCode).Append(",");
-            query.Append(maintenanceData.SubelementCode).Append(",");
-            query.Append(maintenanceData.ActionType.SafeSqlLiteral()).Append(",");
-            query.Append(maintenanceData.ActionYear).Append(",");
-            query.Append(maintenanceData.RemainingLife).Append(",");
-            query.Append(maintenanceData.ConditionCode).Append(",");
-            query.Append(maintenanceData.PriorityCode).Append(",");
-            query.Append(maintenanceData.Quantity).Append(",");
-            query.Append(maintenanceData.Cost).Append(",");
-            query.Append(maintenanceData.CostOverride).Append(",");
-            query.Append(maintenanceData.ScaffoldCode.SafeSqlLiteral()).Append(",");
-            query.Append(maintenanceData.ScaffoldCost).Append(",");
-            query.Append(maintenanceData.ScaffoldQuantity).Append(",");
-            query.Append(maintenanceData.Completed).Append(",");
-            query.Append(maintenanceData.OriginalActionYear).Append(",");
-            query.Append(maintenanceData.OriginalCompleted).Append(",");
-            query.Append(maintenanceData.OriginalCost).Append(",");
-            query.Append(maintenanceData.OriginalScaffoldCost);
-            query.Append(")");
-
-            return Convert.ToInt32(server.ExecuteAndLogError(query.ToString(), SQLServer.ErrorHandlerType.RethrowWithSql));
-        }
         #endregion
         #region "CRUD : Transmission Log"
 

@@ -14,7 +14,7 @@ namespace Lifespan.Data_Access_Objects
     /// Reads and writes maintenance headers and their planned works rows through SQL built as text.
     /// Literals are escaped by SqlHelpers, and numbers are concatenated directly.
     /// </summary>
-    public class MaintenanceDao
+    public partial class MaintenanceDao
     {
         /// <summary>
         /// Pair of next free codes, one for headers and one for works rows, returned together by

@@ -11,7 +11,7 @@ namespace Lifespan.Data_Access_Objects
     /// Reads and writes rows of [Surveys - Property Attributes]. Every query wraps its failure in a
     /// DataAccessException that carries the SQL text, so callers see the statement that failed.
     /// </summary>
-    public class PropertyAttributeDao
+    public partial class PropertyAttributeDao
     {
         public PropertyAttributeDao()
         { }

@@ -12,7 +12,7 @@ namespace Lifespan.Data_Access_Objects
     /// - Column names must match DataTable columns.
     /// - If a column doesn't exist, this will throw an ArgumentException from DataRow indexer.
     /// </summary>
-    public static class RdSapDataRowReaders
+    public static partial class RdSapDataRowReaders
     {
         /// <summary>
         /// Builds one RdSAP2009Data from a single DataRow, copying each column into the property of

@@ -1,6 +1,6 @@
 #region
 
-using Lifespan.Business_Objects.WhqsBusObj;
+using static Lifespan.Business_Objects.WhqsBusObj;
 using Lifespan.Common;
 using Lifespan.Core;
 

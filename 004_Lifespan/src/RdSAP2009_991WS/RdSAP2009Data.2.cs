@@ -10,46 +10,30 @@ namespace Lifespan.RdSAP2009_991WS {
         /// eight families. Renumbering or dropping a slot in one family without the others would
         /// attach values to the wrong window.
         /// </summary>
-        private string windowOrientation9Field;
         
         /// <summary>
         /// Orientation is free text. Null and empty are both accepted with no check, and nothing
         /// here maps the text to a direction.
         /// </summary>
-        private string windowOrientation10Field;
         
-        private string windowOrientation11Field;
         
-        private string windowOrientation12Field;
         
         /// <summary>
         /// Each DoubleGlazingValuesKnownN flag goes with DoubleGlazingUValueN, DoubleGlazingGValueN
         /// and DoubleGlazingSourceN of the same N. Being a bool, the flag defaults to false, so a
         /// window that is never filled in reads as "values not known".
         /// </summary>
-        private bool doubleGlazingValuesKnown1Field;
         
-        private bool doubleGlazingValuesKnown2Field;
         
-        private bool doubleGlazingValuesKnown3Field;
         
-        private bool doubleGlazingValuesKnown4Field;
         
-        private bool doubleGlazingValuesKnown5Field;
         
-        private bool doubleGlazingValuesKnown6Field;
         
-        private bool doubleGlazingValuesKnown7Field;
         
-        private bool doubleGlazingValuesKnown8Field;
         
-        private bool doubleGlazingValuesKnown9Field;
         
-        private bool doubleGlazingValuesKnown10Field;
         
-        private bool doubleGlazingValuesKnown11Field;
         
-        private bool doubleGlazingValuesKnown12Field;
         
         /// <summary>
         /// The U-values are plain doubles with no nullable wrapper, so an unset slot holds 0.0. A
@@ -57,114 +41,66 @@ namespace Lifespan.RdSAP2009_991WS {
         /// DoubleGlazingValuesKnownN flag. Nothing stops a value being stored while that flag is
         /// false.
         /// </summary>
-        private double doubleGlazingUValue1Field;
         
-        private double doubleGlazingUValue2Field;
         
-        private double doubleGlazingUValue3Field;
         
-        private double doubleGlazingUValue4Field;
         
-        private double doubleGlazingUValue5Field;
         
-        private double doubleGlazingUValue6Field;
         
-        private double doubleGlazingUValue7Field;
         
-        private double doubleGlazingUValue8Field;
         
-        private double doubleGlazingUValue9Field;
         
-        private double doubleGlazingUValue10Field;
         
-        private double doubleGlazingUValue11Field;
         
-        private double doubleGlazingUValue12Field;
         
         /// <summary>
         /// The g-values follow the same rules as the U-values: 0.0 when unset, and no range check
         /// on set. Negative or out-of-range numbers pass straight through to the serialized record.
         /// </summary>
-        private double doubleGlazingGValue1Field;
         
-        private double doubleGlazingGValue2Field;
         
-        private double doubleGlazingGValue3Field;
         
-        private double doubleGlazingGValue4Field;
         
-        private double doubleGlazingGValue5Field;
         
-        private double doubleGlazingGValue6Field;
         
-        private double doubleGlazingGValue7Field;
         
-        private double doubleGlazingGValue8Field;
         
-        private double doubleGlazingGValue9Field;
         
-        private double doubleGlazingGValue10Field;
         
-        private double doubleGlazingGValue11Field;
         
-        private double doubleGlazingGValue12Field;
         
         /// <summary>
         /// The source is a free string. A null reference stays null, and under XmlSerializer's
         /// default handling a null string property writes no element, while the double and bool
         /// slots beside it are always written.
         /// </summary>
-        private string doubleGlazingSource1Field;
         
-        private string doubleGlazingSource2Field;
         
-        private string doubleGlazingSource3Field;
         
-        private string doubleGlazingSource4Field;
         
-        private string doubleGlazingSource5Field;
         
-        private string doubleGlazingSource6Field;
         
-        private string doubleGlazingSource7Field;
         
-        private string doubleGlazingSource8Field;
         
-        private string doubleGlazingSource9Field;
         
-        private string doubleGlazingSource10Field;
         
-        private string doubleGlazingSource11Field;
         
-        private string doubleGlazingSource12Field;
         
         /// <summary>
         /// Window type is kept as text, not an enum, so any spelling is accepted here. Agreement on
         /// valid codes rests entirely with whatever reads the record.
         /// </summary>
-        private string windowType1Field;
         
-        private string windowType2Field;
         
-        private string windowType3Field;
         
-        private string windowType4Field;
         
-        private string windowType5Field;
         
-        private string windowType6Field;
         
-        private string windowType7Field;
         
-        private string windowType8Field;
         
-        private string windowType9Field;
         
-        private string windowType10Field;
         
-        private string windowType11Field;
         
-        private string windowType12Field;
         
         /// <summary>
         /// Areas are doubles that default to 0.0. An unused window slot therefore reports an area
@@ -172,57 +108,33 @@ namespace Lifespan.RdSAP2009_991WS {
         /// by empty slots. For example, areas 1.2 and 0.8 in slots 1 and 2, with the rest unset,
         /// sum to 2.0.
         /// </summary>
-        private double windowArea1Field;
         
-        private double windowArea2Field;
         
-        private double windowArea3Field;
         
-        private double windowArea4Field;
         
-        private double windowArea5Field;
         
-        private double windowArea6Field;
         
-        private double windowArea7Field;
         
-        private double windowArea8Field;
         
-        private double windowArea9Field;
         
-        private double windowArea10Field;
         
-        private double windowArea11Field;
         
-        private double windowArea12Field;
         
         /// <summary>
         /// A rooflight flag marks the window of the same index as a rooflight. It defaults to
         /// false, so every unset slot counts as an ordinary window.
         /// </summary>
-        private bool rooflight1Field;
         
-        private bool rooflight2Field;
         
-        private bool rooflight3Field;
         
-        private bool rooflight4Field;
         
-        private bool rooflight5Field;
         
-        private bool rooflight6Field;
         
-        private bool rooflight7Field;
         
-        private bool rooflight8Field;
         
-        private bool rooflight9Field;
         
-        private bool rooflight10Field;
         
-        private bool rooflight11Field;
         
-        private bool rooflight12Field;
 
         /// <remarks/>
         public string WindowOrientation9 {
@@ -1108,7 +1020,6 @@ namespace Lifespan.RdSAP2009_991WS {
         /// The percentage is a plain int with no clamping. Values below 0 or above 100 are stored
         /// and sent as given, and an unset record reports 0.
         /// </summary>
-        private int percentDraughtStrippedField;
         
         /// <remarks/>
         public int PercentDraughtStripped {
@@ -1125,17 +1036,13 @@ namespace Lifespan.RdSAP2009_991WS {
         /// NoOfInsulatedDoors at or below NoOfDoors or either value non-negative. DoorsUValue is a
         /// single value for all doors, not one per door.
         /// </summary>
-        private int noOfDoorsField;
         
-        private int noOfInsulatedDoorsField;
         
-        private double doorsUValueField;
         
         /// <summary>
         /// The evidence text is free-form. A null value writes no element, unlike the numeric door
         /// fields, which always carry a value (0 when unset).
         /// </summary>
-        private string doorsInsulationEvidenceField;
         
         /// <remarks/>
         public int NoOfDoors {
@@ -1183,52 +1090,37 @@ namespace Lifespan.RdSAP2009_991WS {
         /// Extension4). A change to one block's shape normally needs the same change in all five to
         /// keep them aligned.
         /// </summary>
-        private string groundFloorTypeField;
         
-        private string groundFloorConstructionField;
         
-        private string groundFloorInsulationField;
         
         /// <summary>
         /// When GroundFloorUValueKnown is false, GroundFloorUValue still holds a number (0.0 if
         /// never set) and is still a public read/write property. Readers should check the flag
         /// before trusting the value.
         /// </summary>
-        private bool groundFloorUValueKnownField;
         
-        private double groundFloorUValueField;
         
-        private string groundFloorUValueEvidenceField;
         
         /// <summary>
         /// Insulation thickness is stored as a string, not a number. Text such as a size band or a
         /// unit suffix is kept as entered, and no arithmetic can be done on it without parsing.
         /// </summary>
-        private string groundFloorInsulationThicknessField;
         
-        private string groundFloorInsulationEvidenceField;
         
         /// <summary>
         /// The exposed floor level is an int defaulting to 0. A record that never sets it is
         /// indistinguishable from one that sets level 0.
         /// </summary>
-        private int exposedFloorLevelField;
         
-        private string exposedFloorTypeField;
         
-        private string exposedFloorInsulationField;
         
-        private string exposedFloorInsulationEvidenceField;
         
         /// <summary>
         /// This flag pairs with ExposedFloorUValue just as the ground-floor flag pairs with
         /// GroundFloorUValue. The double is still emitted when the flag is false.
         /// </summary>
-        private bool exposedFloorUValueKnownField;
         
-        private double exposedFloorUValueField;
         
-        private string exposedFloorUValueEvidenceField;
         
         /// <remarks/>
         public string GroundFloorType {
@@ -1384,35 +1276,20 @@ namespace Lifespan.RdSAP2009_991WS {
         /// This is the first extension's floor data, with the same members and the same default
         /// rules as the main block, distinguished only by the Extension suffix.
         /// </summary>
-        private string groundFloorTypeExtensionField;
         
-        private string groundFloorConstructionExtensionField;
         
-        private string groundFloorInsulationExtensionField;
         
-        private bool groundFloorUValueKnownExtensionField;
         
-        private double groundFloorUValueExtensionField;
         
-        private string groundFloorUValueEvidenceExtensionField;
         
-        private string groundFloorInsulationThicknessExtensionField;
         
-        private string groundFloorInsulationEvidenceExtensionField;
         
-        private int exposedFloorLevelExtensionField;
         
-        private string exposedFloorTypeExtensionField;
         
-        private string exposedFloorInsulationExtensionField;
         
-        private string exposedFloorInsulationEvidenceExtensionField;
         
-        private bool exposedFloorUValueKnownExtensionField;
         
-        private double exposedFloorUValueExtensionField;
         
-        private string exposedFloorUValueEvidenceExtensionField;
         
         /// <remarks/>
         public string GroundFloorTypeExtension {
@@ -1568,35 +1445,20 @@ namespace Lifespan.RdSAP2009_991WS {
         /// This is the second extension's floor data, with the same member list and order as the
         /// first extension's block.
         /// </summary>
-        private string groundFloorTypeExtension2Field;
         
-        private string groundFloorConstructionExtension2Field;
         
-        private string groundFloorInsulationExtension2Field;
         
-        private bool groundFloorUValueKnownExtension2Field;
         
-        private double groundFloorUValueExtension2Field;
         
-        private string groundFloorUValueEvidenceExtension2Field;
         
-        private string groundFloorInsulationThicknessExtension2Field;
         
-        private string groundFloorInsulationEvidenceExtension2Field;
         
-        private int exposedFloorLevelExtension2Field;
         
-        private string exposedFloorTypeExtension2Field;
         
-        private string exposedFloorInsulationExtension2Field;
         
-        private string exposedFloorInsulationEvidenceExtension2Field;
         
-        private bool exposedFloorUValueKnownExtension2Field;
         
-        private double exposedFloorUValueExtension2Field;
         
-        private string exposedFloorUValueEvidenceExtension2Field;
         
         /// <remarks/>
         public string GroundFloorTypeExtension2 {
@@ -1752,35 +1614,20 @@ namespace Lifespan.RdSAP2009_991WS {
         /// This is the third extension's floor data, with the same member list and order as the
         /// blocks before it.
         /// </summary>
-        private string groundFloorTypeExtension3Field;
         
-        private string groundFloorConstructionExtension3Field;
         
-        private string groundFloorInsulationExtension3Field;
         
-        private bool groundFloorUValueKnownExtension3Field;
         
-        private double groundFloorUValueExtension3Field;
         
-        private string groundFloorUValueEvidenceExtension3Field;
         
-        private string groundFloorInsulationThicknessExtension3Field;
         
-        private string groundFloorInsulationEvidenceExtension3Field;
         
-        private int exposedFloorLevelExtension3Field;
         
-        private string exposedFloorTypeExtension3Field;
         
-        private string exposedFloorInsulationExtension3Field;
         
-        private string exposedFloorInsulationEvidenceExtension3Field;
         
-        private bool exposedFloorUValueKnownExtension3Field;
         
-        private double exposedFloorUValueExtension3Field;
         
-        private string exposedFloorUValueEvidenceExtension3Field;
         
         /// <remarks/>
         public string GroundFloorTypeExtension3 {
@@ -1939,43 +1786,28 @@ namespace Lifespan.RdSAP2009_991WS {
         /// element order in this block's output follows that arrangement. Reordering these members
         /// changes the serialized element order.
         /// </summary>
-        private string groundFloorTypeExtension4Field;
         
-        private string groundFloorConstructionExtension4Field;
         
-        private string groundFloorInsulationExtension4Field;
         
-        private bool groundFloorUValueKnownExtension4Field;
         
-        private double groundFloorUValueExtension4Field;
         
-        private string groundFloorUValueEvidenceExtension4Field;
         
         /// <summary>
         /// Keep this field and its property in their current relative position if the serialized
         /// order for this block must stay as it is.
         /// </summary>
-        private string groundFloorInsulationEvidenceExtension4Field;
         
-        private string groundFloorInsulationThicknessExtension4Field;
         
         /// <summary>
         /// The fourth extension's exposed floor level defaults to 0, like every other floor level
         /// in this class.
         /// </summary>
-        private int exposedFloorLevelExtension4Field;
         
-        private string exposedFloorTypeExtension4Field;
         
-        private string exposedFloorInsulationExtension4Field;
         
-        private string exposedFloorInsulationEvidenceExtension4Field;
         
-        private bool exposedFloorUValueKnownExtension4Field;
         
-        private double exposedFloorUValueExtension4Field;
         
-        private string exposedFloorUValueEvidenceExtension4Field;
         
         /// <remarks/>
         public string GroundFloorTypeExtension4 {
@@ -2132,31 +1964,22 @@ namespace Lifespan.RdSAP2009_991WS {
         /// RoofInsulationExtraMain are bools that default to false, and RoofUValueMain defaults to
         /// 0.0, so an untouched roof reads as "no access, U-value not known, no extra insulation".
         /// </summary>
-        private string roofConstructionMainField;
         
-        private bool roofAccessMainField;
         
-        private string roofInsulationTypeMainField;
         
         /// <summary>
         /// RoofUValueMain is meaningful only when this flag is true. Otherwise it still holds and
         /// sends a number (0.0 if never set).
         /// </summary>
-        private bool roofUValueKnownMainField;
         
-        private double roofUValueMainField;
         
-        private string roofUValueEvidenceMainField;
         
         /// <summary>
         /// Roof insulation thickness is text, as with the floor thickness members, so values are
         /// neither parsed nor range-checked here.
         /// </summary>
-        private string roofInsulationThicknessMainField;
         
-        private bool roofInsulationExtraMainField;
         
-        private string roofInsulationEvidenceMainField;
         
         /// <remarks/>
         public string RoofConstructionMain {
@@ -2252,23 +2075,14 @@ namespace Lifespan.RdSAP2009_991WS {
         /// This is the first extension's roof data, with the same nine members and defaults as the
         /// main roof block.
         /// </summary>
-        private string roofConstructionExtensionField;
         
-        private bool roofAccessExtensionField;
         
-        private string roofInsulationTypeExtensionField;
         
-        private bool roofUValueKnownExtensionField;
         
-        private double roofUValueExtensionField;
         
-        private string roofUValueEvidenceExtensionField;
         
-        private string roofInsulationThicknessExtensionField;
         
-        private bool roofInsulationExtraExtensionField;
         
-        private string roofInsulationEvidenceExtensionField;
         
         /// <remarks/>
         public string RoofConstructionExtension {
@@ -2364,11 +2178,8 @@ namespace Lifespan.RdSAP2009_991WS {
         /// The second extension's roof is described here only by construction, access and
         /// insulation type. No U-value, thickness or evidence members exist for it in this class.
         /// </summary>
-        private string roofConstructionExtension2Field;
         
-        private bool roofAccessExtension2Field;
         
-        private string roofInsulationTypeExtension2Field;
         
         /// <remarks/>
         public string RoofConstructionExtension2 {

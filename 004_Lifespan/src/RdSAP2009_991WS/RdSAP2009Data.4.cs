@@ -8,379 +8,192 @@ namespace Lifespan.RdSAP2009_991WS
     public partial class RdSAP2009Data
     {
 
-        private double fourthFloorHeightField;
 
-        private double fourthFloorPerimeterField;
 
-        private double fifthFloorAreaField;
 
-        private double fifthFloorHeightField;
 
-        private double fifthFloorPerimeterField;
 
-        private double sixthFloorAreaField;
 
-        private double sixthFloorHeightField;
 
-        private double sixthFloorPerimeterField;
 
-        private double seventhFloorAreaField;
 
-        private double seventhFloorHeightField;
 
-        private double seventhFloorPerimeterField;
 
-        private double groundFloorAreaExtensionField;
 
-        private double groundFloorHeightExtensionField;
 
-        private double groundFloorPerimeterExtensionField;
 
-        private double firstFloorAreaExtensionField;
 
-        private double firstFloorHeightExtensionField;
 
-        private double firstFloorPerimeterExtensionField;
 
-        private double secondFloorAreaExtensionField;
 
-        private double secondFloorHeightExtensionField;
 
-        private double secondFloorPerimeterExtensionField;
 
-        private double thirdFloorAreaExtensionField;
 
-        private double thirdFloorHeightExtensionField;
 
-        private double thirdFloorPerimeterExtensionField;
 
-        private double fourthFloorAreaExtensionField;
 
-        private double fourthFloorHeightExtensionField;
 
-        private double fourthFloorPerimeterExtensionField;
 
-        private double fifthFloorAreaExtensionField;
 
-        private double fifthFloorHeightExtensionField;
 
-        private double fifthFloorPerimeterExtensionField;
 
-        private double sixthFloorAreaExtensionField;
 
-        private double sixthFloorHeightExtensionField;
 
-        private double sixthFloorPerimeterExtensionField;
 
-        private double seventhFloorAreaExtensionField;
 
-        private double seventhFloorHeightExtensionField;
 
-        private double seventhFloorPerimeterExtensionField;
 
-        private double groundFloorAreaExtension2Field;
 
-        private double groundFloorHeightExtension2Field;
 
-        private double groundFloorPerimeterExtension2Field;
 
-        private double firstFloorAreaExtension2Field;
 
-        private double firstFloorHeightExtension2Field;
 
-        private double firstFloorPerimeterExtension2Field;
 
-        private double secondFloorAreaExtension2Field;
 
-        private double secondFloorHeightExtension2Field;
 
-        private double secondFloorPerimeterExtension2Field;
 
-        private double thirdFloorAreaExtension2Field;
 
-        private double thirdFloorHeightExtension2Field;
 
-        private double thirdFloorPerimeterExtension2Field;
 
-        private double fourthFloorAreaExtension2Field;
 
-        private double fourthFloorHeightExtension2Field;
 
-        private double fourthFloorPerimeterExtension2Field;
 
-        private double fifthFloorAreaExtension2Field;
 
-        private double fifthFloorHeightExtension2Field;
 
-        private double fifthFloorPerimeterExtension2Field;
 
-        private double sixthFloorAreaExtension2Field;
 
-        private double sixthFloorHeightExtension2Field;
 
-        private double sixthFloorPerimeterExtension2Field;
 
-        private double seventhFloorAreaExtension2Field;
 
-        private double seventhFloorHeightExtension2Field;
 
-        private double seventhFloorPerimeterExtension2Field;
 
-        private double groundFloorAreaExtension3Field;
 
-        private double groundFloorHeightExtension3Field;
 
-        private double groundFloorPerimeterExtension3Field;
 
-        private double firstFloorAreaExtension3Field;
 
-        private double firstFloorHeightExtension3Field;
 
-        private double firstFloorPerimeterExtension3Field;
 
-        private double secondFloorAreaExtension3Field;
 
-        private double secondFloorHeightExtension3Field;
 
-        private double secondFloorPerimeterExtension3Field;
 
-        private double thirdFloorAreaExtension3Field;
 
-        private double thirdFloorHeightExtension3Field;
 
-        private double thirdFloorPerimeterExtension3Field;
 
-        private double fourthFloorAreaExtension3Field;
 
-        private double fourthFloorHeightExtension3Field;
 
-        private double fourthFloorPerimeterExtension3Field;
 
-        private double fifthFloorAreaExtension3Field;
 
-        private double fifthFloorHeightExtension3Field;
 
-        private double fifthFloorPerimeterExtension3Field;
 
-        private double sixthFloorAreaExtension3Field;
 
-        private double sixthFloorHeightExtension3Field;
 
-        private double sixthFloorPerimeterExtension3Field;
 
-        private double seventhFloorAreaExtension3Field;
 
-        private double seventhFloorHeightExtension3Field;
 
-        private double seventhFloorPerimeterExtension3Field;
 
-        private double groundFloorAreaExtension4Field;
 
-        private double groundFloorHeightExtension4Field;
 
-        private double groundFloorPerimeterExtension4Field;
 
-        private double firstFloorAreaExtension4Field;
 
-        private double firstFloorHeightExtension4Field;
 
-        private double firstFloorPerimeterExtension4Field;
 
-        private double secondFloorAreaExtension4Field;
 
-        private double secondFloorHeightExtension4Field;
 
-        private double secondFloorPerimeterExtension4Field;
 
-        private double thirdFloorAreaExtension4Field;
 
-        private double thirdFloorHeightExtension4Field;
 
-        private double thirdFloorPerimeterExtension4Field;
 
-        private double fourthFloorAreaExtension4Field;
 
-        private double fourthFloorHeightExtension4Field;
 
-        private double fourthFloorPerimeterExtension4Field;
 
-        private double fifthFloorAreaExtension4Field;
 
-        private double fifthFloorHeightExtension4Field;
 
-        private double fifthFloorPerimeterExtension4Field;
 
-        private double sixthFloorAreaExtension4Field;
 
-        private double sixthFloorHeightExtension4Field;
 
-        private double sixthFloorPerimeterExtension4Field;
 
-        private double seventhFloorAreaExtension4Field;
 
-        private double seventhFloorHeightExtension4Field;
 
-        private double seventhFloorPerimeterExtension4Field;
 
-        private double conservatoryAreaField;
 
-        private string conservatoryHeightField;
 
-        private double conservatoryPerimeterField;
 
-        private bool conservatoryDoubleGlazedField;
 
-        private string blockCorridorTypeField;
 
-        private double blockWallLengthField;
 
-        private int blockFloorLevelField;
 
-        private int blockNoOfStoreysField;
 
-        private string blockFloorTypeField;
 
-        private string primaryHeatingType1Field;
 
-        private string primaryHeatingType2Field;
 
-        private string boilerSelectField;
 
-        private string boilerManufacturerField;
 
-        private string boilerModelField;
 
-        private string boilerVersionField;
 
-        private string primaryHeatingType3Field;
 
-        private string primaryHeatingType4Field;
 
-        private string primaryHeatingControlTypeField;
 
-        private string primaryHeatingEmitterTypeField;
 
-        private string meterTypeField;
 
-        private string flueTypeField;
 
-        private bool fanAssistedPresentField;
 
-        private bool mainsGasAvailableField;
 
-        private bool fGHRSPresent1Field;
 
-        private long fGHRSCode1Field;
 
-        private string fGHRSManufacturer1Field;
 
-        private string fGHRSModel1Field;
 
-        private string fGHRSVersion1Field;
 
-        private bool fGHRSCloseCoupledStore1Field;
 
-        private bool fGHRSPVPresent1Field;
 
-        private double fGHRSPVPower1Field;
 
-        private string fGHRSPVAngle1Field;
 
-        private string fGHRSPVOrientation1Field;
 
-        private string fGHRSPVShading1Field;
 
-        private string primaryHeatingType1_2Field;
 
-        private string primaryHeatingType2_2Field;
 
-        private string boilerSelect_2Field;
 
-        private string boilerManufacturer_2Field;
 
-        private string boilerModel_2Field;
 
-        private string boilerVersion_2Field;
 
-        private string primaryHeatingType3_2Field;
 
-        private string primaryHeatingType4_2Field;
 
-        private string primaryHeatingControlType_2Field;
 
-        private string primaryHeatingEmitterType_2Field;
 
-        private string flueType_2Field;
 
-        private bool fanAssistedPresent_2Field;
 
-        private bool boilerDHWOnly_2Field;
 
-        private double boilerFraction_2Field;
 
-        private bool heatingSeparateField;
 
-        private bool fGHRSPresent2Field;
 
-        private long fGHRSCode2Field;
 
-        private string fGHRSManufacturer2Field;
 
-        private string fGHRSModel2Field;
 
-        private string fGHRSVersion2Field;
 
-        private bool fGHRSCloseCoupledStore2Field;
 
-        private bool fGHRSPVPresent2Field;
 
-        private double fGHRSPVPower2Field;
 
-        private string fGHRSPVAngle2Field;
 
-        private string fGHRSPVOrientation2Field;
 
-        private string fGHRSPVShading2Field;
 
-        private string cHPFuelField;
 
-        private double cHPfractionField;
 
-        private double cHPElectricalEfficiencyField;
 
-        private double cHPHeatEfficiencyField;
 
-        private string mainsDistributionTypeField;
 
-        private string secondaryHeatingType1Field;
 
-        private string secondaryHeatingType2Field;
 
-        private string waterHeatingTypeField;
 
-        private bool electricImmersionSeparateCylinderField;
 
-        private bool electricImmersionOffPeakField;
 
-        private string cylinderSizeField;
 
-        private int otherCylinderSizeField;
 
-        private string cylinderInsulationTypeField;
 
-        private string cylinderInsulationThicknessField;
 
-        private bool cylinderStatPresentField;
 
-        private string dHWOnlySourceField;
 
-        private string dHWOnlyFuelField;
 
-        private double dHWOnlyHeatEfficiencyField;
 
-        private double dHWOnlyFractionField;
 
-        private double dHWOnlyElectricalEfficiencyField;
 
         /// <summary>
         /// A double field cannot hold "no value", so any dimension left unset is sent as 0 and

@@ -9,544 +9,338 @@ namespace Lifespan.RdSAP2009_991WS {
         /// int and double, and false for bool. String and object fields start as null. So a code of
         /// 0 cannot be told apart from a code that was never set.
         /// </summary>
-        private long dHWOnlyHeatingCodeField;
         
-        private long dHWOnlyFuelCodeField;
         
-        private string dHWOnlyChargingField;
         
-        private string dHWOnlyMainsDistributionTypeField;
         
         /// <summary>
         /// WWHRSRooms, WWHRSRooms2 and WWHRSRooms3 are three independent counters. Nothing here
         /// ties them to each other or to the numbered WWHRS groups below.
         /// </summary>
-        private int wWHRSRoomsField;
         
-        private int wWHRSRooms2Field;
         
-        private int wWHRSRooms3Field;
         
         /// <summary>
         /// The numbered WWHRS members form two parallel groups, suffix 1 and suffix 2.
         /// WWHRSPresent1 or WWHRSPresent2 does not clear or guard the other members of its group,
         /// so stale values survive when the flag is set to false.
         /// </summary>
-        private bool wWHRSPresent1Field;
         
-        private long wWHRSCode1Field;
         
-        private string wWHRSManufacturer1Field;
         
-        private string wWHRSModel1Field;
         
-        private string wWHRSVersion1Field;
         
-        private int wWHRSShowersBath1Field;
         
-        private int wWHRSShowersNoBath1Field;
         
-        private bool wWHRSPresent2Field;
         
-        private long wWHRSCode2Field;
         
-        private string wWHRSManufacturer2Field;
         
-        private string wWHRSModel2Field;
         
-        private string wWHRSVersion2Field;
         
-        private int wWHRSShowersBath2Field;
         
-        private int wWHRSShowersNoBath2Field;
         
         /// <summary>
         /// SolarHeatingPresent and SolarHeatingKnown are separate flags. Every combination,
         /// including "present but not known", can be stored.
         /// </summary>
-        private bool solarHeatingPresentField;
         
-        private bool solarHeatingKnownField;
         
-        private string solarHeatingEvidence1Field;
         
-        private string solarHeatingEvidence2Field;
         
-        private string solarHeatingCollectorSourceField;
         
-        private string solarHeatingCollectorTypeField;
         
         /// <summary>
         /// Collector angle and orientation are held as strings, not numbers. No parsing or range
         /// check happens on assignment.
         /// </summary>
-        private string solarHeatingCollectorAngleField;
         
-        private string solarHeatingCollectorOrientationField;
         
-        private string solarHeatingShadingField;
         
-        private double solarHeatingAreaField;
         
-        private double solarHeatingZLCEfficiencyField;
         
-        private double solarHeatingAreaCollectorHeatLossField;
         
-        private bool solarHeatingStorageKnownField;
         
-        private bool solarHeatingStorageCombinedField;
         
-        private double solarHeatingStorageVolumeField;
         
-        private string solarHeatingPumpTypeField;
 
         /// <summary>
         /// The PV members repeat the power, orientation, angle and shading set three times:
         /// unsuffixed, then 2, then 3. Adding a fourth set means adding four fields and four
         /// properties by the same pattern.
         /// </summary>
-        private bool pVPresentField;
         
-        private bool pVKnownField;
 
-        private string pVEvidenceField;
         
         /// <summary>
         /// PVPercentage is an int, so a fractional percentage assigned by a caller must already be
         /// rounded or truncated before it reaches here. No 0 to 100 bound is enforced.
         /// </summary>
-        private int pVPercentageField;
 
-        private double pVPowerField;
 
-        private string pVOrientationField;
 
         
-        private string pVAngleField;
         
-        private string pVShadingField;
 
-        private double pVPower2Field;
         
-        private string pVOrientation2Field;
         
-        private string pVAngle2Field;
 
-        private string pVShading2Field;
 
-        private double pVPower3Field;
         
-        private string pVOrientation3Field;
 
-        private string pVAngle3Field;
         
-        private string pVShading3Field;
         
         /// <summary>
         /// The wind turbine values are not checked against WTPresent. A turbine count, diameter or
         /// height can be stored while WTPresent is false.
         /// </summary>
-        private bool wTPresentField;
         
-        private bool wTKnownField;
         
-        private string wTEvidenceField;
         
-        private int wTNoOfTurbinesField;
         
-        private double wTRotorDiameterField;
         
-        private double wTTurbineHeightField;
         
-        private bool cWAccessIssuesField;
         
-        private bool cWNarrowCavityField;
         
-        private bool cWHighExposureField;
         
         /// <summary>
         /// The heating and fuel codes are stored as long. The meaning of each value is defined
         /// outside this class. A value of 0 is also the default.
         /// </summary>
-        private long heatingCodePrimaryField;
         
-        private long fuelCodePrimaryField;
         
-        private long heatingCodeControlsField;
         
-        private long heatingCodeSecondaryField;
         
-        private long fuelCodeSecondaryField;
         
-        private long heatingCodeWaterField;
         
-        private long fuelCodeWaterField;
         
         /// <summary>
         /// WaterHeatingFuel is a string, while FuelCodeWater is a long. The two are stored
         /// independently and are not kept in step by this class.
         /// </summary>
-        private string waterHeatingFuelField;
         
         /// <summary>
         /// Members ending in _2 mirror the unsuffixed primary members for a second entry. Setting
         /// one never changes its counterpart.
         /// </summary>
-        private long heatingCodePrimary_2Field;
         
-        private long fuelCodePrimary_2Field;
         
-        private long heatingCodeControls_2Field;
 
-        private string boilerDatabaseVersionField;
         
         /// <summary>
         /// BoilerDatabaseDate is typed object, not a date type. Any value can be stored, and
         /// readers must check the runtime type before using it. When written with XmlSerializer, an
         /// object member is emitted according to its runtime type.
         /// </summary>
-        private object boilerDatabaseDateField;
         
         /// <summary>
         /// BoilerCode, BoilerEfficiency and the related boiler members are stored separately.
         /// Changing the boiler code does not refresh the efficiency or any other boiler figure.
         /// </summary>
-        private long boilerCodeField;
         
-        private double boilerEfficiencyField;
         
-        private int primaryHeatingGroupField;
         
-        private bool autoFanAssistedField;
         
-        private int noOfWarmAirField;
         
-        private bool condensingBoilerField;
 
-        private long boilerCode_2Field;
         
-        private double boilerEfficiency_2Field;
         
-        private int primaryHeatingGroup_2Field;
         
-        private bool autoFanAssisted_2Field;
         
-        private int noOfWarmAir_2Field;
         
-        private bool condensingBoiler_2Field;
 
         /// <summary>
         /// Members that begin with an underscore are ordinary public properties like the rest. The
         /// underscore carries no access or visibility meaning in C#.
         /// </summary>
-        private string _StoreTypeField;
         
-        private double _StoreVolumeField;
         
-        private string _StoreInsulationTypeField;
         
-        private double _StoreInsulationThicknessField;
         
         /// <summary>
         /// _LastYearOfManufacture is a string, so a year can be stored without being parsed.
         /// Non-numeric text is also accepted.
         /// </summary>
-        private string _LastYearOfManufactureField;
         
-        private string _MainTypeField;
         
         /// <summary>
         /// _AutoCombi, _StorageCombi and _Combi are independent flags. The class does not stop more
         /// than one of them from being true at the same time.
         /// </summary>
-        private bool _AutoCombiField;
         
-        private bool _StorageCombiField;
         
-        private bool _CombiField;
         
-        private string _FlueTypeField;
         
-        private bool _FanAssistedField;
         
-        private string _ServiceProvisionField;
         
-        private string _HWVesselField;
         
-        private string _StoreType_2Field;
         
-        private double _StoreVolume_2Field;
         
-        private string _StoreInsulationType_2Field;
         
-        private double _StoreInsulationThickness_2Field;
         
-        private string _LastYearOfManufacture_2Field;
         
-        private string _MainType_2Field;
         
-        private bool _AutoCombi_2Field;
         
-        private bool _StorageCombi_2Field;
         
-        private bool _Combi_2Field;
         
-        private string _FlueType_2Field;
         
-        private bool _FanAssisted_2Field;
         
-        private string _ServiceProvision_2Field;
         
-        private string _HWVessel_2Field;
 
-        private string eDVersionField;
         
         /// <summary>
         /// EDDate has the same object typing as BoilerDatabaseDate, and the same runtime-type
         /// caveat applies.
         /// </summary>
-        private object eDDateField;
         
-        private double _BoilerECaseField;
         
-        private double _BoilerEWaterField;
         
-        private double _BoilerECase_2Field;
         
-        private double _BoilerEWater_2Field;
         
-        private bool applySecondaryGlazingField;
         
         /// <summary>
         /// The glazing percentages are doubles with no bound. Whether they are fractions or
         /// whole-number percentages is decided by the code that fills them in.
         /// </summary>
-        private double _DGPercentageField;
         
-        private double _SGPercentageField;
         
         /// <summary>
         /// The DG and SG areas are stored both as totals and per part: main plus four extensions.
         /// Nothing recomputes the totals from the parts. For example, setting _DGAreaMain to 10 and
         /// _DGAreaExtension to 5 leaves _DGArea unchanged rather than making it 15.
         /// </summary>
-        private double _DGAreaField;
         
-        private double _SGAreaField;
         
-        private double _DGAreaMainField;
         
-        private double _SGAreaMainField;
         
-        private double _DGAreaExtensionField;
         
-        private double _SGAreaExtensionField;
         
-        private double _DGAreaExtension2Field;
         
-        private double _SGAreaExtension2Field;
         
-        private double _DGAreaExtension3Field;
         
-        private double _SGAreaExtension3Field;
         
-        private double _DGAreaExtension4Field;
         
-        private double _SGAreaExtension4Field;
         
-        private double _AverageWindowUValueField;
         
-        private string primaryHeatingType2RDSAPField;
         
-        private string waterHeatingTypeRDSAPField;
         
         /// <summary>
         /// _PVPower is a separate field from PVPower. Writing one never updates the other.
         /// </summary>
-        private double _PVPowerField;
         
         /// <summary>
         /// _TripleGlazed, _DoubleGlazed and _SecondaryGlazed are independent flags, so any
         /// combination can be stored.
         /// </summary>
-        private bool _TripleGlazedField;
         
-        private bool _DoubleGlazedField;
         
-        private bool _SecondaryGlazedField;
         
         /// <summary>
         /// The roof area and roof wall area members cover the main part plus four extensions. They
         /// are not declared in extension order: extensions 3 and 4 come after _TimerPresent.
         /// </summary>
-        private double _RoofAreaField;
         
-        private double _RoofAreaExtensionField;
         
-        private double _RoofAreaExtension2Field;
         
-        private double _RoofWallAreaField;
         
-        private double _RoofWallAreaExtensionField;
         
-        private double _RoofWallAreaExtension2Field;
         
         /// <summary>
         /// _TimerPresent sits between the roof members only by declaration order. It is not related
         /// to them in the code.
         /// </summary>
-        private bool _TimerPresentField;
         
-        private double _RoofAreaExtension3Field;
         
-        private double _RoofAreaExtension4Field;
         
-        private double _RoofWallAreaExtension3Field;
         
-        private double _RoofWallAreaExtension4Field;
 
-        private double _ConservatoryPercentageField;
         
-        private double _DoorPercentageField;
         
-        private double _DGPercentage_DField;
         
-        private double _DGPercentage_OField;
         
         /// <summary>
         /// The floor type strings cover extensions 1 to 4 only. There is no main-part member in
         /// this group.
         /// </summary>
-        private string _FloorTypeExtensionField;
         
-        private string _FloorTypeExtension2Field;
         
-        private string _FloorTypeExtension3Field;
         
-        private string _FloorTypeExtension4Field;
         
-        private string _HeatSourceField;
         
-        private bool _FGHRSIllustrative1Field;
         
-        private bool _FGHRSIllustrative2Field;
         
-        private bool _WWHRSIllustrative1Field;
         
-        private bool _WWHRSIllustrative2Field;
         
         /// <summary>
         /// _GroundFloorInsulationThicknessAssumed and its extension variants are strings, not
         /// numbers. No unit or format is enforced.
         /// </summary>
-        private string _GroundFloorInsulationThicknessAssumedField;
         
-        private string _GroundFloorInsulationThicknessAssumedExtensionField;
         
-        private string _GroundFloorInsulationThicknessAssumedExtension2Field;
         
-        private string _GroundFloorInsulationThicknessAssumedExtension3Field;
         
-        private string _GroundFloorInsulationThicknessAssumedExtension4Field;
         
         /// <summary>
         /// pSelectedIndex is an int with no bound check. A negative value or a value past the end
         /// of whatever list it indexes is stored as given. The p-prefixed members that follow are
         /// stored independently of it, so changing the index does not reload them.
         /// </summary>
-        private int pSelectedIndexField;
 
-        private string pWindowLocationField;
         
-        private string pWindowOrientationField;
         
         /// <summary>
         /// pDoubleGlazingValuesKnown does not guard pDoubleGlazingUValue or pDoubleGlazingGValue.
         /// Both keep their last value, or 0 by default, whatever the flag says.
         /// </summary>
-        private bool pDoubleGlazingValuesKnownField;
         
-        private double pDoubleGlazingUValueField;
         
-        private double pDoubleGlazingGValueField;
         
-        private string pDoubleGlazingSourceField;
         
-        private string pWindowTypeField;
         
         /// <summary>
         /// pWindowArea accepts any double, including 0 or a negative value.
         /// </summary>
-        private double pWindowAreaField;
         
-        private bool pRooflightField;
 
-        private string pPrimaryHeatingType1Field;
         
-        private string pPrimaryHeatingType2Field;
         
         /// <summary>
         /// pBoilerSelect, pBoilerManufacturer, pBoilerModel and pBoilerVersion are free strings.
         /// They are not checked against pBoilerCode.
         /// </summary>
-        private string pBoilerSelectField;
         
-        private string pBoilerManufacturerField;
 
-        private string pBoilerModelField;
         
-        private string pBoilerVersionField;
         
-        private string pPrimaryHeatingType3Field;
         
-        private string pPrimaryHeatingType4Field;
         
         /// <summary>
         /// The p-prefixed boiler and heating codes shadow the unsuffixed and _2 members of the same
         /// names. Copying between them is left to callers.
         /// </summary>
-        private long pBoilerCodeField;
         
-        private double pBoilerEfficiencyField;
         
-        private long pHeatingCodePrimaryField;
         
-        private long pFuelCodePrimaryField;
         
-        private long pHeatingCodeControlsField;
         
-        private string pPrimaryHeatingControlTypeField;
 
-        private string pFlueTypeField;
         
-        private bool pFanAssistedPresentField;
         
-        private string pPrimaryHeatingEmitterTypeField;
         
         /// <summary>
         /// p_MainType, p_StoreType and the members after them mirror _MainType, _StoreType and the
         /// related store members. Assigning one set does not change the other.
         /// </summary>
-        private string p_MainTypeField;
         
-        private string p_StoreTypeField;
         
-        private double p_StoreVolumeField;
         
-        private string p_StoreInsulationTypeField;
         
-        private double p_StoreInsulationThicknessField;
         
-        private string p_LastYearOfManufactureField;
         
-        private bool pCondensingBoilerField;
         
-        private bool pAutoFanAssistedField;
         
         /// <summary>
         /// p_BoilerECase mirrors _BoilerECase. There is no p-prefixed counterpart to _BoilerEWater.
         /// </summary>
-        private double p_BoilerECaseField;
 
         public long DHWOnlyHeatingCode {
             get {

@@ -1,4 +1,4 @@
-namespace Evrarel.RdSAP2009_991WS
+namespace Lifespan.RdSAP2009_991WS
 {
     public partial class RdSAP2009Data
     {
