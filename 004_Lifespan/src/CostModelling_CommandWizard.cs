@@ -7,8 +7,6 @@ using Lifespan.Common;
 using Lifespan.Core;
 using Lifespan.Custom_Controls;
 using Lifespan.Business_Objects;
-using Lifespan.Business_Objects.Enhanced_Report_Console;
-using Lifespan.CostModel_Commands;
 
 namespace Lifespan
 {

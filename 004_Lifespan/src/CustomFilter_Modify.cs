@@ -4,7 +4,6 @@ using System.Windows.Forms;
 using Lifespan.Core;
 using Lifespan.Business_Objects;
 using Lifespan.Custom_Controls;
-using Lifespan.Service_Layer;
 using Lifespan.Properties;
 using System.Linq;
 

@@ -3,11 +3,8 @@ using System.Windows.Forms;
 using System.Drawing;
 using System.ComponentModel;
 using Lifespan.Core;
-using Lifespan.Core.Controls;
 using Lifespan.Core.Resources;
 using Lifespan.Business_Objects;
-using Lifespan.Reports;
-using Lifespan.Reports.CustomReports;
 using Aspose.Words;
 
 namespace Lifespan

@@ -3,7 +3,6 @@ using System.Collections.Generic;
 using System.Text;
 using System.Windows.Forms;
 using Lifespan.Common;
-using Lifespan.Common.IO;
 using Lifespan.Core;
 
 

@@ -4,7 +4,6 @@ using System.Windows.Forms;
 using static Lifespan.Core.Utilities;
 using Lifespan.Business_Objects;
 using static Lifespan.Business_Objects.DataDictionary;
-using FormToolsDataTracking;
 using Lifespan.Common;
 
 namespace Lifespan

@@ -2,7 +2,6 @@ using System;
 using System.Collections.Generic;
 using System.ComponentModel;
 using System.Windows.Forms;
-using Lifespan.User_Controls.QuickSearchControls;
 using Lifespan.Common;
 
 namespace Lifespan{

@@ -4,10 +4,7 @@ using Lifespan.Business_Objects;
 using Lifespan.Common;
 using Lifespan.Core;
 using Lifespan.Data_Access_Objects;
-using Lifespan.JobManagement;
-using Lifespan.Objects;
 using Lifespan.Transfer_Objects;
-using Lifespan.Control_Panels;
 
 namespace Lifespan
 {

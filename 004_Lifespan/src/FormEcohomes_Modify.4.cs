@@ -3,12 +3,10 @@ using System.ComponentModel;
 using System.Windows.Forms;
 
 using Lifespan.Core;
-using Lifespan.Core.AsyncOperation;
 using Lifespan.Data_Access_Objects;
 using Lifespan.Transfer_Objects;
 using Lifespan.Business_Objects;
 using Lifespan.Common;
-using Lifespan.Exceptions;
 
 namespace Lifespan
 {

@@ -1,14 +1,9 @@
 using System;
 using System.IO;
 using System.Windows.Forms;
-using CommonModule;
 using System.Data.SqlServerCe;
 using Lifespan.Core;
 using Lifespan.Transfer_Objects;
-using Lifespan.Profile_Objects;
-using Lifespan.Controllers;
-using Lifespan.Views;
-using Lifespan.Reporting;
 using Lifespan.Common;
 using Lifespan.Properties;
 using Lifespan.Business_Objects;

@@ -1,4 +1,3 @@
-using RdSAP.Calculations;
 using System;
 using System.Collections;
 using System.ComponentModel;

@@ -1,8 +1,6 @@
 using System;
 using System.Windows.Forms;
 using System.Data.SqlClient;
-using Lifespan.ODBC_Interface;
-using Lifespan.SQL_SERVER_Interface;   
 using Lifespan.Business_Objects.RdSAP2005BusObj;
 
 namespace Lifespan

@@ -4,18 +4,9 @@ using System.Drawing;
 //Do not remove this using directive, we pull in a bunch of RdSAP983Lib methods so we can realistically 
 //remove the using directive for this namespace.
 using Lifespan.Data_Access_Objects;
-using Lifespan.Data_Access_Objects.Bridges;
 using Lifespan.Transfer_Objects;
 using RdSAP983Calculation;
-using RdSAP983Lib;
 using Lifespan.Common;
-using Lifespan.Features.TechnicalSurvey.DataAccess;
-using Lifespan.Features.TechnicalSurvey.Entity;
-using Lifespan.Features.TechnicalSurvey.Repository;
-using Lifespan.Classes.EnergyPerformance.RdSap2005.DataAccessLayer;
-using Lifespan.Classes.EnergyPerformance.RdSap2005.Entity;
-using Lifespan.Classes.TechnicalSurvey.DataAccessLayer;
-using Lifespan.Classes.TechnicalSurvey.Entity;
 
 namespace Lifespan
 {

@@ -4,7 +4,6 @@ using System.Drawing;
 using System.Threading;
 using System.Windows.Forms;
 using dotnetCHARTING.WinForms;
-using RdSAP2005;
 using Lifespan.Common;
 using Lifespan.Core;
 using Lifespan.Ext.SAP2005WS;

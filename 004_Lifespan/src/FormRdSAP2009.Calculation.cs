@@ -1,7 +1,6 @@
 using System;
 using dotnetCHARTING;
 using System.Windows.Forms;
-using Support;
 
 namespace Lifespan
 {

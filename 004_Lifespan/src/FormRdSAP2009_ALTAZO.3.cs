@@ -4,7 +4,6 @@ using System.Windows.Forms;
 using Aspose.Cells;
 using RdSAP2009;
 using RdSAP2009.SAP2009Calculations;
-using RdSAP2009.SAP2009Generic;
 using RdSAP2009.SAP2009Outputs;
 
 namespace Lifespan

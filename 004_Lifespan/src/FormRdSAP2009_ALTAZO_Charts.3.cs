@@ -3,7 +3,6 @@ using System.Drawing;
 using System.Windows.Forms;
 using System.Drawing.Drawing2D;
 using System.ComponentModel;
-using RdSAP2005_Equations;
 using dotnetCHARTING.WinForms;
 using RdSAP2009;
 using Lifespan.Core;

@@ -5,7 +5,6 @@ using System.Data.SqlClient;
 using RdSAP983Calculation;
 using RdSAP2009_991;
 using Lifespan.Business_Objects;
-using Dwg2RdSAP2005_2008;
 
 namespace Lifespan
 {

@@ -1,16 +1,10 @@
 using System;
 using System.Drawing;
 using System.Windows.Forms;
-using Common_Functions;
 
-using SQLRoutines;
-using Lifespan.English_Text.RdSAP2005;
-using Lifespan.Welsh_Text.RdSAP2005;
-using SAP2005_Calculations;
 using RdSAP2009_991;
 using RdSAP2009_991.SAP2009Calculations;
 using System.Data.SqlServerCe;
-using RdSAP2009.Properties;
 
 namespace Lifespan
 {

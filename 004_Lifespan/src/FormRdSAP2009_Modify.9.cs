@@ -3,7 +3,6 @@
 using System;
 using System.Data.SqlServerCe;
 using System.Windows.Forms;
-using LifespanProject;
 #endregion
 
 namespace Lifespan

@@ -7,36 +7,13 @@ using System.Windows.Forms;
 
 using Lifespan.Core;
 using static Lifespan.Core.Utilities;
-using Lifespan.Core.Utilities.Diagnostics;
 
 using Lifespan.Business_Objects.Utilities;
-using Lifespan.Business_Objects.RdSAP2009BusObj;
 
-using Lifespan.Data_Components.RdSAP2009DataObj;
 
-using Lifespan.Reports.RdSAPReport;
-using Lifespan.Reports.RdSAPReport_CHART;
-using Lifespan.Reports.RdSAPReport_SUMMARY;
-using Lifespan.Reports.RdSAPReport_ENGLAND;
-using Lifespan.Reports.RdSAPReport_WALES;
-using Lifespan.Reports.RdSAPReport_SCOTLAND;
 
-using RdSAP2009.SAP2009EfficiencyScale;
-using RdSAP2009.SAP2009HeatPumpScale;
-using RdSAP2009.SAP2009ApplianceScale;
-using RdSAP2009.SAP2009Compliance_Library;
-using RdSAP2009.SAP2009FuelScale;
 using RdSAP2009.SAP2009Calculations;
-using RdSAP2009.SAP2009EnergyBanding;
-using RdSAP2009.SAP2009Compliance;
-using RdSAP2009.SAP2009Improvements;
-using RdSAP2009.SAP2009EnergyUse;
-using RdSAP2009.SAP2009HeatDemand;
 
-using RdSAP2009_991.SAP2009_991Compliance_Library;
-using RdSAP2009_991.SAP2009_991Compliance;
-using RdSAP2009_991.SAP2009_991Improvements;
-using RdSAP2009_991.SAP2009_991Calculations;
 
 namespace Lifespan {
 	public partial class FormRdSAP2009_Modify : System.Windows.Forms.Form

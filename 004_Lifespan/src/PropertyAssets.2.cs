@@ -6,18 +6,11 @@ using Lifespan.Business_Objects;
 using System.Windows.Forms;
 using System.Web;
 using System.Security.Permissions;
-using Condition.Core;
 using Lifespan.Common;
 using System.Configuration;
-using Lifespan.Forms.Threaded;
 using Lifespan.Core;
-using Lifespan.Forms.General;
 using System.Web.Services.Protocols;
-using RdSAP.Models;
-using RdSAP.Views;
 using Lifespan.Forms.SAP2009;
-using Lifespan.Forms.Export;
-using Lifespan.Forms.Import;
 using System.Collections.Generic;
 using Lifespan.Data_Access_Objects;
 

@@ -11,17 +11,13 @@ using static Lifespan.Business_Objects.DataDictionary;
 using Lifespan.Common;
 using Lifespan.Core;
 using static Lifespan.Core.Utilities;
-using Lifespan.KeepUpToDate;
-using Lifespan.OrdnanceSurvey;
 using Lifespan.Transfer_Objects;
 using System.Security.Cryptography.X509Certificates;
 using Microsoft.Win32;
 using Lifespan.Custom_Controls;
 using Lifespan.Properties;
-using Lifespan.VectorMap;
 using System.Threading;
 using System.Diagnostics;
-using LifespanData;
 
 namespace Lifespan
 {

@@ -5,10 +5,7 @@ using System.Windows.Forms;
 using System.Drawing;
 using System.Drawing.Imaging;
 using Lifespan.Common;
-using Lifespan.Common.Data;
 using RdSAP2009;
-using vbRdSAP2009;
-using Lifespan.Common.Data.Reports;
 using Aspose.Words;
 using System.Web.Services;
 using System.DirectoryServices;
@@ -16,7 +13,6 @@ using System.Security.Principal;
 using System.Web;
 using Lifespan.Common.Data.SAP2009;
 using dotnetCHARTING;
-using dotCHEPMod;
 #endregion
 
 namespace Lifespan

@@ -1,5 +1,4 @@
 using System.Web;
-using RdSAP2009Calculation;
 using System.Data.SqlClient;
 namespace Lifespan
 {

@@ -8,7 +8,6 @@ namespace Lifespan
 
     using Lifespan.Common;
  // ConvertAdapter
-    using Lifespan.Config;
 
     using System.Collections.Specialized;
  // ListDictionary

@@ -9,7 +9,6 @@ using Lifespan.Common;
 using Lifespan.Transfer_Objects;
 using Lifespan.Business_Objects;
 using static Lifespan.Business_Objects.DataDictionary;
-using Lifespan.Data_Access_Objects.SQL;
 using Lifespan.Properties;
 using Aspose.Cells;
 

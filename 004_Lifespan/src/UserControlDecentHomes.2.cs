@@ -4,7 +4,6 @@ using System.Data;
 using System.Windows.Forms;
 using System.Data.Common;
 using System.Collections;
-using Lifespan.Stock_Modelling;
 using Lifespan.Common;
 using dotnetCHARTING;
 

@@ -12,21 +12,10 @@ using dotnetCHARTING.WinForms;
 using Lifespan.Common;
 using Lifespan.Core;
 using Lifespan.Data_Access_Objects;
-using Lifespan.Data_Entry;
-using Lifespan.RdSAP983Calculation;
-using Lifespan.User_Controls;
 using DataTable = System.Data.DataTable;
-using GB_Registers.Reports;
-using SAP2005Calc2;
 using System.Data.SqlClient;
 using Aspose.Words;
-using Lifespan.Data_Access_Objects.SAP_2005.Interface_methods;
-using Lifespan.RdSAP983Calculation.RdSAP983Calculation_SQL;
-using Lifespan.RdSAP983Calculation.SAP2005_SQL;
-using Lifespan.Reports;
-using Lifespan.RdSAP_DEAP_SQL;
 using Lifespan.Transfer_Objects;
-using Lifespan.Transfer_Objects.RdSAP983_web_services;
 using Lifespan.Transfer_Objects.SAP2005;
 
 namespace Lifespan

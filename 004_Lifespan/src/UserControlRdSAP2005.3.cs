@@ -6,12 +6,8 @@ using System.Data.SqlClient;
 using System.Collections.Generic;
 using Lifespan.Custom_Controls;
 using Lifespan.SQLInterface;
-using Lifespan_Table_Adapters;
 using Lifespan.Common;
-using Lifespan.Compatibility;
-using Lifespan.Core.Properties;
 using static Lifespan.Core.Utilities;
-using RdSAP_WS;
 
 namespace Lifespan
 {

@@ -7,8 +7,6 @@ using System.Windows.Forms;
 using System.Threading;
 using Lifespan.Common;
 using Lifespan.Core;
-using Lifespan.Maintenance;
-using Lifespan.PropertyAdd;
 
 namespace Lifespan {
 	public partial class UserControlRdSAP2005 : UserControl {

@@ -8,13 +8,7 @@ using Aspose.Words;
 
 using dotnetCHARTING;
 using Lifespan;
-using Lifespan.CustomControls;
 using Lifespan.Core;
-using Lifespan.RdSAP2005;
-using Lifespan.RdSAP983;
-using Lifespan.RdSAP2009;
-using Lifespan.HemsLite;
-using Lifespan.Login;
 
 using Common = Lifespan.Common;
 

@@ -10,9 +10,7 @@ using System.Windows.Forms;
 using System.Data.SqlServerCe;
 
 using Lifespan;
-using Lifespan.SearchCode;
 using Lifespan.Core;
-using Lifespan.Core.Framework_Controls;
 using Lifespan.Data_Access_Objects;
 using Lifespan.Business_Objects;
 using static Lifespan.Business_Objects.DataDictionary;
@@ -24,8 +22,6 @@ using Aspose.Words;
 
 using dotnetCHARTING.WinForms;
 using Lifespan.Forms;
-using Lifespan.Data_Access_Objects.RdSAP2009;
-using Lifespan.Transfer_Objects.RdSAP2009;
 using System.Data;
 using System.DirectoryServices;
 

@@ -5,7 +5,6 @@ using System.Data.SqlClient;
 using System.Data.Sql;
 using System.IO;
 using Lifespan.Core;
-using Lifespan.Data_Transfer_Directory;
 using Lifespan.Data_Access_Objects;
 using Lifespan.Transfer_Objects;
 using Lifespan.Common;

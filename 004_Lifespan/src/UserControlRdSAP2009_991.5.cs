@@ -2,9 +2,7 @@ using System.ComponentModel;
 using System.Drawing;
 using System.Windows.Forms;
 using System.Data.SqlServerCe;
-using RdSAP;
 
-using Adjust;
 
 namespace Lifespan
 {

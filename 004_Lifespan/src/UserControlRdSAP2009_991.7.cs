@@ -1,10 +1,6 @@
 using System.Windows.Forms;
 using Aspose.Words;
-using Lifespan.Calculation_Objects;
-using Lifespan.Dialogues;
-using Lifespan.SameObjectsCache;
 using Lifespan.Transfer_Objects;
-using Lifespan.Utility;
 using Microsoft.Win32;
 using EventLog = System.Diagnostics.EventLog;
 namespace Lifespan

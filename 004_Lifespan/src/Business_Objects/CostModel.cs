@@ -3,7 +3,6 @@ using System.Collections.Generic;
 using System.Linq;
 using System.Data;
 using System.Windows.Forms;
-using Lifespan.Business_Objects.Reporting_Models;
 using Lifespan.Common;
 using System.Threading;
 using dotnetCHARTING.WinForms;

@@ -5,7 +5,6 @@ namespace Lifespan.Business_Objects
     using System.Xml.Serialization;
     using Lifespan.Common;
     using System.Windows.Forms;
-    using Lifespan.Common.Listings;
     using Lifespan.Core;
 
     [Serializable]

@@ -4,8 +4,6 @@ using System.Windows.Forms;
 using System.Data.SqlServerCe;
 using System.Data.SqlClient;
 using System.DirectoryServices;
-using CoreSystem;
-using Lifespan.SqlSDK;
 
 namespace Lifespan.Business_Objects
 {

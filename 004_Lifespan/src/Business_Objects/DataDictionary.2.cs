@@ -1,7 +1,5 @@
 using System;
 using System.Collections.Generic;
-using ComTrackFunctionsNetWinForm;
-using Lifespan.DataSets;
 using Lifespan.Utilities;
 namespace Lifespan.Business_Objects
 {

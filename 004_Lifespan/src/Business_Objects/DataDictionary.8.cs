@@ -4,11 +4,7 @@ using System.Data.SqlClient;
 using System.Windows.Forms;
 using System.Drawing.Printing;
 
-using Lifespan.Reports;
 using Lifespan.Business_Objects;
-using WHQSCOMBase;
-using ZaltavexControls;
-using ZaltavexVariableTypes;
 
 namespace Lifespan.Business_Objects
 {

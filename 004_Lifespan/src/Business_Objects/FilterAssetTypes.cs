@@ -4,7 +4,6 @@ namespace Lifespan.Business_Objects
     using System.Xml.Serialization;
     using Lifespan.Common;
     using System.Windows.Forms;
-    using Lifespan.Common.Listings;
     using Lifespan.Core;
 
     [Serializable]

@@ -1,7 +1,6 @@
 using System;
 using Lifespan.Core;
 using Lifespan.Transfer_Objects;
-using Lifespan.Core.Objects;
 using Lifespan.Properties;
 using System.Web;
 using System.Net;

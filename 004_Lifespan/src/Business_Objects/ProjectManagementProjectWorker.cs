@@ -1,7 +1,6 @@
 using System;
 using System.Threading;
 using System.Windows.Forms;
-using Lifespan.Core.Objects;
 using Lifespan.Transfer_Objects;
 using Lifespan.Business_Objects;
 

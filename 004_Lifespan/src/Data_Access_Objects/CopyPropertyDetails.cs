@@ -5,7 +5,6 @@ using System.Collections.Generic;
 
 using Lifespan.Transfer_Objects;
 using Lifespan.Common;
-using Lifespan.Business_Logic;
 
 using RdSAP2009_991;
 

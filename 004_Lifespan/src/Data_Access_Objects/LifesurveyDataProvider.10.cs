@@ -6,7 +6,6 @@ using Lifespan.AsbestosModule;
 using Lifespan.Business_Objects;
 using Lifespan.Common;
 using Lifespan.Core;
-using Lifespan.SpecialistModule;
 using Lifespan.Transfer_Objects;
 
 namespace Lifespan.Data_Access_Objects

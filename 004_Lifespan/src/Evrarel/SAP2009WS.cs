@@ -1,6 +1,4 @@
 using Evrarel;
-using Evrarel.RdSAP2009WS;
-using Evrarel.Transfer_Objects;
 using System;
 
 namespace Evrarel

@@ -7,7 +7,6 @@ using Lifespan.Business_Objects;
 using Lifespan.Data_Access_Objects;
 using System.IO;
 using System.Windows.Forms;
-using Lifespan.Reports.Custom;
 
 namespace Lifespan.Generic_Interface
 {

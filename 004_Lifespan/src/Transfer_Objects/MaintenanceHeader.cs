@@ -1,5 +1,4 @@
 using System;
-using Lifespan.Collections;
 
 namespace Lifespan.Transfer_Objects {
     /// <summary>
