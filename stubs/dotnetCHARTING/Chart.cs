@@ -1,6 +1,5 @@
-// Stand-in for dotnetCHARTING.WinForms (not served): only the members Lifespan calls. The Chart
-// control keeps the settings the callers make and draws them through Mono's
-// System.Windows.Forms.DataVisualization chart; it can render a bitmap and save it as a file.
+// Stand-in for dotnetCHARTING.WinForms (not served): only the members Lifespan calls. These are
+// the settings objects the callers fill in; ChartControl.cs draws them with System.Drawing.
 using System;
 using System.Collections.Generic;
 using System.Data;
@@ -8,8 +7,6 @@ using System.Drawing;
 using System.Drawing.Drawing2D;
 using System.IO;
 using System.Linq;
-using System.Windows.Forms;
-using Ms = System.Windows.Forms.DataVisualization.Charting;
 
 namespace dotnetCHARTING.WinForms
 {
@@ -186,7 +183,6 @@ namespace dotnetCHARTING.WinForms
     public class Axis
     {
         internal ChartArea Area;
-        internal bool IsY;
         public Tick DefaultTick { get; } = new Tick();
         public Tick ZeroTick { get; } = new Tick();
         public GaugeLabelMode GaugeLabelMode { get; set; }
@@ -200,20 +196,19 @@ namespace dotnetCHARTING.WinForms
         public List<AxisMarker> Markers { get; } = new List<AxisMarker>();
         public object Maximum { get; set; }
 
-        /// <summary>The axis value at a pixel position "x,y" of the last drawn chart; throws when the chart has not been drawn.</summary>
+        /// <summary>The value-axis value at pixel position "x,y" of the last drawing; throws before the chart is drawn.</summary>
         public object GetValueAtY(string position)
         {
             int y = int.Parse(position.Split(',')[1].Trim());
-            var axis = Area.Drawn.AxisY;
-            RectangleF plot = Area.PlotRectangle();
+            RectangleF plot = Area.Plot;
             if (plot.Height <= 0) throw new InvalidOperationException("The chart has not been drawn.");
-            return axis.Maximum - (y - plot.Top) / plot.Height * (axis.Maximum - axis.Minimum);
+            return Area.ScaleMax - (y - plot.Top) / plot.Height * (Area.ScaleMax - Area.ScaleMin);
         }
     }
 
     public class ChartArea
     {
-        public ChartArea() { XAxis = new Axis { Area = this }; YAxis = new Axis { Area = this, IsY = true }; }
+        public ChartArea() { XAxis = new Axis { Area = this }; YAxis = new Axis { Area = this }; }
         public ChartArea(Series series) : this() { SeriesCollection.Add(series); }
         public ChartArea(SeriesCollection series) : this() { SeriesCollection.AddRange(series); }
 
@@ -232,8 +227,9 @@ namespace dotnetCHARTING.WinForms
         public Axis YAxis { get; }
         public SeriesCollection SeriesCollection { get; } = new SeriesCollection();
 
-        internal Ms.ChartArea Drawn;
-        internal Chart Owner;
+        /// <summary>Plot rectangle and value-axis range of the last drawing.</summary>
+        internal RectangleF Plot;
+        internal double ScaleMin, ScaleMax;
 
         /// <summary>Forgets the colours set on the area and its elements.</summary>
         public void ClearColors()
@@ -246,18 +242,8 @@ namespace dotnetCHARTING.WinForms
         /// <summary>The corners of the plot area in pixels, as last drawn (all zero before).</summary>
         public Point[] GetCoordinates()
         {
-            var r = PlotRectangle();
+            var r = Plot;
             return new[] { new Point((int)r.Left, (int)r.Top), new Point((int)r.Right, (int)r.Top), new Point((int)r.Right, (int)r.Bottom), new Point((int)r.Left, (int)r.Bottom) };
-        }
-
-        internal RectangleF PlotRectangle()
-        {
-            if (Drawn == null || Owner == null) return RectangleF.Empty;
-            var a = Drawn.Position.ToRectangleF();
-            var p = Drawn.InnerPlotPosition.ToRectangleF();
-            float w = Owner.Width / 100f, h = Owner.Height / 100f;
-            float left = a.X * w, top = a.Y * h, aw = a.Width * w, ah = a.Height * h;
-            return new RectangleF(left + p.X * aw / 100f, top + p.Y * ah / 100f, p.Width * aw / 100f, p.Height * ah / 100f);
         }
     }
 
