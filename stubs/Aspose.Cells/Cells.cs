@@ -46,8 +46,34 @@ namespace Aspose.Cells
 
         public Workbook() { Worksheets.Add(); }
 
+        /// <summary>Opens an .xls or .xlsx file (a .csv file as CSV).</summary>
+        public Workbook(string file)
+        {
+            if (Path.GetExtension(file).Equals(".csv", StringComparison.OrdinalIgnoreCase)) { Worksheets.Add(); ReadCsv(file); return; }
+            using (var fs = File.OpenRead(file))
+            {
+                var wb = WorkbookFactory.Create(fs);
+                for (int i = 0; i < wb.NumberOfSheets; i++)
+                {
+                    var sheet = wb.GetSheetAt(i);
+                    Worksheets.Add();
+                    Worksheets[i].Name = sheet.SheetName;
+                    foreach (IRow row in sheet)
+                        foreach (var c in row.Cells)
+                        {
+                            var type = c.CellType == CellType.Formula ? c.CachedFormulaResultType : c.CellType;
+                            object v = type == CellType.Numeric ? (DateUtil.IsCellDateFormatted(c) ? (object)c.DateCellValue : c.NumericCellValue)
+                                     : type == CellType.Boolean ? (object)c.BooleanCellValue : type == CellType.String ? c.StringCellValue : null;
+                            if (v != null) Worksheets[i].Cells[c.RowIndex, c.ColumnIndex].PutValue(v);
+                        }
+                }
+            }
+        }
+
         /// <summary>Opens a CSV file: each line a row, quoted fields allowed, numbers read as numbers.</summary>
-        public Workbook(string file, LoadOptions options) : this()
+        public Workbook(string file, LoadOptions options) : this() { ReadCsv(file); }
+
+        void ReadCsv(string file)
         {
             var cells = Worksheets[0].Cells;
             int r = 0;
