@@ -1,5 +1,5 @@
 // Stand-in for Aspose.Cells (paid, not served): only the members Lifespan calls, writing real
-// .xls/.xlsx files through NPOI and CSV/tab-delimited text itself.
+// .xls/.xlsx files through NPOI, CSV/tab-delimited text itself, and a plain PDF grid through PdfSharpCore.
 using System;
 using System.Collections.Generic;
 using System.Globalization;
@@ -9,6 +9,7 @@ using System.Text;
 using NPOI.HSSF.UserModel;
 using NPOI.SS.UserModel;
 using NPOI.XSSF.UserModel;
+using PdfSharpCore.Drawing;
 
 namespace Aspose.Cells
 {
@@ -110,13 +111,54 @@ namespace Aspose.Cells
             yield return sb.ToString();
         }
 
+        /// <summary>Each sheet's cells as a text grid on A4 pages (landscape when wide); bold cells in bold.</summary>
+        void SavePdf(string fileName)
+        {
+            var pdf = new PdfSharpCore.Pdf.PdfDocument();
+            XFont plain = new XFont("Arial", 8), bold = new XFont("Arial", 8, XFontStyle.Bold);
+            var measure = XGraphics.CreateMeasureContext(new XSize(2000, 2000), XGraphicsUnit.Point, XPageDirection.Downwards);
+            foreach (var ws in Worksheets)
+            {
+                var widths = Enumerable.Range(0, ws.Cells.MaxColumn + 1).Select(c => Math.Min(200, ws.Cells.All.Where(x => x.Column == c).Select(x => measure.MeasureString(x.DisplayText, bold).Width).DefaultIfEmpty(20).Max()) + 6).ToArray();
+                bool wide = widths.Sum() > 495;
+                XGraphics g = null;
+                PdfSharpCore.Pdf.PdfPage page = null;
+                double y = 0, lineHeight = plain.GetHeight() * 1.3;
+                for (int r = 0; r <= ws.Cells.MaxRow; r++)
+                {
+                    if (page == null || y > page.Height.Point - 50)
+                    {
+                        if (g != null) g.Dispose();
+                        page = pdf.AddPage();
+                        page.Size = PdfSharpCore.PageSize.A4;
+                        if (wide) page.Orientation = PdfSharpCore.PageOrientation.Landscape;
+                        g = XGraphics.FromPdfPage(page);
+                        g.DrawString(ws.Name, bold, XBrushes.Black, 50, 30, XStringFormats.TopLeft);
+                        y = 50;
+                    }
+                    double x = 50;
+                    for (int c = 0; c < widths.Length; c++)
+                    {
+                        var cell = ws.Cells.Find(r, c);
+                        if (cell != null && x < page.Width.Point - 50)
+                            g.DrawString(cell.DisplayText, cell.Style != null && cell.Style.Font.IsBold ? bold : plain, XBrushes.Black, new XRect(x, y, widths[c] - 4, lineHeight), XStringFormats.TopLeft);
+                        x += widths[c];
+                    }
+                    y += lineHeight;
+                }
+                if (g != null) g.Dispose();
+            }
+            if (pdf.PageCount == 0) pdf.AddPage();
+            pdf.Save(fileName);
+        }
+
         public void Save(string fileName, SaveFormat format)
         {
             switch (format)
             {
                 case SaveFormat.CSV: File.WriteAllText(fileName, Worksheets[0].ToText(',')); return;
                 case SaveFormat.TabDelimited: File.WriteAllText(fileName, Worksheets[0].ToText('\t')); return;
-                case SaveFormat.Pdf: throw new NotSupportedException("Saving a workbook as PDF is not available.");
+                case SaveFormat.Pdf: SavePdf(fileName); return;
             }
             IWorkbook wb = format == SaveFormat.Excel97To2003 ? (IWorkbook)new HSSFWorkbook() : new XSSFWorkbook();
             foreach (var ws in Worksheets) ws.WriteTo(wb);
