@@ -13,7 +13,7 @@ namespace dotnetCHARTING.WinForms
     public enum ChartType { Combo, ComboHorizontal, Pie, BarVert3d, BarHoriz3d }
     public enum SeriesType { Bar, Line, Column }
     public enum Scale { Normal, Range, Stacked }
-    public enum Palette { Autumn }
+    public enum Palette { None, Autumn }
     public enum BoxCorner { Square, Cut, Round }
     public enum LegendBoxPosition { Top, Bottom, Left, Right }
     public enum TitleBoxPosition { Inside, Center, Full, Top }
