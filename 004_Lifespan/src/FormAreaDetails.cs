@@ -8,7 +8,6 @@ using Lifespan.Transfer_Objects;
 
 
 using Aspose.Words;
-using Aspose.Words.Tables;
 using Aspose.Words.Reporting;
 
 namespace Lifespan

@@ -1,7 +1,5 @@
 using System.Windows.Forms;
 using Aspose.Words;
-using Aspose.Words.Saving;
-using Aspose.Words.Tables;
 using Aspose.Cells;
 
 namespace Lifespan {

@@ -13,7 +13,6 @@ using Lifespan.Transfer_Objects;
 using Aspose.Words;
 using Aspose.Words.Drawing;
 using Aspose.Words.Reporting;
-using Aspose.Words.Tables;
 
 namespace Lifespan
 {

@@ -17,7 +17,6 @@ using static Lifespan.Business_Objects.DataDictionary;
 using Lifespan.Transfer_Objects;
 using Lifespan.Common;
 using Aspose.Cells;
-using AsposeMail = Aspose.Words.Tables;
 using Aspose.Words;
 
 using dotnetCHARTING.WinForms;
