@@ -1,4 +1,3 @@
-Imports SAP2005Calculations
 Public Class CalculateRdSAP983
 
     Private objSAPCalc As SAP2005Calculations
@@ -17,8 +16,8 @@ Public Class CalculateRdSAP983
         Dim reSearch As New SAP2005DataReduced
         Dim rd As New SAP2005Data
         Dim rdSearch As New SAP2005Data
-        Dim ri As New a
-        Dim riSearch As New a
+        Dim ri As New PhaseOutputs
+        Dim riSearch As New PhaseOutputs
         Dim im As New SAP2005Improvements
         Dim re_el As New SAP2005Elements
         Dim re_est As New SAP2005Estimates
@@ -62,7 +61,7 @@ Public Class CalculateRdSAP983
         Dim reSearch As New SAP2005DataReduced
         Dim rd As New SAP2005Data
         Dim rdSearch As New SAP2005Data
-        Dim riSearch As New a
+        Dim riSearch As New PhaseOutputs
         Dim re_el As New SAP2005Elements
         Dim re_est As New SAP2005Estimates
 

@@ -11,7 +11,7 @@ Partial Public Class SAP2005Calculations
     ''' except the three floor flags, which are reset first.
     ''' </summary>
     Public Function RDCalculateGroundFloorValues(strBlockFloorType As String, ByVal strRegion As String, ByVal strAgeBand As String, ByVal strGroundFloorConstructionRDSAP As String, ByVal strGroundFloorInsulationRDSAP As String, ByRef strGroundFloorInsulationType As String, ByRef strGroundFloorInsulationThickness As String, _
-                                        ByRef dblGroundFloorPerimeter As Double, ByRef dblGroundFloorUValue As Double, ByRef fWoodenFloorPresent As Boolean, ByRef fWoodenFloorSealed As Boolean, ByRef fSuspendedFloorPresent As Boolean) As Boolean
+                                        ByRef dblGroundFloorPerimeter As Double, ByRef dblGroundFloorUValue As Double, Optional ByRef fWoodenFloorPresent As Boolean = False, Optional ByRef fWoodenFloorSealed As Boolean = False, Optional ByRef fSuspendedFloorPresent As Boolean = False) As Boolean
         ' Reset first so that branches which set no flag report False rather than a value left
         ' over from the caller.
         fWoodenFloorPresent = False

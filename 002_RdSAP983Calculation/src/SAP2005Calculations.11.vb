@@ -9,7 +9,7 @@ Partial Public Class SAP2005Calculations
     ''' the element name, description, cost band and CO2 band. Text is Welsh when Reduced.WelshEPC
     ''' is set. Opens a SQL connection for the controls lookups and closes it before returning.
     ''' </summary>
-    Public Function CreateElementBands(ByRef Reduced As SAP2005DataReduced, ByRef Energy As SAP2005Data, ByRef Calculations As a, ByRef EE As SAP2005Elements) As Boolean
+    Public Function CreateElementBands(ByRef Reduced As SAP2005DataReduced, ByRef Energy As SAP2005Data, ByRef Calculations As PhaseOutputs, ByRef EE As SAP2005Elements) As Boolean
 
         Dim strWhere, strSelect, strDataField As String
         Dim dataValue As Object = Nothing

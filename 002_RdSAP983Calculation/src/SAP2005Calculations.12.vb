@@ -7,7 +7,6 @@ Partial Public Class SAP2005Calculations
 
 #Region "Constants"
 
-    Public Const MAXIMUM_SAP As Integer = 100
 
 
 #End Region

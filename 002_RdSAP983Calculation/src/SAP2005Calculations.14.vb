@@ -18,10 +18,10 @@ Partial Public Class SAP2005Calculations
     ''' Energy_Enhanced and Calculations_Enhanced hold the output of the last RE_Enhanced
     ''' calculation run, which can belong to a measure that was then rolled back.
     ''' </summary>
-    Public Function CreateImprovementMeasures(ByVal RE_Normal As SAP2005DataReduced, ByRef RE_Enhanced As SAP2005DataReduced, ByRef Energy_Enhanced As SAP2005Data, ByRef Calculations_Enhanced As a, ByRef IM As SAP2005Improvements, ByRef Est As SAP2005Estimates) As Boolean
-        Dim CalcsOrig As a
-        Dim CalcsCosts As a
-        Dim CalcsNormalCosts As a
+    Public Function CreateImprovementMeasures(ByVal RE_Normal As SAP2005DataReduced, ByRef RE_Enhanced As SAP2005DataReduced, ByRef Energy_Enhanced As SAP2005Data, ByRef Calculations_Enhanced As PhaseOutputs, ByRef IM As SAP2005Improvements, ByRef Est As SAP2005Estimates) As Boolean
+        Dim CalcsOrig As PhaseOutputs
+        Dim CalcsCosts As PhaseOutputs
+        Dim CalcsNormalCosts As PhaseOutputs
         Dim Energy_EnhancedForChanges As SAP2005Data
         Dim Energy_Normalised As SAP2005Data
         Dim Energy_Costs As SAP2005Data
@@ -50,7 +50,7 @@ Partial Public Class SAP2005Calculations
         RE_Enhanced = New SAP2005DataReduced
         Energy_EnhancedForChanges = New SAP2005Data
         Energy_Enhanced = New SAP2005Data
-        Calculations_Enhanced = New a
+        Calculations_Enhanced = New PhaseOutputs
         Est = New SAP2005Estimates
 
         'Set the booleans

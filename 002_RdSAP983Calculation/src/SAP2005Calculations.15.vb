@@ -38,7 +38,7 @@ Partial Public Class SAP2005Calculations
         Return (strRoofConstruction = "Pitched (Thatched)")
     End Function
 
-    Public Sub CreateEstimates(ByVal Reduced As SAP2005DataReduced, ByVal Calculations As SAP2005Calculations.a, ByRef dblPrimaryEnergy As Double, ByRef dblCO2Emissions As Double, ByRef dblLightingCost As Double, ByRef dblHeatingCost As Double, ByRef dblWaterCost As Double)
+    Public Sub CreateEstimates(ByVal Reduced As SAP2005DataReduced, ByVal Calculations As SAP2005Calculations.PhaseOutputs, ByRef dblPrimaryEnergy As Double, ByRef dblCO2Emissions As Double, ByRef dblLightingCost As Double, ByRef dblHeatingCost As Double, ByRef dblWaterCost As Double)
         dblPrimaryEnergy = Round(Reduced.PrimaryEnergyM2, 0)
 
         ' Community CHP schemes take emissions from dblField119 and all other systems from
@@ -249,7 +249,7 @@ Partial Public Class SAP2005Calculations
     '# More than 75 per cent of dwelling is unheated. In the case of flats and maisonettes, if
     '# the heating system is completely unheated the dwelling is considered uninhabitable so a
     '# lower temperature is needed otherwise more than 75 per cent heated. 
-    Public Sub SwitchHeatingSystemsImprovements(ByRef pReducedData As SAP2005DataReduced, ByVal pData As SAP2005Data, ByVal pCalculations As SAP2005Calculations.a)
+    Public Sub SwitchHeatingSystemsImprovements(ByRef pReducedData As SAP2005DataReduced, ByVal pData As SAP2005Data, ByVal pCalculations As SAP2005Calculations.PhaseOutputs)
         Dim strTemphold As String
         Dim strTemphold1 As String
 
@@ -302,7 +302,7 @@ Partial Public Class SAP2005Calculations
     '# is unheated. In the case of flats and maisonettes if the heating system is completely 
     '# unheated the dwelling is considered uninhabitable so a lower temperature is needed 
     '# otherwise more than 75 per cent heated.
-    Public Sub SwitchHeatingSystemsElements(ByRef pReducedData As SAP2005DataReduced, ByVal pData As SAP2005Data, ByVal pCalculations As SAP2005Calculations.a, ByRef fMainHeatingSwitched As Boolean, ByRef fSecondaryHeatingSwitched As Boolean)
+    Public Sub SwitchHeatingSystemsElements(ByRef pReducedData As SAP2005DataReduced, ByVal pData As SAP2005Data, ByVal pCalculations As SAP2005Calculations.PhaseOutputs, ByRef fMainHeatingSwitched As Boolean, ByRef fSecondaryHeatingSwitched As Boolean)
         Dim strTemphold As String
         Dim strTemphold1 As String
 

@@ -18,7 +18,7 @@ Partial Public Class SAP2005Calculations
     ''' Solar water heating input (Field 50). It needs Field5, Field39 and Field40 to be set first,
     ''' and it always returns True.
     ''' </summary>
-    Private Function CalculateSAP_Solar(ByRef Energy As SAP2005Data, ByRef Calculations As CalculationRecord) As Boolean
+    Private Function CalculateSAP_Solar(ByRef Energy As SAP2005Data, ByRef Calculations As PhaseOutputs) As Boolean
         'Output:	Calculations.dblField50
 
         'Variables
@@ -249,7 +249,7 @@ Partial Public Class SAP2005Calculations
     ''' Photovoltaic generation: its annual value and the CO2 and primary energy it saves by
     ''' displacing grid electricity.
     ''' </summary>
-    Private Function CalculateSAP_PV(ByRef Energy As SAP2005Data, ByRef Calculations As CalculationRecord, ByRef CO2 As CO2Record, ByVal fCommunity As Boolean) As Boolean
+    Private Function CalculateSAP_PV(ByRef Energy As SAP2005Data, ByRef Calculations As PhaseOutputs, ByRef CO2 As CO2Record, ByVal fCommunity As Boolean) As Boolean
         'Outputs:	Calculations.dblField95PV
         '           Calculations.dblProducedPricePV
         '           Calculations.dblField95aPV
@@ -374,7 +374,7 @@ Partial Public Class SAP2005Calculations
     ''' <summary>
     ''' Micro wind turbines: the annual output of all turbines, its value and its CO2 saving.
     ''' </summary>
-    Private Function CalculateSAP_MWT(ByRef Energy As SAP2005Data, ByRef Calculations As CalculationRecord, ByRef CO2 As CO2Record, ByVal fCommunity As Boolean) As Boolean
+    Private Function CalculateSAP_MWT(ByRef Energy As SAP2005Data, ByRef Calculations As PhaseOutputs, ByRef CO2 As CO2Record, ByVal fCommunity As Boolean) As Boolean
         'Outputs:	Calculations.dblField95MWT
         '           Calculations.dblProducedPriceMWT
         '           Calculations.dblField95aMWT
@@ -511,7 +511,7 @@ Partial Public Class SAP2005Calculations
     ''' Heat exchanger: the entered energy saving is valued as electricity and credited at the grid
     ''' displacement factor.
     ''' </summary>
-    Private Function CalculateSAP_HE(ByRef Energy As SAP2005Data, ByRef Calculations As CalculationRecord, ByRef CO2 As CO2Record, ByVal fCommunity As Boolean) As Boolean
+    Private Function CalculateSAP_HE(ByRef Energy As SAP2005Data, ByRef Calculations As PhaseOutputs, ByRef CO2 As CO2Record, ByVal fCommunity As Boolean) As Boolean
         'Outputs:	Calculations.dblField95HE
         '           Calculations.dblProducedPriceHE
         '           Calculations.dblField95aHE
@@ -596,7 +596,7 @@ Partial Public Class SAP2005Calculations
     ''' Saved and used fuels are priced and rated separately. dblUsedPriceNT and dblUsedCostNT are
     ''' returned through ByRef, not stored in Calculations.
     ''' </summary>
-    Private Function CalculateSAP_NT(ByRef Energy As SAP2005Data, ByRef Calculations As CalculationRecord, ByRef CO2 As CO2Record, _
+    Private Function CalculateSAP_NT(ByRef Energy As SAP2005Data, ByRef Calculations As PhaseOutputs, ByRef CO2 As CO2Record, _
                                      ByRef dblUsedPriceNT As Double, ByRef dblUsedCostNT As Double, ByVal fCommunity As Boolean) As Boolean
         'Notes on implementation of NT scheme.
         'This scheme calculates the saving from the energy saved and the energy used according to user input,
@@ -748,7 +748,7 @@ Partial Public Class SAP2005Calculations
     ''' Community hot water only. The result reflects only whether the distribution loss row was
     ''' found.
     ''' </summary>
-    Private Function CalculateDHWonly(ByRef Energy As SAP2005Data, ByRef Calculations As CalculationRecord) As Boolean
+    Private Function CalculateDHWonly(ByRef Energy As SAP2005Data, ByRef Calculations As PhaseOutputs) As Boolean
         'Community hot water only: applies the distribution loss factor of the mains
         'distribution type to the heat and hot water delivered.
 

@@ -9,7 +9,7 @@ Partial Public Class SAP2005Calculations
     ''' condition, so the caller must add them. Column names are mostly the member names without the
     ''' dbl or int prefix; the database columns must carry exactly these names.
     ''' </summary>
-    Public Function FormatCalculationFields(ByVal Calculations As SAP2005Calculations.Calculations) As String
+    Public Function FormatCalculationFields(ByVal Calculations As SAP2005Calculations.PhaseOutputs) As String
         ' Starting from Nothing does no harm, because VB treats Nothing as an empty string in &
         ' concatenation. After the first append the text begins with "SAPValue = ".
         Dim tmpText As String = Nothing

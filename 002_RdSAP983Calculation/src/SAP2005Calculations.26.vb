@@ -8,7 +8,7 @@ Partial Public Class SAP2005Calculations
     ''' into the wrong column. Values are written as held, with no rounding, range check or
     ''' default.
     ''' </summary>
-    Public Function FormatCalculationFieldValues(ByVal Calculations As CalculationResults) As String
+    Public Function FormatCalculationFieldValues(ByVal Calculations As PhaseOutputs) As String
 
         ' strFields starts as Nothing rather than an empty string. The Visual Basic & operator
         ' treats Nothing as an empty string, so the first append gives just the property code,

@@ -6,7 +6,7 @@ Partial Public Class SAP2005Calculations
     ''' <summary>
     ''' CO2 emissions, environmental impact rating and primary energy
     ''' </summary>
-    Private Function CalculateSAP_CO2(ByRef Energy As SAP2005Data, ByRef Calculations As CalculationResults, ByRef CO2 As CO2Record) As Boolean
+    Private Function CalculateSAP_CO2(ByRef Energy As SAP2005Data, ByRef Calculations As PhaseOutputs, ByRef CO2 As CO2Record) As Boolean
         ' Branches on the primary heating type: community CHP-style schemes with a second fuel,
         ' then local boiler or community boilers. Each branch fills the numbered worksheet fields
         ' on Calculations, derives emissions, rating and primary energy, and copies them onto

@@ -13,7 +13,7 @@ Partial Public Class SAP2005Calculations
     ''' case-insensitive. dblSolarVolume and strWaterHeatingFuel matter only for solar water heating
     ''' on a cylinder.
     ''' </summary>
-    Public Function CalculateRDSAP2005(ByRef pReducedData As SAP2005DataReduced, ByRef pData As SAP2005Data, ByRef pCalculations As a, ByVal fShowErrorMessage As Boolean, Optional dblSolarVolume As Double = 0.0, Optional strWaterHeatingFuel As String = Nothing) As Boolean
+    Public Function CalculateRDSAP2005(ByRef pReducedData As SAP2005DataReduced, ByRef pData As SAP2005Data, ByRef pCalculations As PhaseOutputs, Optional ByVal fShowErrorMessage As Boolean = False, Optional dblSolarVolume As Double = 0.0, Optional strWaterHeatingFuel As String = Nothing) As Boolean
 
         Dim dblComparativeHeightRatio As Double
         Dim dblFirstFloorPercentage As Double

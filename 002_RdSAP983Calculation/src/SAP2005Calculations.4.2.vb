@@ -13,7 +13,7 @@ Partial Public Class SAP2005Calculations
     ''' Works out the summer overheating temperature (P6) and its band. Existing dwellings get zeros
     ''' and "N/A" with no lookups. Otherwise the result comes from the final CalculateP6 call.
     ''' </summary>
-    Private Function CalculateSAP_Overheating(ByRef Energy As SAP2005Data, ByRef Calculations As SAP2005Results) As Boolean
+    Private Function CalculateSAP_Overheating(ByRef Energy As SAP2005Data, ByRef Calculations As PhaseOutputs) As Boolean
 
         Dim strFrontOrientations(5) As String
         Dim strBackOrientations(5) As String
@@ -234,7 +234,7 @@ Partial Public Class SAP2005Calculations
 
         ' end of function CalculateSAP_Overheating
     End Function
-    Private Function CalculateP6(ByVal strFrontOrientation As String, ByVal strBackOrientation As String, ByVal strITCurtains As String, ByRef Energy As SAP2005Data, ByRef Calculations As SAP2005Results) As Boolean
+    Private Function CalculateP6(ByVal strFrontOrientation As String, ByVal strBackOrientation As String, ByVal strITCurtains As String, ByRef Energy As SAP2005Data, ByRef Calculations As PhaseOutputs) As Boolean
         Dim dblResult As Double
 
 
@@ -383,7 +383,7 @@ Partial Public Class SAP2005Calculations
     ''' secondary heating, electric panel heating at 100%. pData is changed in place, so the caller
     ''' sees these defaults afterwards.
     ''' </summary>
-    Public Function CalculateDER2005(ByRef pData As SAP2005Data, ByRef pCalculations As SAP2005Results) As Boolean
+    Public Function CalculateDER2005(ByRef pData As SAP2005Data, ByRef pCalculations As PhaseOutputs) As Boolean
         Dim Result As Boolean
 
         pData.NoOfLowEnergyLights = 30

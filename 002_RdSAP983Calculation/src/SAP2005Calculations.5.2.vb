@@ -4,12 +4,6 @@ Option Explicit On
 Partial Public Class SAP2005Calculations
     Inherits SQLInterface
 
-    Public Const MAXIMUM_SAP As Integer = 100
-    Public Const REFERENCE_BOILER_EFFICIENCY As Integer = 78
-    Public Const TARGET_PRESSURE_TEST_LEAKAGE_RATE As Integer = 10
-    Public Const ASSUMED_PRESSURE_TEST_LEAKAGE_RATE As Integer = 15
-    Public Const TARGET_BOILER_EFFICIENCY_OIL_ROOM_HEATER As Integer = 60
-    Public Const SAP_NO_OF_IMPROVEMENT_ROWS As Integer = 21
 
     ''' <summary>
     ''' Overwrites the caller's dwelling data with the reference specification, because pData is
@@ -17,7 +11,7 @@ Partial Public Class SAP2005Calculations
     ''' dwelling must pass a copy. The result is that of CalculateSAP2005 alone.
     ''' </summary>
     Public Function CalculateTER2005(ByRef pData As SAP2005Data, _
-                                     ByRef pCalculations As a) _
+                                     ByRef pCalculations As PhaseOutputs) _
                                      As Boolean
 
         Dim dblEmissionsHeating, dblEmissionsLighting As Double
@@ -544,7 +538,7 @@ Partial Public Class SAP2005Calculations
     ''' level 3 and 4 credits. When DER exceeds TER the result is negative, so level and credits are
     ''' 0.
     ''' </summary>
-    Public Function CalculateCSH(ByRef Energy As SAP2005Data, ByRef Calculations As a) As Boolean
+    Public Function CalculateCSH(ByRef Energy As SAP2005Data, ByRef Calculations As PhaseOutputs) As Boolean
         '=IF('physical parameters'!$L$19=1,($H$20-$H$18)*100/$H$20,0)
         Dim blnOK As Boolean = True
         Dim intCO2 As Integer = 0
@@ -637,7 +631,7 @@ Partial Public Class SAP2005Calculations
         Return blnOK
     End Function
 
-    Public Function CalculateZC(ByRef Energy As SAP2005Data, ByRef Calculations As a, ByRef CalculationsDER As a) As Boolean
+    Public Function CalculateZC(ByRef Energy As SAP2005Data, ByRef Calculations As PhaseOutputs, ByRef CalculationsDER As PhaseOutputs) As Boolean
         Dim blnOK As Boolean
 
         Dim dblFa As Double

@@ -1,7 +1,6 @@
 Option Compare Text
 
 Partial Public Class SAP2005Calculations : Inherits SQLInterface
-    Public Const SAP_NO_OF_IMPROVEMENT_ROWS As Integer = 21
 #Region "Member Variables"
     'SQL Query Member Variables
 #End Region

@@ -1,8 +1,5 @@
 Option Compare Text
 
-Imports RdSAP983Calculation.FunctionsMaths
-Imports RdSAP983Calculation.CostFunctions
-Imports RdSAP983Calculation.clsConstants
 
 Partial Public Class SAP2005Calculations
     Inherits SQLInterface
@@ -510,7 +507,7 @@ Partial Public Class SAP2005Calculations
     ''' Calculations. A non-zero dblSolarTransmittanceFactor overrides the glazing lookup. An
     ''' unknown orientation returns False and leaves Calculations unchanged.
     ''' </summary>
-    Private Function GetSolarFlux(ByRef Calculations As CalculationFields, _
+    Private Function GetSolarFlux(ByRef Calculations As PhaseOutputs, _
                                   ByVal strOrientation As String, _
                                   ByVal strConstruction As String, _
                                   ByVal strFrame As String, _
@@ -658,7 +655,7 @@ Partial Public Class SAP2005Calculations
     End Function
 
     'rdsap7 - no table 6d for flat roof windows
-    Private Sub RDGetSolarFluxRooflight(ByRef Calculations As CalculationFields, ByVal strConstruction As String, ByVal strFrame As String, ByVal strCoating As String, ByVal dblArea As Double)
+    Private Sub RDGetSolarFluxRooflight(ByRef Calculations As PhaseOutputs, ByVal strConstruction As String, ByVal strFrame As String, ByVal strCoating As String, ByVal dblArea As Double)
         ' Rooflights use a single flux of 75 for every orientation and always look up g and the
         ' frame factor. A supplied g and a BFRC source are not considered. The Factor field is
         ' reset to 1 on every call.

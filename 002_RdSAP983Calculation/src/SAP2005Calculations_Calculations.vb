@@ -359,10 +359,10 @@ Partial Public Class SAP2005Calculations
         Dim rsData As SqlDataReader = Nothing
         Dim Reduced As New SAP2005DataReduced
         Dim Energy As New SAP2005Data
-        Dim Calculation As New SAP2005CalculationData
+        Dim Calculation As New PhaseOutputs
         Dim ReducedImprovements As New SAP2005DataReduced
         Dim EnergyImprovements As New SAP2005Data
-        Dim CalculationImprovements As New SAP2005CalculationData
+        Dim CalculationImprovements As New PhaseOutputs
         Dim Improvements As New SAP2005Improvements
         Dim Elements As New SAP2005Elements
         Dim Estimate As New SAP2005Estimates
