@@ -428,7 +428,7 @@ Partial Public Class SAP2005Calculations : Inherits SQLInterface
         dblDegreeDays = 0
 
         strTableName = "983 RdSAP2005-SAP - Degree Days"
-        strFieldName = "BaseTemperature"
+        strFieldName = "DegreeDays"
         strWhereClause = "BaseTemperature = " & dblBaseTemperature
         strOrderBy = Nothing
         'If there is an exact match then there is no need to perform an interpolation
