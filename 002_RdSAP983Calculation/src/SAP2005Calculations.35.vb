@@ -211,7 +211,7 @@ Partial Public Class SAP2005Calculations
         C.dblField52 = 0.25 * (C.dblField39 + C.dblField49) + 0.8 * (C.dblField40 + C.dblField47 + C.dblField48)
 
         '5. Internal gains (W): (53) Table 5, (53a) lighting (Appendix L), (53b) pumps, (54) water heating
-        C.dblLightingEB = 9.3 * (dblTFA * dblOccupancy) ^ 0.4714
+        C.dblLightingEB = 59.73 * (dblTFA * dblOccupancy) ^ 0.4714
         If pData.NoOfLights > 0 Then
             C.dblLightingC1 = 1 - 0.5 * pData.NoOfLowEnergyLights / pData.NoOfLights
         Else
