@@ -116,9 +116,9 @@ Partial Public Class SAP2005Calculations
 
         '3. Heat losses and heat loss parameter
         Dim dblArea As Double = 0
-        AddElement(C.dblField24, C.dblField25, pData.DoorType1Area, pData.DoorType1UValue)
-        AddElement(C.dblField24, C.dblField25, pData.DoorType2Area, pData.DoorType2UValue)
-        AddElement(C.dblField24, C.dblField25, pData.DoorType3Area, pData.DoorType3UValue)
+        AddElement(C.dblField24, C.dblField25, pData.DoorType1Area, DoorUValue(pData.DoorType1UValue, pData.DoorType1Area, pData.DoorType1Construction, pData.DoorType1Frame, pData.DoorType1AirGap, pData.DoorType1Coating, pData.DoorType1HalfGlazed))
+        AddElement(C.dblField24, C.dblField25, pData.DoorType2Area, DoorUValue(pData.DoorType2UValue, pData.DoorType2Area, pData.DoorType2Construction, pData.DoorType2Frame, pData.DoorType2AirGap, pData.DoorType2Coating, pData.DoorType2HalfGlazed))
+        AddElement(C.dblField24, C.dblField25, pData.DoorType3Area, DoorUValue(pData.DoorType3UValue, pData.DoorType3Area, pData.DoorType3Construction, pData.DoorType3Frame, pData.DoorType3AirGap, pData.DoorType3Coating, pData.DoorType3HalfGlazed))
         If C.dblField24 > 0 Then C.dblDoorsAverageUValue = C.dblField25 / C.dblField24
         AddWindow(pData, C, pData.WindowType1Orientation, pData.WindowType1Construction, pData.WindowType1Frame, pData.WindowType1AirGap, pData.WindowType1Coating, pData.WindowType1Area, pData.WindowType1UValue, pData.WindowType1SolarTransmittanceFactor, pData.WindowType1Source, pData._WindowType1Rooflight)
         AddWindow(pData, C, pData.WindowType2Orientation, pData.WindowType2Construction, pData.WindowType2Frame, pData.WindowType2AirGap, pData.WindowType2Coating, pData.WindowType2Area, pData.WindowType2UValue, pData.WindowType2SolarTransmittanceFactor, pData.WindowType2Source, pData._WindowType2Rooflight)
@@ -141,6 +141,10 @@ Partial Public Class SAP2005Calculations
         ' Floors: (28) ground floor, (28_0) basement floor, (28_2) second ground floor, (28_3)
         ' exposed floor, (28_Extension/2) extension ground floors
         dblArea = C.dblField24 + C.dblField26 + C.dblField27a
+        fOK = FloorUValue(pData.GroundFloorUValue, pData.GroundFloorInsulationType, pData.GroundFloorInsulationThickness, pData.GroundFloorArea, pData.GroundFloorPerimeter, pData.WoodenFloorPresent) _
+            And FloorUValue(pData.GroundFloorUValueExtension, pData.GroundFloorInsulationTypeExtension, pData.GroundFloorInsulationThicknessExtension, pData.GroundFloorAreaExtension, pData.GroundFloorPerimeterExtension, pData.WoodenFloorPresent) _
+            And FloorUValue(pData.GroundFloorUValueExtension2, pData.GroundFloorInsulationTypeExtension2, pData.GroundFloorInsulationThicknessExtension2, pData.GroundFloorAreaExtension2, pData.GroundFloorPerimeterExtension2, pData.WoodenFloorPresent)
+        If Not fOK Then Return FinishSAP2005(pCalculations, C, False, fShowErrorMessage)
         C.dblField28 = pData.GroundFloorArea * pData.GroundFloorUValue
         C.dblField28_0 = pData.BasementFloorArea * pData.BasementFloorUValue
         C.dblField28_2 = pData.GroundFloor2Area * pData.GroundFloor2UValue
@@ -278,6 +282,22 @@ Partial Public Class SAP2005Calculations
         pCalculations = C
         If Not fOK And fShowErrorMessage And strErrorMessage <> Nothing Then StopMessage(strErrorMessage)
         Return fOK
+    End Function
+
+    ''' <summary>
+    ''' A door with no U-value takes the glazing table value (half glazed: mean with a solid door).
+    ''' </summary>
+    Private Function DoorUValue(ByVal dblUValue As Double, ByVal dblArea As Double, ByVal strConstruction As String, ByVal strFrame As String, ByVal strAirGap As String, ByVal strCoating As String, ByVal fHalfGlazed As Boolean) As Double
+        If dblUValue > 0 Or dblArea <= 0 Or strConstruction = Nothing Or strConstruction = "N/A" Then Return dblUValue
+        Return GetDoorUValue(strConstruction, strFrame, strAirGap, strCoating, fHalfGlazed)
+    End Function
+
+    ''' <summary>
+    ''' A ground floor with no U-value is worked out from its perimeter/area ratio and insulation.
+    ''' </summary>
+    Private Function FloorUValue(ByRef dblUValue As Double, ByVal strInsulationType As String, ByVal strInsulationThickness As String, ByVal dblArea As Double, ByVal dblPerimeter As Double, ByVal fWoodenFloor As Boolean) As Boolean
+        If dblUValue > 0 Or dblArea <= 0 Or dblPerimeter <= 0 Then Return True
+        Return GetGroundFloorUValue(dblUValue, If(strInsulationType = Nothing Or strInsulationType = "N/A", "None", strInsulationType), strInsulationThickness, dblArea, dblPerimeter, fWoodenFloor)
     End Function
 
     Private Sub AddElement(ByRef dblAreaTotal As Double, ByRef dblLossTotal As Double, ByVal dblArea As Double, ByVal dblUValue As Double)
