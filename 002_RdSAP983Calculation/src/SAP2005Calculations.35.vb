@@ -22,7 +22,6 @@ Partial Public Class SAP2005Calculations
         strTableNameFuelPrices = "983 RdSAP2005-SAP - Fuel Prices"
         intCalculationCounter += 1
         fOkToContinue = True
-        strErrorMessage = Nothing
         sqlOpenConnection()
 
         '1. Overall dwelling dimensions: (1a-4a) floor areas, (1b-4b) volumes, (5) TFA, (6) volume
