@@ -612,7 +612,10 @@ Partial Public Class SAP2005Calculations
         C.dblConventionalWaterPrice = GetFuelUnitPrice(strWaterFuel, dblStandingWater)
         If Contains(strWaterFuel, "off-peak") Then
             dblHigh = GetOffPeakFraction(pData.PrimaryHeatingFuel, pData.HotWaterHeatingType, C.dblField41, GetOccupancy(C.dblField5))
-            C.dblConventionalWaterPrice = Math.Min(1, dblHigh) * C.dblConventionalOnPeakPrice + (1 - Math.Min(1, dblHigh)) * C.dblConventionalOffPeakPrice
+            dblHigh = Math.Min(1, dblHigh)
+            C.dblConventionalWaterPrice = dblHigh * C.dblConventionalOnPeakPrice + (1 - dblHigh) * C.dblConventionalOffPeakPrice
+            ' (91a) the low-rate share of water heating cost, (91) the rest
+            C.dblConventionalField91a = C.dblConventionalField86a * (1 - dblHigh) * C.dblConventionalOffPeakPrice * 0.01
         End If
         If C.dblConventionalField85 = 0 Then dblStanding = 0
         If strWaterFuel <> strMainFuel And dblStandingWater > dblStanding Then dblStanding = dblStandingWater
@@ -621,7 +624,7 @@ Partial Public Class SAP2005Calculations
         C.dblConventionalLightingEnergy = C.dblLightingEL
         C.dblConventionalField88 = C.dblConventionalField85 * C.dblConventionalFuelPrice * 0.01
         C.dblConventionalField89 = C.dblConventionalField85a * C.dblConventionalSecondaryPrice * 0.01
-        C.dblConventionalField91 = C.dblConventionalField86a * C.dblConventionalWaterPrice * 0.01
+        C.dblConventionalField91 = C.dblConventionalField86a * C.dblConventionalWaterPrice * 0.01 - C.dblConventionalField91a
         C.dblConventionalField92 = C.dblConventionalField87 * C.dblConventionalPumpFanPrice * 0.01
         C.dblConventionalField93 = C.dblConventionalLightingEnergy * C.dblConventionalOnPeakPrice * 0.01
         C.dblConventionalField94 = dblStanding
@@ -634,7 +637,7 @@ Partial Public Class SAP2005Calculations
         C.dblConventionalField96a = dblUsedCostNT
         C.dblConventionalProducedPrice = If(C.dblConventionalField95 > 0, C.dblConventionalField95a * 100 / C.dblConventionalField95, 0.0)
         C.dblConventionalConsumedPrice = dblUsedPriceNT
-        C.dblConventionalField97 = C.dblConventionalField88 + C.dblConventionalField89 + C.dblConventionalField91 + C.dblConventionalField92 + C.dblConventionalField93 + C.dblConventionalField94 _
+        C.dblConventionalField97 = C.dblConventionalField88 + C.dblConventionalField89 + C.dblConventionalField91 + C.dblConventionalField91a + C.dblConventionalField92 + C.dblConventionalField93 + C.dblConventionalField94 _
             - C.dblConventionalField95a + C.dblConventionalField96a
 
         ' CO2 inputs for CalculateSAP_CO2
