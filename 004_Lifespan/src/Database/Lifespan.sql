@@ -1,15 +1,59 @@
 -- Lifespan main catalog: tables
 
 CREATE TABLE [dbo].[983 RdSAP2005-RDSAP - Wall Thickness] (
-  [AgeBand] nvarchar(255) NULL,
+  [AgeBandA] nvarchar(255) NULL,
+  [AgeBandB] nvarchar(255) NULL,
+  [AgeBandC] nvarchar(255) NULL,
+  [AgeBandD] nvarchar(255) NULL,
+  [AgeBandE] nvarchar(255) NULL,
+  [AgeBandF] nvarchar(255) NULL,
+  [AgeBandG] nvarchar(255) NULL,
+  [AgeBandH] nvarchar(255) NULL,
+  [AgeBandI] nvarchar(255) NULL,
+  [AgeBandJ] nvarchar(255) NULL,
+  [AgeBandK] nvarchar(255) NULL,
+  [AgeBandL] nvarchar(255) NULL,
+  [BoilerOptions] nvarchar(255) NULL,
+  [BoilerType] nvarchar(255) NULL,
+  [ControlType] nvarchar(255) NULL,
+  [ExcludeRDSAP] nvarchar(255) NULL,
   [FuelCode] int NULL,
-  [HeatingCode] int NULL
+  [FuelType] nvarchar(255) NULL,
+  [HeatingCode] int NULL,
+  [HeatingType1] nvarchar(255) NULL,
+  [HeatingType2] nvarchar(255) NULL,
+  [PrimaryHeatingFuel] nvarchar(255) NULL,
+  [PrimaryHeatingType] nvarchar(255) NULL,
+  [Region] nvarchar(255) NULL,
+  [WallConstruction] nvarchar(255) NULL,
+  [WallInsulation] nvarchar(255) NULL
 )
 GO
 
 CREATE TABLE [dbo].[983 RdSAP2005-RDSAP - Wall U-Values] (
-  [AgeBand] nvarchar(255) NULL,
-  [Efficiency] float NULL
+  [AgeBandA] nvarchar(255) NULL,
+  [AgeBandB] nvarchar(255) NULL,
+  [AgeBandC] nvarchar(255) NULL,
+  [AgeBandD] nvarchar(255) NULL,
+  [AgeBandE] nvarchar(255) NULL,
+  [AgeBandF] nvarchar(255) NULL,
+  [AgeBandG] nvarchar(255) NULL,
+  [AgeBandH] nvarchar(255) NULL,
+  [AgeBandI] nvarchar(255) NULL,
+  [AgeBandJ] nvarchar(255) NULL,
+  [AgeBandK] nvarchar(255) NULL,
+  [AgeBandL] nvarchar(255) NULL,
+  [BoilerOptions] nvarchar(255) NULL,
+  [BoilerType] nvarchar(255) NULL,
+  [Efficiency] float NULL,
+  [FlueTypeRDSAP] nvarchar(255) NULL,
+  [HeatingType1] nvarchar(255) NULL,
+  [HeatingType2] nvarchar(255) NULL,
+  [PrimaryHeatingFuel] nvarchar(255) NULL,
+  [PrimaryHeatingType] nvarchar(255) NULL,
+  [Region] nvarchar(255) NULL,
+  [WallConstruction] nvarchar(255) NULL,
+  [WallInsulation] nvarchar(255) NULL
 )
 GO
 
@@ -33,7 +77,8 @@ CREATE TABLE [dbo].[983 RdSAP2005-SAP - Boiler Efficiency] (
   [SEDBUK] float NULL,
   [Efficiency] float NULL,
   [Condensing] bit NULL,
-  [Combi] bit NULL
+  [Combi] bit NULL,
+  [FuelType] nvarchar(255) NULL
 )
 GO
 
@@ -46,7 +91,8 @@ CREATE TABLE [dbo].[983 RdSAP2005-SAP - Boiler Efficiency Cogen] (
   [SEDBUK] float NULL,
   [Efficiency] float NULL,
   [Condensing] bit NULL,
-  [Combi] bit NULL
+  [Combi] bit NULL,
+  [FuelType] nvarchar(255) NULL
 )
 GO
 
@@ -72,7 +118,8 @@ CREATE TABLE [dbo].[983 RdSAP2005-SAP - Boiler Efficiency Solid Fuel] (
   [SEDBUK] float NULL,
   [Efficiency] float NULL,
   [Condensing] bit NULL,
-  [Combi] bit NULL
+  [Combi] bit NULL,
+  [FuelType] nvarchar(255) NULL
 )
 GO
 
@@ -90,8 +137,15 @@ CREATE TABLE [dbo].[983 RdSAP2005-Sap - Degree Days] (
   [Code] int NULL,
   [DegreeDays] smallint NULL,
   [SearchField] smallint NULL,
-  [ControlType] nvarchar(255) NULL,
-  [UValue] nvarchar(255) NULL
+  [ControlType1] nvarchar(255) NULL,
+  [ControlType2] nvarchar(255) NULL,
+  [ControlType3] nvarchar(255) NULL,
+  [DepthValue] nvarchar(255) NULL,
+  [Difference] nvarchar(255) NULL,
+  [HLP] nvarchar(255) NULL,
+  [PerimeterAreaRatio] nvarchar(255) NULL,
+  [UValue] nvarchar(255) NULL,
+  [Width] nvarchar(255) NULL
 )
 GO
 
@@ -103,21 +157,48 @@ CREATE TABLE [dbo].[983 RdSAP2005-Sap - Difference in Temperatures] (
   [HLP] float NULL,
   [SearchField] smallint NULL,
   [BaseTemperature] nvarchar(255) NULL,
-  [ControlType] nvarchar(255) NULL,
-  [UValue] nvarchar(255) NULL
+  [DepthValue] nvarchar(255) NULL,
+  [Difference] nvarchar(255) NULL,
+  [PerimeterAreaRatio] nvarchar(255) NULL,
+  [UValue] nvarchar(255) NULL,
+  [Width] nvarchar(255) NULL
 )
 GO
 
 CREATE TABLE [dbo].[983 RdSAP2005-SAP - Distribution Loss Factor] (
-  [Factor] float NULL
+  [Factor] float NULL,
+  [MainsDistributionType] nvarchar(255) NULL
 )
 GO
 
 CREATE TABLE [dbo].[983 RdSAP2005-SAP - Fuel Prices] (
-  [AgeBand] nvarchar(255) NULL,
+  [AgeBandA] nvarchar(255) NULL,
+  [AgeBandB] nvarchar(255) NULL,
+  [AgeBandC] nvarchar(255) NULL,
+  [AgeBandD] nvarchar(255) NULL,
+  [AgeBandE] nvarchar(255) NULL,
+  [AgeBandF] nvarchar(255) NULL,
+  [AgeBandG] nvarchar(255) NULL,
+  [AgeBandH] nvarchar(255) NULL,
+  [AgeBandI] nvarchar(255) NULL,
+  [AgeBandJ] nvarchar(255) NULL,
+  [AgeBandK] nvarchar(255) NULL,
+  [AgeBandL] nvarchar(255) NULL,
+  [BoilerOptions] nvarchar(255) NULL,
+  [BoilerType] nvarchar(255) NULL,
+  [ControlType] nvarchar(255) NULL,
   [EnergyCostDeflator] nvarchar(255) NULL,
+  [ExcludeRDSAP] nvarchar(255) NULL,
   [FuelCode] int NULL,
-  [HeatingCode] int NULL
+  [FuelType] nvarchar(255) NULL,
+  [HeatingCode] int NULL,
+  [HeatingType1] nvarchar(255) NULL,
+  [HeatingType2] nvarchar(255) NULL,
+  [PrimaryHeatingFuel] nvarchar(255) NULL,
+  [PrimaryHeatingFuelRDSAP] nvarchar(255) NULL,
+  [PrimaryHeatingType] nvarchar(255) NULL,
+  [WallConstruction] nvarchar(255) NULL,
+  [WallInsulation] nvarchar(255) NULL
 )
 GO
 
@@ -127,37 +208,91 @@ CREATE TABLE [dbo].[983 RdSAP2005-Sap - Ground Floor] (
   [SearchField] smallint NULL,
   [UValue] float NULL,
   [BaseTemperature] nvarchar(255) NULL,
-  [ControlType] nvarchar(255) NULL
+  [ControlType1] nvarchar(255) NULL,
+  [ControlType2] nvarchar(255) NULL,
+  [ControlType3] nvarchar(255) NULL,
+  [DepthValue] nvarchar(255) NULL,
+  [Difference] nvarchar(255) NULL,
+  [HLP] nvarchar(255) NULL,
+  [Width] nvarchar(255) NULL
 )
 GO
 
 CREATE TABLE [dbo].[983 RdSAP2005-SAP - Ground Floor Insulation] (
+  [Material] nvarchar(255) NULL,
   [ThermalConductivity] nvarchar(255) NULL
 )
 GO
 
 CREATE TABLE [dbo].[983 RdSAP2005-SAP - Heating System Controls] (
-  [AgeBand] nvarchar(255) NULL,
+  [AgeBandA] nvarchar(255) NULL,
+  [AgeBandB] nvarchar(255) NULL,
+  [AgeBandC] nvarchar(255) NULL,
+  [AgeBandD] nvarchar(255) NULL,
+  [AgeBandE] nvarchar(255) NULL,
+  [AgeBandF] nvarchar(255) NULL,
+  [AgeBandG] nvarchar(255) NULL,
+  [AgeBandH] nvarchar(255) NULL,
+  [AgeBandI] nvarchar(255) NULL,
+  [AgeBandJ] nvarchar(255) NULL,
+  [AgeBandK] nvarchar(255) NULL,
+  [AgeBandL] nvarchar(255) NULL,
   [BandRDSAP] nvarchar(255) NULL,
+  [BoilerOptions] nvarchar(255) NULL,
+  [BoilerType] nvarchar(255) NULL,
+  [ControlType] nvarchar(255) NULL,
   [ControlTypeRDSAP] nvarchar(255) NULL,
+  [ExcludeRDSAP] nvarchar(255) NULL,
   [FuelCode] int NULL,
-  [HeatingCode] int NULL
+  [FuelType] nvarchar(255) NULL,
+  [HeatingCode] int NULL,
+  [HeatingType1] nvarchar(255) NULL,
+  [HeatingType2] nvarchar(255) NULL,
+  [PrimaryHeatingFuel] nvarchar(255) NULL,
+  [PrimaryHeatingFuelRDSAP] nvarchar(255) NULL,
+  [PrimaryHeatingType] nvarchar(255) NULL,
+  [WallConstruction] nvarchar(255) NULL,
+  [WallInsulation] nvarchar(255) NULL
 )
 GO
 
 CREATE TABLE [dbo].[983 RdSAP2005-Sap - Heating Systems] (
-  [AgeBand] nvarchar(255) NULL,
+  [AgeBandA] nvarchar(255) NULL,
+  [AgeBandB] nvarchar(255) NULL,
+  [AgeBandC] nvarchar(255) NULL,
+  [AgeBandD] nvarchar(255) NULL,
+  [AgeBandE] nvarchar(255) NULL,
+  [AgeBandF] nvarchar(255) NULL,
+  [AgeBandG] nvarchar(255) NULL,
+  [AgeBandH] nvarchar(255) NULL,
+  [AgeBandI] nvarchar(255) NULL,
+  [AgeBandJ] nvarchar(255) NULL,
+  [AgeBandK] nvarchar(255) NULL,
+  [AgeBandL] nvarchar(255) NULL,
   [AutoCombi] bit NULL,
   [AutoFanAssisted] bit NULL,
+  [BoilerOptions] nvarchar(255) NULL,
+  [BoilerType] nvarchar(255) NULL,
   [Combi] bit NULL,
   [Condensing] bit NULL,
+  [ControlType] nvarchar(255) NULL,
   [Efficiency] float NULL,
+  [ExcludeRDSAP] nvarchar(255) NULL,
   [FanAssisted] bit NULL,
+  [FlueTypeRDSAP] nvarchar(255) NULL,
   [FuelCode] int NULL,
+  [FuelType] nvarchar(255) NULL,
   [HeatingCode] int NULL,
+  [HeatingType1] nvarchar(255) NULL,
+  [HeatingType2] nvarchar(255) NULL,
+  [Pipes] nvarchar(255) NULL,
   [PrimaryHeatingFuel] nvarchar(255) NULL,
+  [PrimaryHeatingFuelRDSAP] nvarchar(255) NULL,
+  [PrimaryHeatingType] nvarchar(255) NULL,
   [ResponsivenessRadiators] nvarchar(255) NULL,
   [StorageCombi] bit NULL,
+  [WallConstruction] nvarchar(255) NULL,
+  [WallInsulation] nvarchar(255) NULL,
   [WarmAir] bit NULL
 )
 GO
@@ -170,6 +305,10 @@ CREATE TABLE [dbo].[983 RdSAP2005-SAP - IT Curtains and Blinds] (
   [UseFraction] bit NULL,
   [ACH4] nvarchar(255) NULL,
   [Band] nvarchar(255) NULL,
+  [MaximumTemperature] nvarchar(255) NULL,
+  [MinimumTemperature] nvarchar(255) NULL,
+  [Opening] nvarchar(255) NULL,
+  [Shading] nvarchar(255) NULL,
   [SummerFactor] nvarchar(255) NULL
 )
 GO
@@ -181,8 +320,11 @@ CREATE TABLE [dbo].[983 RdSAP2005-SAP - IT High Internal Temperature] (
   [MinimumTemperature] float NULL,
   [Order] int NULL,
   [ACH4] nvarchar(255) NULL,
+  [Opening] nvarchar(255) NULL,
+  [Shading] nvarchar(255) NULL,
   [ShadingFactor] nvarchar(255) NULL,
-  [SummerFactor] nvarchar(255) NULL
+  [SummerFactor] nvarchar(255) NULL,
+  [Type] nvarchar(255) NULL
 )
 GO
 
@@ -191,6 +333,7 @@ CREATE TABLE [dbo].[983 RdSAP2005-SAP - IT Mean External Temperature] (
   [MET] float NULL,
   [Order] int NULL,
   [Region] nvarchar(100) NULL,
+  [Shading] nvarchar(255) NULL,
   [SummerFactor] nvarchar(255) NULL
 )
 GO
@@ -207,7 +350,12 @@ CREATE TABLE [dbo].[983 RdSAP2005-SAP - IT Overhangs] (
   [SouthEast] float NULL,
   [Width] nvarchar(100) NULL,
   [BaseTemperature] nvarchar(255) NULL,
-  [ControlType] nvarchar(255) NULL,
+  [ControlType1] nvarchar(255) NULL,
+  [ControlType2] nvarchar(255) NULL,
+  [ControlType3] nvarchar(255) NULL,
+  [Difference] nvarchar(255) NULL,
+  [HLP] nvarchar(255) NULL,
+  [PerimeterAreaRatio] nvarchar(255) NULL,
   [UValue] nvarchar(255) NULL
 )
 GO
@@ -221,8 +369,12 @@ CREATE TABLE [dbo].[983 RdSAP2005-SAP - IT Window Openings] (
   [Opening] nvarchar(100) NULL,
   [Order] int NULL,
   [Band] nvarchar(255) NULL,
+  [MaximumTemperature] nvarchar(255) NULL,
+  [MinimumTemperature] nvarchar(255) NULL,
+  [Shading] nvarchar(255) NULL,
   [ShadingFactor] nvarchar(255) NULL,
-  [SummerFactor] nvarchar(255) NULL
+  [SummerFactor] nvarchar(255) NULL,
+  [Type] nvarchar(255) NULL
 )
 GO
 
@@ -237,8 +389,7 @@ CREATE TABLE [dbo].[983 RdSAP2005-SAP - Mean Internal Temperature] (
   [SearchField] smallint NULL,
   [T16] float NULL,
   [T24] float NULL,
-  [T9] float NULL,
-  [HeatingType] nvarchar(255) NULL
+  [T9] float NULL
 )
 GO
 
@@ -325,10 +476,34 @@ CREATE TABLE [dbo].[983 RdSAP2005-SAP - RPD] (
 GO
 
 CREATE TABLE [dbo].[983 RdSAP2005-Sap - Secondary Heating] (
-  [AgeBand] nvarchar(255) NULL,
+  [AgeBandA] nvarchar(255) NULL,
+  [AgeBandB] nvarchar(255) NULL,
+  [AgeBandC] nvarchar(255) NULL,
+  [AgeBandD] nvarchar(255) NULL,
+  [AgeBandE] nvarchar(255) NULL,
+  [AgeBandF] nvarchar(255) NULL,
+  [AgeBandG] nvarchar(255) NULL,
+  [AgeBandH] nvarchar(255) NULL,
+  [AgeBandI] nvarchar(255) NULL,
+  [AgeBandJ] nvarchar(255) NULL,
+  [AgeBandK] nvarchar(255) NULL,
+  [AgeBandL] nvarchar(255) NULL,
+  [BoilerOptions] nvarchar(255) NULL,
+  [BoilerType] nvarchar(255) NULL,
+  [ControlType] nvarchar(255) NULL,
   [Efficiency] float NULL,
+  [ExcludeRDSAP] nvarchar(255) NULL,
+  [FlueTypeRDSAP] nvarchar(255) NULL,
   [FuelCode] int NULL,
-  [HeatingCode] int NULL
+  [FuelType] nvarchar(255) NULL,
+  [HeatingCode] int NULL,
+  [HeatingType1] nvarchar(255) NULL,
+  [HeatingType2] nvarchar(255) NULL,
+  [PrimaryHeatingFuel] nvarchar(255) NULL,
+  [PrimaryHeatingFuelRDSAP] nvarchar(255) NULL,
+  [PrimaryHeatingType] nvarchar(255) NULL,
+  [WallConstruction] nvarchar(255) NULL,
+  [WallInsulation] nvarchar(255) NULL
 )
 GO
 
@@ -336,8 +511,14 @@ CREATE TABLE [dbo].[983 RdSAP2005-SAP - Solar Access Factors] (
   [ACH4] nvarchar(255) NULL,
   [Band] nvarchar(255) NULL,
   [MET] nvarchar(255) NULL,
+  [MaximumTemperature] nvarchar(255) NULL,
+  [MinimumTemperature] nvarchar(255) NULL,
+  [Opening] nvarchar(255) NULL,
+  [Region] nvarchar(255) NULL,
+  [Shading] nvarchar(255) NULL,
   [ShadingFactor] nvarchar(255) NULL,
-  [SummerFactor] nvarchar(255) NULL
+  [SummerFactor] nvarchar(255) NULL,
+  [Type] nvarchar(255) NULL
 )
 GO
 
@@ -348,6 +529,10 @@ CREATE TABLE [dbo].[983 RdSAP2005-SAP - Wind Speed Correction Factors] (
 GO
 
 CREATE TABLE [dbo].[983 RdSAP2005-SAP - Windows] (
+  [AirGap] nvarchar(255) NULL,
+  [Coating] nvarchar(255) NULL,
+  [FrameType] nvarchar(255) NULL,
+  [GlazingType] nvarchar(255) NULL,
   [UValue] nvarchar(255) NULL
 )
 GO
@@ -431,6 +616,7 @@ CREATE TABLE [dbo].[983 RdSAP2005-Surveys - Energy Survey - Data Reduced] (
   [EIband] nvarchar(255) NULL,
   [EIrating] int NULL,
   [EIvalue] float NULL,
+  [EditMode] nvarchar(255) NULL,
   [EnergyCode] int NULL,
   [EnergyCost] float NULL,
   [FanAssistedPresent] bit NULL,
@@ -689,7 +875,8 @@ CREATE TABLE [dbo].[983 RdSAP2005-Surveys - Energy Survey - Data Reduced] (
   [_StoreInsulationThickness] int NULL,
   [_StoreInsulationType] nvarchar(255) NULL,
   [_StoreType] nvarchar(255) NULL,
-  [_StoreVolume] float NULL
+  [_StoreVolume] float NULL,
+  [data] nvarchar(255) NULL
 )
 GO
 
@@ -1744,7 +1931,8 @@ GO
 
 CREATE TABLE [dbo].[ED_DatabaseVersion] (
   [EDDate] datetime NULL,
-  [EDVersion] nvarchar(255) NULL
+  [EDVersion] nvarchar(255) NULL,
+  [PropertyCode] int NULL
 )
 GO
 
@@ -1758,7 +1946,9 @@ CREATE TABLE [dbo].[ED_ImprovementMeasures] (
   [RecAction] nvarchar(255) NULL,
   [RecAction_NI] nvarchar(255) NULL,
   [RecAction_Scotland] nvarchar(255) NULL,
-  [RecAction_Welsh] nvarchar(255) NULL
+  [RecAction_Welsh] nvarchar(255) NULL,
+  [RecNumber] nvarchar(255) NULL,
+  [RecType] nvarchar(255) NULL
 )
 GO
 
@@ -1773,9 +1963,11 @@ CREATE TABLE [dbo].[ED_RPD] (
   [AgeBandRoofExtension2] nvarchar(255) NULL,
   [AgeBandRoofExtension3] nvarchar(255) NULL,
   [AgeBandRoofExtension4] nvarchar(255) NULL,
+  [BoilerCode] int NULL,
   [BurnerControl] nvarchar(255) NULL,
   [CloneType] int NULL,
   [Code] int NULL,
+  [ControlType] nvarchar(255) NULL,
   [DoubleGlazingInstalledMain] nvarchar(255) NULL,
   [DoubleGlazingMultipleMain] bit NULL,
   [DoubleGlazingPercentageMain] int NULL,
@@ -1813,6 +2005,9 @@ CREATE TABLE [dbo].[ED_RPD] (
   [GroundFloorTypeExtension4] nvarchar(255) NULL,
   [HETASEfficiency] nvarchar(255) NULL,
   [HWVessel] nvarchar(255) NULL,
+  [HeatingCode] int NULL,
+  [HeatingType1] nvarchar(255) NULL,
+  [HeatingType2] nvarchar(255) NULL,
   [NoOfHeatedRooms] int NULL,
   [NoOfRooms] int NULL,
   [NoOfStoreys] int NULL,
@@ -1820,6 +2015,7 @@ CREATE TABLE [dbo].[ED_RPD] (
   [NoOfStoreysExtension2] int NULL,
   [NoOfStoreysExtension3] float NULL,
   [NoOfStoreysExtension4] float NULL,
+  [Orientation] nvarchar(255) NULL,
   [OrientationCode] int NULL,
   [RdRegionCode] int NULL,
   [Region] nvarchar(255) NULL,
@@ -1876,6 +2072,7 @@ CREATE TABLE [dbo].[ED_RPD] (
   [RoomsInRoofWallInsulationThicknessMain] nvarchar(255) NULL,
   [ScotlandCR] bit NULL,
   [ScotlandER] bit NULL,
+  [Shading] nvarchar(255) NULL,
   [ShadingCode] int NULL,
   [SolidFuelBoiler] nvarchar(255) NULL,
   [SurveyDate] datetime NULL,
@@ -1913,7 +2110,8 @@ CREATE TABLE [dbo].[ED_RPD] (
   [WindowLocation6] nvarchar(255) NULL,
   [WindowLocation7] nvarchar(255) NULL,
   [WindowLocation8] nvarchar(255) NULL,
-  [WindowLocation9] nvarchar(255) NULL
+  [WindowLocation9] nvarchar(255) NULL,
+  [pipes] nvarchar(255) NULL
 )
 GO
 
@@ -2458,25 +2656,42 @@ CREATE TABLE [dbo].[P_CarbonInHomes_Def] (
   [AssessmentDate] datetime NULL,
   [AssessmentName] nvarchar(255) NULL,
   [AssessmentType] nvarchar(255) NULL,
+  [Carbon] nvarchar(255) NULL,
+  [DatasetName] nvarchar(255) NULL,
+  [DatasetType] nvarchar(255) NULL,
   [ProjectCode] int NULL,
   [PropertyCode] int NULL,
   [SubsetName] nvarchar(255) NULL,
-  [SubsetType] nvarchar(255) NULL
+  [SubsetType] nvarchar(255) NULL,
+  [_Selected] nvarchar(255) NULL
 )
 GO
 
 CREATE TABLE [dbo].[P_CarbonInHomes_Results] (
+  [AssessmentDate] datetime NULL,
+  [AssessmentName] nvarchar(255) NULL,
+  [AssessmentType] nvarchar(255) NULL,
+  [Carbon] nvarchar(255) NULL,
   [DatasetName] nvarchar(255) NULL,
-  [ProjectCode] int NULL
+  [DatasetType] nvarchar(255) NULL,
+  [ProjectCode] int NULL,
+  [PropertyCode] int NULL,
+  [SubsetName] nvarchar(255) NULL,
+  [SubsetType] nvarchar(255) NULL,
+  [_Selected] nvarchar(255) NULL
 )
 GO
 
 CREATE TABLE [dbo].[P_Data-Envelopes] (
+  [BoilerCode] int NULL,
   [Brand] nvarchar(255) NULL,
   [EfficiencyWinter] float NULL,
+  [EnvelopeCode] int NULL,
   [Model] nvarchar(255) NULL,
   [Name] nvarchar(255) NULL,
-  [Version] nvarchar(255) NULL
+  [ProductCode] int NULL,
+  [Version] nvarchar(255) NULL,
+  [showers] nvarchar(255) NULL
 )
 GO
 
@@ -2718,6 +2933,7 @@ CREATE TABLE [dbo].[P_Data_RDSAP] (
   [PVpercentage] int NULL,
   [PVpresent] bit NULL,
   [P_Project] nvarchar(255) NULL,
+  [Postcode] nvarchar(255) NULL,
   [PrimaryEnergy] float NULL,
   [PrimaryEnergyM2] float NULL,
   [PrimaryHeatingControlType] nvarchar(255) NULL,
@@ -3226,6 +3442,7 @@ CREATE TABLE [dbo].[P_Data_RdSAP_Actual] (
   [PVpercentage] int NULL,
   [PVpresent] bit NULL,
   [P_Project] nvarchar(255) NULL,
+  [Postcode] nvarchar(255) NULL,
   [PrimaryEnergy] float NULL,
   [PrimaryEnergyM2] float NULL,
   [PrimaryHeatingControlType] nvarchar(255) NULL,
@@ -3734,6 +3951,7 @@ CREATE TABLE [dbo].[P_Data_RdSAP_Reference] (
   [PVpercentage] int NULL,
   [PVpresent] bit NULL,
   [P_Project] nvarchar(255) NULL,
+  [Postcode] nvarchar(255) NULL,
   [PrimaryEnergy] float NULL,
   [PrimaryEnergyM2] float NULL,
   [PrimaryHeatingControlType] nvarchar(255) NULL,
@@ -4001,6 +4219,8 @@ CREATE TABLE [dbo].[P_Data_RdSAP_Reference] (
   [_StoreType_2] nvarchar(255) NULL,
   [_StoreVolume] float NULL,
   [_StoreVolume_2] float NULL,
+  [AssessmentName] nvarchar(255) NULL,
+  [DatasetType] nvarchar(255) NULL,
   [ProjectCode] int NULL
 )
 GO
@@ -4300,6 +4520,7 @@ CREATE TABLE [dbo].[P_Improvements_RDSAP] (
   [P_SAPvalue] float NULL,
   [P_Selected] bit NULL,
   [P_Status] nvarchar(255) NULL,
+  [Postcode] nvarchar(255) NULL,
   [Potential_CO2emissions] float NULL,
   [Potential_EIband] nvarchar(255) NULL,
   [Potential_EIrating] int NULL,
@@ -4426,23 +4647,32 @@ GO
 
 CREATE TABLE [dbo].[Product_DatabaseVersion] (
   [ProductDatabaseDate] datetime NULL,
-  [ProductDatabaseVersion] nvarchar(255) NULL
+  [ProductDatabaseVersion] nvarchar(255) NULL,
+  [PropertyCode] int NULL
 )
 GO
 
 CREATE TABLE [dbo].[Product_FGHRS] (
-  [Name] nvarchar(255) NULL
+  [BoilerCode] int NULL,
+  [EnvelopeCode] int NULL,
+  [Name] nvarchar(255) NULL,
+  [ProductCode] int NULL,
+  [showers] nvarchar(255) NULL
 )
 GO
 
 CREATE TABLE [dbo].[Product_FuelPrices] (
+  [BoilerCode] int NULL,
   [Brand] nvarchar(255) NULL,
   [CO2Emissions] float NULL,
   [Compliant] bit NULL,
   [CompliantElectric] nvarchar(255) NULL,
+  [ControlType] nvarchar(255) NULL,
   [EfficiencyWinter] float NULL,
   [FuelCode] int NULL,
+  [FuelType] nvarchar(255) NULL,
   [GasOilBoiler] bit NULL,
+  [HeatingCode] int NULL,
   [HetasEfficiency] nvarchar(255) NULL,
   [Model] nvarchar(255) NULL,
   [ServiceProvision] nvarchar(255) NULL,
@@ -4458,7 +4688,8 @@ CREATE TABLE [dbo].[Product_IndicativeCosts] (
   [CostA_BottomOfRange] float NULL,
   [CostA_TopOfRange] float NULL,
   [CostB_BottomOfRange] float NULL,
-  [CostB_TopOfRange] float NULL
+  [CostB_TopOfRange] float NULL,
+  [RecNumber] nvarchar(255) NULL
 )
 GO
 
@@ -4575,67 +4806,128 @@ CREATE TABLE [dbo].[Product_Manufacturer2] (
 GO
 
 CREATE TABLE [dbo].[Product_MH_Cogen] (
+  [BoilerCode] int NULL,
   [BurnerControl] nvarchar(255) NULL,
   [CO2Emissions] float NULL,
   [Code] int NULL,
+  [ControlType] nvarchar(255) NULL,
+  [EnglishText] nvarchar(255) NULL,
   [FlueType] nvarchar(255) NULL,
+  [FuelType] nvarchar(255) NULL,
+  [HeatingCode] int NULL,
+  [HeatingType1] nvarchar(255) NULL,
+  [HeatingType2] nvarchar(255) NULL,
   [ManufacturerCode] int NULL,
+  [Orientation] nvarchar(255) NULL,
   [OrientationCode] int NULL,
   [RdRegionCode] int NULL,
+  [Region] nvarchar(255) NULL,
   [ServiceProvision] nvarchar(255) NULL,
-  [ShadingCode] int NULL
+  [Shading] nvarchar(255) NULL,
+  [ShadingCode] int NULL,
+  [pipes] nvarchar(255) NULL
 )
 GO
 
 CREATE TABLE [dbo].[Product_MH_Cooker] (
+  [BoilerCode] int NULL,
   [BurnerControl] nvarchar(255) NULL,
   [CO2Emissions] float NULL,
   [Code] int NULL,
+  [ControlType] nvarchar(255) NULL,
+  [EnglishText] nvarchar(255) NULL,
+  [EnvelopeCode] int NULL,
   [FlueType] nvarchar(255) NULL,
+  [FuelType] nvarchar(255) NULL,
+  [HeatingCode] int NULL,
+  [HeatingType1] nvarchar(255) NULL,
+  [HeatingType2] nvarchar(255) NULL,
   [Name] nvarchar(255) NULL,
+  [Orientation] nvarchar(255) NULL,
   [OrientationCode] int NULL,
+  [ProductCode] int NULL,
   [RdRegionCode] int NULL,
+  [Region] nvarchar(255) NULL,
   [ServiceProvision] nvarchar(255) NULL,
-  [ShadingCode] int NULL
+  [Shading] nvarchar(255) NULL,
+  [ShadingCode] int NULL,
+  [pipes] nvarchar(255) NULL,
+  [showers] nvarchar(255) NULL
 )
 GO
 
 CREATE TABLE [dbo].[Product_MH_GasOil] (
+  [BoilerCode] int NULL,
   [BurnerControl] nvarchar(255) NULL,
   [CO2Emissions] float NULL,
   [Code] int NULL,
   [Combi] bit NULL,
+  [ControlType] nvarchar(255) NULL,
+  [EnglishText] nvarchar(255) NULL,
+  [EnvelopeCode] int NULL,
   [FlueType] nvarchar(255) NULL,
+  [FuelType] nvarchar(255) NULL,
+  [HeatingCode] int NULL,
+  [HeatingType1] nvarchar(255) NULL,
+  [HeatingType2] nvarchar(255) NULL,
   [MainType] nvarchar(255) NULL,
   [Name] nvarchar(255) NULL,
+  [Orientation] nvarchar(255) NULL,
   [OrientationCode] int NULL,
+  [ProductCode] int NULL,
   [RdRegionCode] int NULL,
+  [Region] nvarchar(255) NULL,
   [ServiceProvision] nvarchar(255) NULL,
-  [ShadingCode] int NULL
+  [Shading] nvarchar(255) NULL,
+  [ShadingCode] int NULL,
+  [pipes] nvarchar(255) NULL,
+  [showers] nvarchar(255) NULL
 )
 GO
 
 CREATE TABLE [dbo].[Product_MH_HeatPump] (
+  [BoilerCode] int NULL,
   [BurnerControl] nvarchar(255) NULL,
   [CO2Emissions] float NULL,
   [Code] int NULL,
+  [ControlType] nvarchar(255) NULL,
+  [EnglishText] nvarchar(255) NULL,
   [FlueType] nvarchar(255) NULL,
+  [FuelType] nvarchar(255) NULL,
+  [HeatingCode] int NULL,
+  [HeatingType1] nvarchar(255) NULL,
+  [HeatingType2] nvarchar(255) NULL,
+  [Orientation] nvarchar(255) NULL,
   [OrientationCode] int NULL,
   [RdRegionCode] int NULL,
+  [Region] nvarchar(255) NULL,
   [ServiceProvision] nvarchar(255) NULL,
-  [ShadingCode] int NULL
+  [Shading] nvarchar(255) NULL,
+  [ShadingCode] int NULL,
+  [pipes] nvarchar(255) NULL
 )
 GO
 
 CREATE TABLE [dbo].[Product_MH_SolidFuel] (
+  [BoilerCode] int NULL,
   [BurnerControl] nvarchar(255) NULL,
   [CO2Emissions] float NULL,
   [Code] int NULL,
+  [ControlType] nvarchar(255) NULL,
+  [EnglishText] nvarchar(255) NULL,
   [FlueType] nvarchar(255) NULL,
+  [FuelType] nvarchar(255) NULL,
+  [HeatingCode] int NULL,
+  [HeatingType1] nvarchar(255) NULL,
+  [HeatingType2] nvarchar(255) NULL,
+  [Orientation] nvarchar(255) NULL,
   [OrientationCode] int NULL,
   [RdRegionCode] int NULL,
+  [Region] nvarchar(255) NULL,
   [ServiceProvision] nvarchar(255) NULL,
-  [ShadingCode] int NULL
+  [Shading] nvarchar(255) NULL,
+  [ShadingCode] int NULL,
+  [pipes] nvarchar(255) NULL
 )
 GO
 
@@ -4665,12 +4957,17 @@ CREATE TABLE [dbo].[Product_Postcodes] (
   [Postcode] nvarchar(10) NULL,
   [Country] nvarchar(50) NULL,
   [Region] nvarchar(50) NULL,
-  [RegionCode] int NULL
+  [RegionCode] int NULL,
+  [PropertyCode] int NULL
 )
 GO
 
 CREATE TABLE [dbo].[Product_WWHRS] (
-  [Name] nvarchar(255) NULL
+  [BoilerCode] int NULL,
+  [EnvelopeCode] int NULL,
+  [Name] nvarchar(255) NULL,
+  [ProductCode] int NULL,
+  [showers] nvarchar(255) NULL
 )
 GO
 
@@ -4681,12 +4978,40 @@ CREATE TABLE [dbo].[Property Details - Selected Properties - List] (
 GO
 
 CREATE TABLE [dbo].[RDSAP_WallThickness] (
-  [AgeBand] nvarchar(255) NULL
+  [AgeBandA] nvarchar(255) NULL,
+  [AgeBandB] nvarchar(255) NULL,
+  [AgeBandC] nvarchar(255) NULL,
+  [AgeBandD] nvarchar(255) NULL,
+  [AgeBandE] nvarchar(255) NULL,
+  [AgeBandF] nvarchar(255) NULL,
+  [AgeBandG] nvarchar(255) NULL,
+  [AgeBandH] nvarchar(255) NULL,
+  [AgeBandI] nvarchar(255) NULL,
+  [AgeBandJ] nvarchar(255) NULL,
+  [AgeBandK] nvarchar(255) NULL,
+  [AgeBandL] nvarchar(255) NULL,
+  [Region] nvarchar(255) NULL,
+  [WallConstruction] nvarchar(255) NULL,
+  [WallInsulation] nvarchar(255) NULL
 )
 GO
 
 CREATE TABLE [dbo].[RDSAP_WallUValues] (
-  [AgeBand] nvarchar(255) NULL
+  [AgeBandA] nvarchar(255) NULL,
+  [AgeBandB] nvarchar(255) NULL,
+  [AgeBandC] nvarchar(255) NULL,
+  [AgeBandD] nvarchar(255) NULL,
+  [AgeBandE] nvarchar(255) NULL,
+  [AgeBandF] nvarchar(255) NULL,
+  [AgeBandG] nvarchar(255) NULL,
+  [AgeBandH] nvarchar(255) NULL,
+  [AgeBandI] nvarchar(255) NULL,
+  [AgeBandJ] nvarchar(255) NULL,
+  [AgeBandK] nvarchar(255) NULL,
+  [AgeBandL] nvarchar(255) NULL,
+  [Region] nvarchar(255) NULL,
+  [WallConstruction] nvarchar(255) NULL,
+  [WallInsulation] nvarchar(255) NULL
 )
 GO
 
@@ -4718,90 +5043,164 @@ GO
 
 CREATE TABLE [dbo].[SAP_HeatingSystemControls] (
   [AutoCombi] bit NULL,
+  [BoilerCode] int NULL,
+  [BoilerOptions] nvarchar(255) NULL,
+  [BoilerType] nvarchar(255) NULL,
   [BurnerControl] nvarchar(255) NULL,
   [CO2Emissions] float NULL,
+  [Category] nvarchar(255) NULL,
   [Code] int NULL,
+  [ControlType] nvarchar(255) NULL,
   [EfficiencyWinter] float NULL,
   [EnergyRating] nvarchar(255) NULL,
+  [EnglishText] nvarchar(255) NULL,
+  [ExcludeRDSAP] nvarchar(255) NULL,
   [FanAssisted] bit NULL,
   [Flue] bit NULL,
   [FlueType] nvarchar(255) NULL,
+  [FuelType] nvarchar(255) NULL,
   [HeatingCode] int NULL,
+  [HeatingType1] nvarchar(255) NULL,
+  [HeatingType2] nvarchar(255) NULL,
+  [Orientation] nvarchar(255) NULL,
   [OrientationCode] int NULL,
+  [PrimaryHeatingFuel] nvarchar(255) NULL,
+  [PrimaryHeatingType] nvarchar(255) NULL,
+  [PropertyCode] int NULL,
   [RdRegionCode] int NULL,
+  [Region] nvarchar(255) NULL,
   [ServiceProvision] nvarchar(255) NULL,
+  [Shading] nvarchar(255) NULL,
   [ShadingCode] int NULL,
   [StorageCombi] bit NULL,
   [Tariff10] bit NULL,
   [Tariff7] bit NULL,
-  [TariffStandard] bit NULL
+  [TariffStandard] bit NULL,
+  [pipes] nvarchar(255) NULL
 )
 GO
 
 CREATE TABLE [dbo].[SAP_HeatingSystems] (
   [AutoFanAssisted] bit NULL,
+  [BoilerCode] int NULL,
+  [BoilerOptions] nvarchar(255) NULL,
   [BoilerType] nvarchar(255) NULL,
   [BurnerControl] nvarchar(255) NULL,
   [CO2Emissions] float NULL,
   [Code] int NULL,
   [Combi] bit NULL,
   [Condensing] bit NULL,
+  [ControlType] nvarchar(255) NULL,
+  [EnglishText] nvarchar(255) NULL,
+  [ExcludeRDSAP] nvarchar(255) NULL,
   [FlueType] nvarchar(255) NULL,
+  [FuelType] nvarchar(255) NULL,
   [HeatingCode] int NULL,
+  [HeatingType1] nvarchar(255) NULL,
+  [HeatingType2] nvarchar(255) NULL,
   [MainType] nvarchar(255) NULL,
+  [Orientation] nvarchar(255) NULL,
   [OrientationCode] int NULL,
+  [PrimaryHeatingFuel] nvarchar(255) NULL,
+  [PrimaryHeatingType] nvarchar(255) NULL,
+  [PropertyCode] int NULL,
   [RdRegionCode] int NULL,
+  [Region] nvarchar(255) NULL,
   [ServiceProvision] nvarchar(255) NULL,
+  [Shading] nvarchar(255) NULL,
   [ShadingCode] int NULL,
-  [WarmAir] bit NULL
+  [WarmAir] bit NULL,
+  [pipes] nvarchar(255) NULL
 )
 GO
 
 CREATE TABLE [dbo].[SAP_MET] (
+  [BoilerCode] int NULL,
   [BurnerControl] nvarchar(255) NULL,
   [Code] int NULL,
+  [ControlType] nvarchar(255) NULL,
+  [EnglishText] nvarchar(255) NULL,
   [FlueType] nvarchar(255) NULL,
+  [HeatingCode] int NULL,
+  [HeatingType1] nvarchar(255) NULL,
+  [HeatingType2] nvarchar(255) NULL,
+  [Orientation] nvarchar(255) NULL,
   [OrientationCode] int NULL,
   [RdRegionCode] int NULL,
-  [ShadingCode] int NULL
+  [Region] nvarchar(255) NULL,
+  [Shading] nvarchar(255) NULL,
+  [ShadingCode] int NULL,
+  [pipes] nvarchar(255) NULL
 )
 GO
 
 CREATE TABLE [dbo].[SAP_Orientation] (
+  [BoilerCode] int NULL,
   [BurnerControl] nvarchar(255) NULL,
   [Code] int NULL,
+  [ControlType] nvarchar(255) NULL,
+  [EnglishText] nvarchar(255) NULL,
   [FlueType] nvarchar(255) NULL,
+  [HeatingCode] int NULL,
+  [HeatingType1] nvarchar(255) NULL,
+  [HeatingType2] nvarchar(255) NULL,
   [Orientation] nvarchar(255) NULL,
   [OrientationCode] int NULL,
   [OverhangWidth] nvarchar(255) NULL,
+  [OverhangWidthCode] int NULL,
   [RdRegionCode] int NULL,
-  [ShadingCode] int NULL
+  [Region] nvarchar(255) NULL,
+  [Shading] nvarchar(255) NULL,
+  [ShadingCode] int NULL,
+  [pipes] nvarchar(255) NULL
 )
 GO
 
 CREATE TABLE [dbo].[SAP_OverhangWidth] (
   [Orientation] nvarchar(255) NULL,
-  [OverhangWidth] nvarchar(255) NULL
+  [OrientationCode] int NULL,
+  [OverhangWidth] nvarchar(255) NULL,
+  [OverhangWidthCode] int NULL
 )
 GO
 
 CREATE TABLE [dbo].[SAP_SecondaryHeating] (
+  [BoilerCode] int NULL,
   [BurnerControl] nvarchar(255) NULL,
   [Code] int NULL,
+  [ControlType] nvarchar(255) NULL,
+  [EnglishText] nvarchar(255) NULL,
   [FlueType] nvarchar(255) NULL,
+  [HeatingCode] int NULL,
+  [HeatingType1] nvarchar(255) NULL,
+  [HeatingType2] nvarchar(255) NULL,
+  [Orientation] nvarchar(255) NULL,
   [OrientationCode] int NULL,
   [RdRegionCode] int NULL,
-  [ShadingCode] int NULL
+  [Region] nvarchar(255) NULL,
+  [Shading] nvarchar(255) NULL,
+  [ShadingCode] int NULL,
+  [pipes] nvarchar(255) NULL
 )
 GO
 
 CREATE TABLE [dbo].[SAP_SolarAccessFactors] (
+  [BoilerCode] int NULL,
   [BurnerControl] nvarchar(255) NULL,
   [Code] int NULL,
+  [ControlType] nvarchar(255) NULL,
+  [EnglishText] nvarchar(255) NULL,
   [FlueType] nvarchar(255) NULL,
+  [HeatingCode] int NULL,
+  [HeatingType1] nvarchar(255) NULL,
+  [HeatingType2] nvarchar(255) NULL,
+  [Orientation] nvarchar(255) NULL,
   [OrientationCode] int NULL,
   [RdRegionCode] int NULL,
-  [ShadingCode] int NULL
+  [Region] nvarchar(255) NULL,
+  [Shading] nvarchar(255) NULL,
+  [ShadingCode] int NULL,
+  [pipes] nvarchar(255) NULL
 )
 GO
 
@@ -4823,6 +5222,7 @@ CREATE TABLE [dbo].[SAP_WelshText] (
 GO
 
 CREATE TABLE [dbo].[SAP_Windows] (
+  [ConstructionCode] int NULL,
   [ConstructionType] nvarchar(255) NULL
 )
 GO
@@ -6527,6 +6927,7 @@ CREATE TABLE [dbo].[Surveys - Energy Survey - Data Reduced] (
   [EIband] nvarchar(255) NULL,
   [EIrating] int NULL,
   [EIvalue] float NULL,
+  [EditMode] nvarchar(255) NULL,
   [EnergyCode] int NULL,
   [EnergyCost] float NULL,
   [FanAssistedPresent] bit NULL,
@@ -6785,7 +7186,8 @@ CREATE TABLE [dbo].[Surveys - Energy Survey - Data Reduced] (
   [_StoreInsulationThickness] int NULL,
   [_StoreInsulationType] nvarchar(255) NULL,
   [_StoreType] nvarchar(255) NULL,
-  [_StoreVolume] float NULL
+  [_StoreVolume] float NULL,
+  [data] nvarchar(255) NULL
 )
 GO
 
@@ -8030,10 +8432,13 @@ CREATE TABLE [dbo].[Surveys - Properties] (
   [Appl] nvarchar(255) NULL,
   [ArchetypeCode] int NULL,
   [BlockCode] int NULL,
+  [BoilerOptions] nvarchar(255) NULL,
+  [BoilerType] nvarchar(255) NULL,
   [CloneType] nvarchar(255) NULL,
   [ClonedFromUPRN] nvarchar(255) NULL,
   [Comments] nvarchar(max) NULL,
   [ConsultantName] nvarchar(255) NULL,
+  [ControlType] nvarchar(255) NULL,
   [County] nvarchar(255) NULL,
   [DataValidationOverride] bit NULL,
   [Declaration] nvarchar(255) NULL,
@@ -8042,6 +8447,7 @@ CREATE TABLE [dbo].[Surveys - Properties] (
   [DetrArchetypeCode] int NULL,
   [DistrictCode] int NULL,
   [EstateCode] int NULL,
+  [ExcludeRDSAP] nvarchar(255) NULL,
   [ExpiredDate1] datetime NULL,
   [ExpiredDate2] datetime NULL,
   [ExpiredProperty1] bit NULL,
@@ -8058,6 +8464,8 @@ CREATE TABLE [dbo].[Surveys - Properties] (
   [NoAccess] bit NULL,
   [PPCSurveyType] int NULL,
   [PostCode] nvarchar(255) NULL,
+  [PrimaryHeatingFuel] nvarchar(255) NULL,
+  [PrimaryHeatingType] nvarchar(255) NULL,
   [Rent] float NULL,
   [Resurvey] bit NULL,
   [SAPvalue] float NULL,
