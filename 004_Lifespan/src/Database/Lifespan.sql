@@ -282,6 +282,7 @@ CREATE TABLE [dbo].[983 RdSAP2005-Sap - Heating Systems] (
   [FlueTypeRDSAP] nvarchar(255) NULL,
   [FuelCode] int NULL,
   [FuelType] nvarchar(255) NULL,
+  [Group] int NULL,
   [HeatingCode] int NULL,
   [HeatingType1] nvarchar(255) NULL,
   [HeatingType2] nvarchar(255) NULL,
@@ -1914,6 +1915,7 @@ CREATE TABLE [dbo].[Decent Homes 2 - Costs] (
   [AttributeCode] int NULL,
   [AttributeFieldName] nvarchar(255) NULL,
   [Cost] float NULL,
+  [Group] nvarchar(255) NULL,
   [MenuOrder1] int NULL,
   [MenuOrder2] int NULL,
   [MenuOrder3] nvarchar(255) NULL,
@@ -2119,9 +2121,12 @@ CREATE TABLE [dbo].[HHSRS - ATTRIBUTES] (
   [Attribute] nvarchar(255) NULL,
   [AttributeFieldName] nvarchar(255) NULL,
   [Cost] float NULL,
+  [Group1] nvarchar(255) NULL,
   [Group2] nvarchar(255) NULL,
   [Hazard] nvarchar(255) NULL,
   [HazardGroup] nvarchar(255) NULL,
+  [MenuOrder1] int NULL,
+  [MenuOrder3] nvarchar(255) NULL,
   [Score] int NULL
 )
 GO
@@ -2175,25 +2180,29 @@ GO
 CREATE TABLE [dbo].[Lookup - Asbestos - Action] (
   [Code] int IDENTITY(1,1) NOT NULL PRIMARY KEY,
   [Active] bit NULL,
-  [Description] nvarchar(max) NULL
+  [Description] nvarchar(max) NULL,
+  [Order] int NULL
 )
 GO
 
 CREATE TABLE [dbo].[Lookup - Asbestos - Element] (
   [Code] int IDENTITY(1,1) NOT NULL PRIMARY KEY,
-  [Description] nvarchar(max) NULL
+  [Description] nvarchar(max) NULL,
+  [Order] int NULL
 )
 GO
 
 CREATE TABLE [dbo].[Lookup - Asbestos - Location1] (
   [Code] int IDENTITY(1,1) NOT NULL PRIMARY KEY,
-  [Description] nvarchar(max) NULL
+  [Description] nvarchar(max) NULL,
+  [Order] int NULL
 )
 GO
 
 CREATE TABLE [dbo].[Lookup - Asbestos - Location2] (
   [Code] int IDENTITY(1,1) NOT NULL PRIMARY KEY,
-  [Description] nvarchar(max) NULL
+  [Description] nvarchar(max) NULL,
+  [Order] int NULL
 )
 GO
 
@@ -2252,6 +2261,7 @@ CREATE TABLE [dbo].[Lookup - Condition Codes] (
   [ConditionCode] int IDENTITY(1,1) NOT NULL PRIMARY KEY,
   [AllowPriorityCode] bit NULL,
   [Condition] nvarchar(255) NULL,
+  [Default] bit NULL,
   [LongDescription] nvarchar(max) NULL,
   [LongLife] bit NULL,
   [MaximumLife] int NULL,
@@ -2270,7 +2280,9 @@ GO
 
 CREATE TABLE [dbo].[Lookup - DETR Archetypes] (
   [DetrArchetypeCode] int IDENTITY(1,1) NOT NULL PRIMARY KEY,
-  [ArchetypeName] nvarchar(255) NULL
+  [ArchetypeName] nvarchar(255) NULL,
+  [Default] bit NULL,
+  [Order] int NULL
 )
 GO
 
@@ -2332,6 +2344,8 @@ CREATE TABLE [dbo].[Lookup - Priority Codes] (
   [PriorityCode] int IDENTITY(1,1) NOT NULL PRIMARY KEY,
   [ActionType] nvarchar(255) NULL,
   [AddressUpdated] bit NULL,
+  [Default] bit NULL,
+  [Group] int NULL,
   [Item] nvarchar(255) NULL,
   [LongDescription] nvarchar(max) NULL,
   [MaintenanceGroupCode] int NULL,
@@ -2537,6 +2551,7 @@ GO
 
 CREATE TABLE [dbo].[Lookup - Rates Groups] (
   [RatesGroupCode] int IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [Group] nvarchar(255) NULL,
   [Marked] bit NULL,
   [RatesGroup] nvarchar(255) NULL,
   [RatesTypeCode] int NULL
@@ -2546,6 +2561,7 @@ GO
 CREATE TABLE [dbo].[Lookup - Rates Header] (
   [RatesHeaderCode] int IDENTITY(1,1) NOT NULL PRIMARY KEY,
   [ActionType] nvarchar(255) NULL,
+  [Default] bit NULL,
   [Material] nvarchar(255) NULL,
   [RatesGroupCode] int NULL,
   [RatesItemCode] int NULL
@@ -2619,6 +2635,7 @@ CREATE TABLE [dbo].[Lookup - Specialist Surveys - 2] (
   [SpecialistCode] int IDENTITY(1,1) NOT NULL PRIMARY KEY,
   [AddressUpdated] bit NULL,
   [CloneType] int NULL,
+  [Default] bit NULL,
   [Description] nvarchar(max) NULL,
   [HAUPRN] nvarchar(255) NULL,
   [MenuOrder] int NULL,
@@ -5095,6 +5112,7 @@ CREATE TABLE [dbo].[SAP_HeatingSystems] (
   [ExcludeRDSAP] nvarchar(255) NULL,
   [FlueType] nvarchar(255) NULL,
   [FuelType] nvarchar(255) NULL,
+  [Group] int NULL,
   [HeatingCode] int NULL,
   [HeatingType1] nvarchar(255) NULL,
   [HeatingType2] nvarchar(255) NULL,
@@ -5228,13 +5246,16 @@ CREATE TABLE [dbo].[SAP_Windows] (
 GO
 
 CREATE TABLE [dbo].[SEARCH LIST] (
-  [SearchString] nvarchar(255) NULL
+  [ProcName] nvarchar(255) NULL,
+  [SearchString] nvarchar(255) NULL,
+  [UserName] nvarchar(255) NULL
 )
 GO
 
 CREATE TABLE [dbo].[Surveys - Analysis 1] (
   [Analysis1Code] int IDENTITY(1,1) NOT NULL PRIMARY KEY,
   [Analysis1Name] nvarchar(255) NULL,
+  [Default] bit NULL,
   [Latitude] nvarchar(255) NULL,
   [Longitude] nvarchar(255) NULL,
   [Marked] bit NULL
@@ -5244,6 +5265,7 @@ GO
 CREATE TABLE [dbo].[Surveys - Analysis 2] (
   [Analysis2Code] int IDENTITY(1,1) NOT NULL PRIMARY KEY,
   [Analysis2Name] nvarchar(255) NULL,
+  [Default] bit NULL,
   [Latitude] nvarchar(255) NULL,
   [Longitude] nvarchar(255) NULL,
   [Marked] bit NULL
@@ -5253,6 +5275,7 @@ GO
 CREATE TABLE [dbo].[Surveys - Analysis 3] (
   [Analysis3Code] int IDENTITY(1,1) NOT NULL PRIMARY KEY,
   [Analysis3Name] nvarchar(255) NULL,
+  [Default] bit NULL,
   [Latitude] nvarchar(255) NULL,
   [Longitude] nvarchar(255) NULL,
   [Marked] bit NULL
@@ -5265,6 +5288,7 @@ CREATE TABLE [dbo].[Surveys - Analysis 4] (
   [CloneType] int NULL,
   [ClonedFromUPRN] nvarchar(255) NULL,
   [ConsultantName] nvarchar(255) NULL,
+  [Default] bit NULL,
   [DemolishedDate] datetime NULL,
   [DemolishedProperty] bit NULL,
   [ExpiredDate1] datetime NULL,
@@ -5376,6 +5400,7 @@ GO
 CREATE TABLE [dbo].[Surveys - Archetypes] (
   [ArchetypeCode] int IDENTITY(1,1) NOT NULL PRIMARY KEY,
   [ArchetypeName] nvarchar(255) NULL,
+  [Default] bit NULL,
   [Marked] bit NULL
 )
 GO
@@ -5474,6 +5499,7 @@ GO
 CREATE TABLE [dbo].[Surveys - Blocks] (
   [BlockCode] int IDENTITY(1,1) NOT NULL PRIMARY KEY,
   [BlockName] nvarchar(255) NULL,
+  [Default] bit NULL,
   [Latitude] nvarchar(255) NULL,
   [Longitude] nvarchar(255) NULL,
   [Marked] bit NULL
@@ -5785,6 +5811,7 @@ GO
 
 CREATE TABLE [dbo].[Surveys - Districts] (
   [DistrictCode] int IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [Default] bit NULL,
   [DistrictName] nvarchar(255) NULL,
   [Latitude] nvarchar(255) NULL,
   [Longitude] nvarchar(255) NULL,
@@ -7998,6 +8025,7 @@ GO
 
 CREATE TABLE [dbo].[Surveys - Estates] (
   [EstateCode] int IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [Default] bit NULL,
   [EstateName] nvarchar(255) NULL,
   [Latitude] nvarchar(255) NULL,
   [Longitude] nvarchar(255) NULL,
@@ -8442,6 +8470,7 @@ CREATE TABLE [dbo].[Surveys - Properties] (
   [County] nvarchar(255) NULL,
   [DataValidationOverride] bit NULL,
   [Declaration] nvarchar(255) NULL,
+  [Default] bit NULL,
   [DemolishedDate] datetime NULL,
   [DemolishedProperty] bit NULL,
   [DetrArchetypeCode] int NULL,
@@ -8833,6 +8862,7 @@ CREATE TABLE [dbo].[Transmission Log - Attributes] (
   [Attribute] nvarchar(255) NULL,
   [AttributeCode] int NULL,
   [ErrorDescription] nvarchar(max) NULL,
+  [Order] int NULL,
   [PropertyCode] int NULL,
   [Type] nvarchar(255) NULL
 )
@@ -9045,6 +9075,7 @@ CREATE TABLE [dbo].[WHQS - COSTS] (
   [Cost] float NULL,
   [CostFieldName] nvarchar(255) NULL,
   [Description] nvarchar(max) NULL,
+  [Group] nvarchar(255) NULL,
   [MenuOrder1] int NULL,
   [MenuOrder2] int NULL,
   [SubGroup] nvarchar(255) NULL,
