@@ -2207,7 +2207,7 @@ CREATE TABLE [dbo].[Lookup - Asbestos - Location2] (
 GO
 
 CREATE TABLE [dbo].[Lookup - Asbestos - Material] (
-  [Code] int IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [Code] int NULL,
   [DescriptionOrder] nvarchar(255) NULL,
   [LongDescription] nvarchar(max) NULL,
   [MaximumCost] nvarchar(255) NULL,
@@ -9425,4 +9425,167 @@ INSERT INTO [dbo].[Lookup - Water Measures] ([GroupDescription],[Description],[U
 ('Water Heaters', 'Replace faulty water heater', '450.00', 'B'),
 ('Water Heaters', 'Repair faulty water heater', '150.00', 'B'),
 ('Tanks', 'Remove tanks', '1500.00', 'A')
+GO
+
+-- HHSRS: the 29 hazards of the Housing Health and Safety Rating System, by hazard group; Category 1 band
+INSERT INTO [dbo].[HHSRS - ATTRIBUTES] ([Attribute],[AttributeFieldName],[Group1],[Group2],[MenuOrder1],[MenuOrder3]) VALUES
+(N'Damp and mould growth',N'R1_1',N'Physiological Requirements',N'Physiological Requirements',1,1),
+(N'Excess cold',N'R1_2',N'Physiological Requirements',N'Physiological Requirements',1,2),
+(N'Excess heat',N'R1_3',N'Physiological Requirements',N'Physiological Requirements',1,3),
+(N'Asbestos and MMF',N'R1_4',N'Physiological Requirements',N'Physiological Requirements',1,4),
+(N'Biocides',N'R1_5',N'Physiological Requirements',N'Physiological Requirements',1,5),
+(N'Carbon monoxide and fuel combustion products',N'R1_6',N'Physiological Requirements',N'Physiological Requirements',1,6),
+(N'Lead',N'R1_7',N'Physiological Requirements',N'Physiological Requirements',1,7),
+(N'Radiation',N'R1_8',N'Physiological Requirements',N'Physiological Requirements',1,8),
+(N'Uncombusted fuel gas',N'R1_9',N'Physiological Requirements',N'Physiological Requirements',1,9),
+(N'Volatile organic compounds',N'R1_10',N'Physiological Requirements',N'Physiological Requirements',1,10),
+(N'Crowding and space',N'R2_1',N'Psychological Requirements',N'Psychological Requirements',2,11),
+(N'Entry by intruders',N'R2_2',N'Psychological Requirements',N'Psychological Requirements',2,12),
+(N'Lighting',N'R2_3',N'Psychological Requirements',N'Psychological Requirements',2,13),
+(N'Noise',N'R2_4',N'Psychological Requirements',N'Psychological Requirements',2,14),
+(N'Domestic hygiene, pests and refuse',N'R3_1',N'Protection Against Infection',N'Protection Against Infection',3,15),
+(N'Food safety',N'R3_2',N'Protection Against Infection',N'Protection Against Infection',3,16),
+(N'Personal hygiene, sanitation and drainage',N'R3_3',N'Protection Against Infection',N'Protection Against Infection',3,17),
+(N'Water supply',N'R3_4',N'Protection Against Infection',N'Protection Against Infection',3,18),
+(N'Falls associated with baths etc',N'R4_1',N'Protection Against Accidents',N'Protection Against Accidents',4,19),
+(N'Falling on level surfaces etc',N'R4_2',N'Protection Against Accidents',N'Protection Against Accidents',4,20),
+(N'Falling on stairs etc',N'R4_3',N'Protection Against Accidents',N'Protection Against Accidents',4,21),
+(N'Falling between levels',N'R4_4',N'Protection Against Accidents',N'Protection Against Accidents',4,22),
+(N'Electrical hazards',N'R4_5',N'Protection Against Accidents',N'Protection Against Accidents',4,23),
+(N'Fire',N'R4_6',N'Protection Against Accidents',N'Protection Against Accidents',4,24),
+(N'Flames, hot surfaces etc',N'R4_7',N'Protection Against Accidents',N'Protection Against Accidents',4,25),
+(N'Collision and entrapment',N'R4_8',N'Protection Against Accidents',N'Protection Against Accidents',4,26),
+(N'Explosions',N'R4_9',N'Protection Against Accidents',N'Protection Against Accidents',4,27),
+(N'Position and operability of amenities etc',N'R4_10',N'Protection Against Accidents',N'Protection Against Accidents',4,28),
+(N'Structural collapse and falling elements',N'R4_11',N'Protection Against Accidents',N'Protection Against Accidents',4,29)
+GO
+INSERT INTO [dbo].[HHSRS - Risks] ([Risk],[DefaultScore],[Compliant]) VALUES
+(N'5 - Severe',1000,0)
+GO
+
+-- Decent Homes: component lifetimes (house or bungalow, flat under 6 storeys, flat of 6 storeys or more)
+INSERT INTO [dbo].[Decent Homes 2 - Ages] ([FieldName],[Life1],[Life2],[Life3]) VALUES
+(N'DH2Key1',80,80,80),
+(N'DH2Key2',60,60,30),
+(N'DH2Key3',50,50,30),
+(N'DH2Key4',50,50,30),
+(N'DH2Key5',50,50,50),
+(N'DH2Key6',40,40,30),
+(N'DH2Key7',40,40,30),
+(N'DH2Key8',15,15,15),
+(N'DH2Key9',30,30,30),
+(N'DH2Key10',30,30,30),
+(N'DH2Key11',40,40,40),
+(N'DH2Other1',20,20,20),
+(N'DH2Other2',30,30,30),
+(N'DH2Other3',40,40,40)
+GO
+
+-- Asbestos: HSG264 material assessment, HSG227 priority assessment, actions, locations, elements
+INSERT INTO [dbo].[Lookup - Asbestos - Material] ([Code],[Name],[NameOrder],[ShortDescription],[LongDescription],[DescriptionOrder],[Score],[MinimumCost],[MaximumCost],[UOM]) VALUES
+(1,N'Product Type (or debris from product)',1,N'Asbestos cement / composite',N'Asbestos reinforced composites (plastics, resins, mastics, roofing felts, vinyl floor tiles, semi-rigid paints or decorative finishes, asbestos cement etc.)',1,1,0,0,N'm2'),
+(2,N'Product Type (or debris from product)',1,N'Asbestos insulating board / textiles',N'Asbestos insulating board, mill boards, other low density insulation boards, asbestos textiles, gaskets, ropes and woven textiles, asbestos paper and felt',2,2,0,0,N'm2'),
+(3,N'Product Type (or debris from product)',1,N'Thermal insulation / sprayed coating',N'Thermal insulation (e.g. pipe and boiler lagging), sprayed asbestos, loose asbestos, asbestos mattresses and packing',3,3,0,0,N'm'),
+(4,N'Product Type (or debris from product)',1,N'No access presumed',NULL,4,0,0,0,N'Not Applicable'),
+(5,N'Extent of damage/deterioration',2,N'Good condition',N'Good condition: no visible damage',1,0,0,0,NULL),
+(6,N'Extent of damage/deterioration',2,N'Low damage',N'Low damage: a few scratches or surface marks, broken edges on boards, tiles etc.',2,1,0,0,NULL),
+(7,N'Extent of damage/deterioration',2,N'Medium damage',N'Medium damage: significant breakage of materials or several small areas where material has been damaged revealing loose asbestos fibres',3,2,0,0,NULL),
+(8,N'Extent of damage/deterioration',2,N'High damage',N'High damage or delamination of materials, sprays and thermal insulation. Visible asbestos debris',4,3,0,0,NULL),
+(9,N'Surface treatment',3,N'Composite materials',N'Composite materials containing asbestos: reinforced plastics, resins, vinyl tiles',1,0,0,0,NULL),
+(10,N'Surface treatment',3,N'Enclosed / sealed',N'Enclosed sprays and lagging, asbestos insulating board (with exposed face painted or encapsulated), asbestos cement sheets etc.',2,1,0,0,NULL),
+(11,N'Surface treatment',3,N'Unsealed board / encapsulated lagging',N'Unsealed asbestos insulating board, or encapsulated lagging and sprays',3,2,0,0,NULL),
+(12,N'Surface treatment',3,N'Unsealed lagging and sprays',N'Unsealed lagging and sprays',4,3,0,0,NULL),
+(13,N'Asbestos type',4,N'Chrysotile',NULL,1,1,0,0,NULL),
+(14,N'Asbestos type',4,N'Amphibole asbestos excluding Crocidolite',NULL,2,2,0,0,NULL),
+(15,N'Asbestos type',4,N'Crocidolite',NULL,3,3,0,0,NULL),
+(16,N'Asbestos type',4,N'Chrysotile and Amosite',NULL,4,2,0,0,NULL),
+(17,N'Asbestos type',4,N'Chrysotile and Crocidolite',NULL,5,3,0,0,NULL),
+(18,N'Asbestos type',4,N'Chrysotile, Amosite and Crocidolite',NULL,6,3,0,0,N'Not Applicable')
+GO
+INSERT INTO [dbo].[Lookup - Asbestos - Priority] ([Name],[NameOrder],[SubName],[SubNameOrder],[ShortDescription],[LongDescription],[DescriptionOrder],[Score]) VALUES
+(N'Normal occupant activity',1,N'Main type of activity in area',1,N'Rare disturbance activity (e.g. little used store room)',N'Rare disturbance activity (e.g. little used store room)',1,0),
+(N'Normal occupant activity',1,N'Main type of activity in area',1,N'Low disturbance activities (e.g. office type activity)',N'Low disturbance activities (e.g. office type activity)',2,1),
+(N'Normal occupant activity',1,N'Main type of activity in area',1,N'Periodic disturbance (e.g. industrial or vehicular activity which may contact ACMs)',N'Periodic disturbance (e.g. industrial or vehicular activity which may contact ACMs)',3,2),
+(N'Normal occupant activity',1,N'Main type of activity in area',1,N'High levels of disturbance (e.g. fire door with asbestos insulating board sheet in constant use)',N'High levels of disturbance (e.g. fire door with asbestos insulating board sheet in constant use)',4,3),
+(N'Likelihood of disturbance',2,N'Location',1,N'Outdoors',N'Outdoors',1,0),
+(N'Likelihood of disturbance',2,N'Location',1,N'Large rooms or well-ventilated areas',N'Large rooms or well-ventilated areas',2,1),
+(N'Likelihood of disturbance',2,N'Location',1,N'Rooms up to 100 m2',N'Rooms up to 100 m2',3,2),
+(N'Likelihood of disturbance',2,N'Location',1,N'Confined spaces',N'Confined spaces',4,3),
+(N'Likelihood of disturbance',2,N'Accessibility',2,N'Usually inaccessible or unlikely to be disturbed',N'Usually inaccessible or unlikely to be disturbed',1,0),
+(N'Likelihood of disturbance',2,N'Accessibility',2,N'Occasionally likely to be disturbed',N'Occasionally likely to be disturbed',2,1),
+(N'Likelihood of disturbance',2,N'Accessibility',2,N'Easily disturbed',N'Easily disturbed',3,2),
+(N'Likelihood of disturbance',2,N'Accessibility',2,N'Routinely disturbed',N'Routinely disturbed',4,3),
+(N'Likelihood of disturbance',2,N'Extent/amount',3,N'Small amounts or items (e.g. strings, gaskets)',N'Small amounts or items (e.g. strings, gaskets)',1,0),
+(N'Likelihood of disturbance',2,N'Extent/amount',3,N'Up to 10 m2 or 10 m pipe run',N'Up to 10 m2 or 10 m pipe run',2,1),
+(N'Likelihood of disturbance',2,N'Extent/amount',3,N'More than 10 m2 to 50 m2 or more than 10 m to 50 m pipe run',N'More than 10 m2 to 50 m2 or more than 10 m to 50 m pipe run',3,2),
+(N'Likelihood of disturbance',2,N'Extent/amount',3,N'More than 50 m2 or more than 50 m pipe run',N'More than 50 m2 or more than 50 m pipe run',4,3),
+(N'Human exposure potential',3,N'Number of occupants',1,N'None',N'None',1,0),
+(N'Human exposure potential',3,N'Number of occupants',1,N'1 to 3',N'1 to 3',2,1),
+(N'Human exposure potential',3,N'Number of occupants',1,N'4 to 10',N'4 to 10',3,2),
+(N'Human exposure potential',3,N'Number of occupants',1,N'More than 10',N'More than 10',4,3),
+(N'Human exposure potential',3,N'Frequency of use of area',2,N'Infrequent',N'Infrequent',1,0),
+(N'Human exposure potential',3,N'Frequency of use of area',2,N'Monthly',N'Monthly',2,1),
+(N'Human exposure potential',3,N'Frequency of use of area',2,N'Weekly',N'Weekly',3,2),
+(N'Human exposure potential',3,N'Frequency of use of area',2,N'Daily',N'Daily',4,3),
+(N'Human exposure potential',3,N'Average time area is in use',3,N'Less than 1 hour',N'Less than 1 hour',1,0),
+(N'Human exposure potential',3,N'Average time area is in use',3,N'1 to 3 hours',N'1 to 3 hours',2,1),
+(N'Human exposure potential',3,N'Average time area is in use',3,N'3 to 6 hours',N'3 to 6 hours',3,2),
+(N'Human exposure potential',3,N'Average time area is in use',3,N'More than 6 hours',N'More than 6 hours',4,3),
+(N'Maintenance activity',4,N'Type of maintenance activity',1,N'Minor disturbance (e.g. possibility of contact when gaining access)',N'Minor disturbance (e.g. possibility of contact when gaining access)',1,0),
+(N'Maintenance activity',4,N'Type of maintenance activity',1,N'Low disturbance (e.g. changing light bulbs in asbestos insulating board ceiling)',N'Low disturbance (e.g. changing light bulbs in asbestos insulating board ceiling)',2,1),
+(N'Maintenance activity',4,N'Type of maintenance activity',1,N'Medium disturbance (e.g. lifting one or two asbestos insulating board ceiling tiles to access a valve)',N'Medium disturbance (e.g. lifting one or two asbestos insulating board ceiling tiles to access a valve)',3,2),
+(N'Maintenance activity',4,N'Type of maintenance activity',1,N'High levels of disturbance (e.g. removing a number of asbestos insulating board ceiling tiles to replace a valve or for recabling)',N'High levels of disturbance (e.g. removing a number of asbestos insulating board ceiling tiles to replace a valve or for recabling)',4,3),
+(N'Maintenance activity',4,N'Frequency of maintenance activity',2,N'Asbestos unlikely to be disturbed for maintenance',N'Asbestos unlikely to be disturbed for maintenance',1,0),
+(N'Maintenance activity',4,N'Frequency of maintenance activity',2,N'Once a year or less',N'Once a year or less',2,1),
+(N'Maintenance activity',4,N'Frequency of maintenance activity',2,N'More than once a year',N'More than once a year',3,2),
+(N'Maintenance activity',4,N'Frequency of maintenance activity',2,N'More than once a month',N'More than once a month',4,3)
+GO
+INSERT INTO [dbo].[Lookup - Asbestos - Action] ([Description],[Order],[Active]) VALUES
+(N'Monitor condition',1,1),
+(N'Label',2,1),
+(N'Repair',3,1),
+(N'Encapsulate',4,1),
+(N'Enclose',5,1),
+(N'Remove',6,1),
+(N'Not Applicable',7,1),
+(N'No Access',10,1)
+GO
+INSERT INTO [dbo].[Lookup - Asbestos - Location2] ([Description],[Order]) VALUES
+(N'Kitchen',1),
+(N'Lounge',2),
+(N'Bathroom',3),
+(N'WC',4),
+(N'Dining Room',5),
+(N'Airing Cupboard',6),
+(N'Store Cupboard',7),
+(N'Bedroom',8),
+(N'Roof Space',9),
+(N'Service Riser',10),
+(N'Plant Room',11),
+(N'Stairwell',12),
+(N'Electrical Cupboard',13),
+(N'Corridor',14),
+(N'Hallway',15),
+(N'Sluice Room',16),
+(N'Office',17),
+(N'Not Applicable',18)
+GO
+INSERT INTO [dbo].[Lookup - Asbestos - Location1] ([Description],[Order]) VALUES
+(N'Internal',1),
+(N'External',2),
+(N'Communal',3),
+(N'Not Applicable',4)
+GO
+INSERT INTO [dbo].[Lookup - Asbestos - Element] ([Description],[Order]) VALUES
+(N'Ceiling',1),
+(N'Wall',2),
+(N'Floor',3),
+(N'Roof',4),
+(N'Pipework',5),
+(N'Boiler / Flue',6),
+(N'Water Tank',7),
+(N'No Suspect Material',8),
+(N'Soffit Board',9),
+(N'Door Panel',10),
+(N'Cupboard Lining',11)
 GO
