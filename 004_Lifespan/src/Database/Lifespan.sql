@@ -525,7 +525,8 @@ GO
 
 CREATE TABLE [dbo].[983 RdSAP2005-SAP - Wind Speed Correction Factors] (
   [Factor] float NULL,
-  [Height] float NULL
+  [Height] float NULL,
+  [TerrainType] nvarchar(255) NULL
 )
 GO
 
@@ -5034,6 +5035,7 @@ GO
 
 CREATE TABLE [dbo].[Sap - Energy Survey - Pages] (
   [PageNumber] nvarchar(255) NULL,
+  [QueryPage] nvarchar(255) NULL,
   [QueryPageName] nvarchar(255) NULL
 )
 GO
@@ -5248,6 +5250,7 @@ GO
 CREATE TABLE [dbo].[SEARCH LIST] (
   [ProcName] nvarchar(255) NULL,
   [SearchString] nvarchar(255) NULL,
+  [Time] datetime NULL,
   [UserName] nvarchar(255) NULL
 )
 GO
