@@ -9592,3 +9592,15 @@ INSERT INTO [dbo].[Lookup - Asbestos - Element] ([Description],[Order]) VALUES
 (N'Door Panel',10),
 (N'Cupboard Lining',11)
 GO
+
+-- Archetypes: the eight dwelling types of the English House Condition Survey
+INSERT INTO [dbo].[Lookup - DETR Archetypes] ([ArchetypeName],[Order],[Default]) VALUES
+(N'Small terraced house',1,0),
+(N'Medium/large terraced house',2,0),
+(N'Semi-detached house',3,0),
+(N'Detached house',4,0),
+(N'Bungalow',5,0),
+(N'Converted flat',6,0),
+(N'Purpose built flat, low rise',7,0),
+(N'Purpose built flat, high rise',8,0)
+GO
