@@ -240,11 +240,13 @@ CREATE TABLE [dbo].[983 RdSAP2005-SAP - Heating System Controls] (
   [BandRDSAP] nvarchar(255) NULL,
   [BoilerOptions] nvarchar(255) NULL,
   [BoilerType] nvarchar(255) NULL,
+  [ControlOrder] nvarchar(255) NULL,
   [ControlType] nvarchar(255) NULL,
   [ControlTypeRDSAP] nvarchar(255) NULL,
   [ExcludeRDSAP] nvarchar(255) NULL,
   [FuelCode] int NULL,
   [FuelType] nvarchar(255) NULL,
+  [Group] int NULL,
   [HeatingCode] int NULL,
   [HeatingType1] nvarchar(255) NULL,
   [HeatingType2] nvarchar(255) NULL,
@@ -471,7 +473,7 @@ CREATE TABLE [dbo].[983 RdSAP2005-SAP - Mechanical Ventilation - Manufacturer] (
 GO
 
 CREATE TABLE [dbo].[983 RdSAP2005-SAP - RPD] (
-  [Code] int NULL,
+  [CODE] int NULL,
   [EnglishText] nvarchar(255) NULL
 )
 GO
@@ -500,6 +502,8 @@ CREATE TABLE [dbo].[983 RdSAP2005-Sap - Secondary Heating] (
   [HeatingCode] int NULL,
   [HeatingType1] nvarchar(255) NULL,
   [HeatingType2] nvarchar(255) NULL,
+  [Order1] nvarchar(255) NULL,
+  [Order2] nvarchar(255) NULL,
   [PrimaryHeatingFuel] nvarchar(255) NULL,
   [PrimaryHeatingFuelRDSAP] nvarchar(255) NULL,
   [PrimaryHeatingType] nvarchar(255) NULL,
@@ -1205,25 +1209,62 @@ CREATE TABLE [dbo].[983 RdSAP2005-Surveys - Energy Survey - Improvement Measures
 GO
 
 CREATE TABLE [dbo].[991 RdSAP2009-P_Data_RDSAP_991_1] (
+  [BasementPresent] bit NULL,
+  [CO2emissions] float NULL,
+  [DERvalue] float NULL,
+  [EIband] nvarchar(255) NULL,
+  [EIrating] int NULL,
+  [EIvalue] float NULL,
   [EnergyCode] int NULL,
+  [LELpercentage] int NULL,
   [PropertyCode] int NULL,
+  [SAPband] nvarchar(255) NULL,
+  [SAPsystem] nvarchar(255) NULL,
+  [SAPvalue] float NULL,
   [SurveyDate] datetime NULL,
+  [TERrating] float NULL,
+  [TERvalue] float NULL,
   [TransactionType] nvarchar(255) NULL
 )
 GO
 
 CREATE TABLE [dbo].[991 RdSAP2009-P_Data_RdSAP_991_2] (
+  [BasementFloorInsulation] nvarchar(255) NULL,
+  [BasementFloorInsulationEvidence] nvarchar(255) NULL,
   [PropertyCode] int NULL
 )
 GO
 
 CREATE TABLE [dbo].[991 RdSAP2009-P_Data_RDSAP_991_3] (
+  [BasementFloorArea] float NULL,
+  [BasementFloorHeight] float NULL,
+  [BasementFloorPerimeter] float NULL,
+  [CHPFraction] float NULL,
   [CloneType] int NULL,
   [Comments] nvarchar(max) NULL,
+  [CommunityHeatingKnown] bit NULL,
+  [ConservatoryPresent] bit NULL,
   [ConsultantName] nvarchar(255) NULL,
+  [DoubleGlazingAreaExtension] float NULL,
+  [DoubleGlazingAreaMain] float NULL,
+  [DoubleGlazingInstalledExtension] nvarchar(255) NULL,
+  [DoubleGlazingInstalledExtension2] nvarchar(255) NULL,
+  [DoubleGlazingPercentageExtension] int NULL,
+  [DoubleGlazingPercentageExtension2] int NULL,
+  [EIValueOld] float NULL,
+  [ImmersionType] nvarchar(255) NULL,
+  [NoOfGasFires] int NULL,
+  [NoOfOpenFlues] int NULL,
   [PropertyCode] int NULL,
+  [SAPValueOld] float NULL,
+  [SingleGlazingAreaExtension] float NULL,
+  [SingleGlazingAreaMain] float NULL,
+  [SolarHeatingCylinderSize] float NULL,
   [SurveyorName] nvarchar(255) NULL,
-  [Updated] bit NULL
+  [Telephone] nvarchar(255) NULL,
+  [Updated] bit NULL,
+  [WindowAreaExtension] nvarchar(255) NULL,
+  [WindowAreaExtension2] nvarchar(255) NULL
 )
 GO
 
@@ -1597,6 +1638,7 @@ CREATE TABLE [dbo].[991 RdSAP2009-P_Improvements_RDSAP] (
   [S_Potential_EIrating] int NULL,
   [S_Potential_EIvalue] float NULL,
   [S_Potential_EnergyCost] float NULL,
+  [S_Potential_PrimaryEnergy] float NULL,
   [S_Potential_SAPband] nvarchar(255) NULL,
   [S_Potential_SAPrating] int NULL,
   [S_Potential_SAPvalue] float NULL,
@@ -1718,49 +1760,27 @@ CREATE TABLE [dbo].[991 RdSAP2009-Product_Manufacturer1] (
 GO
 
 CREATE TABLE [dbo].[ALTAZO_IndicativeCosts] (
-  [A_IndicativeCost] nvarchar(255) NULL,
   [A_UOM] nvarchar(255) NULL,
-  [B_IndicativeCost] nvarchar(255) NULL,
   [B_UOM] nvarchar(255) NULL,
-  [C_IndicativeCost] nvarchar(255) NULL,
   [C_UOM] nvarchar(255) NULL,
-  [D_IndicativeCost] nvarchar(255) NULL,
   [D_UOM] nvarchar(255) NULL,
-  [E_IndicativeCost] nvarchar(255) NULL,
   [E_UOM] nvarchar(255) NULL,
-  [F_IndicativeCost] nvarchar(255) NULL,
   [F_UOM] nvarchar(255) NULL,
-  [G_IndicativeCost] nvarchar(255) NULL,
   [G_UOM] nvarchar(255) NULL,
-  [H_IndicativeCost] nvarchar(255) NULL,
   [H_UOM] nvarchar(255) NULL,
-  [I_IndicativeCost] nvarchar(255) NULL,
   [I_UOM] nvarchar(255) NULL,
-  [J_IndicativeCost] nvarchar(255) NULL,
   [J_UOM] nvarchar(255) NULL,
-  [K_IndicativeCost] nvarchar(255) NULL,
   [K_UOM] nvarchar(255) NULL,
-  [L_IndicativeCost] nvarchar(255) NULL,
   [L_UOM] nvarchar(255) NULL,
-  [M_IndicativeCost] nvarchar(255) NULL,
   [M_UOM] nvarchar(255) NULL,
-  [N_IndicativeCost] nvarchar(255) NULL,
   [N_UOM] nvarchar(255) NULL,
-  [O_IndicativeCost] nvarchar(255) NULL,
   [O_UOM] nvarchar(255) NULL,
-  [P_IndicativeCost] nvarchar(255) NULL,
   [P_UOM] nvarchar(255) NULL,
-  [Q_IndicativeCost] nvarchar(255) NULL,
   [Q_UOM] nvarchar(255) NULL,
-  [R_IndicativeCost] nvarchar(255) NULL,
   [R_UOM] nvarchar(255) NULL,
-  [S_IndicativeCost] nvarchar(255) NULL,
   [S_UOM] nvarchar(255) NULL,
-  [T_IndicativeCost] nvarchar(255) NULL,
   [T_UOM] nvarchar(255) NULL,
-  [U_IndicativeCost] nvarchar(255) NULL,
   [U_UOM] nvarchar(255) NULL,
-  [V_IndicativeCost] nvarchar(255) NULL,
   [V_UOM] nvarchar(255) NULL
 )
 GO
@@ -1926,8 +1946,8 @@ CREATE TABLE [dbo].[Decent Homes 2 - Costs] (
 GO
 
 CREATE TABLE [dbo].[ED_Addenda] (
+  [CODE] int NULL,
   [Circumstance] nvarchar(255) NULL,
-  [Code] int NULL,
   [Text] nvarchar(255) NULL
 )
 GO
@@ -2121,14 +2141,12 @@ GO
 CREATE TABLE [dbo].[HHSRS - ATTRIBUTES] (
   [Attribute] nvarchar(255) NULL,
   [AttributeFieldName] nvarchar(255) NULL,
-  [Cost] float NULL,
   [Group1] nvarchar(255) NULL,
   [Group2] nvarchar(255) NULL,
   [Hazard] nvarchar(255) NULL,
   [HazardGroup] nvarchar(255) NULL,
   [MenuOrder1] int NULL,
-  [MenuOrder3] nvarchar(255) NULL,
-  [Score] int NULL
+  [MenuOrder3] nvarchar(255) NULL
 )
 GO
 
@@ -2304,24 +2322,11 @@ GO
 
 CREATE TABLE [dbo].[Lookup - Fire Descriptions] (
   [FireDescriptionCode] int IDENTITY(1,1) NOT NULL PRIMARY KEY,
-  [Action] nvarchar(255) NULL,
   [AssessmentTypeCode] int NULL,
-  [Completed] bit NULL,
-  [CompletedDate] datetime NULL,
-  [Compliant] bit NULL,
-  [Cost] float NULL,
   [Description] nvarchar(max) NULL,
   [DescriptionGroup] nvarchar(255) NULL,
-  [FireHazardCode] int NULL,
-  [FireRiskCode] int NULL,
-  [IsPATTested] bit NULL,
-  [IsPresent] bit NULL,
   [Location] nvarchar(255) NULL,
-  [Note] nvarchar(255) NULL,
   [OrderAppearsOnForm] int NULL,
-  [Priority] nvarchar(255) NULL,
-  [PropertyCode] int NULL,
-  [Quantity] int NULL,
   [Type] nvarchar(255) NULL
 )
 GO
@@ -2336,28 +2341,17 @@ GO
 CREATE TABLE [dbo].[Lookup - Maintenance Groups] (
   [MaintenanceGroupCode] int IDENTITY(1,1) NOT NULL PRIMARY KEY,
   [MaintenanceGroup] nvarchar(255) NULL,
-  [RatesGroupCode] int NULL,
-  [RatesHeaderCode] int NULL
+  [RatesGroupCode] int NULL
 )
 GO
 
 CREATE TABLE [dbo].[Lookup - Priority Codes] (
   [PriorityCode] int IDENTITY(1,1) NOT NULL PRIMARY KEY,
-  [ActionType] nvarchar(255) NULL,
   [AddressUpdated] bit NULL,
   [Default] bit NULL,
-  [Group] int NULL,
-  [Item] nvarchar(255) NULL,
   [LongDescription] nvarchar(max) NULL,
-  [MaintenanceGroupCode] int NULL,
-  [Material] nvarchar(255) NULL,
   [MenuOrder] int NULL,
   [Priority] nvarchar(255) NULL,
-  [PropertyCode] int NULL,
-  [RatesGroupCode] int NULL,
-  [RatesHeaderCode] int NULL,
-  [RatesItemCode] int NULL,
-  [RatesTypeCode] int NULL,
   [RepairConditionCode] int NULL,
   [RepairPriorityCode] int NULL,
   [RepairRatesDataCode] int NULL,
@@ -2365,9 +2359,7 @@ CREATE TABLE [dbo].[Lookup - Priority Codes] (
   [ReplacePriorityCode] int NULL,
   [ReplaceRatesDataCode] int NULL,
   [ReplaceRatesHeaderCode] int NULL,
-  [ShortDescription] nvarchar(max) NULL,
-  [Type] nvarchar(255) NULL,
-  [UPRN] nvarchar(255) NULL
+  [ShortDescription] nvarchar(max) NULL
 )
 GO
 
@@ -2388,14 +2380,8 @@ GO
 CREATE TABLE [dbo].[Lookup - Property - Values] (
   [ValueCode] int IDENTITY(1,1) NOT NULL PRIMARY KEY,
   [AddressUpdated] bit NULL,
-  [Attribute] nvarchar(255) NULL,
   [AttributeCode] int NULL,
   [MenuOrder] int NULL,
-  [PropertyCode] int NULL,
-  [SurveyDate] datetime NULL,
-  [SurveyorName] nvarchar(255) NULL,
-  [UPRN] nvarchar(255) NULL,
-  [Updated] bit NULL,
   [Value] nvarchar(255) NULL
 )
 GO
@@ -2571,14 +2557,10 @@ GO
 
 CREATE TABLE [dbo].[Lookup - Rates Items] (
   [RatesItemCode] int IDENTITY(1,1) NOT NULL PRIMARY KEY,
-  [ActionType] nvarchar(255) NULL,
-  [InstallationDate] datetime NULL,
   [IsLocked] bit NULL,
   [Item] nvarchar(255) NULL,
-  [MaintenanceGroupCode] int NULL,
   [Marked] bit NULL,
   [RatesGroupCode] int NULL,
-  [RatesHeaderCode] int NULL,
   [RepairConditionCode] int NULL,
   [RepairCost] float NULL,
   [RepairCostOverride] bit NULL,
@@ -2600,12 +2582,7 @@ CREATE TABLE [dbo].[Lookup - Rates Items] (
   [ReplaceScaffoldCode] nvarchar(255) NULL,
   [ReplaceScaffoldCost] float NULL,
   [ReplaceScaffoldQuantity] int NULL,
-  [SpecialistCode] int NULL,
-  [Status] nvarchar(255) NULL,
-  [StatusComments] nvarchar(max) NULL,
-  [SurveyDate] datetime NULL,
-  [SurveyorName] nvarchar(255) NULL,
-  [Updated] bit NULL
+  [SpecialistCode] int NULL
 )
 GO
 
@@ -2635,20 +2612,10 @@ GO
 CREATE TABLE [dbo].[Lookup - Specialist Surveys - 2] (
   [SpecialistCode] int IDENTITY(1,1) NOT NULL PRIMARY KEY,
   [AddressUpdated] bit NULL,
-  [CloneType] int NULL,
   [Default] bit NULL,
-  [Description] nvarchar(max) NULL,
-  [HAUPRN] nvarchar(255) NULL,
   [MenuOrder] int NULL,
   [NotSpecialist] bit NULL,
-  [PPCSurveyType] int NULL,
-  [Problem] nvarchar(255) NULL,
-  [PropertyCode] int NULL,
-  [Specialist] nvarchar(255) NULL,
-  [SurveyDate] datetime NULL,
-  [SurveyorName] nvarchar(255) NULL,
-  [UPRN] nvarchar(255) NULL,
-  [Updated] bit NULL
+  [Specialist] nvarchar(255) NULL
 )
 GO
 
@@ -2671,14 +2638,11 @@ CREATE TABLE [dbo].[Lookup - Water Measures] (
 GO
 
 CREATE TABLE [dbo].[P_CarbonInHomes_Def] (
-  [AssessmentDate] datetime NULL,
   [AssessmentName] nvarchar(255) NULL,
   [AssessmentType] nvarchar(255) NULL,
   [Carbon] nvarchar(255) NULL,
-  [DatasetName] nvarchar(255) NULL,
   [DatasetType] nvarchar(255) NULL,
   [ProjectCode] int NULL,
-  [PropertyCode] int NULL,
   [SubsetName] nvarchar(255) NULL,
   [SubsetType] nvarchar(255) NULL,
   [_Selected] nvarchar(255) NULL
@@ -2686,14 +2650,11 @@ CREATE TABLE [dbo].[P_CarbonInHomes_Def] (
 GO
 
 CREATE TABLE [dbo].[P_CarbonInHomes_Results] (
-  [AssessmentDate] datetime NULL,
-  [AssessmentName] nvarchar(255) NULL,
   [AssessmentType] nvarchar(255) NULL,
   [Carbon] nvarchar(255) NULL,
   [DatasetName] nvarchar(255) NULL,
   [DatasetType] nvarchar(255) NULL,
   [ProjectCode] int NULL,
-  [PropertyCode] int NULL,
   [SubsetName] nvarchar(255) NULL,
   [SubsetType] nvarchar(255) NULL,
   [_Selected] nvarchar(255) NULL
@@ -2701,14 +2662,11 @@ CREATE TABLE [dbo].[P_CarbonInHomes_Results] (
 GO
 
 CREATE TABLE [dbo].[P_Data-Envelopes] (
-  [BoilerCode] int NULL,
   [Brand] nvarchar(255) NULL,
   [EfficiencyWinter] float NULL,
   [EnvelopeCode] int NULL,
   [Model] nvarchar(255) NULL,
-  [Name] nvarchar(255) NULL,
   [ProductCode] int NULL,
-  [Version] nvarchar(255) NULL,
   [showers] nvarchar(255) NULL
 )
 GO
@@ -2917,6 +2875,7 @@ CREATE TABLE [dbo].[P_Data_RDSAP] (
   [GroundFloorTypeExtension2] nvarchar(255) NULL,
   [GroundFloorTypeExtension3] nvarchar(255) NULL,
   [GroundFloorTypeExtension4] nvarchar(255) NULL,
+  [HAUPRN] nvarchar(255) NULL,
   [HeatingCodeControls] int NULL,
   [HeatingCodeControls_2] float NULL,
   [HeatingCodePrimary] int NULL,
@@ -2943,6 +2902,7 @@ CREATE TABLE [dbo].[P_Data_RDSAP] (
   [NoOfStoreysExtension4] float NULL,
   [NoOfWarmAir] int NULL,
   [NoOfWarmAir_2] float NULL,
+  [PPCSurveyType] int NULL,
   [PVAngle] nvarchar(255) NULL,
   [PVKnown] bit NULL,
   [PVOrientation] nvarchar(255) NULL,
@@ -2951,7 +2911,6 @@ CREATE TABLE [dbo].[P_Data_RDSAP] (
   [PVpercentage] int NULL,
   [PVpresent] bit NULL,
   [P_Project] nvarchar(255) NULL,
-  [Postcode] nvarchar(255) NULL,
   [PrimaryEnergy] float NULL,
   [PrimaryEnergyM2] float NULL,
   [PrimaryHeatingControlType] nvarchar(255) NULL,
@@ -3426,6 +3385,7 @@ CREATE TABLE [dbo].[P_Data_RdSAP_Actual] (
   [GroundFloorTypeExtension2] nvarchar(255) NULL,
   [GroundFloorTypeExtension3] nvarchar(255) NULL,
   [GroundFloorTypeExtension4] nvarchar(255) NULL,
+  [HAUPRN] nvarchar(255) NULL,
   [HeatingCodeControls] int NULL,
   [HeatingCodeControls_2] float NULL,
   [HeatingCodePrimary] int NULL,
@@ -3452,6 +3412,7 @@ CREATE TABLE [dbo].[P_Data_RdSAP_Actual] (
   [NoOfStoreysExtension4] float NULL,
   [NoOfWarmAir] int NULL,
   [NoOfWarmAir_2] float NULL,
+  [PPCSurveyType] int NULL,
   [PVAngle] nvarchar(255) NULL,
   [PVKnown] bit NULL,
   [PVOrientation] nvarchar(255) NULL,
@@ -3460,7 +3421,6 @@ CREATE TABLE [dbo].[P_Data_RdSAP_Actual] (
   [PVpercentage] int NULL,
   [PVpresent] bit NULL,
   [P_Project] nvarchar(255) NULL,
-  [Postcode] nvarchar(255) NULL,
   [PrimaryEnergy] float NULL,
   [PrimaryEnergyM2] float NULL,
   [PrimaryHeatingControlType] nvarchar(255) NULL,
@@ -3935,6 +3895,7 @@ CREATE TABLE [dbo].[P_Data_RdSAP_Reference] (
   [GroundFloorTypeExtension2] nvarchar(255) NULL,
   [GroundFloorTypeExtension3] nvarchar(255) NULL,
   [GroundFloorTypeExtension4] nvarchar(255) NULL,
+  [HAUPRN] nvarchar(255) NULL,
   [HeatingCodeControls] int NULL,
   [HeatingCodeControls_2] float NULL,
   [HeatingCodePrimary] int NULL,
@@ -3961,6 +3922,7 @@ CREATE TABLE [dbo].[P_Data_RdSAP_Reference] (
   [NoOfStoreysExtension4] float NULL,
   [NoOfWarmAir] int NULL,
   [NoOfWarmAir_2] float NULL,
+  [PPCSurveyType] int NULL,
   [PVAngle] nvarchar(255) NULL,
   [PVKnown] bit NULL,
   [PVOrientation] nvarchar(255) NULL,
@@ -3969,7 +3931,6 @@ CREATE TABLE [dbo].[P_Data_RdSAP_Reference] (
   [PVpercentage] int NULL,
   [PVpresent] bit NULL,
   [P_Project] nvarchar(255) NULL,
-  [Postcode] nvarchar(255) NULL,
   [PrimaryEnergy] float NULL,
   [PrimaryEnergyM2] float NULL,
   [PrimaryHeatingControlType] nvarchar(255) NULL,
@@ -4237,7 +4198,6 @@ CREATE TABLE [dbo].[P_Data_RdSAP_Reference] (
   [_StoreType_2] nvarchar(255) NULL,
   [_StoreVolume] float NULL,
   [_StoreVolume_2] float NULL,
-  [AssessmentName] nvarchar(255) NULL,
   [DatasetType] nvarchar(255) NULL,
   [ProjectCode] int NULL
 )
@@ -4538,7 +4498,6 @@ CREATE TABLE [dbo].[P_Improvements_RDSAP] (
   [P_SAPvalue] float NULL,
   [P_Selected] bit NULL,
   [P_Status] nvarchar(255) NULL,
-  [Postcode] nvarchar(255) NULL,
   [Potential_CO2emissions] float NULL,
   [Potential_EIband] nvarchar(255) NULL,
   [Potential_EIrating] int NULL,
@@ -4583,7 +4542,6 @@ CREATE TABLE [dbo].[P_Improvements_RDSAP] (
   [R_SAPvalue] float NULL,
   [R_Selected] bit NULL,
   [R_Status] nvarchar(255) NULL,
-  [SAPvalue] float NULL,
   [S_CO2emissions] float NULL,
   [S_CO2reduction] float NULL,
   [S_Cancelled] nvarchar(255) NULL,
@@ -5069,6 +5027,7 @@ CREATE TABLE [dbo].[SAP_HeatingSystemControls] (
   [CO2Emissions] float NULL,
   [Category] nvarchar(255) NULL,
   [Code] int NULL,
+  [ControlOrder] nvarchar(255) NULL,
   [ControlType] nvarchar(255) NULL,
   [EfficiencyWinter] float NULL,
   [EnergyRating] nvarchar(255) NULL,
@@ -5078,6 +5037,7 @@ CREATE TABLE [dbo].[SAP_HeatingSystemControls] (
   [Flue] bit NULL,
   [FlueType] nvarchar(255) NULL,
   [FuelType] nvarchar(255) NULL,
+  [Group] int NULL,
   [HeatingCode] int NULL,
   [HeatingType1] nvarchar(255) NULL,
   [HeatingType2] nvarchar(255) NULL,
@@ -5288,36 +5248,11 @@ GO
 CREATE TABLE [dbo].[Surveys - Analysis 4] (
   [Analysis4Code] int IDENTITY(1,1) NOT NULL PRIMARY KEY,
   [Analysis4Name] nvarchar(255) NULL,
-  [CloneType] int NULL,
-  [ClonedFromUPRN] nvarchar(255) NULL,
-  [ConsultantName] nvarchar(255) NULL,
   [Default] bit NULL,
-  [DemolishedDate] datetime NULL,
-  [DemolishedProperty] bit NULL,
-  [ExpiredDate1] datetime NULL,
-  [ExpiredDate2] datetime NULL,
-  [ExpiredProperty1] bit NULL,
-  [ExpiredProperty2] bit NULL,
-  [GovernmentUPRN] nvarchar(255) NULL,
   [Latitude] nvarchar(255) NULL,
-  [LeaseExpiryDate] datetime NULL,
-  [LeaseProperty] bit NULL,
   [Longitude] nvarchar(255) NULL,
   [Marked] bit NULL,
-  [NoAccess] bit NULL,
-  [PropertyCode] int NULL,
-  [PropertyNotes] nvarchar(255) NULL,
-  [Rent] float NULL,
-  [SoldDate] datetime NULL,
-  [SoldProperty] bit NULL,
-  [SurveyDate] datetime NULL,
-  [SurveyType] nvarchar(255) NULL,
-  [SurveyorName] nvarchar(255) NULL,
-  [TransferedDate] datetime NULL,
-  [TransferedProperty] bit NULL,
-  [UPRN] nvarchar(255) NULL,
-  [Updated] bit NULL,
-  [Validated] bit NULL
+  [PropertyNotes] nvarchar(255) NULL
 )
 GO
 
@@ -5824,43 +5759,11 @@ GO
 
 CREATE TABLE [dbo].[Surveys - Documents] (
   [DocumentCode] int IDENTITY(1,1) NOT NULL PRIMARY KEY,
-  [AssessorName] nvarchar(255) NULL,
-  [CompetentPerson] nvarchar(255) NULL,
   [Description] nvarchar(max) NULL,
-  [DetectionAndWarning] nvarchar(255) NULL,
-  [EnforcingAuthority] nvarchar(255) NULL,
-  [EscapeRoutes] nvarchar(255) NULL,
-  [ExternalAreas] nvarchar(255) NULL,
   [FileType] nvarchar(255) NULL,
   [Filename] nvarchar(255) NULL,
-  [FireFighting] nvarchar(255) NULL,
-  [FireRisk] nvarchar(255) NULL,
-  [FireRiskAdditionalComments] nvarchar(max) NULL,
-  [FireSafetyArrangements] nvarchar(255) NULL,
-  [FireSafetyManager] nvarchar(255) NULL,
-  [FireSummaryCode] int NULL,
-  [FuelSources] nvarchar(255) NULL,
-  [IgnitionSources] nvarchar(255) NULL,
-  [IsFireAssessmentRequired] bit NULL,
-  [LastAssessmentDate] datetime NULL,
-  [Lighting] nvarchar(255) NULL,
-  [LikelihoodAdditionalComments] nvarchar(max) NULL,
-  [LikelihoodOfFire] nvarchar(255) NULL,
-  [LikelyConsequence] nvarchar(255) NULL,
-  [LikelyConsequenceAdditionalComments] nvarchar(max) NULL,
   [MainDocument] nvarchar(255) NULL,
-  [Maintenance] nvarchar(255) NULL,
-  [NextReviewDate] datetime NULL,
-  [OccupantsAtRisk] nvarchar(255) NULL,
-  [OriginalAssessmentDate] datetime NULL,
-  [OutstandingNotices] nvarchar(255) NULL,
-  [OxygenSources] nvarchar(255) NULL,
   [PropertyCode] int NULL,
-  [PropertyDescription] nvarchar(max) NULL,
-  [ReasonNotRequired] nvarchar(255) NULL,
-  [RecordedFireIncidents] nvarchar(255) NULL,
-  [ResponsiblePerson] nvarchar(255) NULL,
-  [SignsAndNotices] nvarchar(255) NULL,
   [SpecialistCode] int NULL
 )
 GO
@@ -8062,24 +7965,14 @@ CREATE TABLE [dbo].[Surveys - Fire - Risk Protectors] (
   [Completed] bit NULL,
   [CompletedDate] datetime NULL,
   [Action] nvarchar(255) NULL,
-  [AssessmentTypeCode] int NULL,
-  [Comments] nvarchar(max) NULL,
   [Compliant] nvarchar(255) NULL,
-  [ConsultantName] nvarchar(255) NULL,
   [Cost] float NULL,
-  [EventDate] datetime NULL,
   [FireAssessmentCode] int NULL,
   [FireDescriptionCode] int NULL,
-  [FireEventCode] int NULL,
-  [FireSummaryCode] int NULL,
-  [MenuOrder] int NULL,
   [Note] nvarchar(255) NULL,
   [Priority] nvarchar(255) NULL,
   [PropertyCode] int NULL,
   [Quantity] int NULL,
-  [ReviewDate] datetime NULL,
-  [SurveyorName] nvarchar(255) NULL,
-  [Type] nvarchar(255) NULL,
   [isCompliant] bit NULL,
   [isNotApplicable] bit NULL
 )
@@ -8223,7 +8116,6 @@ CREATE TABLE [dbo].[Surveys - HHSRS] (
   [CompliantOverride] bit NULL,
   [CompliantOverrideReason] nvarchar(max) NULL,
   [DwellingType] nvarchar(255) NULL,
-  [FieldName] nvarchar(255) NULL,
   [Occupancy] nvarchar(255) NULL,
   [PropertyCode] int NULL,
   [R1Compliant] bit NULL,
@@ -8351,16 +8243,16 @@ CREATE TABLE [dbo].[Surveys - Maintenance - Data] (
   [Category2Code] int NULL,
   [Category3Code] int NULL,
   [Category4Code] int NULL,
-  [Completed] bit NULL,
+  [Completed] nvarchar(255) NULL,
   [ConditionCode] int NULL,
   [Cost] float NULL,
-  [CostOverride] bit NULL,
+  [CostOverride] nvarchar(255) NULL,
   [ElementCode] int NULL,
   [MaintenanceGroupCode] int NULL,
   [MaintenanceHeaderCode] int NULL,
   [MaintenanceYear] nvarchar(255) NULL,
   [OriginalActionYear] int NULL,
-  [OriginalCompleted] bit NULL,
+  [OriginalCompleted] nvarchar(255) NULL,
   [OriginalCost] float NULL,
   [OriginalScaffoldCost] float NULL,
   [PriorityCode] int NULL,
@@ -8375,9 +8267,7 @@ CREATE TABLE [dbo].[Surveys - Maintenance - Data] (
   [ScaffoldCode] nvarchar(255) NULL,
   [ScaffoldCost] float NULL,
   [ScaffoldQuantity] int NULL,
-  [SubelementCode] int NULL,
-  [TotalCost] float NULL,
-  [Updated] bit NULL
+  [SubElementCode] int NULL
 )
 GO
 
@@ -8405,11 +8295,7 @@ CREATE TABLE [dbo].[Surveys - Maintenance - Header] (
   [SurveyorName] varchar(40) NULL,
   [SurveyDate] datetime NULL,
   [ActionType] nvarchar(255) NULL,
-  [Condition] nvarchar(255) NULL,
-  [Description] nvarchar(max) NULL,
   [MaintenanceGroupCode] int NULL,
-  [Material] nvarchar(255) NULL,
-  [Priority] nvarchar(255) NULL,
   [PropertyCode] int NULL,
   [RatesHeaderCode] int NULL,
   [RatesHeaderCodeCurrent] int NULL,
@@ -8441,9 +8327,7 @@ CREATE TABLE [dbo].[Surveys - Photographs] (
   [SurveyorName] varchar(40) NULL,
   [SurveyDate] datetime NULL,
   [Description] nvarchar(max) NULL,
-  [FileName] nvarchar(255) NULL,
   [MainPhotograph] bit NULL,
-  [PathName] nvarchar(255) NULL,
   [Portrait] bit NULL,
   [PropertyCode] int NULL,
   [SpecialistCode] int NULL
@@ -8463,17 +8347,13 @@ CREATE TABLE [dbo].[Surveys - Properties] (
   [Appl] nvarchar(255) NULL,
   [ArchetypeCode] int NULL,
   [BlockCode] int NULL,
-  [BoilerOptions] nvarchar(255) NULL,
-  [BoilerType] nvarchar(255) NULL,
   [CloneType] nvarchar(255) NULL,
   [ClonedFromUPRN] nvarchar(255) NULL,
   [Comments] nvarchar(max) NULL,
   [ConsultantName] nvarchar(255) NULL,
-  [ControlType] nvarchar(255) NULL,
   [County] nvarchar(255) NULL,
   [DataValidationOverride] bit NULL,
   [Declaration] nvarchar(255) NULL,
-  [Default] bit NULL,
   [DemolishedDate] datetime NULL,
   [DemolishedProperty] bit NULL,
   [DetrArchetypeCode] int NULL,
@@ -8494,13 +8374,8 @@ CREATE TABLE [dbo].[Surveys - Properties] (
   [Longitude] nvarchar(255) NULL,
   [Marked] bit NULL,
   [NoAccess] bit NULL,
-  [PPCSurveyType] int NULL,
-  [PostCode] nvarchar(255) NULL,
-  [PrimaryHeatingFuel] nvarchar(255) NULL,
-  [PrimaryHeatingType] nvarchar(255) NULL,
   [Rent] float NULL,
   [Resurvey] bit NULL,
-  [SAPvalue] float NULL,
   [SoldDate] datetime NULL,
   [SoldProperty] bit NULL,
   [SurveyDate] datetime NULL,
@@ -8538,16 +8413,10 @@ GO
 CREATE TABLE [dbo].[Surveys - Property Attributes] (
   [SurveyorName] varchar(40) NULL,
   [SurveyDate] datetime NULL,
-  [Address1] nvarchar(255) NULL,
-  [Address2] nvarchar(255) NULL,
   [Attribute] nvarchar(255) NULL,
   [AttributeCode] int NULL,
-  [County] nvarchar(255) NULL,
   [MenuOrder] int NULL,
-  [Postcode] nvarchar(255) NULL,
   [PropertyCode] int NULL,
-  [Town] nvarchar(255) NULL,
-  [UPRN] nvarchar(255) NULL,
   [Updated] bit NULL,
   [Value] nvarchar(255) NULL,
   [ValueCode] int NULL
@@ -8686,28 +8555,15 @@ CREATE TABLE [dbo].[Surveys - WHQS] (
   [R7_8Class] varchar(50) NULL,
   [R7_9Class] varchar(50) NULL,
   [SurveyorName] varchar(40) NULL,
-  [Address] nvarchar(255) NULL,
-  [Analysis1Code] int NULL,
-  [Analysis1Name] nvarchar(255) NULL,
-  [Analysis2Name] nvarchar(255) NULL,
-  [CloneType] int NULL,
-  [Code] int NULL,
   [Comments] nvarchar(max) NULL,
   [Compliant] bit NULL,
   [CompliantOverride] bit NULL,
   [CompliantOverrideReason] nvarchar(max) NULL,
   [Cost] float NULL,
   [CurrentSAPValue] float NULL,
-  [Current_SAPvalue] float NULL,
-  [DistrictCode] int NULL,
-  [DistrictName] nvarchar(255) NULL,
-  [EstateCode] int NULL,
-  [EstateName] nvarchar(255) NULL,
   [MaxCost] float NULL,
   [MinCost] float NULL,
-  [Name] nvarchar(255) NULL,
   [PotentialSAPvalue] float NULL,
-  [Potential_SAPvalue] float NULL,
   [PropertyCode] int NULL,
   [R1_1] bit NULL,
   [R1_10] bit NULL,
@@ -8848,8 +8704,6 @@ CREATE TABLE [dbo].[Surveys - WHQS] (
   [R7_9] bit NULL,
   [R7_9Cost] nvarchar(255) NULL,
   [SurveyDate] datetime NULL,
-  [TotalCost] float NULL,
-  [UPRN] nvarchar(255) NULL,
   [Updated] bit NULL,
   [WHQSCode] int NULL
 )
@@ -9077,7 +8931,6 @@ CREATE TABLE [dbo].[WHQS - COSTS] (
   [AttributeFieldName] nvarchar(255) NULL,
   [Cost] float NULL,
   [CostFieldName] nvarchar(255) NULL,
-  [Description] nvarchar(max) NULL,
   [Group] nvarchar(255) NULL,
   [MenuOrder1] int NULL,
   [MenuOrder2] int NULL,
