@@ -473,7 +473,7 @@ CREATE TABLE [dbo].[983 RdSAP2005-SAP - Mechanical Ventilation - Manufacturer] (
 GO
 
 CREATE TABLE [dbo].[983 RdSAP2005-SAP - RPD] (
-  [CODE] int NULL,
+  [Code] int NULL,
   [EnglishText] nvarchar(255) NULL
 )
 GO
@@ -622,7 +622,6 @@ CREATE TABLE [dbo].[983 RdSAP2005-Surveys - Energy Survey - Data Reduced] (
   [EIband] nvarchar(255) NULL,
   [EIrating] int NULL,
   [EIvalue] float NULL,
-  [EditMode] nvarchar(255) NULL,
   [EnergyCode] int NULL,
   [EnergyCost] float NULL,
   [FanAssistedPresent] bit NULL,
@@ -881,8 +880,7 @@ CREATE TABLE [dbo].[983 RdSAP2005-Surveys - Energy Survey - Data Reduced] (
   [_StoreInsulationThickness] int NULL,
   [_StoreInsulationType] nvarchar(255) NULL,
   [_StoreType] nvarchar(255) NULL,
-  [_StoreVolume] float NULL,
-  [data] nvarchar(255) NULL
+  [_StoreVolume] float NULL
 )
 GO
 
@@ -1946,8 +1944,8 @@ CREATE TABLE [dbo].[Decent Homes 2 - Costs] (
 GO
 
 CREATE TABLE [dbo].[ED_Addenda] (
-  [CODE] int NULL,
   [Circumstance] nvarchar(255) NULL,
+  [Code] int NULL,
   [Text] nvarchar(255) NULL
 )
 GO
@@ -2638,11 +2636,14 @@ CREATE TABLE [dbo].[Lookup - Water Measures] (
 GO
 
 CREATE TABLE [dbo].[P_CarbonInHomes_Def] (
+  [AssessmentDate] datetime NULL,
   [AssessmentName] nvarchar(255) NULL,
   [AssessmentType] nvarchar(255) NULL,
   [Carbon] nvarchar(255) NULL,
+  [DatasetName] nvarchar(255) NULL,
   [DatasetType] nvarchar(255) NULL,
   [ProjectCode] int NULL,
+  [PropertyCode] int NULL,
   [SubsetName] nvarchar(255) NULL,
   [SubsetType] nvarchar(255) NULL,
   [_Selected] nvarchar(255) NULL
@@ -2650,11 +2651,14 @@ CREATE TABLE [dbo].[P_CarbonInHomes_Def] (
 GO
 
 CREATE TABLE [dbo].[P_CarbonInHomes_Results] (
+  [AssessmentDate] datetime NULL,
+  [AssessmentName] nvarchar(255) NULL,
   [AssessmentType] nvarchar(255) NULL,
   [Carbon] nvarchar(255) NULL,
   [DatasetName] nvarchar(255) NULL,
   [DatasetType] nvarchar(255) NULL,
   [ProjectCode] int NULL,
+  [PropertyCode] int NULL,
   [SubsetName] nvarchar(255) NULL,
   [SubsetType] nvarchar(255) NULL,
   [_Selected] nvarchar(255) NULL
@@ -2662,11 +2666,14 @@ CREATE TABLE [dbo].[P_CarbonInHomes_Results] (
 GO
 
 CREATE TABLE [dbo].[P_Data-Envelopes] (
+  [EnvelopeCode] int NULL,
+  [Name] nvarchar(255) NULL,
+  [BoilerCode] int NULL,
   [Brand] nvarchar(255) NULL,
   [EfficiencyWinter] float NULL,
-  [EnvelopeCode] int NULL,
   [Model] nvarchar(255) NULL,
   [ProductCode] int NULL,
+  [Version] nvarchar(255) NULL,
   [showers] nvarchar(255) NULL
 )
 GO
@@ -2911,6 +2918,7 @@ CREATE TABLE [dbo].[P_Data_RDSAP] (
   [PVpercentage] int NULL,
   [PVpresent] bit NULL,
   [P_Project] nvarchar(255) NULL,
+  [Postcode] nvarchar(255) NULL,
   [PrimaryEnergy] float NULL,
   [PrimaryEnergyM2] float NULL,
   [PrimaryHeatingControlType] nvarchar(255) NULL,
@@ -3421,6 +3429,7 @@ CREATE TABLE [dbo].[P_Data_RdSAP_Actual] (
   [PVpercentage] int NULL,
   [PVpresent] bit NULL,
   [P_Project] nvarchar(255) NULL,
+  [Postcode] nvarchar(255) NULL,
   [PrimaryEnergy] float NULL,
   [PrimaryEnergyM2] float NULL,
   [PrimaryHeatingControlType] nvarchar(255) NULL,
@@ -3931,6 +3940,7 @@ CREATE TABLE [dbo].[P_Data_RdSAP_Reference] (
   [PVpercentage] int NULL,
   [PVpresent] bit NULL,
   [P_Project] nvarchar(255) NULL,
+  [Postcode] nvarchar(255) NULL,
   [PrimaryEnergy] float NULL,
   [PrimaryEnergyM2] float NULL,
   [PrimaryHeatingControlType] nvarchar(255) NULL,
@@ -4198,6 +4208,7 @@ CREATE TABLE [dbo].[P_Data_RdSAP_Reference] (
   [_StoreType_2] nvarchar(255) NULL,
   [_StoreVolume] float NULL,
   [_StoreVolume_2] float NULL,
+  [AssessmentName] nvarchar(255) NULL,
   [DatasetType] nvarchar(255) NULL,
   [ProjectCode] int NULL
 )
@@ -4498,6 +4509,7 @@ CREATE TABLE [dbo].[P_Improvements_RDSAP] (
   [P_SAPvalue] float NULL,
   [P_Selected] bit NULL,
   [P_Status] nvarchar(255) NULL,
+  [Postcode] nvarchar(255) NULL,
   [Potential_CO2emissions] float NULL,
   [Potential_EIband] nvarchar(255) NULL,
   [Potential_EIrating] int NULL,
@@ -4542,6 +4554,7 @@ CREATE TABLE [dbo].[P_Improvements_RDSAP] (
   [R_SAPvalue] float NULL,
   [R_Selected] bit NULL,
   [R_Status] nvarchar(255) NULL,
+  [SAPvalue] float NULL,
   [S_CO2emissions] float NULL,
   [S_CO2reduction] float NULL,
   [S_Cancelled] nvarchar(255) NULL,
@@ -6860,7 +6873,6 @@ CREATE TABLE [dbo].[Surveys - Energy Survey - Data Reduced] (
   [EIband] nvarchar(255) NULL,
   [EIrating] int NULL,
   [EIvalue] float NULL,
-  [EditMode] nvarchar(255) NULL,
   [EnergyCode] int NULL,
   [EnergyCost] float NULL,
   [FanAssistedPresent] bit NULL,
@@ -7119,8 +7131,7 @@ CREATE TABLE [dbo].[Surveys - Energy Survey - Data Reduced] (
   [_StoreInsulationThickness] int NULL,
   [_StoreInsulationType] nvarchar(255) NULL,
   [_StoreType] nvarchar(255) NULL,
-  [_StoreVolume] float NULL,
-  [data] nvarchar(255) NULL
+  [_StoreVolume] float NULL
 )
 GO
 
@@ -8267,7 +8278,7 @@ CREATE TABLE [dbo].[Surveys - Maintenance - Data] (
   [ScaffoldCode] nvarchar(255) NULL,
   [ScaffoldCost] float NULL,
   [ScaffoldQuantity] int NULL,
-  [SubElementCode] int NULL
+  [SubelementCode] int NULL
 )
 GO
 
@@ -8327,6 +8338,7 @@ CREATE TABLE [dbo].[Surveys - Photographs] (
   [SurveyorName] varchar(40) NULL,
   [SurveyDate] datetime NULL,
   [Description] nvarchar(max) NULL,
+  [Filename] nvarchar(255) NULL,
   [MainPhotograph] bit NULL,
   [Portrait] bit NULL,
   [PropertyCode] int NULL,
@@ -8359,7 +8371,6 @@ CREATE TABLE [dbo].[Surveys - Properties] (
   [DetrArchetypeCode] int NULL,
   [DistrictCode] int NULL,
   [EstateCode] int NULL,
-  [ExcludeRDSAP] nvarchar(255) NULL,
   [ExpiredDate1] datetime NULL,
   [ExpiredDate2] datetime NULL,
   [ExpiredProperty1] bit NULL,
@@ -8374,6 +8385,7 @@ CREATE TABLE [dbo].[Surveys - Properties] (
   [Longitude] nvarchar(255) NULL,
   [Marked] bit NULL,
   [NoAccess] bit NULL,
+  [Postcode] nvarchar(255) NULL,
   [Rent] float NULL,
   [Resurvey] bit NULL,
   [SoldDate] datetime NULL,
