@@ -78,7 +78,9 @@ CREATE TABLE [dbo].[983 RdSAP2005-SAP - Boiler Efficiency] (
   [Efficiency] float NULL,
   [Condensing] bit NULL,
   [Combi] bit NULL,
-  [FuelType] nvarchar(255) NULL
+  [Brand] nvarchar(255) NULL,
+  [FuelType] nvarchar(255) NULL,
+  [Version] nvarchar(255) NULL
 )
 GO
 
@@ -92,7 +94,9 @@ CREATE TABLE [dbo].[983 RdSAP2005-SAP - Boiler Efficiency Cogen] (
   [Efficiency] float NULL,
   [Condensing] bit NULL,
   [Combi] bit NULL,
-  [FuelType] nvarchar(255) NULL
+  [Brand] nvarchar(255) NULL,
+  [FuelType] nvarchar(255) NULL,
+  [Version] nvarchar(255) NULL
 )
 GO
 
@@ -105,7 +109,9 @@ CREATE TABLE [dbo].[983 RdSAP2005-SAP - Boiler Efficiency Cooker] (
   [SEDBUK] float NULL,
   [Efficiency] float NULL,
   [Condensing] bit NULL,
-  [Combi] bit NULL
+  [Combi] bit NULL,
+  [Brand] nvarchar(255) NULL,
+  [Version] nvarchar(255) NULL
 )
 GO
 
@@ -119,7 +125,9 @@ CREATE TABLE [dbo].[983 RdSAP2005-SAP - Boiler Efficiency Solid Fuel] (
   [Efficiency] float NULL,
   [Condensing] bit NULL,
   [Combi] bit NULL,
-  [FuelType] nvarchar(255) NULL
+  [Brand] nvarchar(255) NULL,
+  [FuelType] nvarchar(255) NULL,
+  [Version] nvarchar(255) NULL
 )
 GO
 
@@ -2701,26 +2709,34 @@ CREATE TABLE [dbo].[Lookup - Asbestos - Priority] (
 GO
 
 CREATE TABLE [dbo].[Lookup - Category 1] (
-  [Category1Code] int NULL,
-  [Category1Name] nvarchar(255) NULL
+  [Category1Code] int IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [Category1Name] nvarchar(255) NULL,
+  [Default] bit NULL,
+  [Marked] bit NULL
 )
 GO
 
 CREATE TABLE [dbo].[Lookup - Category 2] (
-  [Category2Code] int NULL,
-  [Category2Name] nvarchar(255) NULL
+  [Category2Code] int IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [Category2Name] nvarchar(255) NULL,
+  [Default] bit NULL,
+  [Marked] bit NULL
 )
 GO
 
 CREATE TABLE [dbo].[Lookup - Category 3] (
-  [Category3Code] int NULL,
-  [Category3Name] nvarchar(255) NULL
+  [Category3Code] int IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [Category3Name] nvarchar(255) NULL,
+  [Default] bit NULL,
+  [Marked] bit NULL
 )
 GO
 
 CREATE TABLE [dbo].[Lookup - Category 4] (
-  [Category4Code] int NULL,
-  [Category4Name] nvarchar(255) NULL
+  [Category4Code] int IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [Category4Name] nvarchar(255) NULL,
+  [Default] bit NULL,
+  [Marked] bit NULL
 )
 GO
 
@@ -3189,11 +3205,8 @@ CREATE TABLE [dbo].[P_Data-Envelopes] (
   [EnvelopeCode] int NULL,
   [Name] nvarchar(255) NULL,
   [BoilerCode] int NULL,
-  [Brand] nvarchar(255) NULL,
   [EfficiencyWinter] float NULL,
-  [Model] nvarchar(255) NULL,
   [ProductCode] int NULL,
-  [Version] nvarchar(255) NULL,
   [showers] nvarchar(255) NULL
 )
 GO
@@ -5172,7 +5185,6 @@ GO
 
 CREATE TABLE [dbo].[Product_FuelPrices] (
   [BoilerCode] int NULL,
-  [Brand] nvarchar(255) NULL,
   [CO2Emissions] float NULL,
   [Compliant] bit NULL,
   [CompliantElectric] nvarchar(255) NULL,
@@ -5183,9 +5195,7 @@ CREATE TABLE [dbo].[Product_FuelPrices] (
   [GasOilBoiler] bit NULL,
   [HeatingCode] int NULL,
   [HetasEfficiency] nvarchar(255) NULL,
-  [Model] nvarchar(255) NULL,
-  [ServiceProvision] nvarchar(255) NULL,
-  [Version] nvarchar(255) NULL
+  [ServiceProvision] nvarchar(255) NULL
 )
 GO
 
@@ -5316,17 +5326,20 @@ GO
 
 CREATE TABLE [dbo].[Product_MH_Cogen] (
   [BoilerCode] int NULL,
+  [Brand] nvarchar(255) NULL,
   [BurnerControl] nvarchar(255) NULL,
   [CO2Emissions] float NULL,
   [Code] int NULL,
   [ControlType] nvarchar(255) NULL,
   [EnglishText] nvarchar(255) NULL,
   [FlueType] nvarchar(255) NULL,
+  [Fuel] nvarchar(255) NULL,
   [FuelType] nvarchar(255) NULL,
   [HeatingCode] int NULL,
   [HeatingType1] nvarchar(255) NULL,
   [HeatingType2] nvarchar(255) NULL,
   [ManufacturerCode] int NULL,
+  [Model] nvarchar(255) NULL,
   [Orientation] nvarchar(255) NULL,
   [OrientationCode] int NULL,
   [RdRegionCode] int NULL,
@@ -5334,12 +5347,14 @@ CREATE TABLE [dbo].[Product_MH_Cogen] (
   [ServiceProvision] nvarchar(255) NULL,
   [Shading] nvarchar(255) NULL,
   [ShadingCode] int NULL,
+  [Version] nvarchar(255) NULL,
   [pipes] nvarchar(255) NULL
 )
 GO
 
 CREATE TABLE [dbo].[Product_MH_Cooker] (
   [BoilerCode] int NULL,
+  [Brand] nvarchar(255) NULL,
   [BurnerControl] nvarchar(255) NULL,
   [CO2Emissions] float NULL,
   [Code] int NULL,
@@ -5347,10 +5362,12 @@ CREATE TABLE [dbo].[Product_MH_Cooker] (
   [EnglishText] nvarchar(255) NULL,
   [EnvelopeCode] int NULL,
   [FlueType] nvarchar(255) NULL,
+  [Fuel] nvarchar(255) NULL,
   [FuelType] nvarchar(255) NULL,
   [HeatingCode] int NULL,
   [HeatingType1] nvarchar(255) NULL,
   [HeatingType2] nvarchar(255) NULL,
+  [Model] nvarchar(255) NULL,
   [Name] nvarchar(255) NULL,
   [Orientation] nvarchar(255) NULL,
   [OrientationCode] int NULL,
@@ -5360,6 +5377,7 @@ CREATE TABLE [dbo].[Product_MH_Cooker] (
   [ServiceProvision] nvarchar(255) NULL,
   [Shading] nvarchar(255) NULL,
   [ShadingCode] int NULL,
+  [Version] nvarchar(255) NULL,
   [pipes] nvarchar(255) NULL,
   [showers] nvarchar(255) NULL
 )
@@ -5367,6 +5385,7 @@ GO
 
 CREATE TABLE [dbo].[Product_MH_GasOil] (
   [BoilerCode] int NULL,
+  [Brand] nvarchar(255) NULL,
   [BurnerControl] nvarchar(255) NULL,
   [CO2Emissions] float NULL,
   [Code] int NULL,
@@ -5375,11 +5394,13 @@ CREATE TABLE [dbo].[Product_MH_GasOil] (
   [EnglishText] nvarchar(255) NULL,
   [EnvelopeCode] int NULL,
   [FlueType] nvarchar(255) NULL,
+  [Fuel] nvarchar(255) NULL,
   [FuelType] nvarchar(255) NULL,
   [HeatingCode] int NULL,
   [HeatingType1] nvarchar(255) NULL,
   [HeatingType2] nvarchar(255) NULL,
   [MainType] nvarchar(255) NULL,
+  [Model] nvarchar(255) NULL,
   [Name] nvarchar(255) NULL,
   [Orientation] nvarchar(255) NULL,
   [OrientationCode] int NULL,
@@ -5389,6 +5410,7 @@ CREATE TABLE [dbo].[Product_MH_GasOil] (
   [ServiceProvision] nvarchar(255) NULL,
   [Shading] nvarchar(255) NULL,
   [ShadingCode] int NULL,
+  [Version] nvarchar(255) NULL,
   [pipes] nvarchar(255) NULL,
   [showers] nvarchar(255) NULL
 )
@@ -5396,16 +5418,19 @@ GO
 
 CREATE TABLE [dbo].[Product_MH_HeatPump] (
   [BoilerCode] int NULL,
+  [Brand] nvarchar(255) NULL,
   [BurnerControl] nvarchar(255) NULL,
   [CO2Emissions] float NULL,
   [Code] int NULL,
   [ControlType] nvarchar(255) NULL,
   [EnglishText] nvarchar(255) NULL,
   [FlueType] nvarchar(255) NULL,
+  [Fuel] nvarchar(255) NULL,
   [FuelType] nvarchar(255) NULL,
   [HeatingCode] int NULL,
   [HeatingType1] nvarchar(255) NULL,
   [HeatingType2] nvarchar(255) NULL,
+  [Model] nvarchar(255) NULL,
   [Orientation] nvarchar(255) NULL,
   [OrientationCode] int NULL,
   [RdRegionCode] int NULL,
@@ -5413,22 +5438,26 @@ CREATE TABLE [dbo].[Product_MH_HeatPump] (
   [ServiceProvision] nvarchar(255) NULL,
   [Shading] nvarchar(255) NULL,
   [ShadingCode] int NULL,
+  [Version] nvarchar(255) NULL,
   [pipes] nvarchar(255) NULL
 )
 GO
 
 CREATE TABLE [dbo].[Product_MH_SolidFuel] (
   [BoilerCode] int NULL,
+  [Brand] nvarchar(255) NULL,
   [BurnerControl] nvarchar(255) NULL,
   [CO2Emissions] float NULL,
   [Code] int NULL,
   [ControlType] nvarchar(255) NULL,
   [EnglishText] nvarchar(255) NULL,
   [FlueType] nvarchar(255) NULL,
+  [Fuel] nvarchar(255) NULL,
   [FuelType] nvarchar(255) NULL,
   [HeatingCode] int NULL,
   [HeatingType1] nvarchar(255) NULL,
   [HeatingType2] nvarchar(255) NULL,
+  [Model] nvarchar(255) NULL,
   [Orientation] nvarchar(255) NULL,
   [OrientationCode] int NULL,
   [RdRegionCode] int NULL,
@@ -5436,6 +5465,7 @@ CREATE TABLE [dbo].[Product_MH_SolidFuel] (
   [ServiceProvision] nvarchar(255) NULL,
   [Shading] nvarchar(255) NULL,
   [ShadingCode] int NULL,
+  [Version] nvarchar(255) NULL,
   [pipes] nvarchar(255) NULL
 )
 GO
@@ -6124,7 +6154,8 @@ CREATE TABLE [dbo].[Surveys - Decent Homes 2] (
   [SurveyDate] datetime NULL,
   [TotalCost] float NULL,
   [TotalNonCompliantAttributes] int NULL,
-  [Updated] bit NULL
+  [Updated] bit NULL,
+  [attributefield] nvarchar(255) NULL
 )
 GO
 
@@ -6276,6 +6307,7 @@ CREATE TABLE [dbo].[Surveys - Decent Homes 2 - History] (
   [TotalCost] float NULL,
   [TotalNonCompliantAttributes] int NULL,
   [Updated] bit NULL,
+  [attributefield] nvarchar(255) NULL,
   [HistoryDate] datetime NULL
 )
 GO
