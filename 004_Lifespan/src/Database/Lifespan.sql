@@ -2242,112 +2242,112 @@ CREATE TABLE [dbo].[ALTAZO_IndicativeCosts] (
 GO
 
 CREATE TABLE [dbo].[Appliance - Appliance] (
-  [Code] int IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [Code] int NOT NULL IDENTITY(1,1) PRIMARY KEY,
   [Description] nvarchar(255) NULL,
   [Default] bit NULL
 )
 GO
 
 CREATE TABLE [dbo].[Appliance - Appliance Type] (
-  [Code] int IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [Code] int NOT NULL IDENTITY(1,1) PRIMARY KEY,
   [Description] nvarchar(255) NULL,
   [Default] bit NULL
 )
 GO
 
 CREATE TABLE [dbo].[Appliance - Brand Name] (
-  [Code] int IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [Code] int NOT NULL IDENTITY(1,1) PRIMARY KEY,
   [Description] nvarchar(255) NULL,
   [Default] bit NULL
 )
 GO
 
 CREATE TABLE [dbo].[Appliance - Company] (
-  [Code] int IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [Code] int NOT NULL IDENTITY(1,1) PRIMARY KEY,
   [Description] nvarchar(255) NULL,
   [Default] bit NULL
 )
 GO
 
 CREATE TABLE [dbo].[Appliance - Engineer] (
-  [Code] int IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [Code] int NOT NULL IDENTITY(1,1) PRIMARY KEY,
   [Description] nvarchar(255) NULL,
   [Default] bit NULL
 )
 GO
 
 CREATE TABLE [dbo].[Appliance - Flue Type] (
-  [Code] int IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [Code] int NOT NULL IDENTITY(1,1) PRIMARY KEY,
   [Description] nvarchar(255) NULL,
   [Default] bit NULL
 )
 GO
 
 CREATE TABLE [dbo].[Appliance - Fuel Type] (
-  [Code] int IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [Code] int NOT NULL IDENTITY(1,1) PRIMARY KEY,
   [Description] nvarchar(255) NULL,
   [Default] bit NULL
 )
 GO
 
 CREATE TABLE [dbo].[Appliance - Installed] (
-  [Code] int IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [Code] int NOT NULL IDENTITY(1,1) PRIMARY KEY,
   [Description] nvarchar(255) NULL,
   [Default] bit NULL
 )
 GO
 
 CREATE TABLE [dbo].[Appliance - Location 1] (
-  [Code] int IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [Code] int NOT NULL IDENTITY(1,1) PRIMARY KEY,
   [Description] nvarchar(255) NULL,
   [Default] bit NULL
 )
 GO
 
 CREATE TABLE [dbo].[Appliance - Location 2] (
-  [Code] int IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [Code] int NOT NULL IDENTITY(1,1) PRIMARY KEY,
   [Description] nvarchar(255) NULL,
   [Default] bit NULL
 )
 GO
 
 CREATE TABLE [dbo].[Appliance - Model Name] (
-  [Code] int IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [Code] int NOT NULL IDENTITY(1,1) PRIMARY KEY,
   [Description] nvarchar(255) NULL,
   [Default] bit NULL
 )
 GO
 
 CREATE TABLE [dbo].[Appliance - System Type] (
-  [Code] int IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [Code] int NOT NULL IDENTITY(1,1) PRIMARY KEY,
   [Description] nvarchar(255) NULL,
   [Default] bit NULL
 )
 GO
 
 CREATE TABLE [dbo].[Appliance - Valve Type] (
-  [Code] int IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [Code] int NOT NULL IDENTITY(1,1) PRIMARY KEY,
   [Description] nvarchar(255) NULL,
   [Default] bit NULL
 )
 GO
 
 CREATE TABLE [dbo].[Appliance - Version] (
-  [Code] int IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [Code] int NOT NULL IDENTITY(1,1) PRIMARY KEY,
   [Description] nvarchar(255) NULL,
   [Default] bit NULL
 )
 GO
 
 CREATE TABLE [dbo].[Appliance - Warranty] (
-  [Code] int IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [Code] int NOT NULL IDENTITY(1,1) PRIMARY KEY,
   [Description] nvarchar(255) NULL,
   [Default] bit NULL
 )
 GO
 
 CREATE TABLE [dbo].[Cost Models] (
-  [ModelCode] int IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [ModelCode] int NOT NULL IDENTITY(1,1) PRIMARY KEY,
   [DateCreated] datetime NULL,
   [DateLastRevised] datetime NULL,
   [DesignXml] nvarchar(max) NULL,
@@ -2359,7 +2359,7 @@ CREATE TABLE [dbo].[Cost Models] (
 GO
 
 CREATE TABLE [dbo].[Custom Filters] (
-  [CustomFilterCode] int IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [CustomFilterCode] int NOT NULL IDENTITY(1,1) PRIMARY KEY,
   [Name] varchar(150) NULL,
   [FilterDesignXml] text NULL,
   [UserName] nvarchar(30) NULL
@@ -2367,7 +2367,7 @@ CREATE TABLE [dbo].[Custom Filters] (
 GO
 
 CREATE TABLE [dbo].[Custom Reports] (
-  [CustomReportCode] int IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [CustomReportCode] int NOT NULL IDENTITY(1,1) PRIMARY KEY,
   [ReportType] varchar(50) NULL,
   [ReportName] varchar(150) NULL,
   [PreparedFor] varchar(150) NULL,
@@ -2653,7 +2653,7 @@ CREATE TABLE [dbo].[Interface - OmniledgerRatesLookup] (
 GO
 
 CREATE TABLE [dbo].[Lookup - Asbestos - Action] (
-  [Code] int IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [Code] int NOT NULL IDENTITY(1,1) PRIMARY KEY,
   [Active] bit NULL,
   [Description] nvarchar(max) NULL,
   [Order] int NULL
@@ -2661,21 +2661,21 @@ CREATE TABLE [dbo].[Lookup - Asbestos - Action] (
 GO
 
 CREATE TABLE [dbo].[Lookup - Asbestos - Element] (
-  [Code] int IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [Code] int NOT NULL IDENTITY(1,1) PRIMARY KEY,
   [Description] nvarchar(max) NULL,
   [Order] int NULL
 )
 GO
 
 CREATE TABLE [dbo].[Lookup - Asbestos - Location1] (
-  [Code] int IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [Code] int NOT NULL IDENTITY(1,1) PRIMARY KEY,
   [Description] nvarchar(max) NULL,
   [Order] int NULL
 )
 GO
 
 CREATE TABLE [dbo].[Lookup - Asbestos - Location2] (
-  [Code] int IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [Code] int NOT NULL IDENTITY(1,1) PRIMARY KEY,
   [Description] nvarchar(max) NULL,
   [Order] int NULL
 )
@@ -2696,7 +2696,7 @@ CREATE TABLE [dbo].[Lookup - Asbestos - Material] (
 GO
 
 CREATE TABLE [dbo].[Lookup - Asbestos - Priority] (
-  [Code] int IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [Code] int NOT NULL IDENTITY(1,1) PRIMARY KEY,
   [DescriptionOrder] nvarchar(255) NULL,
   [LongDescription] nvarchar(max) NULL,
   [Name] nvarchar(255) NULL,
@@ -2709,7 +2709,7 @@ CREATE TABLE [dbo].[Lookup - Asbestos - Priority] (
 GO
 
 CREATE TABLE [dbo].[Lookup - Category 1] (
-  [Category1Code] int IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [Category1Code] int NOT NULL IDENTITY(1,1) PRIMARY KEY,
   [Category1Name] nvarchar(255) NULL,
   [Default] bit NULL,
   [Marked] bit NULL
@@ -2717,7 +2717,7 @@ CREATE TABLE [dbo].[Lookup - Category 1] (
 GO
 
 CREATE TABLE [dbo].[Lookup - Category 2] (
-  [Category2Code] int IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [Category2Code] int NOT NULL IDENTITY(1,1) PRIMARY KEY,
   [Category2Name] nvarchar(255) NULL,
   [Default] bit NULL,
   [Marked] bit NULL
@@ -2725,7 +2725,7 @@ CREATE TABLE [dbo].[Lookup - Category 2] (
 GO
 
 CREATE TABLE [dbo].[Lookup - Category 3] (
-  [Category3Code] int IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [Category3Code] int NOT NULL IDENTITY(1,1) PRIMARY KEY,
   [Category3Name] nvarchar(255) NULL,
   [Default] bit NULL,
   [Marked] bit NULL
@@ -2733,7 +2733,7 @@ CREATE TABLE [dbo].[Lookup - Category 3] (
 GO
 
 CREATE TABLE [dbo].[Lookup - Category 4] (
-  [Category4Code] int IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [Category4Code] int NOT NULL IDENTITY(1,1) PRIMARY KEY,
   [Category4Name] nvarchar(255) NULL,
   [Default] bit NULL,
   [Marked] bit NULL
@@ -2741,7 +2741,7 @@ CREATE TABLE [dbo].[Lookup - Category 4] (
 GO
 
 CREATE TABLE [dbo].[Lookup - Condition Codes] (
-  [ConditionCode] int IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [ConditionCode] int NOT NULL IDENTITY(1,1) PRIMARY KEY,
   [AllowPriorityCode] bit NULL,
   [Condition] nvarchar(255) NULL,
   [Default] bit NULL,
@@ -2756,13 +2756,13 @@ CREATE TABLE [dbo].[Lookup - Condition Codes] (
 GO
 
 CREATE TABLE [dbo].[Lookup - Contractors] (
-  [ContractorID] int IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [ContractorID] int NOT NULL IDENTITY(1,1) PRIMARY KEY,
   [ContractorName] varchar(150) NULL
 )
 GO
 
 CREATE TABLE [dbo].[Lookup - DETR Archetypes] (
-  [DetrArchetypeCode] int IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [DetrArchetypeCode] int NOT NULL IDENTITY(1,1) PRIMARY KEY,
   [ArchetypeName] nvarchar(255) NULL,
   [Default] bit NULL,
   [Order] int NULL
@@ -2770,7 +2770,7 @@ CREATE TABLE [dbo].[Lookup - DETR Archetypes] (
 GO
 
 CREATE TABLE [dbo].[Lookup - Elements] (
-  [ElementCode] int IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [ElementCode] int NOT NULL IDENTITY(1,1) PRIMARY KEY,
   [ElementName] nvarchar(255) NULL,
   [Marked] bit NULL,
   [MenuOrder] int NULL
@@ -2778,14 +2778,14 @@ CREATE TABLE [dbo].[Lookup - Elements] (
 GO
 
 CREATE TABLE [dbo].[Lookup - Fire - Types] (
-  [AssessmentTypeCode] int IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [AssessmentTypeCode] int NOT NULL IDENTITY(1,1) PRIMARY KEY,
   [MenuOrder] int NULL,
   [Type] nvarchar(255) NULL
 )
 GO
 
 CREATE TABLE [dbo].[Lookup - Fire Descriptions] (
-  [FireDescriptionCode] int IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [FireDescriptionCode] int NOT NULL IDENTITY(1,1) PRIMARY KEY,
   [AssessmentTypeCode] int NULL,
   [Description] nvarchar(max) NULL,
   [DescriptionGroup] nvarchar(255) NULL,
@@ -2803,14 +2803,14 @@ CREATE TABLE [dbo].[Lookup - Fires Types] (
 GO
 
 CREATE TABLE [dbo].[Lookup - Maintenance Groups] (
-  [MaintenanceGroupCode] int IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [MaintenanceGroupCode] int NOT NULL IDENTITY(1,1) PRIMARY KEY,
   [MaintenanceGroup] nvarchar(255) NULL,
   [RatesGroupCode] int NULL
 )
 GO
 
 CREATE TABLE [dbo].[Lookup - Priority Codes] (
-  [PriorityCode] int IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [PriorityCode] int NOT NULL IDENTITY(1,1) PRIMARY KEY,
   [AddressUpdated] bit NULL,
   [Default] bit NULL,
   [LongDescription] nvarchar(max) NULL,
@@ -2828,7 +2828,7 @@ CREATE TABLE [dbo].[Lookup - Priority Codes] (
 GO
 
 CREATE TABLE [dbo].[Lookup - Property - Attributes] (
-  [AttributeCode] int IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [AttributeCode] int NOT NULL IDENTITY(1,1) PRIMARY KEY,
   [Attribute] nvarchar(255) NULL,
   [Mandatory1] bit NULL,
   [Mandatory2] bit NULL,
@@ -2842,7 +2842,7 @@ CREATE TABLE [dbo].[Lookup - Property - Attributes] (
 GO
 
 CREATE TABLE [dbo].[Lookup - Property - Values] (
-  [ValueCode] int IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [ValueCode] int NOT NULL IDENTITY(1,1) PRIMARY KEY,
   [AddressUpdated] bit NULL,
   [AttributeCode] int NULL,
   [MenuOrder] int NULL,
@@ -2851,7 +2851,7 @@ CREATE TABLE [dbo].[Lookup - Property - Values] (
 GO
 
 CREATE TABLE [dbo].[Lookup - Rates Data] (
-  [RatesDataCode] int IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [RatesDataCode] int NOT NULL IDENTITY(1,1) PRIMARY KEY,
   [RequiresCyclicalMaintenance] bit NULL,
   [CyclicalCost] float NULL,
   [CyclicalFrequency] float NULL,
@@ -3001,7 +3001,7 @@ CREATE TABLE [dbo].[Lookup - Rates Data] (
 GO
 
 CREATE TABLE [dbo].[Lookup - Rates Groups] (
-  [RatesGroupCode] int IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [RatesGroupCode] int NOT NULL IDENTITY(1,1) PRIMARY KEY,
   [Group] nvarchar(255) NULL,
   [Marked] bit NULL,
   [RatesGroup] nvarchar(255) NULL,
@@ -3010,7 +3010,7 @@ CREATE TABLE [dbo].[Lookup - Rates Groups] (
 GO
 
 CREATE TABLE [dbo].[Lookup - Rates Header] (
-  [RatesHeaderCode] int IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [RatesHeaderCode] int NOT NULL IDENTITY(1,1) PRIMARY KEY,
   [ActionType] nvarchar(255) NULL,
   [Default] bit NULL,
   [Material] nvarchar(255) NULL,
@@ -3020,7 +3020,7 @@ CREATE TABLE [dbo].[Lookup - Rates Header] (
 GO
 
 CREATE TABLE [dbo].[Lookup - Rates Items] (
-  [RatesItemCode] int IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [RatesItemCode] int NOT NULL IDENTITY(1,1) PRIMARY KEY,
   [IsLocked] bit NULL,
   [Item] nvarchar(255) NULL,
   [Marked] bit NULL,
@@ -3051,7 +3051,7 @@ CREATE TABLE [dbo].[Lookup - Rates Items] (
 GO
 
 CREATE TABLE [dbo].[Lookup - Rates Types] (
-  [RatesTypeCode] int IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [RatesTypeCode] int NOT NULL IDENTITY(1,1) PRIMARY KEY,
   [MenuOrder] int NULL,
   [Type] nvarchar(255) NULL
 )
@@ -3068,13 +3068,13 @@ CREATE TABLE [dbo].[Lookup - Scaffold] (
 GO
 
 CREATE TABLE [dbo].[Lookup - Specialist Surveys - 1] (
-  [ProblemCode] int IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [ProblemCode] int NOT NULL IDENTITY(1,1) PRIMARY KEY,
   [Problem] nvarchar(255) NULL
 )
 GO
 
 CREATE TABLE [dbo].[Lookup - Specialist Surveys - 2] (
-  [SpecialistCode] int IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [SpecialistCode] int NOT NULL IDENTITY(1,1) PRIMARY KEY,
   [AddressUpdated] bit NULL,
   [Default] bit NULL,
   [MenuOrder] int NULL,
@@ -3084,7 +3084,7 @@ CREATE TABLE [dbo].[Lookup - Specialist Surveys - 2] (
 GO
 
 CREATE TABLE [dbo].[Lookup - SubElements] (
-  [SubelementCode] int IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [SubelementCode] int NOT NULL IDENTITY(1,1) PRIMARY KEY,
   [ElementCode] int NULL,
   [Marked] bit NULL,
   [MenuOrder] int NULL,
@@ -3093,7 +3093,7 @@ CREATE TABLE [dbo].[Lookup - SubElements] (
 GO
 
 CREATE TABLE [dbo].[Lookup - Water Measures] (
-  [WaterDescriptionCode] int IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [WaterDescriptionCode] int NOT NULL IDENTITY(1,1) PRIMARY KEY,
   [GroupDescription] varchar(50) NULL,
   [Description] varchar(100) NULL,
   [UnitCost] decimal(10,2) NULL,
@@ -5849,7 +5849,7 @@ CREATE TABLE [dbo].[SEARCH LIST] (
 GO
 
 CREATE TABLE [dbo].[Surveys - Analysis 1] (
-  [Analysis1Code] int IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [Analysis1Code] int NOT NULL IDENTITY(1,1) PRIMARY KEY,
   [Analysis1Name] nvarchar(255) NULL,
   [Default] bit NULL,
   [Latitude] nvarchar(255) NULL,
@@ -5859,7 +5859,7 @@ CREATE TABLE [dbo].[Surveys - Analysis 1] (
 GO
 
 CREATE TABLE [dbo].[Surveys - Analysis 2] (
-  [Analysis2Code] int IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [Analysis2Code] int NOT NULL IDENTITY(1,1) PRIMARY KEY,
   [Analysis2Name] nvarchar(255) NULL,
   [Default] bit NULL,
   [Latitude] nvarchar(255) NULL,
@@ -5869,7 +5869,7 @@ CREATE TABLE [dbo].[Surveys - Analysis 2] (
 GO
 
 CREATE TABLE [dbo].[Surveys - Analysis 3] (
-  [Analysis3Code] int IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [Analysis3Code] int NOT NULL IDENTITY(1,1) PRIMARY KEY,
   [Analysis3Name] nvarchar(255) NULL,
   [Default] bit NULL,
   [Latitude] nvarchar(255) NULL,
@@ -5879,7 +5879,7 @@ CREATE TABLE [dbo].[Surveys - Analysis 3] (
 GO
 
 CREATE TABLE [dbo].[Surveys - Analysis 4] (
-  [Analysis4Code] int IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [Analysis4Code] int NOT NULL IDENTITY(1,1) PRIMARY KEY,
   [Analysis4Name] nvarchar(255) NULL,
   [Default] bit NULL,
   [Latitude] nvarchar(255) NULL,
@@ -5890,7 +5890,7 @@ CREATE TABLE [dbo].[Surveys - Analysis 4] (
 GO
 
 CREATE TABLE [dbo].[Surveys - Appliances] (
-  [ApplianceCode] int IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [ApplianceCode] int NOT NULL IDENTITY(1,1) PRIMARY KEY,
   [ServiceCost] float NULL,
   [ServiceCost2] float NULL,
   [ServiceCost3] float NULL,
@@ -5969,7 +5969,7 @@ CREATE TABLE [dbo].[Surveys - Appliances] (
 GO
 
 CREATE TABLE [dbo].[Surveys - Archetypes] (
-  [ArchetypeCode] int IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [ArchetypeCode] int NOT NULL IDENTITY(1,1) PRIMARY KEY,
   [ArchetypeName] nvarchar(255) NULL,
   [Default] bit NULL,
   [Marked] bit NULL
@@ -5977,7 +5977,7 @@ CREATE TABLE [dbo].[Surveys - Archetypes] (
 GO
 
 CREATE TABLE [dbo].[Surveys - Asbestos - Data] (
-  [AsbestosDataCode] int IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [AsbestosDataCode] int NOT NULL IDENTITY(1,1) PRIMARY KEY,
   [ActionRequired] nvarchar(255) NULL,
   [AsbestosHeaderCode] int NULL,
   [AsbestosSummaryCode] int NULL,
@@ -5990,7 +5990,7 @@ CREATE TABLE [dbo].[Surveys - Asbestos - Data] (
 GO
 
 CREATE TABLE [dbo].[Surveys - Asbestos - Header] (
-  [AsbestosHeaderCode] int IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [AsbestosHeaderCode] int NOT NULL IDENTITY(1,1) PRIMARY KEY,
   [Updated] bit NULL,
   [ActionRequired] nvarchar(255) NULL,
   [ActionTaken] nvarchar(255) NULL,
@@ -6060,7 +6060,7 @@ CREATE TABLE [dbo].[Surveys - Asbestos - Header] (
 GO
 
 CREATE TABLE [dbo].[Surveys - Asbestos - Summary] (
-  [AsbestosSummaryCode] int IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [AsbestosSummaryCode] int NOT NULL IDENTITY(1,1) PRIMARY KEY,
   [PropertyCode] int NULL,
   [AsbestosHeaderCode] int NULL,
   [Comments] nvarchar(max) NULL
@@ -6068,7 +6068,7 @@ CREATE TABLE [dbo].[Surveys - Asbestos - Summary] (
 GO
 
 CREATE TABLE [dbo].[Surveys - Blocks] (
-  [BlockCode] int IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [BlockCode] int NOT NULL IDENTITY(1,1) PRIMARY KEY,
   [BlockName] nvarchar(255) NULL,
   [Default] bit NULL,
   [Latitude] nvarchar(255) NULL,
@@ -6383,7 +6383,7 @@ CREATE TABLE [dbo].[Surveys - Decent Homes 2 - History] (
 GO
 
 CREATE TABLE [dbo].[Surveys - Districts] (
-  [DistrictCode] int IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [DistrictCode] int NOT NULL IDENTITY(1,1) PRIMARY KEY,
   [Default] bit NULL,
   [DistrictName] nvarchar(255) NULL,
   [Latitude] nvarchar(255) NULL,
@@ -6393,7 +6393,7 @@ CREATE TABLE [dbo].[Surveys - Districts] (
 GO
 
 CREATE TABLE [dbo].[Surveys - Documents] (
-  [DocumentCode] int IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [DocumentCode] int NOT NULL IDENTITY(1,1) PRIMARY KEY,
   [Description] nvarchar(max) NULL,
   [FileType] nvarchar(255) NULL,
   [Filename] nvarchar(255) NULL,
@@ -6404,7 +6404,7 @@ CREATE TABLE [dbo].[Surveys - Documents] (
 GO
 
 CREATE TABLE [dbo].[Surveys - Drawings] (
-  [DrawingCode] int IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [DrawingCode] int NOT NULL IDENTITY(1,1) PRIMARY KEY,
   [Description] nvarchar(max) NULL,
   [Filename] nvarchar(255) NULL,
   [PropertyCode] int NULL,
@@ -6414,7 +6414,7 @@ GO
 
 CREATE TABLE [dbo].[Surveys - Ecohomes] (
   [PropertyCode] int NOT NULL,
-  [EcohomesCode] int IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [EcohomesCode] int NOT NULL IDENTITY(1,1) PRIMARY KEY,
   [SiteReference] varchar(50) NULL,
   [HouseType] varchar(50) NULL,
   [AgeBand] varchar(50) NULL,
@@ -6534,7 +6534,7 @@ GO
 
 CREATE TABLE [dbo].[Surveys - Ecohomes - Archive] (
   [PropertyCode] int NOT NULL,
-  [EcohomesCode] int IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [EcohomesCode] int NOT NULL IDENTITY(1,1) PRIMARY KEY,
   [SiteReference] varchar(50) NULL,
   [HouseType] varchar(50) NULL,
   [AgeBand] varchar(50) NULL,
@@ -10148,7 +10148,7 @@ CREATE TABLE [dbo].[Surveys - Energy Survey - Improvements Reduced] (
 GO
 
 CREATE TABLE [dbo].[Surveys - Estates] (
-  [EstateCode] int IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [EstateCode] int NOT NULL IDENTITY(1,1) PRIMARY KEY,
   [Default] bit NULL,
   [EstateName] nvarchar(255) NULL,
   [Latitude] nvarchar(255) NULL,
@@ -10158,7 +10158,7 @@ CREATE TABLE [dbo].[Surveys - Estates] (
 GO
 
 CREATE TABLE [dbo].[Surveys - Fire - Assessments] (
-  [FireAssessmentCode] int IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [FireAssessmentCode] int NOT NULL IDENTITY(1,1) PRIMARY KEY,
   [ConsultantName] varchar(100) NULL,
   [AssessmentDate] datetime NULL,
   [AssessmentTypeCode] int NULL,
@@ -10170,7 +10170,7 @@ CREATE TABLE [dbo].[Surveys - Fire - Assessments] (
 GO
 
 CREATE TABLE [dbo].[Surveys - Fire - Hazards] (
-  [FireHazardCode] int IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [FireHazardCode] int NOT NULL IDENTITY(1,1) PRIMARY KEY,
   [FireAssessmentCode] int NULL,
   [FireDescriptionCode] int NULL,
   [IsPATTested] bit NULL,
@@ -10179,7 +10179,7 @@ CREATE TABLE [dbo].[Surveys - Fire - Hazards] (
 GO
 
 CREATE TABLE [dbo].[Surveys - Fire - Risk Protectors] (
-  [FireRiskCode] int IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [FireRiskCode] int NOT NULL IDENTITY(1,1) PRIMARY KEY,
   [Completed] bit NULL,
   [CompletedDate] datetime NULL,
   [Action] nvarchar(255) NULL,
@@ -10197,7 +10197,7 @@ CREATE TABLE [dbo].[Surveys - Fire - Risk Protectors] (
 GO
 
 CREATE TABLE [dbo].[Surveys - Fire - Summary] (
-  [FireSummaryCode] int IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [FireSummaryCode] int NOT NULL IDENTITY(1,1) PRIMARY KEY,
   [AssessorName] nvarchar(255) NULL,
   [CompetentPerson] nvarchar(255) NULL,
   [DetectionAndWarning] nvarchar(255) NULL,
@@ -10234,7 +10234,7 @@ CREATE TABLE [dbo].[Surveys - Fire - Summary] (
 GO
 
 CREATE TABLE [dbo].[Surveys - Fire - Summary Events] (
-  [FireEventCode] int IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [FireEventCode] int NOT NULL IDENTITY(1,1) PRIMARY KEY,
   [FireSummaryCode] int NOT NULL,
   [PropertyCode] int NOT NULL,
   [EventDate] datetime NULL,
@@ -10246,7 +10246,7 @@ CREATE TABLE [dbo].[Surveys - Fire - Summary Events] (
 GO
 
 CREATE TABLE [dbo].[Surveys - Fire - Summary2] (
-  [FireSummaryCode] int IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [FireSummaryCode] int NOT NULL IDENTITY(1,1) PRIMARY KEY,
   [AssessorName] nvarchar(255) NULL,
   [CompetentPerson] nvarchar(255) NULL,
   [DetectionAndWarning] nvarchar(255) NULL,
@@ -10283,7 +10283,7 @@ CREATE TABLE [dbo].[Surveys - Fire - Summary2] (
 GO
 
 CREATE TABLE [dbo].[Surveys - Fire - Training] (
-  [FireTrainingCode] int IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [FireTrainingCode] int NOT NULL IDENTITY(1,1) PRIMARY KEY,
   [FireDescriptionCode] int NULL,
   [FrequencyOfTraining] int NULL,
   [IsDone] bit NULL,
@@ -10293,7 +10293,7 @@ CREATE TABLE [dbo].[Surveys - Fire - Training] (
 GO
 
 CREATE TABLE [dbo].[Surveys - HHSRS] (
-  [HHSRSCode] int IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [HHSRSCode] int NOT NULL IDENTITY(1,1) PRIMARY KEY,
   [SurveyorName] varchar(40) NULL,
   [R1_1Cost] float NULL,
   [R1_2Cost] float NULL,
@@ -10438,7 +10438,7 @@ CREATE TABLE [dbo].[Surveys - HHSRS] (
 GO
 
 CREATE TABLE [dbo].[Surveys - Maintenance - Cyclical Data] (
-  [CyclicalDataCode] int IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [CyclicalDataCode] int NOT NULL IDENTITY(1,1) PRIMARY KEY,
   [MaintenanceHeaderCode] int NOT NULL,
   [PropertyCode] int NOT NULL,
   [Cost] float NULL,
@@ -10453,7 +10453,7 @@ CREATE TABLE [dbo].[Surveys - Maintenance - Cyclical Data] (
 GO
 
 CREATE TABLE [dbo].[Surveys - Maintenance - Data] (
-  [MaintenanceDataCode] int IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [MaintenanceDataCode] int NOT NULL IDENTITY(1,1) PRIMARY KEY,
   [SurveyorActionYearAudit] int NULL,
   [ActionType] nvarchar(255) NULL,
   [ActionYear] int NULL,
@@ -10496,7 +10496,7 @@ CREATE TABLE [dbo].[Surveys - Maintenance - Data - Transmission Log] (
 GO
 
 CREATE TABLE [dbo].[Surveys - Maintenance - Header] (
-  [MaintenanceHeaderCode] int IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [MaintenanceHeaderCode] int NOT NULL IDENTITY(1,1) PRIMARY KEY,
   [InstallationDate] datetime NULL,
   [CyclicalStartDate] datetime NULL,
   [AssetID] varchar(100) NULL,
@@ -10529,7 +10529,7 @@ CREATE TABLE [dbo].[Surveys - Maintenance - Header - Transmission Log] (
 GO
 
 CREATE TABLE [dbo].[Surveys - Multimedia] (
-  [MediaCode] int IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [MediaCode] int NOT NULL IDENTITY(1,1) PRIMARY KEY,
   [Description] nvarchar(max) NULL,
   [Filename] nvarchar(255) NULL,
   [MediaType] nvarchar(255) NULL,
@@ -10540,7 +10540,7 @@ CREATE TABLE [dbo].[Surveys - Multimedia] (
 GO
 
 CREATE TABLE [dbo].[Surveys - Photographs] (
-  [PhotographCode] int IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [PhotographCode] int NOT NULL IDENTITY(1,1) PRIMARY KEY,
   [Updated] bit NULL,
   [SurveyorName] varchar(40) NULL,
   [SurveyDate] datetime NULL,
@@ -10554,7 +10554,7 @@ CREATE TABLE [dbo].[Surveys - Photographs] (
 GO
 
 CREATE TABLE [dbo].[Surveys - Properties] (
-  [PropertyCode] int IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [PropertyCode] int NOT NULL IDENTITY(1,1) PRIMARY KEY,
   [Address1] nvarchar(100) NULL,
   [Address2] nvarchar(100) NULL,
   [PropertyNotes] text NULL,
@@ -10656,7 +10656,7 @@ CREATE TABLE [dbo].[Surveys - Specialist Surveys] (
 GO
 
 CREATE TABLE [dbo].[Surveys - Water - Assessment Events] (
-  [WaterAssessmentEventCode] int IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [WaterAssessmentEventCode] int NOT NULL IDENTITY(1,1) PRIMARY KEY,
   [WaterAssessmentCode] int NOT NULL,
   [ConsultantName] varchar(150) NULL,
   [SurveyorName] varchar(150) NULL,
@@ -10667,7 +10667,7 @@ CREATE TABLE [dbo].[Surveys - Water - Assessment Events] (
 GO
 
 CREATE TABLE [dbo].[Surveys - Water - Assessments] (
-  [WaterAssessmentCode] int IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [WaterAssessmentCode] int NOT NULL IDENTITY(1,1) PRIMARY KEY,
   [PropertyCode] int NULL,
   [SummaryOfResults] text NULL,
   [SummaryOfMeasures] text NULL,
@@ -10679,7 +10679,7 @@ CREATE TABLE [dbo].[Surveys - Water - Assessments] (
 GO
 
 CREATE TABLE [dbo].[Surveys - Water - Measures] (
-  [WaterMeasureCode] int IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [WaterMeasureCode] int NOT NULL IDENTITY(1,1) PRIMARY KEY,
   [WaterAssessmentCode] int NULL,
   [WaterDescriptionCode] int NULL,
   [Priority] varchar(1) NULL,
@@ -10694,7 +10694,7 @@ CREATE TABLE [dbo].[Surveys - Water - Measures] (
 GO
 
 CREATE TABLE [dbo].[Surveys - Water - Samples] (
-  [WaterSampleCode] int IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [WaterSampleCode] int NOT NULL IDENTITY(1,1) PRIMARY KEY,
   [WaterAssessmentCode] int NULL,
   [Source] varchar(50) NULL,
   [Floor] varchar(50) NULL,
@@ -10976,7 +10976,7 @@ CREATE TABLE [dbo].[Transmission Log - Properties] (
 GO
 
 CREATE TABLE [dbo].[User Accounts] (
-  [Code] int IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [Code] int NOT NULL IDENTITY(1,1) PRIMARY KEY,
   [Analysis1] bit NULL,
   [Analysis2] bit NULL,
   [Analysis3] bit NULL,

@@ -1,6 +1,6 @@
 -- lsEPC catalog ([ixbevex.com_lsEPC_9_82]): assessor accounts read by the RdSAP 2009 certificate
 CREATE TABLE [dbo].[SAP User accounts] (
-  [UserId] int IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [UserId] int NOT NULL IDENTITY(1,1) PRIMARY KEY,
   [CertificateNumber] nvarchar(50) NULL,
   [CertificateNumberScotland] nvarchar(50) NULL,
   [FirstName] nvarchar(100) NULL,
@@ -22,7 +22,7 @@ CREATE TABLE [dbo].[SAP User accounts] (
 GO
 
 CREATE TABLE [dbo].[User Accounts PI Insurance] (
-  [ID] int IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [ID] int NOT NULL IDENTITY(1,1) PRIMARY KEY,
   [UserID_FK] int NOT NULL,
   [Insurer] nvarchar(255) NULL,
   [PolicyNumber] nvarchar(100) NULL,
