@@ -173,7 +173,7 @@ CREATE TEMP VIEW [INFORMATION_SCHEMA.COLUMNS] AS SELECT '<catalog>' AS TABLE_CAT
         void Error(Exception e)
         {
             var (num, msg) = Map(e);
-            if (srv.Verbose) Console.Error.WriteLine("error " + num + ": " + msg);
+            if (srv.Verbose) Console.Error.WriteLine("error " + num + ": " + msg + (num == 50000 ? "\n" + e : ""));
             w.Message(true, num, msg, 16, srv.Name);
         }
 
@@ -783,7 +783,7 @@ CREATE TEMP VIEW [INFORMATION_SCHEMA.COLUMNS] AS SELECT '<catalog>' AS TABLE_CAT
             {
                 int close = Lex.Match(t, ne);
                 ps = string.Join(",", Lex.Commas(t.GetRange(ne + 1, close - ne - 1)).Where(p => p.Count > 0).Select(p => p[0].S));
-                int r = Lex.IndexOfWord(t, "returns", close);
+                int r = Lex.IndexOfWord(t, "returns", close + 1);
                 int a = Lex.IndexOfWord(t, "as", r);
                 returns = Lex.Emit(t.GetRange(r + 1, (a > 0 ? a : r + 2) - r - 1)).Replace(" ", "");
                 int ret = Lex.IndexOfWord(t, "return", r + 1);

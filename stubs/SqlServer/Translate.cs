@@ -174,7 +174,7 @@ namespace SqlServerStandIn
 
         public static int IndexOfWord(List<Tok> t, string w, int from = 0)
         {
-            int d = 0;
+            int d = 0; if (from < 0) from = 0;
             for (int i = from; i < t.Count; i++)
             {
                 if (t[i].K == TK.LP) d++; else if (t[i].K == TK.RP) d--;
