@@ -275,7 +275,30 @@ namespace SqlServerStandIn
             }
             while (limits.Count > 0) { o.Add(new Tok(TK.Word, "LIMIT")); o.AddRange(limits.Pop().Value); }
             Concat(o, src, cx);
+            o = Joins(o);
             if (hints != null) Hints(o, src, cx, hints);
+            return o;
+        }
+
+        /// <summary>Nested join syntax "A JOIN B JOIN C ON c1 ON c2" becomes "A JOIN (B JOIN C ON c1) ON c2".</summary>
+        static List<Tok> Joins(List<Tok> t)
+        {
+            var o = new List<Tok>(); var open = new Dictionary<int, Stack<int>>(); int depth = 0;
+            foreach (var k in t)
+            {
+                if (k.K == TK.LP) depth++;
+                else if (k.K == TK.RP) { open.Remove(depth); depth--; }
+                if (!open.TryGetValue(depth, out var st)) open[depth] = st = new Stack<int>();
+                if (k.IsW("on") && st.Count > 0)
+                {
+                    int start = st.Pop(), d = 0; bool nested = false;
+                    for (int j = start; j < o.Count; j++) { if (o[j].K == TK.LP) d++; else if (o[j].K == TK.RP) d--; else if (d == 0 && o[j].IsW("join")) nested = true; }
+                    if (nested) { o.Insert(start, new Tok(TK.LP, "(")); o.Add(new Tok(TK.RP, ")")); }
+                }
+                o.Add(k);
+                if (k.IsW("join") && !(o.Count > 1 && o[o.Count - 2].IsW("cross"))) st.Push(o.Count);
+                if (k.IsW("select") || k.IsW("where") || k.IsW("union")) st.Clear();
+            }
             return o;
         }
 
