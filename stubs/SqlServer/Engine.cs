@@ -56,6 +56,7 @@ namespace SqlServerStandIn
             catalog = name; attached.Clear(); trancount = 0;
             TsqlFunctions.Register(db);
             db.Exec("PRAGMA foreign_keys = ON");
+            db.Run("PRAGMA journal_mode = WAL", n => null);
             db.Exec("CREATE TABLE IF NOT EXISTS __tsql_modules (name TEXT PRIMARY KEY COLLATE NOCASE, kind TEXT, params TEXT, returns TEXT, body TEXT)");
             foreach (var v in Views.Replace("<catalog>", name.Replace("'", "''")).Split(new[] { ";\n" }, StringSplitOptions.RemoveEmptyEntries)) db.Exec(v);
             LoadModules();
@@ -332,6 +333,11 @@ CREATE TEMP VIEW [INFORMATION_SCHEMA.COLUMNS] AS SELECT '<catalog>' AS TABLE_CAT
                     savepoints.Add(t[2].S); Run(Lex.Tokenize("SAVEPOINT [" + t[2].S + "]")); Done(0, false); return;
                 case "print": case "go": case "else": case "end": return;
                 case "return": throw new ReturnSignal();
+                case "raiserror": case "throw":
+                    {
+                        var msg = t.FirstOrDefault(x => x.K == TK.Str);
+                        throw new SqlError(50000, msg != null ? msg.S : "An error was raised.");
+                    }
                 default: Run(Translator.Expr(t, this)); Done(0, false); return;
             }
         }

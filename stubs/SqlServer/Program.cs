@@ -1,6 +1,7 @@
 // Stands in for Microsoft SQL Server: listens on loopback and speaks TDS to System.Data.SqlClient, keeping each
 // catalog in an SQLite file <data>/<catalog>.db, created on first use from the schema script(s).
-//   mono SqlServerStandIn.exe --port 14330 --data /path/to/folder [--schema [GLOB=]script.sql]... [--verbose]
+//   mono SqlServerStandIn.exe --port 14330 --data /path/to/folder [--schema [GLOB=]script.sql]... [--catalog NAME]... [--verbose]
+// --catalog creates that catalog (running its schema script) before listening, so a long script does not delay a login.
 using System;
 using System.Collections.Generic;
 using System.IO;
@@ -40,7 +41,8 @@ namespace SqlServerStandIn
                 using (var s = new Session(this))
                 {
                     s.Open(tmp, catalog);
-                    var script = Scripts.FirstOrDefault(x => Glob(x.Key, catalog)).Value;
+                    bool system = new[] { "master", "tempdb", "model", "msdb" }.Contains(catalog.ToLowerInvariant());
+                    var script = system ? null : Scripts.FirstOrDefault(x => Glob(x.Key, catalog)).Value;
                     if (script != null) s.RunScript(File.ReadAllText(script), catalog);
                 }
                 File.Move(tmp, path);
@@ -49,7 +51,7 @@ namespace SqlServerStandIn
 
         public static int Main(string[] args)
         {
-            var srv = new Server(); int port = 1433; string bind = "127.0.0.1";
+            var srv = new Server(); int port = 1433; string bind = "127.0.0.1"; var precreate = new List<string>();
             for (int i = 0; i < args.Length; i++)
             {
                 switch (args[i])
@@ -58,17 +60,19 @@ namespace SqlServerStandIn
                     case "--data": srv.DataDir = Path.GetFullPath(args[++i]); break;
                     case "--bind": bind = args[++i]; break;
                     case "--verbose": srv.Verbose = true; break;
+                    case "--catalog": precreate.Add(args[++i]); break;
                     case "--schema":
                         {
                             string a = args[++i]; int eq = a.IndexOf('=');
                             srv.Scripts.Add(eq > 0 && !File.Exists(a) ? new KeyValuePair<string, string>(a.Substring(0, eq), a.Substring(eq + 1)) : new KeyValuePair<string, string>("*", a));
                             break;
                         }
-                    default: Console.Error.WriteLine("usage: SqlServerStandIn --port N --data DIR [--schema [GLOB=]FILE.sql]... [--bind 127.0.0.1] [--verbose]"); return 2;
+                    default: Console.Error.WriteLine("usage: SqlServerStandIn --port N --data DIR [--schema [GLOB=]FILE.sql]... [--catalog NAME]... [--bind 127.0.0.1] [--verbose]"); return 2;
                 }
             }
             if (srv.DataDir == null) { Console.Error.WriteLine("--data is required"); return 2; }
             Directory.CreateDirectory(srv.DataDir);
+            foreach (var c in precreate) srv.EnsureCatalog(c);
             var listener = new TcpListener(IPAddress.Parse(bind), port);
             listener.Start();
             Console.WriteLine("listening on " + bind + ":" + ((IPEndPoint)listener.LocalEndpoint).Port);

@@ -123,7 +123,7 @@ namespace SqlServerStandIn
                             start = true; break;
                         case "values": hasSelect = true; break;
                         case "insert": case "truncate": case "declare": case "exec": case "execute": case "use": case "print":
-                        case "return": case "commit": case "rollback": case "save": case "go": case "while":
+                        case "return": case "commit": case "rollback": case "save": case "go": case "while": case "raiserror": case "throw":
                             start = true; break;
                         case "update": case "delete":
                             start = prev == null || !(prev.IsW("on") || prev.IsW("for") || prev.IsW("after") || prev.K == TK.Comma); break;
@@ -244,6 +244,7 @@ namespace SqlServerStandIn
                             }
                     }
                 }
+                if (k.K == TK.Word && k.S.StartsWith("#")) { o.Add(new Tok(TK.Id, k.S)); continue; }
                 if (k.IsW("current_timestamp")) { o.AddRange(Lex.Tokenize("getdate()")); continue; }
                 if (k.IsW("collate") && next != null) { o.Add(k); o.Add(new Tok(TK.Word, "NOCASE")); i++; continue; }
                 if (k.IsW("with") && next != null && next.K == TK.LP && i + 2 < t.Count && (t[i + 2].IsW("nolock") || t[i + 2].IsW("rowlock") || t[i + 2].IsW("updlock") || t[i + 2].IsW("holdlock") || t[i + 2].IsW("readuncommitted"))) { i = Lex.Match(t, i + 1); continue; }
