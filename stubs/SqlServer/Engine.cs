@@ -190,7 +190,7 @@ CREATE TEMP VIEW [INFORMATION_SCHEMA.COLUMNS] AS SELECT '<catalog>' AS TABLE_CAT
             if (m.Contains("FOREIGN KEY constraint failed")) return (547, "The statement conflicted with a FOREIGN KEY constraint.");
             if (m.Contains("duplicate column name")) return (2705, "Column names in each table must be unique. " + m);
             if ((x = Regex.Match(m, "(?:table|index|view) (.*) already exists")).Success) return (2714, "There is already an object named '" + x.Groups[1].Value.Trim('"', '[', ']') + "' in the database.");
-            if (e is FormatException) return (245, m);
+            if (e is FormatException || m.StartsWith("Conversion failed") || m.StartsWith("Error converting")) return (m.Contains("date") ? 241 : 245, m);
             return (50000, m);
         }
 
@@ -456,7 +456,7 @@ CREATE TEMP VIEW [INFORMATION_SCHEMA.COLUMNS] AS SELECT '<catalog>' AS TABLE_CAT
 
         List<Tok> Store(SqlType type, List<Tok> e)
         {
-            if (type == null || !(type.IsDate || type.Name == "bit")) return e;
+            if (type == null || type.IsText || type.Name.Contains("binary") || type.Name == "image" || type.Name == "uniqueidentifier") return e;
             var r = new List<Tok> { new Tok(TK.Word, "tsql_store"), new Tok(TK.LP, "("), new Tok(TK.Str, type.ToString()), new Tok(TK.Comma, ",") };
             r.AddRange(e); r.Add(new Tok(TK.RP, ")"));
             return r;

@@ -55,6 +55,7 @@ namespace SqlServerStandIn
             bool dmy = style == 103 || style == 104 || style == 105 || style == 106 || style == 3 || (style == null && DateFormat == "dmy");
             if (DateTime.TryParseExact(s, IsoFormats, Inv, DateTimeStyles.None, out d)) return true;
             if (DateTime.TryParseExact(s, dmy ? DmyFormats : MdyFormats, Inv, DateTimeStyles.None, out d)) return true;
+            if (style == null && DateTime.TryParseExact(s, dmy ? MdyFormats : DmyFormats, Inv, DateTimeStyles.None, out d)) return true;
             return DateTime.TryParse(s, Inv, DateTimeStyles.None, out d);
         }
 
@@ -111,6 +112,7 @@ namespace SqlServerStandIn
                         if (v is long) return v;
                         if (v is double dv) return (long)Math.Truncate(dv);
                         string s = Str(v).Trim();
+                        if (s.Length == 0) return 0L;
                         if (long.TryParse(s, NumberStyles.Integer, Inv, out var n)) return n;
                         if (!strict && double.TryParse(s, NumberStyles.Float, Inv, out var f)) return v;
                         if (!strict) return v;
@@ -119,7 +121,7 @@ namespace SqlServerStandIn
                 case "float": case "real": case "decimal": case "numeric": case "money": case "smallmoney":
                     {
                         double f;
-                        if (v is long lv) f = lv; else if (v is double dv) f = dv;
+                        if (v is long lv) f = lv; else if (v is double dv) f = dv; else if (Str(v).Trim().Length == 0) f = 0;
                         else if (!double.TryParse(Str(v).Trim(), NumberStyles.Float, Inv, out f))
                         {
                             if (!strict) return v;

@@ -276,9 +276,23 @@ namespace SqlServerStandIn
             }
             while (limits.Count > 0) { o.Add(new Tok(TK.Word, "LIMIT")); o.AddRange(limits.Pop().Value); }
             Concat(o, src, cx);
+            Literals(o, src, cx);
             o = Joins(o);
             if (hints != null) Hints(o, src, cx, hints);
             return o;
+        }
+
+        /// <summary>A string compared with a bit or datetime column is converted as SQL Server would ('True', '14/12/2026 10:00').</summary>
+        static void Literals(List<Tok> o, List<Tok> src, IContext cx)
+        {
+            for (int i = 2; i < o.Count; i++)
+            {
+                if (o[i].K != TK.Str || o[i - 1].K != TK.Op || !"= <> != < > <= >=".Split(' ').Contains(o[i - 1].S) || !o[i - 2].IsName) continue;
+                var qual = i >= 4 && o[i - 3].K == TK.Dot ? o[i - 4] : null;
+                var ty = cx.ColumnType(src, qual, o[i - 2].S);
+                if (ty == null || !(ty.IsDate || ty.Name == "bit")) continue;
+                try { o[i] = new Tok(TK.Str, TsqlFunctions.Str(TsqlFunctions.Store(ty.ToString(), o[i].S))); } catch (FormatException) { }
+            }
         }
 
         /// <summary>Nested join syntax "A JOIN B JOIN C ON c1 ON c2" becomes "A JOIN (B JOIN C ON c1) ON c2".</summary>
@@ -469,6 +483,14 @@ namespace SqlServerStandIn
             if (e.Count == 0) return null;
             if (e.Count >= 2 && e[0].K == TK.LP && Lex.Match(e, 0) == e.Count - 1) return Hint(e.GetRange(1, e.Count - 2), src, cx);
             var k = e[0]; string f = k.S.ToLowerInvariant();
+            if (e.Count == 1 && k.IsName) return cx.ColumnType(src, null, k.S);
+            if (e.Count == 3 && k.IsName && e[1].K == TK.Dot && e[2].IsName) return cx.ColumnType(src, k, e[2].S);
+            if (k.IsW("select"))
+            {
+                int from = Lex.IndexOfWord(e, "from"); var item = e.GetRange(1, (from < 0 ? e.Count : from) - 1);
+                if (item.Count > 2 && item[item.Count - 2].IsW("as")) item = item.GetRange(0, item.Count - 2);
+                return Lex.Commas(item).Count == 1 ? Hint(item, src, cx) : null;
+            }
             if (k.K == TK.Var) return f == "@__identity" ? new SqlType("numeric", 0, 38, 0) : (f == "@__rowcount" || f == "@__trancount") ? new SqlType("int") : null;
             if (e.Any(x => x.K == TK.Op && x.S == "||")) return new SqlType("nvarchar", 4000);
             if (k.K != TK.Word || e.Count < 3 || e[1].K != TK.LP || Lex.Match(e, 1) != e.Count - 1) return null;
