@@ -873,7 +873,8 @@ CREATE TEMP VIEW [INFORMATION_SCHEMA.COLUMNS] AS SELECT '<catalog>' AS TABLE_CAT
                 foreach (var a0 in Lex.Commas(t.GetRange(ne, t.Count - ne)))
                 {
                     var a = a0.Where(x => !x.IsW("output") && !x.IsW("out")).ToList();
-                    if (a.Count > 2 && a[0].K == TK.Var && a[1].S == "=") args.Add(new KeyValuePair<string, object>(a[0].S, Eval(a.GetRange(2, a.Count - 2))));
+                    if (a.Count == 3 && a[0].K == TK.Var && a[1].S == "=" && a[2].K == TK.Word && !a[2].IsW("null") && !a[2].IsW("default")) args.Add(new KeyValuePair<string, object>(a[0].S, a[2].S));
+                    else if (a.Count > 2 && a[0].K == TK.Var && a[1].S == "=") args.Add(new KeyValuePair<string, object>(a[0].S, Eval(a.GetRange(2, a.Count - 2))));
                     else args.Add(new KeyValuePair<string, object>(null, Eval(a)));
                 }
             RunProc(name, args);

@@ -105,7 +105,8 @@ namespace SqlServerStandIn
                 var k = t[i]; Tok prev = i > 0 ? t[i - 1] : null, next = i + 1 < t.Count ? t[i + 1] : null;
                 if (k.K == TK.LP) depth++;
                 else if (k.K == TK.RP) depth--;
-                if (depth == 0 && k.K == TK.Semi) { Flush(); continue; }
+                bool inModule = cur.Count > 1 && (cur[0].IsW("create") || cur[0].IsW("alter")) && (cur[1].IsW("function") || cur[1].IsW("procedure") || cur[1].IsW("proc") || cur[1].IsW("trigger"));
+                if (depth == 0 && k.K == TK.Semi && !inModule) { Flush(); continue; }
                 if (depth == 0 && k.K == TK.Word)
                 {
                     string w = k.S.ToLowerInvariant(); string lead = cur.Count > 0 && cur[0].K == TK.Word ? cur[0].S.ToLowerInvariant() : "";
@@ -392,59 +393,121 @@ namespace SqlServerStandIn
         static bool IsTextConvert(List<Tok> o, int lp)
             => lp > 0 && o[lp - 1].IsW("convert") && lp + 1 < o.Count && o[lp + 1].K == TK.Str && (SqlType.Parse(o[lp + 1].S)?.IsText ?? false);
 
-        static int MatchBack(List<Tok> o, int rp)
+        static readonly HashSet<string> StringFuncs = new HashSet<string> { "ltrim", "rtrim", "trim", "upper", "lower", "substring", "substr", "replace", "tsql_left", "tsql_right", "space", "char", "nchar", "str", "newid" };
+
+        /// <summary>Splits o[a..b) into atoms: single tokens, (groups), CASE..END blocks, function calls and dotted names.</summary>
+        static List<int[]> Atoms(List<Tok> o, int a, int b)
         {
-            int d = 0;
-            for (int i = rp; i >= 0; i--) { if (o[i].K == TK.RP) d++; else if (o[i].K == TK.LP && --d == 0) return i; }
-            return 0;
+            var r = new List<int[]>();
+            for (int i = a; i < b;)
+            {
+                int e = i + 1;
+                if (o[i].K == TK.LP) e = Lex.Match(o, i) + 1;
+                else if (o[i].IsW("case"))
+                {
+                    int d = 0, c = 0;
+                    for (e = i; e < b; e++)
+                    {
+                        if (o[e].K == TK.LP) d++; else if (o[e].K == TK.RP) d--;
+                        else if (d == 0 && o[e].IsW("case")) c++;
+                        else if (d == 0 && o[e].IsW("end") && --c == 0) break;
+                    }
+                    e = Math.Min(e + 1, b);
+                }
+                else if (o[i].IsName && i + 1 < b && o[i + 1].K == TK.LP) e = Lex.Match(o, i + 1) + 1;
+                else if (o[i].IsName) while (e + 1 < b && o[e].K == TK.Dot && o[e + 1].IsName) e += 2;
+                r.Add(new[] { i, Math.Min(e, b) });
+                i = Math.Min(e, b);
+            }
+            return r;
         }
 
-        static bool Stringy(List<Tok> o, int i, bool left, List<Tok> src, IContext cx)
+        static bool IsOp(Tok t, params string[] ops) => t.K == TK.Op && ops.Contains(t.S);
+
+        static bool StringExpr(List<Tok> o, int a, int b, List<Tok> src, IContext cx)
         {
-            if (i < 0 || i >= o.Count) return false;
-            var k = o[i];
+            var at = Atoms(o, a, b);
+            foreach (var x in at) if (x[1] - x[0] == 1 && IsOp(o[x[0]], "||")) return true;
+            foreach (var x in at) if (StringAtom(o, x[0], x[1], src, cx)) return true;
+            return false;
+        }
+
+        static bool StringAtom(List<Tok> o, int a, int b, List<Tok> src, IContext cx)
+        {
+            var k = o[a];
             if (k.K == TK.Str) return true;
-            if (left && k.K == TK.RP)
+            if (k.K == TK.LP)
             {
-                int lp = MatchBack(o, i);
-                if (IsTextConvert(o, lp)) return true;
-                for (int j = lp + 1; j < i; j++) if (o[j].K == TK.Op && o[j].S == "||") return true;
+                if (a + 1 < b && o[a + 1].IsW("select")) { int f = a + 2, d = 0; for (; f < b - 1; f++) { if (o[f].K == TK.LP) d++; else if (o[f].K == TK.RP) d--; else if (d == 0 && (o[f].IsW("from") || o[f].IsW("as") || o[f].K == TK.Comma)) break; } return StringExpr(o, a + 2, f, src, cx); }
+                return StringExpr(o, a + 1, b - 1, src, cx);
+            }
+            if (k.IsW("case"))
+            {
+                int d = 0;
+                for (int i = a + 1; i < b - 1; i++)
+                {
+                    if (o[i].K == TK.LP) d++; else if (o[i].K == TK.RP) d--;
+                    else if (d == 0 && (o[i].IsW("then") || o[i].IsW("else")))
+                    {
+                        int j = i + 1, dd = 0, c = 0;
+                        for (; j < b - 1; j++) { if (o[j].K == TK.LP) dd++; else if (o[j].K == TK.RP) dd--; else if (dd == 0 && o[j].IsW("case")) c++; else if (dd == 0 && o[j].IsW("end") && c-- > 0) continue; else if (dd == 0 && c == 0 && (o[j].IsW("when") || o[j].IsW("else") || o[j].IsW("end"))) break; }
+                        if (StringExpr(o, i + 1, j, src, cx)) return true;
+                    }
+                }
                 return false;
             }
-            if (!left && k.IsW("convert") && i + 1 < o.Count && o[i + 1].K == TK.LP) return IsTextConvert(o, i + 1);
-            if (!left && k.K == TK.LP) { int d = 0; for (int j = i; j < o.Count; j++) { if (o[j].K == TK.LP) d++; else if (o[j].K == TK.RP && --d == 0) break; else if (d == 1 && o[j].K == TK.Str) return true; } }
+            if (k.IsName && a + 1 < b && o[a + 1].K == TK.LP)
+            {
+                string f = k.S.ToLowerInvariant();
+                if (StringFuncs.Contains(f)) return true;
+                if (f == "convert") return IsTextConvert(o, a + 1);
+                if (f == "ifnull" || f == "coalesce" || f == "nullif" || f == "iif" || f == "min" || f == "max")
+                    foreach (var arg in ArgRanges(o, a + 1)) if (StringExpr(o, arg[0], arg[1], src, cx)) return true;
+                return false;
+            }
             if (k.IsName && !ExprEnd.Contains(k.S.ToLowerInvariant()))
             {
-                int q = left ? i - 2 : i;
-                Tok qual = null; Tok col = k;
-                if (left && i >= 2 && o[i - 1].K == TK.Dot) qual = o[i - 2];
-                if (!left && i + 2 < o.Count && o[i + 1].K == TK.Dot) { qual = k; col = o[i + 2]; }
-                var ty = cx.ColumnType(src, qual, col.S);
+                var ty = b - a >= 3 ? cx.ColumnType(src, o[b - 3], o[b - 1].S) : cx.ColumnType(src, null, k.S);
                 return ty != null && ty.IsText;
             }
             return false;
         }
 
-        /// <summary>'+' between strings becomes '||' (and every '+' of the same chain with it).</summary>
-        static void Concat(List<Tok> o, List<Tok> src, IContext cx)
+        static List<int[]> ArgRanges(List<Tok> o, int lp)
         {
-            for (int i = 0; i < o.Count; i++)
+            var r = new List<int[]>(); int close = Lex.Match(o, lp), s = lp + 1, d = 0;
+            for (int i = lp + 1; i < close; i++)
             {
-                if (!(o[i].K == TK.Op && o[i].S == "+")) continue;
-                if (!(Stringy(o, i - 1, true, src, cx) || Stringy(o, i + 1, false, src, cx))) continue;
-                o[i] = new Tok(TK.Op, "||");
-                foreach (int dir in new[] { -1, 1 })
+                if (o[i].K == TK.LP) d++; else if (o[i].K == TK.RP) d--;
+                else if (d == 0 && o[i].K == TK.Comma) { r.Add(new[] { s, i }); s = i + 1; }
+            }
+            r.Add(new[] { s, close });
+            return r;
+        }
+
+        /// <summary>'+' in a chain with a string operand becomes '||' (inner groups first).</summary>
+        static void Concat(List<Tok> o, List<Tok> src, IContext cx) => Concat(o, 0, o.Count, src, cx);
+
+        static void Concat(List<Tok> o, int a, int b, List<Tok> src, IContext cx)
+        {
+            var at = Atoms(o, a, b);
+            foreach (var x in at)
+            {
+                if (o[x[0]].K == TK.LP) Concat(o, x[0] + 1, x[1] - 1, src, cx);
+                else if (o[x[0]].IsW("case")) Concat(o, x[0] + 1, x[1] - 1, src, cx);
+                else if (x[1] - x[0] > 2 && o[x[0] + 1].K == TK.LP) Concat(o, x[0] + 2, x[1] - 1, src, cx);
+            }
+            for (int i = 0; i < at.Count;)
+            {
+                int j = i; var operands = new List<int[]> { at[i] }; var plus = new List<int>();
+                while (j + 2 < at.Count && at[j + 1][1] - at[j + 1][0] == 1 && IsOp(o[at[j + 1][0]], "+", "||", "-", "*", "/", "%"))
                 {
-                    int d = 0;
-                    for (int j = i + dir; j >= 0 && j < o.Count; j += dir)
-                    {
-                        var k = o[j];
-                        if (k.K == (dir > 0 ? TK.LP : TK.RP)) d++;
-                        else if (k.K == (dir > 0 ? TK.RP : TK.LP)) { if (d == 0) break; d--; }
-                        else if (d == 0 && (k.K == TK.Comma || k.K == TK.Semi || (k.K == TK.Op && k.S != "+" && k.S != "||" && k.S != "-" && k.S != "*" && k.S != "/") || (k.K == TK.Word && ExprEnd.Contains(k.S.ToLowerInvariant())))) break;
-                        else if (d == 0 && k.K == TK.Op && k.S == "+") o[j] = new Tok(TK.Op, "||");
-                    }
+                    if (IsOp(o[at[j + 1][0]], "+")) plus.Add(at[j + 1][0]);
+                    operands.Add(at[j + 2]); j += 2;
                 }
+                if (plus.Count > 0 && operands.Any(x => StringAtom(o, x[0], x[1], src, cx)))
+                    foreach (var p in plus) o[p] = new Tok(TK.Op, "||");
+                i = j + 1;
             }
         }
 
