@@ -157,7 +157,7 @@ namespace SqlServerStandIn
         {
             int d = 0;
             for (int i = lp; i < t.Count; i++) { if (t[i].K == TK.LP) d++; else if (t[i].K == TK.RP && --d == 0) return i; }
-            throw new FormatException("Incorrect syntax near '('.");
+            throw new SqlError(102, "Incorrect syntax near '('.");
         }
 
         /// <summary>Splits at commas of depth 0 (relative to the list).</summary>

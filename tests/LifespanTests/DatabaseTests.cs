@@ -38,14 +38,12 @@ END
         {
             Directory.CreateDirectory(folder);
             File.WriteAllText(Path.Combine(folder, "schema.sql"), Schema);
-            string exe = null;
-            for (var dir = new DirectoryInfo(AppDomain.CurrentDomain.BaseDirectory); dir != null && exe == null; dir = dir.Parent)
-                foreach (var c in new[] { "Debug", "Release" })
-                {
-                    var p = Path.Combine(dir.FullName, "stubs", "SqlServer", "bin", c, "net48", "SqlServerStandIn.exe");
-                    if (File.Exists(p)) { exe = p; break; }
-                }
-            if (exe == null) throw new FileNotFoundException("build stubs/SqlServer first (dotnet build stubs/SqlServer)");
+            var dir = new DirectoryInfo(AppDomain.CurrentDomain.BaseDirectory);
+            while (dir != null && !Directory.Exists(Path.Combine(dir.FullName, "stubs", "SqlServer"))) dir = dir.Parent;
+            if (dir == null) throw new DirectoryNotFoundException("stubs/SqlServer");
+            string project = Path.Combine(dir.FullName, "stubs", "SqlServer");
+            string exe = Path.Combine(project, "bin", "Debug", "net48", "SqlServerStandIn.exe");
+            if (!File.Exists(exe)) Process.Start(new ProcessStartInfo("dotnet", "build \"" + project + "\"") { UseShellExecute = false }).WaitForExit();
             var l = new TcpListener(IPAddress.Loopback, 0); l.Start();
             int port = ((IPEndPoint)l.LocalEndpoint).Port; l.Stop();
             process = Process.Start(new ProcessStartInfo("mono", "\"" + exe + "\" --port " + port + " --data \"" + Path.Combine(folder, "data") + "\" --schema \"" + Path.Combine(folder, "schema.sql") + "\"")
