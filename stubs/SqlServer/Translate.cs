@@ -47,6 +47,12 @@ namespace SqlServerStandIn
                     while (i < n) { if (s[i] == close) { if (i + 1 < n && s[i + 1] == close) { sb.Append(close); i += 2; continue; } i++; break; } sb.Append(s[i++]); }
                     r.Add(new Tok(TK.Id, sb.ToString())); continue;
                 }
+                if (c == '0' && i + 1 < n && (s[i + 1] == 'x' || s[i + 1] == 'X'))
+                {
+                    int st = i + 2; i = st; while (i < n && Uri.IsHexDigit(s[i])) i++;
+                    string hex = s.Substring(st, i - st); if (hex.Length % 2 == 1) hex = "0" + hex;
+                    r.Add(new Tok(TK.Num, "X'" + hex + "'")); continue;
+                }
                 if (char.IsDigit(c) || (c == '.' && i + 1 < n && char.IsDigit(s[i + 1]) && (r.Count == 0 || !(r[r.Count - 1].IsName || r[r.Count - 1].K == TK.RP))))
                 {
                     int st = i; while (i < n && (char.IsDigit(s[i]) || s[i] == '.')) i++;
