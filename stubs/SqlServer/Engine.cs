@@ -60,6 +60,13 @@ namespace SqlServerStandIn
             db.Exec("CREATE TABLE IF NOT EXISTS __tsql_modules (name TEXT PRIMARY KEY COLLATE NOCASE, kind TEXT, params TEXT, returns TEXT, body TEXT)");
             foreach (var v in Views.Replace("<catalog>", name.Replace("'", "''")).Split(new[] { ";\n" }, StringSplitOptions.RemoveEmptyEntries)) db.Exec(v);
             LoadModules();
+            // other catalogs are attached up front as far as they exist, since SQLite cannot attach inside a transaction
+            if (srv.DataDir != null && Path.GetDirectoryName(path) == srv.DataDir)
+                foreach (var f in Directory.GetFiles(srv.DataDir, "*.db").Where(f => f != path).Take(8))
+                {
+                    string other = srv.CatalogName(f);
+                    if (other != null) try { Catalog(other); } catch (SqliteError) { }
+                }
         }
 
         const string Views = @"CREATE TEMP VIEW [sysobjects] AS SELECT (name || '') COLLATE NOCASE AS name, rootpage AS id, CASE type WHEN 'view' THEN 'V' ELSE 'U' END AS xtype, CASE type WHEN 'view' THEN 'V' ELSE 'U' END AS type, 1 AS uid, 0 AS parent_obj FROM main.sqlite_master WHERE type IN ('table','view') AND name NOT LIKE 'sqlite%' AND substr(name,1,2) <> '__' UNION ALL SELECT name, -rowid, kind, kind, 1, 0 FROM main.__tsql_modules;

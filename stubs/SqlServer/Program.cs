@@ -26,6 +26,9 @@ namespace SqlServerStandIn
             return Path.Combine(DataDir, catalog.ToLowerInvariant() + ".db");
         }
 
+        /// <summary>The catalog a data file was created for (its name as first given, kept in a side file).</summary>
+        public string CatalogName(string file) { var n = file + ".name"; return File.Exists(n) ? File.ReadAllText(n) : null; }
+
         public static bool Glob(string pattern, string name)
             => Regex.IsMatch(name, "^" + Regex.Escape(pattern).Replace("\\*", ".*").Replace("\\?", ".") + "$", RegexOptions.IgnoreCase);
 
@@ -45,6 +48,7 @@ namespace SqlServerStandIn
                     var script = system ? null : Scripts.FirstOrDefault(x => Glob(x.Key, catalog)).Value;
                     if (script != null) s.RunScript(File.ReadAllText(script), catalog);
                 }
+                File.WriteAllText(path + ".name", catalog);
                 File.Move(tmp, path);
             }
         }

@@ -64,7 +64,30 @@ namespace System.Data.SqlServerCe
             return c;
         }
 
-        public override int ExecuteNonQuery() { using (var c = Build()) return c.ExecuteNonQuery(); }
+        public override int ExecuteNonQuery()
+        {
+            // SQL Server Compact adds several columns in one ALTER TABLE ... ADD, all or none; SQLite takes one at a time.
+            var m = System.Text.RegularExpressions.Regex.Match(CommandText ?? "", @"^\s*alter\s+table\s+(\[[^\]]+\]|\S+)\s+add\s+(?!constraint\b)(.*)$", System.Text.RegularExpressions.RegexOptions.IgnoreCase | System.Text.RegularExpressions.RegexOptions.Singleline);
+            if (m.Success)
+            {
+                var cols = new List<string>(); int depth = 0, start = 0; string rest = m.Groups[2].Value;
+                for (int i = 0; i < rest.Length; i++)
+                {
+                    if (rest[i] == '(') depth++; else if (rest[i] == ')') depth--;
+                    else if (rest[i] == ',' && depth == 0) { cols.Add(rest.Substring(start, i - start)); start = i + 1; }
+                }
+                cols.Add(rest.Substring(start));
+                if (cols.Count > 1)
+                    using (var tx = Connection.Inner.BeginTransaction())
+                    {
+                        foreach (var col in cols)
+                            using (var c = Connection.Inner.CreateCommand()) { c.Transaction = tx; c.CommandText = "alter table " + m.Groups[1].Value + " add " + col; c.ExecuteNonQuery(); }
+                        tx.Commit();
+                        return 0;
+                    }
+            }
+            using (var c = Build()) return c.ExecuteNonQuery();
+        }
         public override object ExecuteScalar() { using (var c = Build()) return c.ExecuteScalar(); }
         public new SqlCeDataReader ExecuteReader() => ExecuteReader(CommandBehavior.Default);
         public new SqlCeDataReader ExecuteReader(CommandBehavior behavior) => new SqlCeDataReader(Build().ExecuteReader(behavior));
