@@ -2,6 +2,7 @@
 // LEN, CHARINDEX, LEFT, RIGHT, NEWID ...) as SQLite functions; dates are kept as ISO text 'yyyy-MM-dd HH:mm:ss.fff'.
 using System;
 using System.Globalization;
+using System.Linq;
 using System.Text;
 
 namespace SqlServerStandIn
@@ -22,6 +23,8 @@ namespace SqlServerStandIn
             db.Function("dateadd", 3, a => a[1] == null || a[2] == null ? null : Add((string)a[0], System.Convert.ToDouble(a[1]), ToDate(a[2])).ToString(Iso, Inv));
             db.Function("datediff", 3, a => a[1] == null || a[2] == null ? null : (object)Diff((string)a[0], ToDate(a[1]), ToDate(a[2])));
             db.Function("datepart", 2, a => a[1] == null ? null : (object)Part((string)a[0], ToDate(a[1])));
+            db.Function("datename", 2, a => { if (a[1] == null) return null; var d = ToDate(a[1]); var p = PartName((string)a[0]); return p == "month" ? d.ToString("MMMM", Inv) : p == "weekday" ? d.DayOfWeek.ToString() : Part((string)a[0], d).ToString(Inv); });
+            db.Function("replicate", 2, a => a[0] == null ? null : string.Concat(Enumerable.Repeat(Str(a[0]), Math.Max(0, (int)System.Convert.ToInt64(a[1])))));
             db.Function("year", 1, a => a[0] == null ? null : (object)(long)ToDate(a[0]).Year);
             db.Function("month", 1, a => a[0] == null ? null : (object)(long)ToDate(a[0]).Month);
             db.Function("day", 1, a => a[0] == null ? null : (object)(long)ToDate(a[0]).Day);
