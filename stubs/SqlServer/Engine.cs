@@ -56,7 +56,7 @@ namespace SqlServerStandIn
             catalog = name; attached.Clear(); trancount = 0;
             TsqlFunctions.Register(db);
             db.Exec("PRAGMA foreign_keys = ON");
-            db.Run("PRAGMA journal_mode = WAL", n => null);
+            if (!"wal".Equals(db.Run("PRAGMA journal_mode", n => null).Rows[0][0] as string, StringComparison.OrdinalIgnoreCase)) db.Run("PRAGMA journal_mode = WAL", n => null);
             db.Exec("CREATE TABLE IF NOT EXISTS __tsql_modules (name TEXT PRIMARY KEY COLLATE NOCASE, kind TEXT, params TEXT, returns TEXT, body TEXT)");
             foreach (var v in Views.Replace("<catalog>", name.Replace("'", "''")).Split(new[] { ";\n" }, StringSplitOptions.RemoveEmptyEntries)) db.Exec(v);
             LoadModules();
@@ -301,6 +301,7 @@ CREATE TEMP VIEW [INFORMATION_SCHEMA.COLUMNS] AS SELECT '<catalog>' AS TABLE_CAT
         void Exec(Stmt st)
         {
             var t = st.T;
+            if (fmtonly && st.Lead != "select" && st.Lead != "set" && st.Lead != "declare" && st.Lead != "use") { Done(0, false); return; }
             switch (st.Lead)
             {
                 case "select":
@@ -923,7 +924,7 @@ CREATE TEMP VIEW [INFORMATION_SCHEMA.COLUMNS] AS SELECT '<catalog>' AS TABLE_CAT
         {
             if (trancount++ == 0)
             {
-                db.Exec("BEGIN");
+                db.Exec("BEGIN IMMEDIATE");
                 tranId++;
                 writer.EnvBytes(8, BitConverter.GetBytes(tranId), new byte[0]);
             }

@@ -19,6 +19,7 @@ namespace SqlServerStandIn
         public bool Verbose;
         public readonly List<KeyValuePair<string, string>> Scripts = new List<KeyValuePair<string, string>>();
         readonly object createLock = new object();
+        readonly List<SqliteDb> keepers = new List<SqliteDb>(); // one idle connection per catalog keeps its WAL file in place
 
         public string PathOf(string catalog)
         {
@@ -38,7 +39,7 @@ namespace SqlServerStandIn
             string path = PathOf(catalog);
             lock (createLock)
             {
-                if (File.Exists(path)) return;
+                if (File.Exists(path)) { if (!keepers.Any(k => k.Path == path)) keepers.Add(new SqliteDb(path)); return; }
                 string tmp = path + ".new";
                 File.Delete(tmp);
                 using (var s = new Session(this))
@@ -50,6 +51,7 @@ namespace SqlServerStandIn
                 }
                 File.WriteAllText(path + ".name", catalog);
                 File.Move(tmp, path);
+                keepers.Add(new SqliteDb(path));
             }
         }
 

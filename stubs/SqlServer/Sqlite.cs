@@ -19,6 +19,7 @@ namespace SqlServerStandIn
         [DllImport(L)] public static extern int sqlite3_prepare16_v2(IntPtr db, IntPtr sql, int nBytes, out IntPtr stmt, out IntPtr tail);
         [DllImport(L)] public static extern int sqlite3_step(IntPtr stmt);
         [DllImport(L)] public static extern int sqlite3_finalize(IntPtr stmt);
+        [DllImport(L)] public static extern int sqlite3_reset(IntPtr stmt);
         [DllImport(L)] public static extern int sqlite3_column_count(IntPtr stmt);
         [DllImport(L)] public static extern int sqlite3_column_type(IntPtr stmt, int i);
         [DllImport(L)] public static extern IntPtr sqlite3_column_name16(IntPtr stmt, int i);
@@ -62,10 +63,12 @@ namespace SqlServerStandIn
     public class SqliteDb : IDisposable
     {
         public IntPtr Handle;
-        static readonly List<SqlFunc> keep = new List<SqlFunc>();
+        readonly List<SqlFunc> keep = new List<SqlFunc>(); // alive as long as the connection that calls them
 
+        public readonly string Path;
         public SqliteDb(string path)
         {
+            Path = path;
             if (Native.sqlite3_open_v2(Encoding.UTF8.GetBytes(path + "\0"), out Handle, 0x06 /*RW|CREATE*/, IntPtr.Zero) != 0)
                 throw new SqliteError("cannot open " + path);
             Native.sqlite3_busy_timeout(Handle, 30000);
@@ -85,7 +88,7 @@ namespace SqlServerStandIn
                 try { Result(ctx, f(args)); }
                 catch (Exception e) { Native.sqlite3_result_error16(ctx, e.Message, -1); }
             };
-            lock (keep) keep.Add(d);
+            keep.Add(d);
             Native.sqlite3_create_function_v2(Handle, Encoding.UTF8.GetBytes(name + "\0"), nArg, 4 /*UTF16*/, IntPtr.Zero, d, IntPtr.Zero, IntPtr.Zero, IntPtr.Zero);
         }
 
@@ -153,7 +156,12 @@ namespace SqlServerStandIn
                         }
                     }
                     int rc;
-                    while ((rc = Native.sqlite3_step(st)) == 100)
+                    var until = DateTime.UtcNow.AddSeconds(30);
+                    while ((rc = Native.sqlite3_step(st)) == 5 && res.Rows.Count == 0 && !InTransaction && DateTime.UtcNow < until)
+                    {
+                        Native.sqlite3_reset(st); System.Threading.Thread.Sleep(20); // busy outside a transaction: wait as a lock would
+                    }
+                    if (rc == 100) do
                     {
                         var row = new object[nc];
                         for (int i = 0; i < nc; i++)
@@ -168,7 +176,7 @@ namespace SqlServerStandIn
                             }
                         }
                         res.Rows.Add(row);
-                    }
+                    } while ((rc = Native.sqlite3_step(st)) == 100);
                     if (rc != 101) throw new SqliteError(Error);
                     res.Changes = Changes;
                 }
