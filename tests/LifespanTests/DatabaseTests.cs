@@ -38,7 +38,7 @@ END
         {
             Directory.CreateDirectory(folder);
             File.WriteAllText(Path.Combine(folder, "schema.sql"), Schema);
-            var dir = new DirectoryInfo(AppDomain.CurrentDomain.BaseDirectory);
+            var dir = new DirectoryInfo(Path.GetDirectoryName(typeof(StandInServer).Assembly.Location));
             while (dir != null && !Directory.Exists(Path.Combine(dir.FullName, "stubs", "SqlServer"))) dir = dir.Parent;
             if (dir == null) throw new DirectoryNotFoundException("stubs/SqlServer");
             string project = Path.Combine(dir.FullName, "stubs", "SqlServer");
