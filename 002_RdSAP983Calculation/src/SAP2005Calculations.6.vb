@@ -1,7 +1,6 @@
 Option Compare Text
 
 Partial Public Class SAP2005Calculations : Inherits SQLInterface
-    Public Const SAP_NO_OF_IMPROVEMENT_ROWS As Integer = 21
 #Region "Member Variables"
     'SQL Query Member Variables
 #End Region
@@ -429,7 +428,7 @@ Partial Public Class SAP2005Calculations : Inherits SQLInterface
         dblDegreeDays = 0
 
         strTableName = "983 RdSAP2005-SAP - Degree Days"
-        strFieldName = "BaseTemperature"
+        strFieldName = "DegreeDays"
         strWhereClause = "BaseTemperature = " & dblBaseTemperature
         strOrderBy = Nothing
         'If there is an exact match then there is no need to perform an interpolation
