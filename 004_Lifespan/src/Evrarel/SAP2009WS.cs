@@ -1,4 +1,9 @@
 using Evrarel;
+using Evrarel.RdSAP2009WS;
+using Lifespan;
+using Lifespan.RdSAP2009WS;
+using Lifespan.Transfer_Objects;
+using Core = Lifespan.Core;
 using System;
 
 namespace Evrarel

@@ -1,0 +1,27 @@
+namespace Lifespan.RdSAP2005WS {
+    
+    /// <summary>
+    /// The property record sent with RdSAP2005_PostToCompanyAccount (filled by
+    /// SAP2005WS.SurveysProperties_ConvertTo_SurveysPropertiesWS).
+    /// </summary>
+    [System.CodeDom.Compiler.GeneratedCodeAttribute("System.Xml", "4.0.30319.450")]
+    [System.SerializableAttribute()]
+    [System.ComponentModel.DesignerCategoryAttribute("code")]
+    [System.Xml.Serialization.XmlTypeAttribute(Namespace="http://sap-transfer.example/PPC/WebService/TransferData_Energy")]
+    public class SurveysProperties {
+        public string Address1;
+        public string Address2;
+        public string Address3;
+        public string Town;
+        public string Postcode;
+        public string UPRN;
+        public string HAUPRN;
+        public long PropertyCode;
+        public System.DateTime SurveyDate;
+        public string Comments;
+        public string ConsultantName;
+        public string SurveyorName;
+        public int JobID;
+        public int UserID;
+    }
+}
