@@ -12,9 +12,9 @@ using System.Threading;
 
 namespace LifespanServices
 {
-    static class Program
+    public static class Program
     {
-        static int Main(string[] args)
+        public static int Main(string[] args)
         {
             if (args.Length < 3 || !int.TryParse(args[0], out int port))
             {

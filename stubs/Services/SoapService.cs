@@ -62,13 +62,13 @@ namespace LifespanServices
 
                 object result;
                 try { result = method.Invoke(handler, values); }
-                catch (TargetInvocationException ex) { throw ex.InnerException; }
+                catch (TargetInvocationException ex) { System.Runtime.ExceptionServices.ExceptionDispatchInfo.Capture(ex.InnerException).Throw(); throw; }
 
                 var body = new StringBuilder();
                 using (XmlWriter writer = XmlWriter.Create(body, new XmlWriterSettings { OmitXmlDeclaration = true }))
                 {
                     writer.WriteStartElement(op + "Response", ns);
-                    if (method.ReturnType != typeof(void))
+                    if (method.ReturnType != typeof(void) && result != null)
                         Serializer(method.ReturnType, op + "Result").Serialize(writer, result);
                     writer.WriteEndElement();
                 }
