@@ -1,3 +1,4 @@
+extern alias services;
 using System;
 using System.IO;
 using System.Linq;
@@ -21,7 +22,7 @@ namespace LifespanTests
             string data = Path.Combine(Path.GetTempPath(), "svc" + Guid.NewGuid().ToString("N"));
             Directory.CreateDirectory(Path.Combine(data, "Lifesurvey"));
             File.WriteAllText(Path.Combine(data, "Lifesurvey", "users.txt"), "company\tAcme\tboss\tpw\ndea\tAcme\tsam\tspw\n");
-            new Thread(() => LifespanServices.Program.Main(new[] { port.ToString(), data, "" })) { IsBackground = true }.Start();
+            new Thread(() => services::LifespanServices.Program.Main(new[] { port.ToString(), data, "" })) { IsBackground = true }.Start();
             var service = new TransferService { Url = "http://localhost:" + port + "/LifesurveyTransferService" };
             for (int i = 0; i < 50; i++)
             {
