@@ -14,7 +14,7 @@ Partial Public Class RdSAP2009Calculations
     ''' unless the reader was opened with sequential access; in that case columns must be read in
     ''' ascending ordinal order.
     ''' </summary>
-    Public Sub ReadReducedEnergyData(ByVal drEnergy As SqlClient.SqlDataReader, ByRef Energy As SAP2009Calculations.RdSAP2009Data)
+    Public Sub ReadReducedEnergyData(ByVal drEnergy As SqlClient.SqlDataReader, ByRef Energy As RdSAP2009Data)
         'read data from data reader to a RdSAP2009Data object
         Energy.TERValue = drEnergy("TERValue")
         ' Every plain drEnergy(...) read hands back an Object that is converted implicitly to the

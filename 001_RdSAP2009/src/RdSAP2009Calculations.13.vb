@@ -15,7 +15,7 @@ Partial Public Class RdSAP2009Calculations
     ''' the statement must add those and choose the row. Energy must not be Nothing, because the
     ''' first member access below would throw a NullReferenceException before anything is returned.
     ''' </summary>
-    Function FormatReducedEnergyFields(ByVal Energy As SAP2009Calculations.RdSAP2009Data) As String
+    Function FormatReducedEnergyFields(ByVal Energy As RdSAP2009Data) As String
         ' Starting from Nothing works because & treats Nothing as an empty string, so the first
         ' append produces "SAPValue = ..." with nothing in front of it.
         Dim SQLCommand As String = Nothing

@@ -373,7 +373,7 @@ Partial Public Class RdSAP2009Calculations
     ''' as much less or much greater than typical. In every other case the area comes back
     ''' unchanged. Each of the twelve window slots is checked on its own.
     ''' </summary>
-    Public Function RDAdjustRoofArea(ByVal Reduced As SAP2009Calculations.RdSAP2009Data, ByVal Energy As SAP2009Calculations.SAP2009Data, ByVal dblRoofArea As Double, ByVal strLocation As String) As Double
+    Public Function RDAdjustRoofArea(ByVal Reduced As RdSAP2009Data, ByVal Energy As SAP2009Calculations.SAP2009Data, ByVal dblRoofArea As Double, ByVal strLocation As String) As Double
         If Reduced.WindowAreaMain = "Much Less than Typical" Or Reduced.WindowAreaMain = "Much Greater than Typical" Then
             ' A slot counts only if its location matches strLocation, compared ignoring case, and
             ' it is marked as a rooflight. Energy.Openings is read through the intWindowNIndex

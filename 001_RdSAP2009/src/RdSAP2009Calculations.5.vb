@@ -12,9 +12,9 @@ Partial Public Class RdSAP2009Calculations
     ''' removal. Elements under 10 percent of their type's total area get no row and are named
     ''' in that type's info text.
     ''' </summary>
-    Public Sub RDCalculateEnergyBanding(ByVal objRdData As SAP2009Calculations.RdSAP2009Data, _
+    Public Sub RDCalculateEnergyBanding(ByVal objRdData As RdSAP2009Data, _
                                        ByRef objData As SAP2009Calculations.SAP2009Data, _
-                                       ByRef objCalc As SAP2009Calculations.SAP2009Calculations, _
+                                       ByRef objCalc As SAP2009Calculations.a, _
                                        ByRef objBanding As SAP2009Calculations.SAP2009EnergyBanding)
 
         Dim dblTempArea As Double

@@ -384,7 +384,7 @@ Partial Public Class RdSAP2009Calculations
         fWelshEPC = False
     End Sub
 
-    Public Function CalculateRDSAP2009(ByRef objRdData As SAP2009Calculations.RdSAP2009Data, _
+    Public Function CalculateRDSAP2009(ByRef objRdData As RdSAP2009Data, _
             ByRef objData As SAP2009Data, _
             ByRef objCalc As SAP2009Calculations.a, _
             ByVal intCalculationType As SAP2009Calculations.sapCalculationType, _

@@ -16,6 +16,8 @@ Partial Public Module SAP2009
     Public Structure RdSAP2009Data
 
         Public Updated As Boolean
+        Public Comments As String
+        Public CloneType As Integer
         ''' <summary>
         ''' Long is 64-bit, so this code and EnergyCode are not limited to the 32-bit Integer range.
         ''' </summary>

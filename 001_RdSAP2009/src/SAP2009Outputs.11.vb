@@ -13,7 +13,6 @@ Partial Public Class SAP2009Outputs
     ''' <summary>
     ''' 24 + 7 + 7 + 7 = 45 characters in total.
     ''' </summary>
-    Const intColWidth As Integer = 24 + 7 + 7 + 7
 
 #Region "Variables"
 

@@ -37,7 +37,7 @@ Partial Public Class SAP2009Outputs
       ' Bitmap pixel counts are used as points, so the logo is drawn at one pixel per point.
       objForm = New XForm(objDoc, XUnit.FromPoint(objBitmap.Width), XUnit.FromPoint(objBitmap.Height))
       objFormGFX = XGraphics.FromForm(objForm)
-      objFormGFX.DrawImage(XImage.FromGdiPlusImage(objBitmap), 0, 0)
+      objFormGFX.DrawImage(XImage.FromStream(Function() GetManifestResourceStream("LifespanFdSAP.png")), 0, 0)
       ' The form's graphics are disposed before the form is drawn onto the page, which closes
       ' the form's content.
       objFormGFX.Dispose()

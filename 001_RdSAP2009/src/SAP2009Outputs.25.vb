@@ -14,8 +14,8 @@ Partial Public Class SAP2009Outputs
     ''' so the element order here is the order in the report.
     ''' </summary>
     Private Sub PopulateSAPHeating(ByVal objData As SAP2009Calculations.SAP2009Data,
-                                   ByVal objCalc As SAP2009Calculations.SAP2009Calcs,
-                                   ByVal objRdData As SAP2009Calculations.RdSAP2009Data,
+                                   ByVal objCalc As SAP2009Calculations.a,
+                                   ByVal objRdData As RdSAP2009Data,
                                    ByVal objWriter As System.Xml.XmlWriter,
                                    ByVal strPrefix As String, ByVal strNS As String)
         objWriter.WriteStartElement("Main-Heating-Details", strNS)

@@ -325,11 +325,11 @@ Partial Public Class SAP2009Outputs
     ''' </summary>
     Private Function RecommendationCategoryCode(ByVal value As RecommendationCost) As Integer
         Select Case value
-            Case RecommendationCost.low
+            Case RecommendationCost.Lower
                 Return 1
-            Case RecommendationCost.variable
+            Case RecommendationCost.Higher
                 Return 2
-            Case RecommendationCost.high
+            Case RecommendationCost.Further
                 Return 3
             Case Else
                 Throw New Exception("Unknown RecommendationCategoryCode value assigned")

@@ -241,7 +241,7 @@ Partial Public Class SAP2009Outputs
         Public Recommendations() As CalcRecommendations = New CalcRecommendations() {}
 
         Public Sub New(ByVal objIM As SAP2009Calculations.SAP2009Improvements, _
-            ByVal objRdData As SAP2009Calculations.RdSAP2009Data)
+            ByVal objRdData As RdSAP2009Data)
             Dim strFields() As String
             Dim objFields(2) As Object
             Dim intCount As Integer

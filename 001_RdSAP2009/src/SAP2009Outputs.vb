@@ -139,7 +139,7 @@ Partial Public Class SAP2009Outputs
       Case sapOutputType.sapOutputType_InputData
         strReportType = IIf(fRdSAP, "SAP2009 Expanded Data", "SAP 2009 Input Data")
         intOrientation = 0
-      Case sapOutputType.sapOutputType_InputDataImproved
+      Case sapOutputType.sapOutputType_InputDataI
         strReportType = IIf(fRdSAP, "SAP2009 Expanded Data", "SAP 2009 Input Data") & " with Improvements Applied"
         intOrientation = 0
       Case sapOutputType.sapOutputType_RHI
@@ -148,7 +148,7 @@ Partial Public Class SAP2009Outputs
       Case sapOutputType.sapOutputType_FEE
         strReportType = "Calculation of Fabric Energy Efficiency"
         intOrientation = 1
-      Case sapOutputType.sapOutputType_EnergyRating
+      Case sapOutputType.sapOutputType_SAP
         strReportType = "Calculation of Energy Ratings"
         intOrientation = 1
       Case sapOutputType.sapOutputType_DER
@@ -157,7 +157,7 @@ Partial Public Class SAP2009Outputs
       Case sapOutputType.sapOutputType_TER
         strReportType = "Calculation of Target Emissions"
         intOrientation = 1
-      Case sapOutputType.sapOutputType_EnergyRatingImproved
+      Case sapOutputType.sapOutputType_SAPI
         strReportType = "Calculation of Energy Ratings with Improvements Applied"
         intOrientation = 1
       Case sapOutputType.sapOutputType_Summary
@@ -175,16 +175,16 @@ Partial Public Class SAP2009Outputs
       Case sapOutputType.sapOutputType_Improvements
         strReportType = "Improvement Measures"
         intOrientation = 0
-      Case sapOutputType.sapOutputType_EPCData
+      Case sapOutputType.sapOutputType_EPCDataRDSAP
         strReportType = "EPC Data"
         intOrientation = 0
-      Case sapOutputType.sapOutputType_RdSAPInputData
+      Case sapOutputType.sapOutputType_InputDataRDSAP
         strReportType = "Reduced Input Data"
         intOrientation = 0
-      Case sapOutputType.sapOutputType_RdSAPInputDataImproved
+      Case sapOutputType.sapOutputType_InputDataIRDSAP
         strReportType = "Reduced Input Data with Improvements Applied"
         intOrientation = 0
-      Case sapOutputType.sapOutputType_RdSAPImprovements
+      Case sapOutputType.sapOutputType_ImprovementsRDSAP
         strReportType = "Improvement Measures"
         intOrientation = 0
       Case sapOutputType.sapOutputType_BoilerDetails
@@ -246,9 +246,9 @@ Partial Public Class SAP2009Outputs
     sqlOpenConnection()
 
     Select Case intOutputType
-      Case sapOutputType.sapOutputType_InputData, sapOutputType.sapOutputType_InputDataImproved
+      Case sapOutputType.sapOutputType_InputData, sapOutputType.sapOutputType_InputDataI
         SaveInputData(objProject, objData, objCalc)
-      Case sapOutputType.sapOutputType_RHI, sapOutputType.sapOutputType_FEE, sapOutputType.sapOutputType_EnergyRating, sapOutputType.sapOutputType_DER, sapOutputType.sapOutputType_TER, sapOutputType.sapOutputType_EnergyRatingImproved
+      Case sapOutputType.sapOutputType_RHI, sapOutputType.sapOutputType_FEE, sapOutputType.sapOutputType_SAP, sapOutputType.sapOutputType_DER, sapOutputType.sapOutputType_TER, sapOutputType.sapOutputType_SAPI
         SaveCalculations(intOutputType, objData, objCalc)
       Case sapOutputType.sapOutputType_Summary
         SaveSummary(objData, objDataImproved)
@@ -262,11 +262,11 @@ Partial Public Class SAP2009Outputs
         SaveZCHCertificate(objData, objCalc)
       Case sapOutputType.sapOutputType_Improvements
         SaveImprovements(objData, objCalc, objIM)
-      Case sapOutputType.sapOutputType_EPCData
+      Case sapOutputType.sapOutputType_EPCDataRDSAP
         SaveEPCDataRDSAP(objData, objCalc, objEnergyUse, objBanding, objIM, objHeatDemand)
-      Case sapOutputType.sapOutputType_RdSAPInputData, sapOutputType.sapOutputType_RdSAPInputDataImproved
+      Case sapOutputType.sapOutputType_InputDataRDSAP, sapOutputType.sapOutputType_InputDataIRDSAP
         SaveInputDataRDSAP(objProject, objRdData, objCalc)
-      Case sapOutputType.sapOutputType_RdSAPImprovements
+      Case sapOutputType.sapOutputType_ImprovementsRDSAP
         SaveImprovementsRDSAP(objData, objCalc, objIM)
       Case sapOutputType.sapOutputType_BoilerDetails
         SaveBoilerDetails(objData)
@@ -317,7 +317,7 @@ Partial Public Class SAP2009Outputs
         strReportType = "Carbon In Homes Assessment - Carbon Tracker"
         intOrientation = 1
         fCIHdwellingsSelected = False
-      Case sapOutputType.altazoOutputType_PropertiesAffected
+      Case sapOutputType.altazoOutputType_ErrorList
         strReportType = "Carbon In Homes Assessment - Dwellings Affected By"
         intOrientation = 0
         fCIHdwellingsSelected = (strSelectedPropertyCodes <> "")
@@ -412,7 +412,7 @@ Partial Public Class SAP2009Outputs
         SaveALTAZO_Summary(objDef, objALTAZO)
       Case sapOutputType.altazoOutputType_AnalysisCO2
         SaveALTAZO_AnalysisCO2(objDef)
-      Case sapOutputType.altazoOutputType_PropertiesAffected
+      Case sapOutputType.altazoOutputType_ErrorList
         SaveALTAZO_PropertyList(strAffectedPropertyCodes, strSelectedPropertyCodes)
       Case sapOutputType.altazoOutputType_PropertyList
         ' A plain property list never passes selected codes, matching fCIHdwellingsSelected
