@@ -104,10 +104,10 @@ Partial Public Class SAP2009Calculations
         Public BoilerEWater As Double
         Public BoilerEWater2 As String
         Public BoilerEfficiency As Double
-        Public BoilerEfficiency2 As String
+        Public BoilerEfficiency2 As Double
         Public BoilerEfficiencySummer As Double
         Public BoilerEfficiencySummer2 As Double
-        Public BoilerFraction2 As String
+        Public BoilerFraction2 As Double
         Public BoilerInterlock As Boolean
         Public BoilerInterlock2 As Boolean
         Public BoilerMainType As String
@@ -124,21 +124,21 @@ Partial Public Class SAP2009Calculations
         Public CO2Emissions As Double
         Public CombiTestMethod As String
         Public CommunityHeatingControlType As String
-        Public CommunityHeatingEfficiency1 As String
-        Public CommunityHeatingEfficiency2 As String
-        Public CommunityHeatingEfficiency3 As String
-        Public CommunityHeatingEfficiency4 As String
-        Public CommunityHeatingEfficiency5 As String
+        Public CommunityHeatingEfficiency1 As Double
+        Public CommunityHeatingEfficiency2 As Double
+        Public CommunityHeatingEfficiency3 As Double
+        Public CommunityHeatingEfficiency4 As Double
+        Public CommunityHeatingEfficiency5 As Double
         Public CommunityHeatingEfficiencyKnown1 As String
         Public CommunityHeatingEfficiencyKnown2 As String
         Public CommunityHeatingEfficiencyKnown3 As String
         Public CommunityHeatingEfficiencyKnown4 As String
         Public CommunityHeatingEfficiencyKnown5 As String
-        Public CommunityHeatingFraction1 As String
-        Public CommunityHeatingFraction2 As String
-        Public CommunityHeatingFraction3 As String
-        Public CommunityHeatingFraction4 As String
-        Public CommunityHeatingFraction5 As String
+        Public CommunityHeatingFraction1 As Double
+        Public CommunityHeatingFraction2 As Double
+        Public CommunityHeatingFraction3 As Double
+        Public CommunityHeatingFraction4 As Double
+        Public CommunityHeatingFraction5 As Double
         Public CommunityHeatingFuel1 As String
         Public CommunityHeatingFuel2 As String
         Public CommunityHeatingFuel3 As String
@@ -317,7 +317,7 @@ Partial Public Class SAP2009Calculations
         Public NoOfGasFires As Integer
         Public NoOfHabitableRooms As Integer
         Public NoOfHeatedHabitableRooms As Integer
-        Public NoOfHeatingSystems As Integer
+        Public NoOfHeatingSystems As String
         Public NoOfLights As Integer
         Public NoOfLowEnergyLights As Integer
         Public NoOfShelteredSides As Integer
@@ -345,7 +345,7 @@ Partial Public Class SAP2009Calculations
         Public PVPresent2 As Boolean
         Public PVShading As String
         Public PVShading2 As String
-        Public PercentDraughtStripped As Boolean
+        Public PercentDraughtStripped As Double
         Public PercentLowEnergyLights As Double
         Public PipeInsulationPresent As Boolean
         Public PipeMoreThan15 As Boolean
@@ -498,6 +498,7 @@ Partial Public Class SAP2009Calculations
         Public YearOfConstruction As String
         Public _ControlEfficiencyAdjustment As Double
         Public _ControlEfficiencyAdjustment2 As Double
+        Public SecondaryHeatingFuel As String
     End Structure
 
     ''' <summary>The SAP 2009 worksheet: one field per worksheet box (dblFieldNNN), monthly arrays (aFieldNNN, 12 months, index 0-11) and fuel prices/factors.</summary>
@@ -1211,6 +1212,21 @@ Partial Public Class SAP2009Calculations
         Public strServiceProvision As String
         Public TERRating As Integer
         Public WorstCaseOrientation As String
+        Public dblField26 As Double
+        Public dblField27 As Double
+        Public dblField27a As Double
+        Public dblField28 As Double
+        Public dblField29 As Double
+        Public dblField30 As Double
+        Public dblField32 As Double
+        Public dblField208 As Double
+        Public dblField252 As Double
+        Public dblField269 As Double
+        Public dblField275 As Double
+        Public dblField276 As Double
+        Public dblField277 As Double
+        Public dblField278 As Double
+        Public dblField286 As Double
     End Structure
 
     Public Structure SAP2009Improvements

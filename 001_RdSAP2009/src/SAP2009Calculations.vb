@@ -212,19 +212,20 @@ Partial Public Class SAP2009Calculations
 
 #Region " Flags "
     ''' <summary>Which data items apply to an individual main heating system (SAP 2009 section 9).</summary>
-    Public Function GetFlagsMH(ByVal strFuel As String, ByVal strBoilerSelect As String, ByVal strBoilerType As String, ByVal strBoilerOptions As String, ByVal lngHeatingCode As Long, ByVal lngBoilerCode As Long, ByVal strGroup As String) As FlagsMH
+    Public Function GetFlagsMH(ByVal strFuel As String, ByVal strBoilerSelect As String, ByVal strBoilerType As String, ByVal strBoilerOptions As String, ByVal lngHeatingCode As Long, ByVal lngBoilerCode As Long, ByVal intGroup As Integer) As FlagsMH
         Dim f As New FlagsMH
-        Dim fBoiler As Boolean = Contains(strGroup, "boiler") Or strBoilerSelect = BOILER_SOURCE_DATABASE_GAS Or strBoilerSelect = BOILER_SOURCE_DATABASE_SOLID_FUEL Or strBoilerSelect = BOILER_SOURCE_DATABASE_COOKER Or strBoilerSelect = BOILER_SOURCE_MANUFACTURER Or strBoilerSelect = BOILER_SOURCE_MANUFACTURER_2005
-        Dim fWet As Boolean = fBoiler Or Contains(strGroup, "heat pump") Or strBoilerSelect = BOILER_SOURCE_DATABASE_HEAT_PUMP Or strBoilerSelect = BOILER_SOURCE_DATABASE_COGEN
+        ' SAP 2009 Table 4a codes: 101-199 boilers, 201-227 heat pumps, 501-527 warm air.
+        Dim fBoiler As Boolean = (lngHeatingCode >= 101 And lngHeatingCode <= 199) Or strBoilerSelect = BOILER_SOURCE_DATABASE_GAS Or strBoilerSelect = BOILER_SOURCE_DATABASE_SOLID_FUEL Or strBoilerSelect = BOILER_SOURCE_DATABASE_COOKER Or strBoilerSelect = BOILER_SOURCE_MANUFACTURER Or strBoilerSelect = BOILER_SOURCE_MANUFACTURER_2005
+        Dim fWet As Boolean = fBoiler Or (lngHeatingCode >= 201 And lngHeatingCode <= 227) Or strBoilerSelect = BOILER_SOURCE_DATABASE_HEAT_PUMP Or strBoilerSelect = BOILER_SOURCE_DATABASE_COGEN
         f.fShowFlueType = fBoiler And Not IsMH_Fuel_Electric(strFuel)
         f.fShowFlueFanAssisted = f.fShowFlueType And Not IsMH_Fuel_Solid(strFuel)
         f.fShowPumpType = fWet
         f.fShowOilPumpType = fBoiler And IsMH_Fuel_Oil(strFuel)
-        f.fShowEmitterType = fWet Or Contains(strGroup, "electric")
+        f.fShowEmitterType = fWet
         f.fShowCompensatorType = fBoiler
         f.fShowBoilerInterlock = fBoiler
         f.fShowThermalStoreType = Contains(strBoilerType, "CPSU") Or Contains(strBoilerType, "thermal store")
-        f.fShowWarmAir = Contains(strGroup, "warm air")
+        f.fShowWarmAir = (lngHeatingCode >= 501 And lngHeatingCode <= 527)
         f.fShowBurnerControl = fBoiler And Not IsMH_Fuel_Electric(strFuel)
         f.fShowRangeCooker = Contains(strBoilerType, "range cooker") Or strBoilerSelect = BOILER_SOURCE_DATABASE_COOKER
         f.fShowHETAS = IsMH_Fuel_Solid(strFuel)
