@@ -1,0 +1,161 @@
+Option Compare Text
+Option Explicit On
+
+''' <summary>
+''' RdSAP 2009 improvement measures (SAP 2009 Appendix T): each applicable measure is applied on
+''' top of those already kept, the dwelling is rated again and the measure is kept when the SAP
+''' rating rises by at least one point. Lighting, solar water heating, PV and wind (E, N, U, V)
+''' follow in SAP2009Outputs.CalculateImprovementMeasures.
+''' </summary>
+Partial Public Class RdSAP2009Calculations
+    Inherits SAP2009Outputs
+
+    Private Delegate Function MeasureChange(ByRef RE As RdSAP2009Data, ByVal Energy_Normal As SAP2009Data) As Boolean
+
+    Public Function RDCalculateImprovementMeasures(ByVal RE_Normal As RdSAP2009Data, ByVal Calculations_Normal As a, ByRef RE_Enhanced As RdSAP2009Data, ByRef Energy_Enhanced As SAP2009Data, ByRef Calculations_Enhanced As a, ByRef IM As SAP2009Improvements, ByRef EnergyUse As SAP2009EnergyUse, ByVal intCalculationType As sapCalculationType, ByVal fShowErrorMessage As Boolean) As Boolean
+        Dim Energy_Normal As New SAP2009Data
+        Dim Calc_Normal As a = Nothing
+        Dim RE_Base As RdSAP2009Data = RE_Normal
+        fCalculateImprovements = True
+        IM = New SAP2009Improvements
+        IM.PropertyCode = RE_Normal.PropertyCode
+        For Each strLetter As String In "ABCDEFGHIJKLMNOPQRSTUV".Select(Function(c) CStr(c))
+            SetMeasure(IM, strLetter, "Status", "NA")
+        Next
+        If Not CalculateRDSAP2009(RE_Base, Energy_Normal, Calc_Normal, intCalculationType, fShowErrorMessage) Then
+            fCalculateImprovements = False
+            Return False
+        End If
+        RE_Enhanced = RE_Base
+        Energy_Enhanced = Energy_Normal
+        Calculations_Enhanced = Calc_Normal
+
+        ' A: loft insulation to 270 mm (rated as the 250 mm row of Table S9).
+        TryMeasure("A", 5, RE_Enhanced, Energy_Enhanced, Calculations_Enhanced, Energy_Normal, IM, intCalculationType,
+            Function(ByRef RE As RdSAP2009Data, ByVal En As SAP2009Data)
+                If Not IsRoofPitched(RE.RoofConstructionMain) Or Val(RE.RoofInsulationThicknessMain) >= 150 Or RE.RoofFloorArea > 0 Then Return False
+                RE.RoofInsulationTypeMain = "Between Joists"
+                RE.RoofInsulationThicknessMain = "250mm"
+                Return True
+            End Function)
+        ' B: cavity wall insulation.
+        TryMeasure("B", 6, RE_Enhanced, Energy_Enhanced, Calculations_Enhanced, Energy_Normal, IM, intCalculationType,
+            Function(ByRef RE As RdSAP2009Data, ByVal En As SAP2009Data)
+                If RE.WallConstructionMain <> "Cavity" Or (RE.WallInsulationMain <> "As Built" And RE.WallInsulationMain <> DistributionLossSource_Unknown) Then Return False
+                RE.WallInsulationMain = "Filled Cavity"
+                Return True
+            End Function)
+        ' C: cylinder insulation, an 80 mm jacket where the cylinder has less.
+        TryMeasure("C", 1, RE_Enhanced, Energy_Enhanced, Calculations_Enhanced, Energy_Normal, IM, intCalculationType,
+            Function(ByRef RE As RdSAP2009Data, ByVal En As SAP2009Data)
+                If Not En.CylinderPresent Or RE.CylinderInsulationType = "Foam" Or Val(RE.CylinderInsulationThickness) >= 80 Then Return False
+                RE.CylinderInsulationType = "Jacket"
+                RE.CylinderInsulationThickness = "80mm"
+                Return True
+            End Function)
+        ' D: draughtproofing of all windows and doors.
+        TryMeasure("D", 10, RE_Enhanced, Energy_Enhanced, Calculations_Enhanced, Energy_Normal, IM, intCalculationType,
+            Function(ByRef RE As RdSAP2009Data, ByVal En As SAP2009Data)
+                If RE._PercentDraughtStripped >= 100 Then Return False
+                RE._PercentDraughtStripped = 100
+                Return True
+            End Function)
+        ' F: cylinder thermostat.
+        TryMeasure("F", 4, RE_Enhanced, Energy_Enhanced, Calculations_Enhanced, Energy_Normal, IM, intCalculationType,
+            Function(ByRef RE As RdSAP2009Data, ByVal En As SAP2009Data)
+                If Not En.CylinderPresent Or RE.CylinderStatPresent Or IsWH_ElectricImmersion(RE.WaterHeatingType) Then Return False
+                RE.CylinderStatPresent = True
+                Return True
+            End Function)
+        ' G: programmer, room thermostat and TRVs for a wet system.
+        TryMeasure("G", 13, RE_Enhanced, Energy_Enhanced, Calculations_Enhanced, Energy_Normal, IM, intCalculationType,
+            Function(ByRef RE As RdSAP2009Data, ByVal En As SAP2009Data)
+                If RE.PrimaryHeatingGroup <> 1 Or RE.PrimaryHeatingControlType = "Programmer, room thermostat and TRVs" Or Contains(RE.PrimaryHeatingControlType, "zone control") Then Return False
+                RE.PrimaryHeatingControlType = "Programmer, room thermostat and TRVs"
+                Return True
+            End Function)
+        ' I: replace a non-condensing gas boiler with a condensing one.
+        TryMeasure("I", 20, RE_Enhanced, Energy_Enhanced, Calculations_Enhanced, Energy_Normal, IM, intCalculationType,
+            Function(ByRef RE As RdSAP2009Data, ByVal En As SAP2009Data)
+                If RE.PrimaryHeatingGroup <> 1 Or RE.CondensingBoiler Or Not IsMH_Fuel_Gas(RE.PrimaryHeatingType2) Then Return False
+                Return InstallGasCondensingBoiler(RE, En)
+            End Function)
+        ' O: double glazing of the single-glazed windows.
+        TryMeasure("O", 8, RE_Enhanced, Energy_Enhanced, Calculations_Enhanced, Energy_Normal, IM, intCalculationType,
+            Function(ByRef RE As RdSAP2009Data, ByVal En As SAP2009Data)
+                If RE.DoubleGlazingPercentageMain >= 100 Or RE.WindowAreaMain = "Much Less than Typical" Or RE.WindowAreaMain = "Much Greater than Typical" Then Return False
+                RE.DoubleGlazingPercentageMain = 100
+                RE.DoubleGlazingInstalledMain = "2002 or later"
+                Return True
+            End Function)
+        ' Q: solid wall insulation.
+        TryMeasure("Q", 7, RE_Enhanced, Energy_Enhanced, Calculations_Enhanced, Energy_Normal, IM, intCalculationType,
+            Function(ByRef RE As RdSAP2009Data, ByVal En As SAP2009Data)
+                If RE.WallConstructionMain = "Cavity" Or RE.WallConstructionMain = "Timber Frame" Or RE.WallInsulationMain <> "As Built" Then Return False
+                RE.WallInsulationMain = "External"
+                Return True
+            End Function)
+
+        ' E, N, U, V and the current/potential totals, on the SAP data.
+        Dim Calculations_Enhanced2 As a = Nothing
+        Dim fOK As Boolean = CalculateImprovementMeasures(Energy_Normal, Energy_Enhanced, Calculations_Enhanced, IM, EnergyUse, Calculations_Enhanced2)
+        IM.Current_SAPvalue = Energy_Normal.SAPValue
+        IM.Current_SAPrating = Energy_Normal.SAPrating
+        IM.Current_SAPband = Energy_Normal.SAPBand
+        IM.Current_EIvalue = Energy_Normal.EIValue
+        IM.Current_EIrating = Energy_Normal.EIRating
+        IM.Current_EIband = Energy_Normal.EIBand
+        IM.Current_CO2emissions = Energy_Normal.CO2Emissions
+        IM.Current_EnergyCost = Energy_Normal.EnergyCost
+        IM.Potential_CO2emissions = Energy_Enhanced.CO2Emissions
+        IM.Potential_EnergyCost = Energy_Enhanced.EnergyCost
+        fCalculateImprovements = False
+        Return fOK
+    End Function
+
+    Private Sub TryMeasure(ByVal strLetter As String, ByVal intRecNumber As Integer, ByRef RE_Enhanced As RdSAP2009Data, ByRef Energy_Enhanced As SAP2009Data, ByRef Calculations_Enhanced As a, ByVal Energy_Normal As SAP2009Data, ByRef IM As SAP2009Improvements, ByVal intCalculationType As sapCalculationType, ByVal fnChange As MeasureChange)
+        Dim RE_Try As RdSAP2009Data = RE_Enhanced
+        If Not fnChange(RE_Try, Energy_Normal) Then
+            Return
+        End If
+        strImprovementMeasure = strLetter
+        Dim Energy_Try As SAP2009Data = Nothing
+        Dim Calc_Try As a = Nothing
+        If Not CalculateRDSAP2009(RE_Try, Energy_Try, Calc_Try, intCalculationType, False) Then
+            SetMeasure(IM, strLetter, "Status", "NA")
+            Return
+        End If
+        Dim intSAPChange As Integer = Energy_Try.SAPrating - Energy_Enhanced.SAPrating
+        If intSAPChange < 1 Then
+            SetMeasure(IM, strLetter, "Status", "SITS")
+            Return
+        End If
+        SetMeasure(IM, strLetter, "Status", "R")
+        SetMeasure(IM, strLetter, "Selected", True)
+        SetMeasure(IM, strLetter, "RecNumber", intRecNumber)
+        SetMeasure(IM, strLetter, "SAPvalue", Energy_Try.SAPValue)
+        SetMeasure(IM, strLetter, "SAPrating", Energy_Try.SAPrating)
+        SetMeasure(IM, strLetter, "SAPband", Energy_Try.SAPBand)
+        SetMeasure(IM, strLetter, "SAPchange", intSAPChange)
+        SetMeasure(IM, strLetter, "EIvalue", Energy_Try.EIValue)
+        SetMeasure(IM, strLetter, "EIrating", Energy_Try.EIRating)
+        SetMeasure(IM, strLetter, "EIband", Energy_Try.EIBand)
+        SetMeasure(IM, strLetter, "EIchange", Energy_Try.EIRating - Energy_Enhanced.EIRating)
+        SetMeasure(IM, strLetter, "CO2emissions", Energy_Try.CO2Emissions)
+        SetMeasure(IM, strLetter, "CO2reduction", Energy_Enhanced.CO2Emissions - Energy_Try.CO2Emissions)
+        SetMeasure(IM, strLetter, "EnergyCost", Energy_Try.EnergyCost)
+        SetMeasure(IM, strLetter, "CostSaving", Energy_Enhanced.EnergyCost - Energy_Try.EnergyCost)
+        RE_Enhanced = RE_Try
+        Energy_Enhanced = Energy_Try
+        Calculations_Enhanced = Calc_Try
+    End Sub
+
+    ''' <summary>Sets field Letter_Name of the improvements (a structure, so it is boxed and unboxed).</summary>
+    Private Shared Sub SetMeasure(ByRef IM As SAP2009Improvements, ByVal strLetter As String, ByVal strName As String, ByVal objValue As Object)
+        Dim objBoxed As Object = IM
+        Dim objField = GetType(SAP2009Improvements).GetField(strLetter & "_" & strName)
+        objField.SetValue(objBoxed, Convert.ChangeType(objValue, objField.FieldType))
+        IM = CType(objBoxed, SAP2009Improvements)
+    End Sub
+
+End Class
