@@ -106,4 +106,24 @@ Public Class RdSAP2009Tests
         Assert.Equal(0.09, RdSAP2009Calculations.LivingAreaFraction(20))
     End Sub
 
+    <Fact>
+    Public Sub CylinderVolume_ReadsRdSAPSizes()
+        Assert.Equal(110.0, RdSAP2009Calculations.CylinderVolume("Normal (90-130 litres)"))
+        Assert.Equal(160.0, RdSAP2009Calculations.CylinderVolume("Medium (131-170 litres)"))
+        Assert.Equal(180.0, RdSAP2009Calculations.CylinderVolume("180"))
+    End Sub
+
+    <Fact>
+    Public Sub EPC_WritesThreePagePdf()
+        Dim im As New SAP2009Calculations.SAP2009Improvements
+        im.Current_SAPrating = 57 : im.Potential_SAPrating = 74 : im.Current_EIrating = 50 : im.Potential_EIrating = 70
+        Dim project As New SAP2009Calculations.SAP2009Project
+        project.Address1 = "1 Test Street" : project.PostCode = "AB1 2CD"
+        Dim epc As New RdSAP2009EPC(Nothing, im, Nothing, Nothing, Nothing, project, Nothing, Nothing, Nothing, Nothing, Nothing, {"Addendum text"}, "0000-0000-0000-0000-0000", "No related party")
+        Using ms = epc.GenerateReport()
+            Dim doc = PdfSharpCore.Pdf.IO.PdfReader.Open(ms, PdfSharpCore.Pdf.IO.PdfDocumentOpenMode.Import)
+            Assert.Equal(3, doc.PageCount)
+        End Using
+    End Sub
+
 End Class
