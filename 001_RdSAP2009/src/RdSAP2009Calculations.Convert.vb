@@ -259,7 +259,13 @@ Partial Public Class RdSAP2009Calculations
         strElectricityTariff = RDGetElectricityTariff(r.MeterType, r.BoilerSelect, r.PrimaryHeatingType3, r.PrimaryHeatingType4)
         objData.ElectricityTariff = strElectricityTariff
         If RDIsCommunity(r.PrimaryHeatingType1) Then
-            objData.CommunityHeatingSource1 = If(r.CHPfraction > 0, HeatSource_CHP, HeatSource_Boilers)
+            If Contains(r.PrimaryHeatingType1, "heat pump") Then
+                objData.CommunityHeatingSource1 = HeatSource_HeatPump
+            ElseIf Contains(r.PrimaryHeatingType1, "CHP") Or r.CHPfraction > 0 Then
+                objData.CommunityHeatingSource1 = HeatSource_CHP
+            Else
+                objData.CommunityHeatingSource1 = HeatSource_Boilers
+            End If
             objData.CommunityHeatingFuel1 = If(r.CHPFuel <> vbNullString, r.CHPFuel, r.PrimaryHeatingType2)
             objData.CommunityHeatingFraction1 = 1
             objData.MainsDistributionType = r.MainsDistributionType

@@ -120,7 +120,7 @@ Partial Public Class SAP2009Calculations
         Public BoilerType2 As String
         Public BurnerControl As String
         Public BurnerControl2 As String
-        Public CHPElectricalEfficiency1 As String
+        Public CHPElectricalEfficiency1 As Double
         Public CO2Emissions As Double
         Public CombiTestMethod As String
         Public CommunityHeatingControlType As String
@@ -129,11 +129,11 @@ Partial Public Class SAP2009Calculations
         Public CommunityHeatingEfficiency3 As Double
         Public CommunityHeatingEfficiency4 As Double
         Public CommunityHeatingEfficiency5 As Double
-        Public CommunityHeatingEfficiencyKnown1 As String
-        Public CommunityHeatingEfficiencyKnown2 As String
-        Public CommunityHeatingEfficiencyKnown3 As String
-        Public CommunityHeatingEfficiencyKnown4 As String
-        Public CommunityHeatingEfficiencyKnown5 As String
+        Public CommunityHeatingEfficiencyKnown1 As Boolean
+        Public CommunityHeatingEfficiencyKnown2 As Boolean
+        Public CommunityHeatingEfficiencyKnown3 As Boolean
+        Public CommunityHeatingEfficiencyKnown4 As Boolean
+        Public CommunityHeatingEfficiencyKnown5 As Boolean
         Public CommunityHeatingFraction1 As Double
         Public CommunityHeatingFraction2 As Double
         Public CommunityHeatingFraction3 As Double
@@ -158,11 +158,11 @@ Partial Public Class SAP2009Calculations
         Public DHWOnlyCharging As String
         Public DHWonlyElectricalEfficiency As Double
         Public DHWonlyFraction As Double
-        Public DHWonlyFraction2 As String
+        Public DHWonlyFraction2 As Double
         Public DHWonlyFuel As String
         Public DHWonlyFuel2 As String
         Public DHWonlyHeatEfficiency As Double
-        Public DHWonlyHeatEfficiency2 As String
+        Public DHWonlyHeatEfficiency2 As Double
         Public DHWonlyHeatingCode As Long
         Public DHWonlyMainsDistributionLossFactor As Double
         Public DHWonlyMainsDistributionLossFactorKnown As Boolean
@@ -190,8 +190,8 @@ Partial Public Class SAP2009Calculations
         Public FGHRSPVAngle2 As String
         Public FGHRSPVOrientation1 As String
         Public FGHRSPVOrientation2 As String
-        Public FGHRSPVPower1 As String
-        Public FGHRSPVPower2 As String
+        Public FGHRSPVPower1 As Double
+        Public FGHRSPVPower2 As Double
         Public FGHRSPVPresent1 As Boolean
         Public FGHRSPVPresent2 As Boolean
         Public FGHRSPVShading1 As String
@@ -251,7 +251,7 @@ Partial Public Class SAP2009Calculations
         Public MVHRValue As Double
         Public MWT_NoOfTurbines As Integer
         Public MWT_Present As Boolean
-        Public MWT_RotorDiameter As Integer
+        Public MWT_RotorDiameter As Double
         Public MWT_TerrainType As String
         Public MWT_TurbineHeight As Double
         Public MainsDistributionLossFactor As Double
@@ -278,24 +278,24 @@ Partial Public Class SAP2009Calculations
         Public NTDescription5 As String
         Public NTDescription6 As String
         Public NTEnergySaved As Double
-        Public NTEnergySaved2 As String
-        Public NTEnergySaved3 As String
-        Public NTEnergySaved4 As String
-        Public NTEnergySaved5 As String
-        Public NTEnergySaved6 As String
+        Public NTEnergySaved2 As Double
+        Public NTEnergySaved3 As Double
+        Public NTEnergySaved4 As Double
+        Public NTEnergySaved5 As Double
+        Public NTEnergySaved6 As Double
         Public NTEnergyUsed As Double
-        Public NTEnergyUsed2 As String
-        Public NTEnergyUsed3 As String
-        Public NTEnergyUsed4 As String
-        Public NTEnergyUsed5 As String
-        Public NTEnergyUsed6 As String
-        Public NTFuelSaved As Double
+        Public NTEnergyUsed2 As Double
+        Public NTEnergyUsed3 As Double
+        Public NTEnergyUsed4 As Double
+        Public NTEnergyUsed5 As Double
+        Public NTEnergyUsed6 As Double
+        Public NTFuelSaved As String
         Public NTFuelSaved2 As String
         Public NTFuelSaved3 As String
         Public NTFuelSaved4 As String
         Public NTFuelSaved5 As String
         Public NTFuelSaved6 As String
-        Public NTFuelUsed As Double
+        Public NTFuelUsed As String
         Public NTFuelUsed2 As String
         Public NTFuelUsed3 As String
         Public NTFuelUsed4 As String
@@ -340,7 +340,7 @@ Partial Public Class SAP2009Calculations
         Public PVOrientation As String
         Public PVOrientation2 As String
         Public PVPower As Double
-        Public PVPower2 As String
+        Public PVPower2 As Double
         Public PVPresent As Boolean
         Public PVPresent2 As Boolean
         Public PVShading As String
@@ -395,29 +395,29 @@ Partial Public Class SAP2009Calculations
         Public SurveyDate As Object
         Public TBYValue As Double
         Public TBknown As Boolean
-        Public TBlength1 As String
-        Public TBlength10 As String
-        Public TBlength11 As String
-        Public TBlength12 As String
-        Public TBlength13 As String
-        Public TBlength14 As String
-        Public TBlength15 As String
-        Public TBlength16 As String
-        Public TBlength17 As String
-        Public TBlength18 As String
-        Public TBlength19 As String
-        Public TBlength2 As String
-        Public TBlength20 As String
-        Public TBlength21 As String
-        Public TBlength22 As String
-        Public TBlength23 As String
-        Public TBlength3 As String
-        Public TBlength4 As String
-        Public TBlength5 As String
-        Public TBlength6 As String
-        Public TBlength7 As String
-        Public TBlength8 As String
-        Public TBlength9 As String
+        Public TBlength1 As Double
+        Public TBlength10 As Double
+        Public TBlength11 As Double
+        Public TBlength12 As Double
+        Public TBlength13 As Double
+        Public TBlength14 As Double
+        Public TBlength15 As Double
+        Public TBlength16 As Double
+        Public TBlength17 As Double
+        Public TBlength18 As Double
+        Public TBlength19 As Double
+        Public TBlength2 As Double
+        Public TBlength20 As Double
+        Public TBlength21 As Double
+        Public TBlength22 As Double
+        Public TBlength23 As Double
+        Public TBlength3 As Double
+        Public TBlength4 As Double
+        Public TBlength5 As Double
+        Public TBlength6 As Double
+        Public TBlength7 As Double
+        Public TBlength8 As Double
+        Public TBlength9 As Double
         Public TBsource1 As String
         Public TBsource10 As String
         Public TBsource11 As String
@@ -442,29 +442,29 @@ Partial Public Class SAP2009Calculations
         Public TBsource8 As String
         Public TBsource9 As String
         Public TBtype As String
-        Public TBvalue1 As String
-        Public TBvalue10 As String
-        Public TBvalue11 As String
-        Public TBvalue12 As String
-        Public TBvalue13 As String
-        Public TBvalue14 As String
-        Public TBvalue15 As String
-        Public TBvalue16 As String
-        Public TBvalue17 As String
-        Public TBvalue18 As String
-        Public TBvalue19 As String
-        Public TBvalue2 As String
-        Public TBvalue20 As String
-        Public TBvalue21 As String
-        Public TBvalue22 As String
-        Public TBvalue23 As String
-        Public TBvalue3 As String
-        Public TBvalue4 As String
-        Public TBvalue5 As String
-        Public TBvalue6 As String
-        Public TBvalue7 As String
-        Public TBvalue8 As String
-        Public TBvalue9 As String
+        Public TBvalue1 As Double
+        Public TBvalue10 As Double
+        Public TBvalue11 As Double
+        Public TBvalue12 As Double
+        Public TBvalue13 As Double
+        Public TBvalue14 As Double
+        Public TBvalue15 As Double
+        Public TBvalue16 As Double
+        Public TBvalue17 As Double
+        Public TBvalue18 As Double
+        Public TBvalue19 As Double
+        Public TBvalue2 As Double
+        Public TBvalue20 As Double
+        Public TBvalue21 As Double
+        Public TBvalue22 As Double
+        Public TBvalue23 As Double
+        Public TBvalue3 As Double
+        Public TBvalue4 As Double
+        Public TBvalue5 As Double
+        Public TBvalue6 As Double
+        Public TBvalue7 As Double
+        Public TBvalue8 As Double
+        Public TBvalue9 As Double
         Public TERRating As Double
         Public TMPKnown As Boolean
         Public TMPValue As Double

@@ -698,6 +698,12 @@ Partial Public Class SAP2009Calculations
                 aFuelField(i) = (.dblField307a + .dblField310a) * dblShare * 100 / dblEff
                 dblCO2 += aFuelField(i) * f.CO2
                 dblPE += aFuelField(i) * f.Primary
+                ' CHP electricity displaces grid electricity (SAP 2009 section 12b, factor 0.529).
+                If aSources(i) = HeatSource_CHP And i = 0 And objData.CHPElectricalEfficiency1 > 0 Then
+                    Dim dblGenerated As Double = aFuelField(i) * objData.CHPElectricalEfficiency1 / 100
+                    dblCO2 -= dblGenerated * 0.529
+                    dblPE -= dblGenerated * fStd.Primary
+                End If
             Next
             .dblField367a = aFuelField(0) : .dblField367b = aFuelField(1) : .dblField367c = aFuelField(2) : .dblField367d = aFuelField(3) : .dblField367e = aFuelField(4)
             .dblField313 = (.dblField307a + .dblField310a) * 0.01

@@ -113,6 +113,12 @@ Partial Public Class SAP2009Calculations
     Public Function IsMH_Individual(ByVal strPrimaryHeatingType As String) As Boolean
         Return SAP2009.IsMH_Individual(strPrimaryHeatingType)
     End Function
+    Public Function InitHeatingValues(ByVal intNoOfSystems As Integer) As HeatingValues
+        Return SAP2009.InitHeatingValues(intNoOfSystems)
+    End Function
+    Public Function InitHeatingControls() As HeatingControls
+        Return SAP2009.InitHeatingControls()
+    End Function
 #End Region
 
 #Region " Type tests "
