@@ -357,6 +357,7 @@ Partial Public Class SAP2009Calculations
         Dim fPrimary As Boolean = fStorage And Not IsWH_ElectricImmersion(strHW) And Not IsWH_FromCommunityScheme(strHW) And Not IsWH_CommunityHotWaterOnly(strHW)
         Dim dblPipeInsulated As Double = If(objData.PipeInsulationPresent, 1, 0)
         Dim dblHours As Double = If(Not objData.CylinderStatPresent, 11, If(objData.TimerPresent, 3, 5))
+        Dim aSolarWater() As Double = SolarWaterHeating(objData, dblVd, dblCylVolume)
         For m = 0 To 11
             With objCalc
                 .aField44(m) = dblVd * aHWFactor(m)
@@ -366,7 +367,7 @@ Partial Public Class SAP2009Calculations
                 .aField59(m) = If(fPrimary, aDays(m) * 14 * ((0.0091 * dblPipeInsulated + 0.0245 * (1 - dblPipeInsulated)) * dblHours + 0.0263), 0)
                 .aField61(m) = If(fCombi, 600 * Math.Min(1, .aField44(m) / 100) * aDays(m) / 365, 0)
                 .aField62(m) = 0.85 * .aField45(m) + .aField46(m) + .aField57(m) + .aField59(m) + .aField61(m)
-                .aField63(m) = 0
+                .aField63(m) = -Math.Min(.aField62(m), aSolarWater(m))
                 .aField64(m) = Math.Max(0, .aField62(m) + .aField63(m))
                 .aField65(m) = 0.25 * (0.85 * .aField45(m) + .aField61(m)) + 0.8 * (.aField46(m) + .aField57(m) + .aField59(m))
             End With
@@ -638,6 +639,17 @@ Partial Public Class SAP2009Calculations
                 dblPV = 0.8 * objData.PVPower * dblAnnual * OvershadingPV(objData.PVShading)
             End If
             .dblField233 = -dblPV
+            ' Wind turbines (Appendix M2): 1.9 x 8766 h x 0.5 x 1.225 kg/m3 x Cp 0.24 x swept area x v^3,
+            ' v the UK average 5 m/s corrected for hub height and terrain.
+            Dim dblWind As Double = 0
+            If objData.MWT_Present And objData.MWT_NoOfTurbines > 0 And objData.MWT_RotorDiameter > 0 Then
+                Dim dblZ0 As Double = If(objData.MWT_TerrainType = "Dense Urban", 1.0, If(objData.MWT_TerrainType = "Low Rise Urban/Suburban", 0.5, 0.1))
+                Dim dblHub As Double = Math.Max(objData.MWT_TurbineHeight, dblZ0 * 2)
+                Dim dblV As Double = 5.0 * Math.Log(dblHub / dblZ0) / Math.Log(10 / dblZ0)
+                dblWind = objData.MWT_NoOfTurbines * 1.9 * 8766 * 0.5 * 1.225 * 0.24 * (Math.PI * objData.MWT_RotorDiameter ^ 2 / 4) * Math.Max(0, dblV) ^ 3 / 1000
+            End If
+            .dblField234 = -dblWind
+            dblPV += dblWind
             .dblField252 = -dblPV * fStd.Price / 100
             .dblField255 = .dblField240 + .dblField241 + .dblField242 + .dblField245 + .dblField246 + .dblField247 + .dblField249 + .dblField250 + .dblField251 + .dblField252
 
@@ -730,6 +742,38 @@ Partial Public Class SAP2009Calculations
             .EmissionsLighting = .dblField379
         End With
     End Sub
+
+    ''' <summary>
+    ''' Monthly solar input to the hot water (SAP 2009 Appendix H, H2): S x Zpanel x Aap x eta0 x UF
+    ''' x f(a1/eta0) x f(Veff/Vd), shared out over the months by the radiation on the collector.
+    ''' </summary>
+    Private Function SolarWaterHeating(ByVal objData As SAP2009Data, ByVal dblVd As Double, ByVal dblCylinderVolume As Double) As Double()
+        Dim aResult(11) As Double
+        If Not objData.SolarHeatingPresent Or objData.SolarHeatingArea <= 0 Then Return aResult
+        Dim fEvacuated As Boolean = Contains(objData.SolarHeatingCollectorType, "Evacuated")
+        Dim dblArea As Double = objData.SolarHeatingArea
+        If Contains(objData.SolarHeatingAreaType, "Gross") Then dblArea *= If(fEvacuated, 0.72, 0.9)
+        Dim dblEta0 As Double = If(objData.SolarHeatingZLCEfficiencyKnown And objData.SolarHeatingZLCEfficiency > 0, objData.SolarHeatingZLCEfficiency, If(fEvacuated, 0.6, 0.75))
+        Dim dblA1 As Double = If(objData.SolarHeatingCollectorHeatLossKnown And objData.SolarHeatingCollectorHeatLoss > 0, objData.SolarHeatingCollectorHeatLoss, If(fEvacuated, 3.0, 6.0))
+        Dim r As Double = dblA1 / dblEta0
+        Dim dblFa As Double = If(r < 20, 0.97 - 0.0367 * r + 0.0006 * r ^ 2, 0.693 - 0.0108 * r)
+        Dim dblVs As Double = If(objData.SolarHeatingStorageVolume > 0, objData.SolarHeatingStorageVolume, 75)
+        Dim dblVeff As Double = If(Contains(objData.SolarHeatingStorageVolumeType, "Combined"), dblVs + 0.3 * Math.Max(0, dblCylinderVolume - dblVs), dblVs)
+        Dim dblFv As Double = Math.Max(0, 1 + 0.2 * Math.Log(dblVeff / dblVd))
+        Dim dblUF As Double = If(objData.CylinderStatPresent, 1.0, 0.9)
+        Dim dblPitch As Double = PitchOf(objData.SolarHeatingCollectorAngle)
+        Dim intOrient As Integer = OrientationIndex(OrientationCodeOf(objData.SolarHeatingCollectorOrientation))
+        Dim aFlux(11) As Double, dblS As Double = 0
+        For m As Integer = 0 To 11
+            aFlux(m) = SolarFlux(intOrient, dblPitch, m) * 0.024 * aDays(m)
+            dblS += aFlux(m)
+        Next
+        Dim dblQs As Double = dblS * OvershadingPV(objData.SolarHeatingShading) * dblArea * dblEta0 * dblUF * dblFa * dblFv
+        For m As Integer = 0 To 11
+            aResult(m) = dblQs * aFlux(m) / dblS
+        Next
+        Return aResult
+    End Function
 
     Private Shared Function OrientationCodeOf(ByVal strOrientation As String) As Long
         Select Case strOrientation

@@ -126,4 +126,19 @@ Public Class RdSAP2009Tests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub Worksheet_SolarWaterAndPVCutCosts()
+        Dim calc As New SAP2009Calculations
+        Dim plain = TypicalHouse(), solar = TypicalHouse()
+        solar.SolarHeatingPresent = True : solar.SolarHeatingArea = 3 : solar.SolarHeatingCollectorType = "Evacuated tube"
+        solar.SolarHeatingCollectorOrientation = "South" : solar.SolarHeatingCollectorAngle = "30 degrees"
+        solar.PVPresent = True : solar.PVPower = 2.5 : solar.PVOrientation = "South" : solar.PVAngle = "30 degrees"
+        Dim r1 As SAP2009Calculations.a = Nothing, r2 As SAP2009Calculations.a = Nothing
+        calc.CalculateSAP2009(plain, r1, SAP2009Calculations.sapCalculationType.sapCalculationType_SAP, False)
+        calc.CalculateSAP2009(solar, r2, SAP2009Calculations.sapCalculationType.sapCalculationType_SAP, False)
+        Assert.True(r2.aField63.Sum() < 0)
+        Assert.InRange(-r2.dblField233, 1500.0, 2500.0)
+        Assert.True(r2.dblField255 < r1.dblField255)
+    End Sub
+
 End Class
