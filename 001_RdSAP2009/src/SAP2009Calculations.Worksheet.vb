@@ -382,7 +382,9 @@ Partial Public Class SAP2009Calculations
         If objData.Openings IsNot Nothing Then
             For Each objOpening As SAP2009Data_Openings In objData.Openings
                 If IsOpeningTypeGlazing(objOpening.OpeningTypeCode) And Not IsOpeningTypeDoor(objOpening.OpeningTypeCode) Then
-                    dblGL += 0.9 * objOpening.Area * objOpening.GValue * If(objOpening.FrameFactor > 0, objOpening.FrameFactor, 0.7) * 0.83
+                    ' Light transmittance of Table 6b from the glazing's solar g; light access factor 0.83.
+                    Dim dblGLight As Double = If(objOpening.GValue >= 0.8, 0.9, If(objOpening.GValue >= 0.7, 0.8, 0.7))
+                    dblGL += 0.9 * objOpening.Area * dblGLight * If(objOpening.FrameFactor > 0, objOpening.FrameFactor, 0.7) * 0.83
                 End If
             Next
         End If
@@ -399,7 +401,7 @@ Partial Public Class SAP2009Calculations
                 .aField67(m) = dblLightingMonthly(m) * 0.85 * 1000 / (24 * aDays(m))
                 .aField68(m) = dblEA * (1 + 0.157 * Math.Cos(2 * Math.PI * (m + 1 - 1.78) / 12)) * aDays(m) / 365 * 1000 / (24 * aDays(m))
                 .aField69(m) = 35 + 7 * dblN
-                .aField70(m) = If(fHeatingPump And (m <= 4 Or m >= 9), 3, 0)
+                .aField70(m) = If(fHeatingPump And (m <= 4 Or m >= 9), 10, 0)
                 .aField71(m) = -40 * dblN
                 .aField72(m) = .aField65(m) * 1000 / (24 * aDays(m))
                 .aField73(m) = .aField66(m) + .aField67(m) + .aField68(m) + .aField69(m) + .aField70(m) + .aField71(m) + .aField72(m)
@@ -407,7 +409,7 @@ Partial Public Class SAP2009Calculations
         Next
         objCalc.dblField232 = dblEL
 
-        '--- 6. Solar gains: 0.9 x A x S x g x FF x Z for each window (roof windows at 45 degrees)
+        '--- 6. Solar gains: 0.9 x A x S x g(normal) x FF x Z for each window (roof windows at 45 degrees)
         Dim dblZ As Double
         Select Case True
             Case Contains(objData.Shading, "Heavy") : dblZ = 0.3
@@ -422,7 +424,7 @@ Partial Public Class SAP2009Calculations
                     If Not IsOpeningTypeGlazing(objOpening.OpeningTypeCode) Or objOpening.OpeningTypeCode = sapOpeningType.sapOpeningType_DoorHalfGlazed Then Continue For
                     Dim dblPitch As Double = If(IsOpeningTypeRooflight(objOpening.OpeningTypeCode), 45, 90)
                     Dim dblZw As Double = If(IsOpeningTypeRooflight(objOpening.OpeningTypeCode), 1.0, dblZ)
-                    dblSolar += 0.9 * objOpening.Area * SolarFlux(OrientationIndex(objOpening.OrientationCode), dblPitch, m) * 0.9 * objOpening.GValue * If(objOpening.FrameFactor > 0, objOpening.FrameFactor, 0.7) * dblZw
+                    dblSolar += 0.9 * objOpening.Area * SolarFlux(OrientationIndex(objOpening.OrientationCode), dblPitch, m) * objOpening.GValue * If(objOpening.FrameFactor > 0, objOpening.FrameFactor, 0.7) * dblZw
                 Next
             End If
             objCalc.aField83(m) = dblSolar
