@@ -193,6 +193,14 @@ Partial Public Class SAP2009Calculations
             ReDim .aField217(11) : ReDim .aField219(11) : ReDim .aField221(11)
             For m = 0 To 11 : .aField41(m) = aDays(m) : .aField96(m) = aTExt(m) : Next
         End With
+        ' Every other monthly array of the worksheet starts as twelve zero months.
+        Dim objBoxed As Object = objCalc
+        For Each objField As Reflection.FieldInfo In GetType(a).GetFields()
+            If objField.FieldType.IsArray AndAlso objField.FieldType.GetArrayRank() = 1 AndAlso objField.GetValue(objBoxed) Is Nothing Then
+                objField.SetValue(objBoxed, Array.CreateInstance(objField.FieldType.GetElementType(), 12))
+            End If
+        Next
+        objCalc = CType(objBoxed, a)
 
         '--- 1. Dimensions: floors are the InternalFloor envelopes (area, storey height).
         Dim dblTFA As Double = 0, dblVolume As Double = 0, intStoreys As Integer = 0
@@ -311,6 +319,34 @@ Partial Public Class SAP2009Calculations
             End With
         Next
         objData.Envelopes = If(objData.Envelopes Is Nothing, Nothing, aEnvelopes)
+        ' Box (26)-(32): one row per heat-loss element.
+        Dim lstElements As New List(Of Integer)
+        For i = 0 To aEnvelopes.Length - 1
+            If aEnvelopes(i).EnvelopeTypeCode <> sapEnvelopeType.sapEnvelopeType_InternalFloor And aEnvelopes(i).Area > 0 Then lstElements.Add(i)
+        Next
+        With objCalc
+            Dim n As Integer = lstElements.Count
+            ReDim .aField26ElementName(n - 1) : ReDim .aField26AreaGross(n - 1) : ReDim .aField26AreaOpenings(n - 1) : ReDim .aField26AreaNet(n - 1)
+            ReDim .aField26UValue(n - 1) : ReDim .aField26AU(n - 1) : ReDim .aField26KValue(n - 1) : ReDim .aField26AK(n - 1) : ReDim .aField26SAPFieldNumber(n - 1)
+            For j As Integer = 0 To n - 1
+                With aEnvelopes(lstElements(j))
+                    objCalc.aField26ElementName(j) = .Name
+                    objCalc.aField26AreaGross(j) = .Area
+                    objCalc.aField26AreaOpenings(j) = .Area - .AreaNet
+                    objCalc.aField26AreaNet(j) = .AreaNet
+                    objCalc.aField26UValue(j) = .UValue
+                    objCalc.aField26AU(j) = .AreaNet * .UValue
+                    objCalc.aField26KValue(j) = .KValue
+                    objCalc.aField26AK(j) = .AreaNet * .KValue
+                    Select Case .EnvelopeTypeCode
+                        Case sapEnvelopeType.sapEnvelopeType_GroundFloor, sapEnvelopeType.sapEnvelopeType_ExposedFloor, sapEnvelopeType.sapEnvelopeType_BasementFloor : objCalc.aField26SAPFieldNumber(j) = "28"
+                        Case sapEnvelopeType.sapEnvelopeType_PitchedRoof, sapEnvelopeType.sapEnvelopeType_FlatRoof : objCalc.aField26SAPFieldNumber(j) = "30"
+                        Case sapEnvelopeType.sapEnvelopeType_PartyWall : objCalc.aField26SAPFieldNumber(j) = "32"
+                        Case Else : objCalc.aField26SAPFieldNumber(j) = "29"
+                    End Select
+                End With
+            Next
+        End With
         Dim dbl33 As Double = dblDoorsAU + dblWindowsAU + dblRoofWindowsAU + dblFloorAU + dblWallsAU + dblRoofAU + dblPartyAU
         Dim dblTMP As Double = If(objData.TMPKnown And objData.TMPValue > 0, objData.TMPValue, 250)
         Dim dblY As Double = If(objData.TBknown And objData.TBYValue > 0, objData.TBYValue, 0.15)
@@ -417,6 +453,32 @@ Partial Public Class SAP2009Calculations
             Case Contains(objData.Shading, "Very little") : dblZ = 1.0
             Case Else : dblZ = 0.77
         End Select
+        ' Box (74)-(82): one row per glazed opening, monthly flux and gains.
+        Dim lstGlazing As New List(Of SAP2009Data_Openings)
+        If objData.Openings IsNot Nothing Then
+            For Each objOpening As SAP2009Data_Openings In objData.Openings
+                If IsOpeningTypeGlazing(objOpening.OpeningTypeCode) And objOpening.OpeningTypeCode <> sapOpeningType.sapOpeningType_DoorHalfGlazed And objOpening.Area > 0 Then lstGlazing.Add(objOpening)
+            Next
+        End If
+        With objCalc
+            Dim n As Integer = lstGlazing.Count
+            ReDim .aField74Name(n - 1) : ReDim .aField74OrientationCode(n - 1) : ReDim .aField74Factor(n - 1) : ReDim .aField74Area(n - 1)
+            ReDim .aField74G(n - 1) : ReDim .aField74FF(n - 1) : ReDim .aField74Flux(n - 1, 11) : ReDim .aField74(n - 1, 11)
+            For j As Integer = 0 To n - 1
+                Dim o As SAP2009Data_Openings = lstGlazing(j)
+                Dim fRoof As Boolean = IsOpeningTypeRooflight(o.OpeningTypeCode)
+                .aField74Name(j) = o.Name
+                .aField74OrientationCode(j) = o.OrientationCode
+                .aField74Factor(j) = If(fRoof, 1.0, dblZ)
+                .aField74Area(j) = o.Area
+                .aField74G(j) = o.GValue
+                .aField74FF(j) = If(o.FrameFactor > 0, o.FrameFactor, 0.7)
+                For m = 0 To 11
+                    .aField74Flux(j, m) = SolarFlux(OrientationIndex(o.OrientationCode), If(fRoof, 45, 90), m)
+                    .aField74(j, m) = 0.9 * o.Area * .aField74Flux(j, m) * o.GValue * .aField74FF(j) * .aField74Factor(j)
+                Next
+            Next
+        End With
         For m = 0 To 11
             Dim dblSolar As Double = 0
             If objData.Openings IsNot Nothing Then
