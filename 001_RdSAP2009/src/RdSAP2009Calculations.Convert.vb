@@ -148,14 +148,6 @@ Partial Public Class RdSAP2009Calculations
             objData.Envelopes(intWall).Area = dblWallArea
             dblWallAreaTotal += dblWallArea
 
-            ' Roof over the largest floor, unless another dwelling is above.
-            Dim dblRoofArea As Double = part.Areas.Max()
-            If Not (fFlat And Contains(part.RoofConstruction, "Another Dwelling Above")) And part.RoofConstruction <> vbNullString Then
-                Dim dblRoofU As Double = RDCalculateRoofUValue(part.RoofFloorArea > 0, "Ceiling", part.RoofConstruction, part.RoofInsulationType, part.RoofInsulationThickness, part.AgeBand, r.Region, part.RoofExtraInsulation)
-                RdAddRoof(objData, intIndex, part.Name & " Roof", RDAdjustRoofArea(r, objData, dblRoofArea, part.Name), dblRoofU)
-                If Contains(part.RoofConstruction, "Pitched") Then objData.Envelopes(intIndex).EnvelopeTypeCode = sapEnvelopeType.sapEnvelopeType_PitchedRoof
-            End If
-
             ' Ground floor, unless another dwelling is below.
             Dim dblGroundArea As Double = If(part.Areas(0) > 0, part.Areas(0), part.Areas(1))
             Dim dblGroundPerimeter As Double = If(part.Areas(0) > 0, part.Perimeters(0), part.Perimeters(1))
@@ -188,7 +180,23 @@ Partial Public Class RdSAP2009Calculations
             Dim aAreas() As Double = {r.WindowArea1, r.WindowArea2, r.WindowArea3, r.WindowArea4, r.WindowArea5, r.WindowArea6, r.WindowArea7, r.WindowArea8, r.WindowArea9, r.WindowArea10, r.WindowArea11, r.WindowArea12}
             Dim aRoof() As Boolean = {r.Rooflight1, r.Rooflight2, r.Rooflight3, r.Rooflight4, r.Rooflight5, r.Rooflight6, r.Rooflight7, r.Rooflight8, r.Rooflight9, r.Rooflight10, r.Rooflight11, r.Rooflight12}
             For w As Integer = 0 To 11
-                If aAreas(w) > 0 Then RDAddWindowNonTypical(objData, intIndex, "Window " & (w + 1), aTypes(w), aRoof(w), aAreas(w), fTriple, fDouble, fSecondary, dblDGArea, dblSGArea, dblAU)
+                If aAreas(w) <= 0 Then Continue For
+                RDAddWindowNonTypical(objData, intIndex, "Window " & (w + 1), aTypes(w), aRoof(w), aAreas(w), fTriple, fDouble, fSecondary, dblDGArea, dblSGArea, dblAU)
+                ' RDAdjustRoofArea finds each roof light through its window index.
+                Select Case w
+                    Case 0 : intWindow1Index = intIndex
+                    Case 1 : intWindow2Index = intIndex
+                    Case 2 : intWindow3Index = intIndex
+                    Case 3 : intWindow4Index = intIndex
+                    Case 4 : intWindow5Index = intIndex
+                    Case 5 : intWindow6Index = intIndex
+                    Case 6 : intWindow7Index = intIndex
+                    Case 7 : intWindow8Index = intIndex
+                    Case 8 : intWindow9Index = intIndex
+                    Case 9 : intWindow10Index = intIndex
+                    Case 10 : intWindow11Index = intIndex
+                    Case 11 : intWindow12Index = intIndex
+                End Select
             Next
         Else
             Dim dblWindowArea As Double = RDCalculateWindowArea(r.DwellingType1, r.AgeBandMain, dblTFA)
@@ -212,6 +220,18 @@ Partial Public Class RdSAP2009Calculations
                 End If
             End If
         End If
+        ' Roofs over the largest floor of each part (after the windows, so roof lights come off
+        ' their area), unless another dwelling is above.
+        For Each part As RdPart In RdParts(r)
+            If part.Areas.Sum() <= 0 Then Continue For
+            Dim dblRoofArea As Double = part.Areas.Max() * dblAratio
+            If Not (fFlat And Contains(part.RoofConstruction, "Another Dwelling Above")) And part.RoofConstruction <> vbNullString Then
+                Dim dblRoofU As Double = RDCalculateRoofUValue(part.RoofFloorArea > 0, "Ceiling", part.RoofConstruction, part.RoofInsulationType, part.RoofInsulationThickness, part.AgeBand, r.Region, part.RoofExtraInsulation)
+                RdAddRoof(objData, intIndex, part.Name & " Roof", RDAdjustRoofArea(r, objData, dblRoofArea, part.Name), dblRoofU)
+                If Contains(part.RoofConstruction, "Pitched") Then objData.Envelopes(intIndex).EnvelopeTypeCode = sapEnvelopeType.sapEnvelopeType_PitchedRoof
+            End If
+        Next
+
         Dim intDoors As Integer = If(fFlat, 1, 2)
         For d As Integer = 1 To intDoors
             Dim objDoor As SAP2009Data_Openings

@@ -145,6 +145,7 @@ Partial Public Class RdSAP2009Calculations
         SetMeasure(IM, strLetter, "CO2reduction", Energy_Enhanced.CO2Emissions - Energy_Try.CO2Emissions)
         SetMeasure(IM, strLetter, "EnergyCost", Energy_Try.EnergyCost)
         SetMeasure(IM, strLetter, "CostSaving", Energy_Enhanced.EnergyCost - Energy_Try.EnergyCost)
+        SetMeasure(IM, strLetter, "IndicativeCost", GetIndicativeCost(strLetter, 0, 0, RE_Try.NoOfRooms))
         RE_Enhanced = RE_Try
         Energy_Enhanced = Energy_Try
         Calculations_Enhanced = Calc_Try
