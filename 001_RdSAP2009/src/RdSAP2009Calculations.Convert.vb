@@ -271,6 +271,11 @@ Partial Public Class RdSAP2009Calculations
         objData.HeatingCodePrimary = r.HeatingCodePrimary
         objData.EmitterType = r.PrimaryHeatingEmitterType
         objData.HeatingSystemControlType = r.PrimaryHeatingControlType
+        ' Appendix S: a boiler is interlocked when a room thermostat switches it off, and with a
+        ' cylinder, a cylinder thermostat too.
+        Dim strControl As String = r.PrimaryHeatingControlType
+        objData.BoilerInterlock = ((Contains(strControl, "room thermostat") And Not Contains(strControl, "no room thermostat")) Or Contains(strControl, "zone control")) _
+            And (r.CylinderStatPresent Or CylinderVolume(r.CylinderSize) <= 0 Or IsWH_FromCombi(r.WaterHeatingType))
         objData.FlueType = r.FlueType
         objData.FanAssistedPresent = r.FanAssistedPresent
         objData.PrimaryHeatingGroup = r.PrimaryHeatingGroup

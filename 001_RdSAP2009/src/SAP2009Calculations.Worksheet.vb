@@ -596,6 +596,12 @@ Partial Public Class SAP2009Calculations
         Dim dblEff2 As Double = If(objData.BoilerEfficiency2 > 0, objData.BoilerEfficiency2, dblEff1) + objData._ControlEfficiencyAdjustment2
         Dim dblEffSecondary As Double = If(objData.GasFireEfficiency > 0, objData.GasFireEfficiency, 100)
         Dim dblEffSummer As Double = If(objData.BoilerEfficiencySummer > 0, objData.BoilerEfficiencySummer + objData._ControlEfficiencyAdjustment, dblEff1)
+        ' Table 4c: a gas or oil boiler without interlock loses 5 percentage points, space and water.
+        Dim fBoiler As Boolean = (objData.HeatingCodePrimary >= 101 And objData.HeatingCodePrimary <= 199) And Not IsMH_Fuel_Electric(objData.PrimaryHeatingFuel) And Not IsMH_Fuel_Solid(objData.PrimaryHeatingFuel)
+        objCalc._fReductionNoInterlock = fBoiler And Not objData.BoilerInterlock
+        If objCalc._fReductionNoInterlock Then
+            dblEff1 -= 5 : dblEffSummer -= 5
+        End If
         With objCalc
             .dblField201 = dbl201
             .dblField202 = 1 - dbl201

@@ -29,7 +29,7 @@ Public Class RdSAP2009Tests
         d.PrimaryHeatingFuel = "Gas"
         d.BoilerEfficiency = 78
         d.HeatingCodePrimary = 102
-        d.HeatingSystemControlType = "Programmer, room thermostat and TRVs"
+        d.HeatingSystemControlType = "Programmer, room thermostat and TRVs" : d.BoilerInterlock = True
         d.HotWaterHeatingType = "From main heating system"
         d.HotWaterVolume = "110" : d.CylinderStatPresent = True : d.HotWaterInsulationType = "Factory fitted" : d.HotWaterInsulationThickness = "25mm"
         d.NoOfStoreys = 2 : d.NoOfShelteredSides = 1 : d.PercentDraughtStripped = 100
@@ -139,6 +139,17 @@ Public Class RdSAP2009Tests
         Assert.True(r2.aField63.Sum() < 0)
         Assert.InRange(-r2.dblField233, 1500.0, 2500.0)
         Assert.True(r2.dblField255 < r1.dblField255)
+    End Sub
+
+    <Fact>
+    Public Sub Worksheet_BoilerWithoutInterlockLosesFivePoints()
+        Dim calc As New SAP2009Calculations
+        Dim d = TypicalHouse()
+        d.BoilerInterlock = False
+        Dim r As SAP2009Calculations.a = Nothing
+        calc.CalculateSAP2009(d, r, SAP2009Calculations.sapCalculationType.sapCalculationType_SAP, False)
+        Assert.Equal(73.0, r.dblField206, 9)
+        Assert.True(r._fReductionNoInterlock)
     End Sub
 
 End Class
