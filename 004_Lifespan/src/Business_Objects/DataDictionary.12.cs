@@ -1,7 +1,6 @@
 using System;
 using System.ComponentModel;
 using System.Windows.Forms;
-using System.Data.SqlServerCe;
 using System.Data.SqlClient;
 using System.DirectoryServices;
 

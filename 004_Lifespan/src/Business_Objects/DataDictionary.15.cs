@@ -1,7 +1,6 @@
 using System;
 using System.Collections.Generic;
 using System.Xml.Serialization;
-using System.Data.SqlServerCe;
 using System.Data;
 using Lifespan.Common;
 using Lifespan.Core;

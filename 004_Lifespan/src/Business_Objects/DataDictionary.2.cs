@@ -1,6 +1,6 @@
 using System;
 using System.Collections.Generic;
-using Lifespan.Utilities;
+using Lifespan.Core;
 namespace Lifespan.Business_Objects
 {
     public partial class DataDictionary

@@ -1,6 +1,5 @@
 using System;
 using System.Windows.Forms;
-using System.Data.SqlServerCe;
 
 namespace Lifespan.Business_Objects
 {

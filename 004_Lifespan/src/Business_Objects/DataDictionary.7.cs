@@ -1,7 +1,6 @@
 #region using statements
 
 using System;
-using System.Data.SqlServerCe;
 using System.Data.SqlClient;
 
 #endregion
