@@ -1,6 +1,6 @@
 using System;
 using System.Text;
-using DataDictionary;
+using static Lifespan.Business_Objects.DataDictionary;
 
 namespace Lifespan.Business_Objects
 {
@@ -29,7 +29,7 @@ namespace Lifespan.Business_Objects
 		/// <param name="RawHumanQuery">SQL query translated to Human Readable Form</param>
 		public ConventionalFilter(DataDictionary.SurveyModuleItem FilterDataset, string RawSqlQuery, string RawHumanQuery)
 		{
-			FilterCondition = DataDictionary.DataDictionary.And;
+			FilterCondition = DataDictionary.And;
 			this.FilterDataset = FilterDataset;
 			IsRawSql = true;
 			this.RawSqlQuery = RawSqlQuery;
@@ -155,7 +155,7 @@ namespace Lifespan.Business_Objects
 			{
 				string Junction;
 
-				if (this.FilterOperator.Equals(DataDictionary.DataDictionary.Containing) || this.FilterOperator.Equals(DataDictionary.DataDictionary.EqualTo))
+				if (this.FilterOperator.Equals(DataDictionary.Containing) || this.FilterOperator.Equals(DataDictionary.EqualTo))
 				{
 					Junction = " OR ";
 				}

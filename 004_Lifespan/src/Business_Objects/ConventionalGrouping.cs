@@ -1,6 +1,6 @@
 using System;
 using System.Text;
-using DataDictionary;
+using static Lifespan.Business_Objects.DataDictionary;
 
 namespace Lifespan.Business_Objects
 {
@@ -63,7 +63,7 @@ namespace Lifespan.Business_Objects
             }
 
             StringBuilder sb = new StringBuilder();
-            DataDictionary.DataDictionary dd = new DataDictionary.DataDictionary();
+            DataDictionary dd = new DataDictionary();
 
             if (this.GroupingField.IsForeignKey)
             {
@@ -103,7 +103,7 @@ namespace Lifespan.Business_Objects
             }
 
             StringBuilder sb = new StringBuilder();
-            DataDictionary.DataDictionary dd = new DataDictionary.DataDictionary();
+            DataDictionary dd = new DataDictionary();
 
             if (this.GroupingField.IsForeignKey)
             {
@@ -142,7 +142,7 @@ namespace Lifespan.Business_Objects
             }
 
             StringBuilder sb = new StringBuilder();
-            DataDictionary.DataDictionary dd = new DataDictionary.DataDictionary();
+            DataDictionary dd = new DataDictionary();
 
             if (this.GroupingField.IsForeignKey)
             {

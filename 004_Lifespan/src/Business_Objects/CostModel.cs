@@ -624,7 +624,7 @@ namespace Lifespan.Business_Objects
                     // Only switched-on rate commands update the stored rates. This runs before the
                     // maintenance rows are changed, and stored Cost or Life changes only when the
                     // command differs from its original.
-                    if (command.CommandType == ModellingCommandContainer.CommandTypes.ChangeRate && command.IsSwitchedOn)
+                    if (command.CommandType == ModellingCommandContainer.CommandTypes.RateChange && command.IsSwitchedOn)
                     {
                         RatesData _RatesData = new RatesDao().SelectRatesData(command.RateCommand.RatesDataCode, _dao);
 

@@ -1,6 +1,6 @@
 using System;
 using System.Collections.Generic;
-using DataDictionary;
+using static Lifespan.Business_Objects.DataDictionary;
 using System.Collections;
 
 namespace Lifespan.Business_Objects
@@ -98,7 +98,7 @@ namespace Lifespan.Business_Objects
 		public string BuildDatabaseQueryJoins(ArrayList TablesJoined, bool UseOuterJoins)
 		{
 			string RetVal = string.Empty;
-			DataDictionary.DataDictionary dd = new DataDictionary.DataDictionary();
+			DataDictionary dd = new DataDictionary();
 			string JoinTypeString;
 
 			if (UseOuterJoins)

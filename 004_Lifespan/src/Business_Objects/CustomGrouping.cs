@@ -1,6 +1,6 @@
 using System;
 using System.Xml.Serialization;
-using DataDictionary;
+using static Lifespan.Business_Objects.DataDictionary;
 
 namespace Lifespan.Business_Objects
 {

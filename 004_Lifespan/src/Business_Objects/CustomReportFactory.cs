@@ -323,10 +323,10 @@ namespace Lifespan.Business_Objects {
                     return new CyclicalMaintenanceComponentReport();
                 case ReportType.MaintenanceCount:
                     return new MaintenanceCountReport();
+                case ReportType.FireRiskAssessment:
+                    return new FireRiskAssessmentReport();
                 case ReportType.ProjectManagementReport:
                     return new ProjectManagementPackageReport();
-                // FireRiskAssessment has no case here, so it reaches this default and gets a
-                // planned maintenance report.
                 default:
                     return new PlannedMaintenanceReport();
             }

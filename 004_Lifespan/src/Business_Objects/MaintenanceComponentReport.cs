@@ -10,7 +10,7 @@ using Lifespan.Core;
 using Lifespan.Data_Access_Objects;
 using Lifespan.Transfer_Objects;
 
-using DataDictionary;
+using static Lifespan.Business_Objects.DataDictionary;
 
 namespace Lifespan.Business_Objects
 {
@@ -20,7 +20,7 @@ namespace Lifespan.Business_Objects
     /// compiled.
     /// </summary>
     [Serializable]
-	public class MaintenanceComponentReport : AbstractReport
+	public partial class MaintenanceComponentReport : AbstractReport
 	{
         #region Additional Public Properties
 
@@ -637,11 +637,11 @@ namespace Lifespan.Business_Objects
 
             if (this.WorksToInclude == IncludeWorksOptions.CompletedWorks)
             {
-                customFilters.Add(new ConventionalFilter(LogicalOperator.And, new SurveyModuleItem(LifespanDataSets.PlannedMaintenanceData), new SurveyModuleItem(LifespanDataSets.PlannedMaintenanceData).GetFieldItem("Completed"), ComparisonOperator.EqualTo, new FieldValue("Yes", "1")));
+                customFilters.Add(new ConventionalFilter(DataDictionary.And, new SurveyModuleItem(LifespanDataSets.PlannedMaintenanceData), new SurveyModuleItem(LifespanDataSets.PlannedMaintenanceData).GetFieldItem("Completed"), DataDictionary.EqualTo, new FieldValue("Yes", "1")));
             }
             else if (this.WorksToInclude == IncludeWorksOptions.OutstandingWorks)
             {
-                customFilters.Add(new ConventionalFilter(LogicalOperator.And, new SurveyModuleItem(LifespanDataSets.PlannedMaintenanceData), new SurveyModuleItem(LifespanDataSets.PlannedMaintenanceData).GetFieldItem("Completed"), ComparisonOperator.EqualTo, new FieldValue("No", "0")));
+                customFilters.Add(new ConventionalFilter(DataDictionary.And, new SurveyModuleItem(LifespanDataSets.PlannedMaintenanceData), new SurveyModuleItem(LifespanDataSets.PlannedMaintenanceData).GetFieldItem("Completed"), DataDictionary.EqualTo, new FieldValue("No", "0")));
             }
 
             customFilters.Add(new ConventionalFilter(new SurveyModuleItem(LifespanDataSets.PlannedMaintenanceData), " " + LifespanDataSets.PlannedMaintenanceData.Alias + ".ActionYear between " + this.StartYear + " and " + this.EndYear + " ", " Replacement Year between " + this.StartYear + " and " + this.EndYear + " "));

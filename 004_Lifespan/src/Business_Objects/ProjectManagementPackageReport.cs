@@ -413,7 +413,7 @@ namespace Lifespan.Business_Objects
         public override CustomGroupingCollection GetDefaultCustomGroupings()
         {
             CustomGroupingCollection cgc = new CustomGroupingCollection();
-            DataDictionary.SurveyModuleItem myPrimaryModule = new Lifespan.DataDictionary.SurveyModuleItem(DataDictionary.LifespanDataSets.PropertyAddress);
+            DataDictionary.SurveyModuleItem myPrimaryModule = new DataDictionary.SurveyModuleItem(DataDictionary.LifespanDataSets.PropertyAddress);
             cgc.Add(new ConventionalGrouping(myPrimaryModule, myPrimaryModule.GetFieldItem("UPRN")));
             cgc.Add(new ConventionalGrouping(myPrimaryModule, myPrimaryModule.GetFieldItem("Address1")));
 
@@ -717,7 +717,7 @@ inner join [Lookup - Rates Items] on [Lookup - Rates Items].[RatesGroupCode] = [
         {
             CustomGroupingCollection gs = this.ReportGroupings.Clone();
 
-            DataDictionary.SurveyModuleItem spmi = new Lifespan.DataDictionary.SurveyModuleItem(DataDictionary.LifespanDataSets.PropertyAddress);
+            DataDictionary.SurveyModuleItem spmi = new DataDictionary.SurveyModuleItem(DataDictionary.LifespanDataSets.PropertyAddress);
             // important not to break compatibility with pre 6.6.5 so MUST add these as the last items to the end of the collection
             gs.Add(new ConventionalGrouping(spmi, spmi.GetFieldItem("EstateCode")));
             gs.Add(new ConventionalGrouping(spmi, spmi.GetFieldItem("DistrictCode")));
