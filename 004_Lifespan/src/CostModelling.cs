@@ -123,6 +123,8 @@ namespace Lifespan
             DrillDownItem.Items.Add("Current Window"); //index 0
             DrillDownItem.Items.Add("New Window"); //index 1
             DrillDownItem.SelectedIndex = 1;
+
+            this.fileToolStripMenuItem.DropDownItems.Insert(0, new ToolStripMenuItem("New Model", Lifespan.Properties.Resources.New, MenuItemNew_Click));
         }
 
         /// <summary>

@@ -6,7 +6,6 @@ using System.Windows.Forms;
 using Lifespan.Common;
 using Lifespan.Business_Objects;
 using Lifespan.Data_Access_Objects;
-using Lifespan.WindowsControls.Utilities;
 
 namespace Lifespan
 {
