@@ -340,7 +340,7 @@ namespace Lifespan
             // Pass back in the design for edit and preserve current report state for projects
             frmCustomReportsWizard.CurrentDesign = CurrentDesign;
             // A design code of 0 means it has never been stored, so the wizard opens in add mode.
-            frmCustomReportsWizard.LoadFormData(CurrentDesign.CustomReportCode, (CurrentDesign.CustomReportCode == 0 ? Utilities.EditMode.Add : Utilities.EditMode.Edit), CurrentReport);
+            frmCustomReportsWizard.LoadFormData(CurrentDesign.CustomReportCode, (CurrentDesign.CustomReportCode == 0 ? Utilities.EditMode.Create : Utilities.EditMode.Update), CurrentReport);
             DialogResult Result = frmCustomReportsWizard.ShowDialog(this);
 
             // Only if the wizard was not cancelled
