@@ -39,7 +39,7 @@ namespace Lifespan
 
                 AttributeList.BeginUpdate();
                 AttributeList.Items.Clear();
-                List<RatesType> list = dao.SelectMultipleRatesType();
+                System.Collections.ArrayList list = dao.SelectMultipleRatesType();
                 foreach (RatesType attribute in list) 
                 {
                     // Items are stored as RatesType objects because the click handlers cast
