@@ -3,7 +3,6 @@ using System.Windows.Forms;
 using System.Drawing;
 using System.ComponentModel;
 using Lifespan.Core;
-using Lifespan.Core.Resources;
 using Lifespan.Business_Objects;
 using Aspose.Words;
 
