@@ -3,10 +3,12 @@
 // credentials and answers from a data folder:
 //   users.xml                 <Users><User><Name/><Password/><UserID/></User>...</Users>
 //   projects-{UserID}.xml     <ProjectCollection><Project><ProjectID/><Name/></Project>...</ProjectCollection>
-//   programmes/{ProjectID}/   each POSTed programme collection, stored as received
+//   programmes/{ProjectID}/   each POSTed programme collection, stored as received; a work counts as
+//                             completed once its Programme element carries an InstallationDate
 // GET  {base}/User/              -> <ProjectManagementUser><UserID>n</UserID></ProjectManagementUser>
 // GET  {base}/Project/?pmid=n    -> the user's projects (only the signed-in user's own)
 // POST {base}/Programme/{id}     -> stores the body for a project of the signed-in user
+// GET  {base}/Programme/{id}[?completed=true] -> the project's stored works (only completed ones)
 // Usage: ProjectManagementService PORT DATAFOLDER
 using System;
 using System.IO;
@@ -29,6 +31,7 @@ namespace ProjectManagementService
             string data = Path.GetFullPath(args[1]);
             HttpListener listener = new HttpListener();
             listener.Prefixes.Add("http://127.0.0.1:" + int.Parse(args[0]) + "/");
+            listener.Prefixes.Add("http://localhost:" + int.Parse(args[0]) + "/");
             listener.AuthenticationSchemes = AuthenticationSchemes.Basic;
             listener.Start();
             Console.WriteLine("listening on 127.0.0.1:" + args[0]);
@@ -86,11 +89,38 @@ namespace ProjectManagementService
                 else
                     Reply(context, 200, File.Exists(projectsFile) ? XDocument.Load(projectsFile).Root.ToString(SaveOptions.DisableFormatting) : "<ProjectCollection />");
             }
+            else if (context.Request.HttpMethod == "GET" && segments.Length > 1 && segments[segments.Length - 2].Equals("Programme", StringComparison.OrdinalIgnoreCase))
+            {
+                string projectID = segments[segments.Length - 1];
+                if (!OwnProject(projectsFile, projectID))
+                {
+                    Reply(context, 404, "<Error>No such project</Error>");
+                    return;
+                }
+                bool completedOnly = string.Equals(context.Request.QueryString["completed"], "true", StringComparison.OrdinalIgnoreCase);
+                XElement result = new XElement("ArrayOfProgramme");
+                string folder = Path.Combine(data, "programmes", projectID);
+                if (Directory.Exists(folder))
+                {
+                    foreach (string file in Directory.GetFiles(folder, "*.xml").OrderBy(f => f))
+                    {
+                        XElement root = XDocument.Load(file).Root;
+                        result.Name = root.Name;
+                        foreach (XElement programme in root.Elements().Where(e => e.Name.LocalName == "Programme"))
+                        {
+                            XElement installed = programme.Elements().FirstOrDefault(e => e.Name.LocalName == "InstallationDate");
+                            bool completed = installed != null && !string.IsNullOrEmpty(installed.Value);
+                            if (completed || !completedOnly)
+                                result.Add(programme);
+                        }
+                    }
+                }
+                Reply(context, 200, result.ToString(SaveOptions.DisableFormatting));
+            }
             else if (context.Request.HttpMethod == "POST" && resource.Equals("Programme", StringComparison.OrdinalIgnoreCase))
             {
                 string projectID = segments[segments.Length - 1];
-                bool own = File.Exists(projectsFile) && XDocument.Load(projectsFile).Root.Elements("Project").Any(p => (string)p.Element("ProjectID") == projectID);
-                if (!own)
+                if (!OwnProject(projectsFile, projectID))
                 {
                     Reply(context, 404, "<Error>No such project</Error>");
                     return;
@@ -107,6 +137,11 @@ namespace ProjectManagementService
             {
                 Reply(context, 404, "<Error>Not found</Error>");
             }
+        }
+
+        private static bool OwnProject(string projectsFile, string projectID)
+        {
+            return File.Exists(projectsFile) && XDocument.Load(projectsFile).Root.Elements("Project").Any(p => (string)p.Element("ProjectID") == projectID);
         }
 
         private static void Reply(HttpListenerContext context, int status, string xml)
