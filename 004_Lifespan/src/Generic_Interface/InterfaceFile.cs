@@ -236,7 +236,12 @@ namespace Lifespan.Generic_Interface
                 foreach (DataFileRow row in ExportRows)
                 {
                     UpdateProgress("Exporting...", true);
-                    writer.WriteLine(JoinLine(new ArrayList(row.extractDataIntoStringArray())));
+                    ArrayList values = new ArrayList(row.extractDataIntoStringArray());
+                    // Columns the export does not fill (such as the action) are left empty, so the
+                    // file lines up with its header and can be imported again.
+                    while (ImportRowSchema != null && values.Count < ImportRowSchema.columnSchemas.Count)
+                        values.Add(string.Empty);
+                    writer.WriteLine(JoinLine(values));
                 }
             }
         }
