@@ -16,7 +16,7 @@ namespace Aspose.Cells
     public enum SaveFormat { CSV, Xlsx, Excel97To2003, Pdf, TabDelimited }
     public enum LoadFormat { CSV }
     public enum BorderType { TopBorder, BottomBorder, LeftBorder, RightBorder }
-    public enum CellBorderType { None, Thin, Medium, Thick }
+    public enum CellBorderType { None, Thin, Medium, Dashed, Thick }
     public enum TextAlignmentType { General, Top, Center, Bottom, Left, Right }
 
     /// <summary>No licence file ships with the program and none can be verified here, so every call fails.</summary>
@@ -350,6 +350,7 @@ namespace Aspose.Cells
                 {
                     case CellBorderType.Thin: return NPOI.SS.UserModel.BorderStyle.Thin;
                     case CellBorderType.Medium: return NPOI.SS.UserModel.BorderStyle.Medium;
+                    case CellBorderType.Dashed: return NPOI.SS.UserModel.BorderStyle.Dashed;
                     case CellBorderType.Thick: return NPOI.SS.UserModel.BorderStyle.Thick;
                     default: return NPOI.SS.UserModel.BorderStyle.None;
                 }
