@@ -12604,3 +12604,14 @@ INSERT INTO [dbo].[Product_FuelPrices] ([FuelType],[FuelCode],[CO2Emissions]) VA
 (N'Electricity (24 Hour Heating Tariff)',35,0.517),
 (N'Electricity (unspecified tariff)',39,0.517)
 GO
+
+-- 983 RdSAP2005-SAP - RPD: related party disclosure choices of the energy certificate
+INSERT INTO [dbo].[983 RdSAP2005-SAP - RPD] ([Code],[EnglishText]) VALUES
+(1,N'No related party'),
+(2,N'Relative of homeowner or of occupier of the property'),
+(3,N'Residing at the property'),
+(4,N'Financial interest in the property'),
+(5,N'Owner or Director of the organisation dealing with the property transaction'),
+(6,N'Employed by the professional dealing with the property transaction'),
+(7,N'Relative of the professional dealing with the property transaction')
+GO
