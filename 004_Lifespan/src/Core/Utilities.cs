@@ -5,7 +5,6 @@ using System.Data;
 using System.Data.OleDb;
 using System.Data.Common;
 using System.Data.SqlClient;
-using System.Data.SqlServerCe;
 using System.Diagnostics;
 using System.Drawing;
 using System.IO;

@@ -1,0 +1,247 @@
+using System;
+using System.Collections;
+using System.Collections.Generic;
+using System.Data;
+using System.Threading;
+using System.Windows.Forms;
+using Lifespan.Business_Objects;
+using Lifespan.Common;
+using Lifespan.Core;
+using Lifespan.Transfer_Objects;
+using static Lifespan.Business_Objects.DataDictionary;
+
+namespace Lifespan
+{
+    /// <summary>
+    /// The WHERE part and ORDER BY of the property list query, made by PropertyListFilter.Build.
+    /// sql holds the joins and the where clause, to follow "from [Surveys - Properties] ".
+    /// </summary>
+    public class PropertyListQuery
+    {
+        public string sql = string.Empty;
+        public string OrderBy = " order by [Surveys - Properties].[UPRN]";
+
+        /// <summary>Sorts on the given column list, e.g. "[Postcode] DESC".</summary>
+        public void RawSort(string SortCriteria)
+        {
+            OrderBy = String.IsNullOrEmpty(SortCriteria) ? " order by [Surveys - Properties].[UPRN]" : " order by " + SortCriteria;
+        }
+    }
+
+    /// <summary>
+    /// The current filter of the main property list and the list it gives. GetProperties runs on
+    /// a worker thread: it reads the properties that pass the custom and asset filters into
+    /// AddressItemArray (Tag = PropertyCode, ticked when the user has selected the property),
+    /// reports progress through HumanReadableQuery ("Painting user layout" when done) and starts
+    /// the summary figures. The ratings thread fills the ranking column in batches.
+    /// </summary>
+    public class PropertyListFilter
+    {
+        public delegate void HumanReadableQueryDelegate(string message);
+
+        public event HumanReadableQueryDelegate HumanReadableQuery;
+        public event AddressListStatistics.StatisticsCompleted StatsticsCalculated;
+        public event UpdateAddressListCallBackEventHandler UpdateAddressListEvent;
+        public event HandleThreadedExceptionEventHandler PropertyRatingsThreadExceptionEvent;
+
+        public ListViewItem[] AddressItemArray = new ListViewItem[0];
+        public CustomFilterCollection CustomFilters;
+        public FilterAssetTypes CurrentAssetFilter;
+        public CustomFilterDesign CurrentCustomFilterDesign;
+        public PropertyListQuery buildquery = new PropertyListQuery();
+        public bool AutoRank;
+
+        private SQLServer server;
+        private Thread ratingsThread;
+        private volatile bool stopRatings;
+        private PropertyAppraisalBLL appraisal = new PropertyAppraisalBLL();
+        private Dictionary<int, PropertyAppraisal> rankingCache = new Dictionary<int, PropertyAppraisal>();
+
+        public PropertyListFilter(SQLServer server, ref ListViewItem[] addressList)
+        {
+            this.server = server;
+            InitialiseFilters();
+            // The caller's array and this one are the same list from now on.
+            addressList = AddressItemArray;
+        }
+
+        /// <summary>Drops every filter: no custom filters, the default asset types, a new design.</summary>
+        public void InitialiseFilters()
+        {
+            CustomFilters = new CustomFilterCollection();
+            CurrentAssetFilter = new FilterAssetTypes();
+            CurrentAssetFilter.SetToDefaults();
+            CurrentCustomFilterDesign = new CustomFilterDesign();
+            buildquery.RawSort(null);
+        }
+
+        /// <summary>The joins and where clause of the current filter (see Build).</summary>
+        public string QueryFilter
+        {
+            get { return Build().sql; }
+        }
+
+        public PropertyListQuery Build()
+        {
+            string where = CustomFilters.BuildDatabaseQuery();
+            if (!string.IsNullOrEmpty(where)) where = "(" + where + ") and ";
+            where += CurrentAssetFilter.BuildDatabaseQuery();
+            ArrayList tablesJoined = new ArrayList();
+            tablesJoined.Add("Surveys - Properties");
+            buildquery.sql = CustomFilters.BuildDatabaseQueryJoins(tablesJoined, true) + " where " + where;
+            return buildquery;
+        }
+
+        /// <summary>
+        /// Adds "field = value" for the control the user right-clicked: the control's name is the
+        /// field of the data set, its text (the selected part of a text box, if any) the value.
+        /// </summary>
+        public void AddFilterBySelection(SurveyModuleItem dataSet, Control source)
+        {
+            if (source == null) return;
+            string text = source.Text;
+            TextBoxBase box = source as TextBoxBase;
+            if (box != null && box.SelectionLength > 0) text = box.SelectedText;
+            FieldItem field = dataSet.GetFieldItem(source.Name);
+            CustomFilters.Add(new ConventionalFilter(DataDictionary.And, dataSet, field, DataDictionary.EqualTo, field.GetFieldValue(text)));
+        }
+
+        /// <summary>Thread body: loads the list for the current filter.</summary>
+        public void GetProperties()
+        {
+            try
+            {
+                OnHumanReadableQuery("Waiting for the database to return results...");
+                PropertyListQuery query = Build();
+                string selectedList = SqlHelpers.SafeSqlLiteral(SystemSettings.SQLUsername);
+                DataTable table = server.GetDataTable(
+                    "select distinct [Surveys - Properties].[PropertyCode], [Surveys - Properties].[UPRN], " +
+                    "[Surveys - Properties].[Address1], [Surveys - Properties].[Address2], [Surveys - Properties].[Town], [Surveys - Properties].[Postcode], " +
+                    "case when exists (select [PropertyCode] from [Property Details - Selected Properties - List] as sel where sel.[UserName] = '" + selectedList +
+                    "' and sel.[PropertyCode] = [Surveys - Properties].[PropertyCode]) then 1 else 0 end as [Selected] " +
+                    "from [Surveys - Properties] " + query.sql + query.OrderBy);
+
+                ListViewItem[] items = new ListViewItem[table.Rows.Count];
+                for (int i = 0; i < table.Rows.Count; i++)
+                {
+                    DataRow row = table.Rows[i];
+                    string address = ConvertAdapter.ToString(row["Address1"]);
+                    string address2 = ConvertAdapter.ToString(row["Address2"]);
+                    if (!String.IsNullOrEmpty(address2)) address += ", " + address2;
+                    ListViewItem item = new ListViewItem(new string[] {
+                        ConvertAdapter.ToString(row["UPRN"]), address, ConvertAdapter.ToString(row["Town"]),
+                        ConvertAdapter.ToString(row["Postcode"]), string.Empty });
+                    item.Tag = ConvertAdapter.ToInt32(row["PropertyCode"]);
+                    item.Checked = ConvertAdapter.ToInt32(row["Selected"]) == 1;
+                    items[i] = item;
+                }
+                AddressItemArray = items;
+                rankingCache.Clear();
+                appraisal.ClearCache();
+
+                string human = CustomFilters.BuildHumanQuery();
+                if (!CurrentAssetFilter.IsDefaulted) human += CurrentAssetFilter.BuildHumanQuery();
+                OnHumanReadableQuery(human.Trim());
+                OnHumanReadableQuery("Painting user layout");
+
+                if (StatsticsCalculated != null)
+                {
+                    AddressListStatistics statistics = new AddressListStatistics(Utilities.CreateSqlServer(), query.sql);
+                    statistics.StatsticsCalculated += delegate(AddressListStatistics.CurrentViewStats current)
+                    {
+                        AddressListStatistics.StatisticsCompleted handler = StatsticsCalculated;
+                        if (handler != null) handler(current);
+                    };
+                    statistics.DoWork();
+                }
+            }
+            catch (Exception ex)
+            {
+                AddressItemArray = new ListViewItem[0];
+                OnHumanReadableQuery("The property list could not be loaded: " + ex.Message);
+                OnHumanReadableQuery("Painting user layout");
+                Utilities.LogGeneralException(ex);
+            }
+        }
+
+        private void OnHumanReadableQuery(string message)
+        {
+            HumanReadableQueryDelegate handler = HumanReadableQuery;
+            if (handler != null) handler(message);
+        }
+
+        public void StartPropertyRatingsThread(int subItem, string filter, bool sortWhenDone)
+        {
+            StartPropertyRatingsThread(subItem, filter, sortWhenDone, false);
+        }
+
+        /// <summary>
+        /// Ranks every property of the list on a background thread and hands the rankings to
+        /// UpdateAddressListEvent in batches; refresh drops the rankings worked out before.
+        /// </summary>
+        public void StartPropertyRatingsThread(int subItem, string filter, bool sortWhenDone, bool refresh)
+        {
+            StopPropertyRatingsThread();
+            if (refresh) RefreshRankings();
+            stopRatings = false;
+            ListViewItem[] items = AddressItemArray;
+            ratingsThread = new Thread(delegate() { RateProperties(subItem, filter, items); });
+            ratingsThread.Name = "Property ratings";
+            ratingsThread.IsBackground = true;
+            ratingsThread.Start();
+        }
+
+        private void RateProperties(int subItem, string filter, ListViewItem[] items)
+        {
+            try
+            {
+                Dictionary<int, PropertyAppraisal> batch = new Dictionary<int, PropertyAppraisal>();
+                SQLServer ratingServer = Utilities.CreateSqlServer();
+                for (int i = 0; i < items.Length && !stopRatings; i++)
+                {
+                    int propertyCode = Convert.ToInt32(items[i].Tag);
+                    PropertyAppraisal result;
+                    if (!rankingCache.TryGetValue(propertyCode, out result))
+                    {
+                        result = appraisal.GetPropertyAppraisal(ratingServer, propertyCode, filter, SystemSettings.PropertyAppraisalEndYears,
+                            SystemSettings.PropertyAppraisalInvestmentRanking, SystemSettings.PropertyAppraisalStandardRanking,
+                            SystemSettings.PropertyAppraisalRdSAPRanking, SystemSettings.DecentHomesVersion);
+                        rankingCache[propertyCode] = result;
+                    }
+                    batch[i] = result;
+                    if (batch.Count >= 50 || i == items.Length - 1)
+                    {
+                        if (UpdateAddressListEvent != null && !stopRatings) UpdateAddressListEvent(this, new UpdateAddressListCallBackEventArgs(subItem, batch));
+                        batch = new Dictionary<int, PropertyAppraisal>();
+                    }
+                }
+            }
+            catch (ThreadAbortException)
+            {
+            }
+            catch (Exception ex)
+            {
+                if (PropertyRatingsThreadExceptionEvent != null) PropertyRatingsThreadExceptionEvent(this, new HandleThreadedExceptionEventArgs(ex));
+            }
+        }
+
+        public void StopPropertyRatingsThread()
+        {
+            stopRatings = true;
+            if (ratingsThread != null && ratingsThread.IsAlive && ratingsThread != Thread.CurrentThread)
+                ratingsThread.Join(5000);
+            ratingsThread = null;
+        }
+
+        /// <summary>Clears the ranking cells and the rankings worked out so far.</summary>
+        public void RefreshRankings()
+        {
+            rankingCache.Clear();
+            appraisal.ClearCache();
+            foreach (ListViewItem item in AddressItemArray)
+            {
+                if (item != null && item.SubItems.Count > 4) item.SubItems[4].Text = string.Empty;
+            }
+        }
+    }
+}
