@@ -10,7 +10,6 @@ using Lifespan.Common;
 using System.Configuration;
 using Lifespan.Core;
 using System.Web.Services.Protocols;
-using Lifespan.Forms.SAP2009;
 using System.Collections.Generic;
 using Lifespan.Data_Access_Objects;
 

@@ -11,7 +11,7 @@ namespace Lifespan
     using System.Threading;
     using System.Windows.Forms;
     using System.Diagnostics;
-    using PropertyFilter = Lifespan.Core.Utilities.PropertyFilter;
+    using static Lifespan.Core.Utilities;
     using paApply = Lifespan.Core.Utilities.paApply;
 
     public partial class PropertyAssets : Form
