@@ -19,13 +19,7 @@ namespace Lifespan.Data_Access_Objects
         {
             try
             {
-                DataTable table = new DataTable();
-                using (SqlConnection connection = new SqlConnection(server.ConnectionString))
-                using (SqlCommand command = new SqlCommand("select * from [User Accounts] where [UserName] = @UserName", connection))
-                {
-                    command.Parameters.AddWithValue("@UserName", userName ?? string.Empty);
-                    new SqlDataAdapter(command).Fill(table);
-                }
+                DataTable table = server.GetDataTable("select * from [User Accounts] where [UserName] = @UserName", new SqlParameter("@UserName", userName ?? string.Empty));
                 if (table.Rows.Count == 0) return null;
                 return DataRowToUserAccount(table.Rows[0]);
             }
