@@ -1,7 +1,7 @@
 using System;
 using Lifespan.Core;
 
-namespace Lifespan.Business_Objects
+namespace Lifespan.Transfer_Objects
 {
     /// <summary>
     /// A saved filter: its name, the user it belongs to (empty for everyone) and the filter

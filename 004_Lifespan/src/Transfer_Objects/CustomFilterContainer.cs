@@ -1,6 +1,7 @@
 using System;
+using Lifespan.Business_Objects;
 
-namespace Lifespan.Business_Objects
+namespace Lifespan.Transfer_Objects
 {
     /// <summary>
     /// What a saved filter holds: the custom filters and the asset type filter. It is stored as
