@@ -28,7 +28,7 @@ namespace Lifespan
             panelReports.Dock = DockStyle.Fill;
             panelReports.FlowDirection = FlowDirection.TopDown;
             panelReports.Padding = new Padding(8);
-            foreach (ReviewReportType type in Enum.GetValues(typeof(ReviewReportType)))
+            foreach (ReviewBusObj.ReviewReportType type in Enum.GetValues(typeof(ReviewBusObj.ReviewReportType)))
             {
                 Button report = new Button();
                 report.Text = System.Text.RegularExpressions.Regex.Replace(type.ToString(), "(?<=[a-z])(?=[A-Z])", " ");
@@ -69,7 +69,7 @@ namespace Lifespan
 
         private void report_Click(object sender, EventArgs e)
         {
-            new ReviewBusObj().GenerateReviewReport((ReviewReportType)((Button)sender).Tag);
+            new ReviewBusObj().GenerateReviewReport((ReviewBusObj.ReviewReportType)((Button)sender).Tag);
         }
 
         private void checkShowOnStartup_CheckedChanged(object sender, EventArgs e)

@@ -406,7 +406,7 @@ namespace Lifespan.Core
                     if (lvi.Checked || ApplySetting == paApply.paApplyAll)
                     {
                         // Each item's Tag must convert to an int property code.
-                        lstPropertycodes.Add(lvi.Tag.ToInt32());
+                        lstPropertycodes.Add(ConvertAdapter.ToInt32(lvi.Tag));
                     }
                 }
             }
