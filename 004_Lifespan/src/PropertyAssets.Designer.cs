@@ -313,7 +313,7 @@ namespace Lifespan
             this.toolStripAddress.Name = "toolStripAddress";
             this.toolStripAddress.Text = "Address";
             this.toolStripPropertyAttributes.Name = "toolStripPropertyAttributes";
-            this.toolStripPropertyAttributes.Text = "Attributes & Notes";
+            this.toolStripPropertyAttributes.Text = "Attributes && Notes";
             this.toolStripDecentHomes.Name = "toolStripDecentHomes";
             this.toolStripDecentHomes.Text = "Decent Homes";
             this.toolStripEnergyEfficiency.Name = "toolStripEnergyEfficiency";
@@ -634,7 +634,8 @@ namespace Lifespan
             //
             this.splitContainer1.Dock = System.Windows.Forms.DockStyle.Fill;
             this.splitContainer1.Name = "splitContainer1";
-            this.splitContainer1.SplitterDistance = 420;
+            this.splitContainer1.Size = new System.Drawing.Size(1100, 720);
+            this.splitContainer1.SplitterDistance = 520;
             this.splitContainer1.Panel1.Controls.Add(this.splitContainer2);
             this.splitContainer1.Panel2.ControlAdded += new System.Windows.Forms.ControlEventHandler(this.splitContainer1_Panel2_ControlAdded);
             //
@@ -643,6 +644,7 @@ namespace Lifespan
             this.splitContainer2.Dock = System.Windows.Forms.DockStyle.Fill;
             this.splitContainer2.Name = "splitContainer2";
             this.splitContainer2.Orientation = System.Windows.Forms.Orientation.Horizontal;
+            this.splitContainer2.Size = new System.Drawing.Size(520, 720);
             this.splitContainer2.SplitterDistance = 480;
             this.splitContainer2.Panel1.Controls.Add(this.tableLayoutPanel1);
             this.splitContainer2.Panel2.Controls.Add(this.panelStatsWindow);

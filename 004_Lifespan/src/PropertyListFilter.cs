@@ -139,10 +139,12 @@ namespace Lifespan
                 rankingCache.Clear();
                 appraisal.ClearCache();
 
+                // "Painting user layout" makes the window show the list; the description of the
+                // filter then replaces that text.
+                OnHumanReadableQuery("Painting user layout");
                 string human = CustomFilters.BuildHumanQuery();
                 if (!CurrentAssetFilter.IsDefaulted) human += CurrentAssetFilter.BuildHumanQuery();
                 OnHumanReadableQuery(human.Trim());
-                OnHumanReadableQuery("Painting user layout");
 
                 if (StatsticsCalculated != null)
                 {
