@@ -1000,6 +1000,8 @@ namespace Lifespan
             this.tableLayoutPanel9.ResumeLayout(false);
             this.ResumeLayout(false);
             this.PerformLayout();
+            this.splitContainer1.FixedPanel = System.Windows.Forms.FixedPanel.Panel1;
+            this.splitContainer1.SplitterDistance = 520;
         }
 
         /// <summary>One summary group: a caption and a read-only figure a row.</summary>

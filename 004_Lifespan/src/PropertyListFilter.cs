@@ -2,6 +2,7 @@ using System;
 using System.Collections;
 using System.Collections.Generic;
 using System.Data;
+using System.Data.SqlClient;
 using System.Threading;
 using System.Windows.Forms;
 using Lifespan.Business_Objects;
@@ -113,13 +114,13 @@ namespace Lifespan
             {
                 OnHumanReadableQuery("Waiting for the database to return results...");
                 PropertyListQuery query = Build();
-                string selectedList = SqlHelpers.SafeSqlLiteral(SystemSettings.SQLUsername);
                 DataTable table = server.GetDataTable(
                     "select distinct [Surveys - Properties].[PropertyCode], [Surveys - Properties].[UPRN], " +
                     "[Surveys - Properties].[Address1], [Surveys - Properties].[Address2], [Surveys - Properties].[Town], [Surveys - Properties].[Postcode], " +
-                    "case when exists (select [PropertyCode] from [Property Details - Selected Properties - List] as sel where sel.[UserName] = '" + selectedList +
-                    "' and sel.[PropertyCode] = [Surveys - Properties].[PropertyCode]) then 1 else 0 end as [Selected] " +
-                    "from [Surveys - Properties] " + query.sql + query.OrderBy);
+                    "case when exists (select [PropertyCode] from [Property Details - Selected Properties - List] where [Property Details - Selected Properties - List].[UserName] = @UserName " +
+                    "and [Property Details - Selected Properties - List].[PropertyCode] = [Surveys - Properties].[PropertyCode]) then 1 else 0 end as [Selected] " +
+                    "from [Surveys - Properties] " + query.sql + query.OrderBy,
+                    new SqlParameter("@UserName", SystemSettings.SQLUsername));
 
                 ListViewItem[] items = new ListViewItem[table.Rows.Count];
                 for (int i = 0; i < table.Rows.Count; i++)
