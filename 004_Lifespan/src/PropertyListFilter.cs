@@ -117,9 +117,10 @@ namespace Lifespan
                 DataTable table = server.GetDataTable(
                     "select distinct [Surveys - Properties].[PropertyCode], [Surveys - Properties].[UPRN], " +
                     "[Surveys - Properties].[Address1], [Surveys - Properties].[Address2], [Surveys - Properties].[Town], [Surveys - Properties].[Postcode], " +
-                    "case when exists (select [PropertyCode] from [Property Details - Selected Properties - List] where [Property Details - Selected Properties - List].[UserName] = @UserName " +
-                    "and [Property Details - Selected Properties - List].[PropertyCode] = [Surveys - Properties].[PropertyCode]) then 1 else 0 end as [Selected] " +
-                    "from [Surveys - Properties] " + query.sql + query.OrderBy,
+                    "[Property Details - Selected Properties - List].[PropertyCode] as [SelectedCode] " +
+                    "from [Surveys - Properties] left outer join [Property Details - Selected Properties - List] " +
+                    "on [Property Details - Selected Properties - List].[PropertyCode] = [Surveys - Properties].[PropertyCode] " +
+                    "and [Property Details - Selected Properties - List].[UserName] = @UserName " + query.sql + query.OrderBy,
                     new SqlParameter("@UserName", SystemSettings.SQLUsername));
 
                 ListViewItem[] items = new ListViewItem[table.Rows.Count];
@@ -133,7 +134,7 @@ namespace Lifespan
                         ConvertAdapter.ToString(row["UPRN"]), address, ConvertAdapter.ToString(row["Town"]),
                         ConvertAdapter.ToString(row["Postcode"]), string.Empty });
                     item.Tag = ConvertAdapter.ToInt32(row["PropertyCode"]);
-                    item.Checked = ConvertAdapter.ToInt32(row["Selected"]) == 1;
+                    item.Checked = row["SelectedCode"] != DBNull.Value;
                     items[i] = item;
                 }
                 AddressItemArray = items;
