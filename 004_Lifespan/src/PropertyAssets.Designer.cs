@@ -1018,10 +1018,12 @@ namespace Lifespan
             table.AutoSize = true;
             table.RowCount = labels.Length;
             for (int i = 0; i < labels.Length; i++)
+                table.RowStyles.Add(new RowStyle(SizeType.Absolute, 26F));
+            for (int i = 0; i < labels.Length; i++)
             {
                 labels[i].Text = captions[i];
-                labels[i].AutoSize = true;
-                labels[i].Anchor = AnchorStyles.Left;
+                labels[i].Dock = DockStyle.Fill;
+                labels[i].TextAlign = System.Drawing.ContentAlignment.MiddleLeft;
                 values[i].ReadOnly = true;
                 values[i].Dock = DockStyle.Fill;
                 values[i].TextAlign = HorizontalAlignment.Right;
