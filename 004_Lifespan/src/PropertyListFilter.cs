@@ -14,22 +14,6 @@ using static Lifespan.Business_Objects.DataDictionary;
 namespace Lifespan
 {
     /// <summary>
-    /// The WHERE part and ORDER BY of the property list query, made by PropertyListFilter.Build.
-    /// sql holds the joins and the where clause, to follow "from [Surveys - Properties] ".
-    /// </summary>
-    public class PropertyListQuery
-    {
-        public string sql = string.Empty;
-        public string OrderBy = " order by [Surveys - Properties].[UPRN]";
-
-        /// <summary>Sorts on the given column list, e.g. "[Postcode] DESC".</summary>
-        public void RawSort(string SortCriteria)
-        {
-            OrderBy = String.IsNullOrEmpty(SortCriteria) ? " order by [Surveys - Properties].[UPRN]" : " order by " + SortCriteria;
-        }
-    }
-
-    /// <summary>
     /// The current filter of the main property list and the list it gives. GetProperties runs on
     /// a worker thread: it reads the properties that pass the custom and asset filters into
     /// AddressItemArray (Tag = PropertyCode, ticked when the user has selected the property),

@@ -1,0 +1,47 @@
+using System;
+using Lifespan;
+using Lifespan.Transfer_Objects;
+using Xunit;
+
+namespace LifespanTests
+{
+    public class StartTests
+    {
+        [Fact]
+        public void FormattedAddressLeavesOutEmptyParts()
+        {
+            Address address = new Address { Address1 = "1 High Street", Address2 = " ", Town = "Cardiff", Postcode = "CF10 1AA" };
+            Assert.Equal("1 High Street, Cardiff, CF10 1AA", address.FormattedAddress);
+            Assert.Equal("", new Address().FormattedAddress);
+        }
+
+        [Fact]
+        public void AddressCloneCopiesTheFields()
+        {
+            Address address = new Address { UPRN = "100001", DistrictName = "North", SurveyDate = new DateTime(2010, 5, 1) };
+            Address copy = (Address)address.Clone();
+            Assert.Equal("100001", copy.UPRN);
+            Assert.Equal("North", copy.DistrictName);
+            Assert.Equal(address.SurveyDate, copy.SurveyDate);
+        }
+
+        [Fact]
+        public void DateRangeIsWholeDays()
+        {
+            DateRangeDialog.DateRange range = new DateRangeDialog.DateRange(new DateTime(2010, 1, 2, 15, 30, 0), new DateTime(2010, 1, 5, 8, 0, 0));
+            Assert.Equal(new DateTime(2010, 1, 2), range.Date1);
+            Assert.Equal(new DateTime(2010, 1, 5), range.Date2);
+            Assert.StartsWith(" BETWEEN convert(datetime, ", range.SQLValue);
+        }
+
+        [Fact]
+        public void RawSortReplacesTheOrderAndEmptyGoesBackToUprn()
+        {
+            PropertyListQuery query = new PropertyListQuery();
+            query.RawSort("[Postcode] DESC");
+            Assert.Equal(" order by [Postcode] DESC", query.OrderBy);
+            query.RawSort("");
+            Assert.Equal(" order by [Surveys - Properties].[UPRN]", query.OrderBy);
+        }
+    }
+}
