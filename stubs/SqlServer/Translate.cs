@@ -140,7 +140,8 @@ namespace SqlServerStandIn
                             start = true; break;
                         case "create": case "alter": case "drop":
                             start = next != null && Objects.Contains(next.S.ToLowerInvariant()); break;
-                        case "if": case "else": start = true; alone = w == "else"; break;
+                        case "if": start = true; break;
+                        case "else": start = alone = caseDepth == 0; break;
                         case "begin":
                             start = true;
                             alone = !(next != null && (next.IsW("tran") || next.IsW("transaction") || next.IsW("distributed")));

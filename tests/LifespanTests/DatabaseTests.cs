@@ -125,11 +125,12 @@ END
             using (var db = new SQLServer(server.ConnectionString))
             {
                 DataRow r = db.GetDataRow("select top 1 convert(varchar, [ServiceDate], 103) as D, dbo.fnLabel([Item], [Cost]) as L, [Item] + ' (' + [Item] + ')' as C, " +
-                    "ISNULL(null, 5) as N, datediff(day, [ServiceDate], dateadd(Day, 2, [ServiceDate])) as Days from [Lookup - Items] order by [Cost] desc");
+                    "ISNULL(null, 5) as N, case when [Cost] > 1 then 'big' else 'small' end AS [Size], datediff(day, [ServiceDate], dateadd(Day, 2, [ServiceDate])) as Days from [Lookup - Items] order by [Cost] desc");
                 Assert.Equal("30/06/2021", r["D"]);
                 Assert.Equal("Roof - 5000.5", r["L"]);
                 Assert.Equal("Roof (Roof)", r["C"]);
                 Assert.Equal(2, r["Days"]);
+                Assert.Equal("big", r["Size"]);
                 db.Execute("IF NOT EXISTS (select [Item] from [Lookup - Items] where [Item] = 'Drain') BEGIN EXEC p_add_item @item = N'Drain' END");
                 db.Execute("IF NOT EXISTS (select [Item] from [Lookup - Items] where [Item] = 'Drain') BEGIN EXEC p_add_item @item = N'Drain' END");
                 Assert.Equal(1, db.ExecuteScalar("select count(*) from [Lookup - Items] where [Item] = 'Drain'"));
