@@ -74,7 +74,7 @@ namespace Lifespan.Data_Access_Objects
             ArrayList retLogs = new ArrayList();
             // PropertyCode is an int, so concatenating it adds only digits and an optional leading
             // minus sign, with no quoting needed.
-            string sql = "select [Address1],[Address2],[ArchetypeCode],[BlockCode],[ClonedFromUPRN],[CloneType],[Comments],[ConsultantName],[County],[DemolishedDate],[DemolishedProperty],[DetrArchetypeCode],[DistrictCode],[EstateCode],[LeaseExpiryDate],[LeaseProperty],[NoAccess],[Postcode],[PropertyCode],[SoldDate],[SoldProperty],[SurveyDate],[SurveyorName],[SurveyType],[Town],[UPRN],[Validated] from [Transmission Log - Properties] inner join [lsSurveysAddresses] on where [PropertyCode] = " + PropertyCode + ";";
+            string sql = "select [Address1],[Address2],[ArchetypeCode],[BlockCode],[ClonedFromUPRN],[CloneType],[Comments],[ConsultantName],[County],[DemolishedDate],[DemolishedProperty],[DetrArchetypeCode],[DistrictCode],[EstateCode],[LeaseExpiryDate],[LeaseProperty],[NoAccess],[Postcode],[PropertyCode],[SoldDate],[SoldProperty],[SurveyDate],[SurveyorName],[SurveyType],[Town],[UPRN],[Validated] from [Transmission Log - Properties] where [PropertyCode] = " + PropertyCode + ";";
             try
             {
                 DataTable Table = server.GetDataTable(sql);
