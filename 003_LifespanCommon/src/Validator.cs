@@ -14,7 +14,12 @@ namespace Lifespan.Common
         Numeric,
         Date,
         Boolean,
-        FreeText
+        FreeText,
+        // The names the asbestos module validates with, for the same checks.
+        String = FreeText,
+        TextBox = FreeText,
+        DateTime = Date,
+        Decimal = Numeric
     }
 }
 

@@ -686,7 +686,7 @@ namespace Lifespan.AsbestosModule
         private void SetSampleID(Asbestos asbestos, SQLServer server, EditMode editMode)
 		{
 			//If EditMode is Edit, the sample ID gets left alone
-			if (editMode == EditMode.Edit)
+			if (editMode == EditMode.Update)
 				return;
 
 			string sampleIdSymbol;
