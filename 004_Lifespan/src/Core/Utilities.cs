@@ -5,7 +5,6 @@ using System.Data;
 using System.Data.OleDb;
 using System.Data.Common;
 using System.Data.SqlClient;
-using System.Data.SqlServerCe;
 using System.Diagnostics;
 using System.Drawing;
 using System.IO;
@@ -407,7 +406,7 @@ namespace Lifespan.Core
                     if (lvi.Checked || ApplySetting == paApply.paApplyAll)
                     {
                         // Each item's Tag must convert to an int property code.
-                        lstPropertycodes.Add(lvi.Tag.ToInt32());
+                        lstPropertycodes.Add(ConvertAdapter.ToInt32(lvi.Tag));
                     }
                 }
             }
