@@ -4,7 +4,7 @@ using System.Data.SqlServerCe;
 
 namespace Lifespan.Common
 {
-    public class SQLCeServer
+    public class SQLCeServer : IDisposable
     {
         private SqlCeConnection connection = new SqlCeConnection();
 

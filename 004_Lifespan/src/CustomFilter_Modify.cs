@@ -67,7 +67,7 @@ namespace Lifespan
         private void CustomFilter_Modify_Shown(object sender, EventArgs e)
         {
             // A new filter opens on the conventional page with nothing selected.
-            if (editmode == Utilities.EditMode.ADD)
+            if (editmode == Utilities.EditMode.Create)
             {                
                 FilterType.SelectedIndex = 0;
                 return;
