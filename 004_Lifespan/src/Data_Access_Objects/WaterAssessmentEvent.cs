@@ -1,6 +1,6 @@
 using System;
 
-namespace Lifespan.Transfer_Objects
+namespace Lifespan.Data_Access_Objects
 {
     /// <summary>
     /// One event (visit, review) of a water risk assessment.
