@@ -19,7 +19,7 @@ namespace Lifespan
         /// </summary>
         public void Form_Shown(object sender, EventArgs e)
         {
-            if (editmode == Utilities.EditMode.NewRecord)
+            if (editmode == Utilities.EditMode.Create)
             {
                 this.Text = "New EcohomesXB Assessment";
                 // The handler is called directly with placeholder arguments, so the transport

@@ -225,7 +225,7 @@ namespace Lifespan
 
 
 				// insert/update the database
-				if (this.editmode == Utilities.EditMode.AddMode)
+				if (this.editmode == Utilities.EditMode.Create)
 				{
 					// Set the property code for the new ecohomes object
 					this.CurrentEcohomes.PropertyCode = this.PropertyCode;

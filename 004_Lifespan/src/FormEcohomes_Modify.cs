@@ -584,7 +584,7 @@ namespace Lifespan
 		/// <summary>
 		/// A form created without further setup is in Insert mode.
 		/// </summary>
-		private EditMode editmode = EditMode.Insert;
+		private EditMode editmode = EditMode.Create;
 		private UpdateHandler ah;
 
 		#region User modified/coded variables
