@@ -830,7 +830,7 @@ namespace Lifespan
         public void LoadFormData(int propertycodeIn)
         {
             PropertyCode = propertycodeIn;
-            editmode = EditMode.Create;
+            editmode = Utilities.EditMode.Create;
         }
 
         /// <summary>
@@ -841,7 +841,7 @@ namespace Lifespan
         {
             PropertyCode = propertycodeIn;
             this.CurrentSelection = CurrentSelection;
-            editmode = EditMode.Update;
+            editmode = Utilities.EditMode.Update;
             edit_strActionType = strActionType;
 
         }

@@ -109,6 +109,7 @@ namespace Lifespan
 		{
 			FormPlannedMaintenance_Modify frm = new FormPlannedMaintenance_Modify();
 			frm.LoadFormData(propertyCode);
+			frm.UpdateParentControl += updateControl;
 			frm.ShowDialog();
 			LoadFormData(propertyCode);
 		}
@@ -128,7 +129,8 @@ namespace Lifespan
 			}
 			if (data == null) return;
 			FormPlannedMaintenance_Modify frm = new FormPlannedMaintenance_Modify();
-			frm.LoadFormData(propertyCode, data, data.ActionType);
+			frm.LoadFormData(propertyCode, data, data.ActionType == "Repair" ? "Repair Only" : "Replace Only");
+			frm.UpdateParentControl += updateControl;
 			frm.ShowDialog();
 			LoadFormData(propertyCode);
 		}
