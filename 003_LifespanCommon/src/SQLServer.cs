@@ -47,8 +47,45 @@ namespace Lifespan.Common
             }
         }
 
+        /// <summary>
+        /// Parameters added to Command go with the next Execute(sql).
+        /// </summary>
+        private SqlCommand command;
+        public SqlCommand Command
+        {
+            get { return command ?? (command = new SqlCommand()); }
+        }
+
+        public enum ErrorHandlerType { RethrowWithSql }
+
+        /// <summary>
+        /// Runs the SQL and returns the first column of the first row. A failure is written to the
+        /// trace log and thrown again as a DataAccessException that carries the SQL.
+        /// </summary>
+        public object ExecuteAndLogError(string sql, ErrorHandlerType errorHandler)
+        {
+            try
+            {
+                return this.ExecuteScalar(sql);
+            }
+            catch (Exception ex)
+            {
+                System.Diagnostics.Trace.TraceError(ex.Message + Environment.NewLine + sql);
+                throw new DataAccessException(sql, ex);
+            }
+        }
+
         public void Execute(string sql)
         {
+            if (command != null)
+            {
+                SqlParameter[] parameters = new SqlParameter[command.Parameters.Count];
+                command.Parameters.CopyTo(parameters, 0);
+                command.Parameters.Clear();
+                command = null;
+                this.Execute(sql, parameters);
+                return;
+            }
             this.SafelyOpenConnection();
             SqlCommand myCommand;
             if (transaction != null)

@@ -9,7 +9,7 @@ namespace Lifespan.Common
 		/// Doubles single quotes for use inside a '...' literal; O'Brien becomes O''Brien. Null
 		/// gives an empty string.
 		/// </summary>
-		public static string SafeSqlLiteral(string inputSQL)
+		public static string SafeSqlLiteral(this string inputSQL)
 		{
             if (inputSQL == null)
                 return "";

@@ -137,6 +137,7 @@ namespace Lifespan
             }
             else
             {
+                new UpdateDatabase().Run(server);
                 Utilities.PropertyFilter = new PropertyListFilter(server, ref AddressList);
                 Utilities.PropertyFilter.UpdateAddressListEvent += PropertyFilter_UpdateAddressListEvent;
                 Utilities.PropertyFilter.PropertyRatingsThreadExceptionEvent += PropertyFilter_PropertyRatingsThreadEvent;

@@ -11,7 +11,7 @@ using Xunit;
 namespace LifespanTests
 {
     /// <summary>Starts the SQL Server stand-in (stubs/SqlServer, built beforehand) on a free loopback port with a temp data folder.</summary>
-    public sealed class StandInServer : IDisposable
+    public class StandInServer : IDisposable
     {
         readonly Process process;
         readonly string folder = Path.Combine(Path.GetTempPath(), "lsdb-" + Guid.NewGuid().ToString("N"));
@@ -34,7 +34,10 @@ CREATE PROCEDURE dbo.p_add_item @item nvarchar(50), @cost float = 10 AS BEGIN
 END
 ";
 
-        public StandInServer()
+        public StandInServer() : this(null) { }
+
+        /// <summary>With the program's own schema (004_Lifespan/src/Database) when shipped is set.</summary>
+        protected StandInServer(string shipped)
         {
             Directory.CreateDirectory(folder);
             File.WriteAllText(Path.Combine(folder, "schema.sql"), Schema);
@@ -46,7 +49,7 @@ END
             if (!File.Exists(exe)) Process.Start(new ProcessStartInfo("dotnet", "build \"" + project + "\"") { UseShellExecute = false }).WaitForExit();
             var l = new TcpListener(IPAddress.Loopback, 0); l.Start();
             int port = ((IPEndPoint)l.LocalEndpoint).Port; l.Stop();
-            process = Process.Start(new ProcessStartInfo("mono", "\"" + exe + "\" --port " + port + " --data \"" + Path.Combine(folder, "data") + "\" --schema \"" + Path.Combine(folder, "schema.sql") + "\"")
+            process = Process.Start(new ProcessStartInfo("mono", "\"" + exe + "\" --port " + port + " --data \"" + Path.Combine(folder, "data") + "\" --schema \"" + (shipped == null ? Path.Combine(folder, "schema.sql") : Path.Combine(dir.FullName, shipped)) + "\"")
             { UseShellExecute = false, RedirectStandardOutput = true });
             if (!(process.StandardOutput.ReadLine() ?? "").StartsWith("listening")) throw new Exception("stand-in did not start");
             ConnectionString = "Data Source=127.0.0.1," + port + ";user=lifespan;pwd=x;Initial Catalog=lsTest;Pooling=false;";
