@@ -60,3 +60,41 @@ namespace LifespanTests
         }
     }
 }
+
+namespace LifespanTests
+{
+    using System;
+    using System.IO;
+    using System.Reflection;
+
+    public class CompactDatabaseTests
+    {
+        [Fact]
+        public void StaffToolsListsTheSurveysOfEachHandheldFile()
+        {
+            string folder = Path.Combine(Path.GetTempPath(), "sdf-" + Guid.NewGuid().ToString("N"));
+            string device = Path.Combine(folder, "device1");
+            Directory.CreateDirectory(device);
+            using (var surveys = new SQLCeServer("Data Source=" + Path.Combine(device, "surveys.sdf")))
+            {
+                surveys.Execute("create table [lsSurveysAddresses] ([PropertyCode] int, [UPRN] nvarchar(20), [SurveyTemplate] bit, [address1] nvarchar(50), [address2] nvarchar(50))");
+                surveys.Execute("insert into [lsSurveysAddresses] values (7, 'U7', 0, '7 High St', 'Town')");
+                surveys.Execute("insert into [lsSurveysAddresses] values (8, 'U8', 0, '8 High St', 'Town')");
+            }
+            using (var epc = new SQLCeServer("Data Source=" + Path.Combine(device, "lsEPC.sdf")))
+            {
+                epc.Execute("create table [Surveys - Properties] ([PropertyCode] int)");
+                epc.Execute("insert into [Surveys - Properties] values (8)");
+            }
+            using (var tools = new Lifespan.StaffTools())
+            {
+                typeof(Lifespan.StaffTools).GetMethod("SDFDirSearch", BindingFlags.NonPublic | BindingFlags.Instance).Invoke(tools, new object[] { folder });
+                string[] lines = typeof(Lifespan.StaffTools).GetField("SDFExportList", BindingFlags.NonPublic | BindingFlags.Instance).GetValue(tools).ToString().Trim().Split('\n');
+                Assert.Equal(2, lines.Length);
+                Assert.StartsWith("False\tU7\t7\t7 High St\tTown\tFalse\t", lines[0]);
+                Assert.StartsWith("False\tU8\t8\t8 High St\tTown\tTrue\t", lines[1]);
+            }
+            Directory.Delete(folder, true);
+        }
+    }
+}
