@@ -267,6 +267,23 @@ namespace Lifespan.Business_Objects
             return true;
         }
 
+        /// <summary>
+        /// Changes the account's password: the current one must match the stored one and the new one
+        /// must be given and typed the same twice. On success the account holds the new password
+        /// encoded and null is returned; otherwise the reason, and the account is left as it was.
+        /// </summary>
+        public string ChangePassword(string currentPassword, string newPassword, string confirmPassword)
+        {
+            if (!DoesPasswordMatch(useraccount.Password, currentPassword))
+                return "The current password is not correct.";
+            if (string.IsNullOrEmpty(newPassword))
+                return "Please enter the new password.";
+            if (newPassword != confirmPassword)
+                return "The new password and its confirmation do not match.";
+            useraccount.Password = encode(newPassword);
+            return null;
+        }
+
         #region encryption & Decryption routines
         public string encode(string password)
         {

@@ -44,5 +44,68 @@ namespace Lifespan.Data_Access_Objects
             }
             return account;
         }
+        /// <summary>Every account, ordered by user name.</summary>
+        public UserAccount[] SelectUserAccounts(SQLServer server)
+        {
+            DataTable table = server.GetDataTable("select * from [User Accounts] order by [UserName]");
+            UserAccount[] accounts = new UserAccount[table.Rows.Count];
+            for (int i = 0; i < accounts.Length; i++) accounts[i] = DataRowToUserAccount(table.Rows[i]);
+            return accounts;
+        }
+
+        /// <summary>Adds the account; every field but Code (the identity) is written.</summary>
+        public void InsertUserAccount(UserAccount account, SQLServer server)
+        {
+            FieldInfo[] fields = WrittenFields();
+            string columns = "", values = "";
+            foreach (FieldInfo field in fields)
+            {
+                columns += (columns.Length > 0 ? ", " : "") + "[" + field.Name + "]";
+                values += (values.Length > 0 ? ", " : "") + "@" + field.Name;
+            }
+            server.Execute("insert into [User Accounts] (" + columns + ") values (" + values + ")", Parameters(account, fields));
+        }
+
+        /// <summary>Writes every field but Code to the account with the account's Code.</summary>
+        public void UpdateUserAccount(UserAccount account, SQLServer server)
+        {
+            FieldInfo[] fields = WrittenFields();
+            string set = "";
+            foreach (FieldInfo field in fields) set += (set.Length > 0 ? ", " : "") + "[" + field.Name + "] = @" + field.Name;
+            SqlParameter[] parameters = Parameters(account, fields);
+            Array.Resize(ref parameters, parameters.Length + 1);
+            parameters[parameters.Length - 1] = new SqlParameter("@Code", account.Code);
+            server.Execute("update [User Accounts] set " + set + " where [Code] = @Code", parameters);
+        }
+
+        /// <summary>Stores an already encoded password.</summary>
+        public void UpdatePassword(int code, string encodedPassword, SQLServer server)
+        {
+            server.Execute("update [User Accounts] set [Password] = @Password where [Code] = @Code",
+                new SqlParameter("@Password", encodedPassword), new SqlParameter("@Code", code));
+        }
+
+        public void DeleteUserAccount(int code, SQLServer server)
+        {
+            server.Execute("delete from [User Accounts] where [Code] = @Code", new SqlParameter("@Code", code));
+        }
+
+        private static FieldInfo[] WrittenFields()
+        {
+            return Array.FindAll(typeof(UserAccount).GetFields(BindingFlags.Public | BindingFlags.Instance), f => f.Name != "Code");
+        }
+
+        private static SqlParameter[] Parameters(UserAccount account, FieldInfo[] fields)
+        {
+            SqlParameter[] parameters = new SqlParameter[fields.Length];
+            for (int i = 0; i < fields.Length; i++)
+            {
+                object value = fields[i].GetValue(account);
+                parameters[i] = new SqlParameter("@" + fields[i].Name, value ?? DBNull.Value);
+                // A null string or time still needs a type for the server.
+                if (value == null) parameters[i].DbType = fields[i].FieldType == typeof(string) ? DbType.String : DbType.DateTime;
+            }
+            return parameters;
+        }
     }
 }
