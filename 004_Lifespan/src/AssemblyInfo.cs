@@ -11,3 +11,4 @@ using System.Runtime.CompilerServices;
 [assembly: AssemblyCulture("")]
 [assembly: AssemblyVersion("6.6.5.0")]
 [assembly: AssemblyFileVersion("6.6.5.0")]
+[assembly: InternalsVisibleTo("LifespanTests")]
