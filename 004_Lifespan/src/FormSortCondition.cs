@@ -25,7 +25,7 @@ namespace Lifespan
             AddField("Sort by:", comboSortBy);
             radioAscending = new RadioButton { Text = "Ascending", Checked = true, AutoSize = true };
             radioDescending = new RadioButton { Text = "Descending", AutoSize = true };
-            FlowLayoutPanel order = new FlowLayoutPanel { Height = 26 };
+            FlowLayoutPanel order = new FlowLayoutPanel { AutoSize = true, WrapContents = false };
             order.Controls.AddRange(new Control[] { radioAscending, radioDescending });
             AddField("Order:", order);
         }
