@@ -364,7 +364,7 @@ namespace Lifespan
             {
                 try
                 {
-                    if (editmode == EditMode.Add)
+                    if (editmode == EditMode.Create)
                     {
                         daoFEvent.CreateFireSummaryEvent(CurrentFireSummaryEvent, server);
                     }

@@ -276,6 +276,29 @@ namespace Lifespan
             frm.ShowDialog();
         }
 
+        /// <summary>
+        /// Formats the fire report's merge fields: true/false values as Yes/No, dates as
+        /// dd/MM/yyyy and costs in pounds.
+        /// </summary>
+        private class HandleMergeField : Aspose.Words.Reporting.IFieldMergingCallback
+        {
+            private System.Globalization.CultureInfo culture = new System.Globalization.CultureInfo("en-GB");
+
+            public void FieldMerging(Aspose.Words.Reporting.FieldMergingArgs e)
+            {
+                if (e.FieldValue is bool)
+                    e.Text = ConvertAdapter.BooleanToYesNo((bool)e.FieldValue);
+                else if (e.FieldValue is DateTime)
+                    e.Text = ((DateTime)e.FieldValue).ToString("dd/MM/yyyy");
+                else if (e.FieldName.Contains("Cost") && e.FieldValue != null && !(e.FieldValue is DBNull))
+                    e.Text = Convert.ToDouble(e.FieldValue).ToString("C", culture);
+            }
+
+            public void ImageFieldMerging(Aspose.Words.Reporting.ImageFieldMergingArgs args)
+            {
+            }
+        }
+
         protected override void Dispose(bool disposing)
         {
             if (disposing && (components != null))

@@ -111,7 +111,7 @@ namespace Lifespan
 
                 // The template is read from an embedded resource, so renaming the resource or the
                 // template's merge fields means changing this call and the queries above together.
-                AsposeWordsWrapper asposeWordsWrapper = new AsposeWordsWrapper(new Document(Utilities.GetManifestResource("Fire Risk Assessment Report.docx")), DataQuery, RegionQueryList, string.Empty, true, new HandleMergeField(), frm.LaunchAfterExport, frm.SaveFormat);
+                AsposeWordsWrapper asposeWordsWrapper = new AsposeWordsWrapper(new Aspose.Words.Document(Utilities.GetManifestResource("Fire Risk Assessment Report.docx")), DataQuery, RegionQueryList, string.Empty, true, new HandleMergeField(), frm.LaunchAfterExport, frm.SaveFormat);
                 asposeWordsWrapper.CustomReportName = frm.FilePath;
 
                 PropertyAssetsProgressBar pb = new PropertyAssetsProgressBar();
