@@ -575,7 +575,7 @@ namespace Lifespan
                 + fireDescriptionCode);
             try
             {
-                return dr[0].ToInt32();
+                return Convert.ToInt32(dr[0]);
             }
             catch(Exception ex)
             {

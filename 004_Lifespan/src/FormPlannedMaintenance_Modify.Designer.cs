@@ -58,6 +58,8 @@ namespace Lifespan
         private bool fRepair;
         private string RepairScaffoldCode = "0.00.0";
         private string ReplaceScaffoldCode = "0.00.0";
+        // New entries are surveyed now: the planning horizon counts from this year.
+        private int intSurveyYear = DateTime.Now.Year;
 
         private TabControl tabControlMaintenance;
         private TabPage tabPageRepair;

@@ -117,7 +117,7 @@ namespace Lifespan
                     ListViewItem item = new ListViewItem(assessment.AssessmentType);
                     item.SubItems.Add(assessment.FloorNumber);
                     item.SubItems.Add(assessment.RoomLocation);
-                    item.SubItems.Add(assessment.AssessmentDate.ToString("dd/MM/yyyy"));
+                    item.SubItems.Add(assessment.AssessmentDate.HasValue ? assessment.AssessmentDate.Value.ToString("dd/MM/yyyy") : string.Empty);
                     item.SubItems.Add(assessment.SurveyorName);
                     item.SubItems.Add(assessment.ConsultantName);
                     item.Tag = assessment.FireAssessmentCode;

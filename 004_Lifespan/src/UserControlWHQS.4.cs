@@ -409,7 +409,7 @@ namespace Lifespan
         {
             // Only users with ReadWrite rights on the module get the editor. Everyone else gets
             // nothing, with no message.
-            if (SystemSettings.CurrentUser.ModulesDecentHomes != Globals.CSharp.SystemSettings.ModuleSetting.ReadWrite)
+            if (SystemSettings.CurrentUser.ModulesDecentHomes != 1)
                 return;
 
             FormWHQS_Edit Edit = new FormWHQS_Edit();

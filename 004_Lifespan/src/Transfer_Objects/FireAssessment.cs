@@ -14,7 +14,7 @@ namespace Lifespan.Transfer_Objects
         public string RoomLocation;
         public int AssessmentTypeCode;
         public string AssessmentType;
-        public DateTime AssessmentDate;
+        public DateTime? AssessmentDate;
         public string SurveyorName;
         public string ConsultantName;
         public ArrayList IgnitionSources;
