@@ -208,6 +208,27 @@ namespace Lifespan.Common
             return resultTable;
         }
 
+        public enum ErrorHandlerType
+        {
+            RethrowWithSql
+        }
+
+        /// <summary>
+        /// Runs the SQL and returns the first value of its result (null when there is none). A
+        /// failure is rethrown as a DataAccessException that carries the SQL.
+        /// </summary>
+        public object ExecuteAndLogError(string sql, ErrorHandlerType errorHandler)
+        {
+            try
+            {
+                return this.ExecuteScalar(sql);
+            }
+            catch (Exception ex)
+            {
+                throw new DataAccessException(sql, ex);
+            }
+        }
+
         public void BeginTransaction()
         {
             this.SafelyOpenConnection();

@@ -9,7 +9,7 @@ namespace Lifespan.Common
 		/// Doubles single quotes for use inside a '...' literal; O'Brien becomes O''Brien. Null
 		/// gives an empty string.
 		/// </summary>
-		public static string SafeSqlLiteral(string inputSQL)
+		public static string SafeSqlLiteral(this string inputSQL)
 		{
             if (inputSQL == null)
                 return "";
@@ -110,6 +110,31 @@ namespace Lifespan.Common
             return ConvertBooleanToBit(boolIn.Value).ToString();
         }
 
+		/// <summary>
+		/// A new T whose public fields and writable properties take the values of the row's
+		/// columns of the same names (a DBNull gives the type's empty value: "", 0, false, null);
+		/// members without a column keep their defaults.
+		/// </summary>
+		public static object CreateItemFromRow<T>(System.Data.DataRow row) where T : new()
+		{
+			T item = new T();
+			foreach (System.Reflection.MemberInfo member in typeof(T).GetMembers(System.Reflection.BindingFlags.Public | System.Reflection.BindingFlags.Instance))
+			{
+				System.Reflection.FieldInfo field = member as System.Reflection.FieldInfo;
+				System.Reflection.PropertyInfo property = member as System.Reflection.PropertyInfo;
+				if ((field == null && (property == null || !property.CanWrite || property.GetIndexParameters().Length > 0)) || !row.Table.Columns.Contains(member.Name)) continue;
+				Type type = field != null ? field.FieldType : property.PropertyType;
+				object value = row[member.Name];
+				Type underlying = Nullable.GetUnderlyingType(type);
+				if (type == typeof(object)) { }
+				else if (value == DBNull.Value || value == null) value = type == typeof(string) ? string.Empty : (type.IsValueType && underlying == null ? Activator.CreateInstance(type) : null);
+				else if (type == typeof(bool)) value = ConvertAdapter.ToBoolean(value);
+				else value = Convert.ChangeType(value, underlying ?? type, System.Globalization.CultureInfo.CurrentCulture);
+				if (field != null) field.SetValue(item, value);
+				else property.SetValue(item, value, null);
+			}
+			return item;
+		}
 	}
 
 }

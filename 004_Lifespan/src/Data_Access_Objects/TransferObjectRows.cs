@@ -16,30 +16,7 @@ namespace Lifespan.Data_Access_Objects
     {
         public static T FromRow<T>(DataRow row) where T : new()
         {
-            T item = new T();
-            foreach (FieldInfo field in typeof(T).GetFields(BindingFlags.Public | BindingFlags.Instance))
-            {
-                if (row.Table.Columns.Contains(field.Name))
-                {
-                    field.SetValue(item, FromDatabase(row[field.Name], field.FieldType));
-                }
-            }
-            return item;
-        }
-
-        private static object FromDatabase(object value, Type type)
-        {
-            if (type == typeof(object)) return value;
-            if (type == typeof(string)) return ConvertAdapter.ToString(value);
-            if (type == typeof(bool)) return ConvertAdapter.ToBoolean(value);
-            if (type == typeof(int)) return ConvertAdapter.ToInt32(value);
-            if (type == typeof(short)) return ConvertAdapter.ToInt16(value);
-            if (type == typeof(double)) return ConvertAdapter.ToDouble(value);
-            if (type == typeof(decimal)) return ConvertAdapter.ToDecimal(value);
-            if (type == typeof(DateTime)) return ConvertAdapter.ToDateTime(value);
-            if (type == typeof(DateTime?)) return ConvertAdapter.ToNullableDateTime(value);
-            if (value == null || value == DBNull.Value) return null;
-            return Convert.ChangeType(value, Nullable.GetUnderlyingType(type) ?? type);
+            return (T)SqlHelpers.CreateItemFromRow<T>(row);
         }
 
         /// <summary>
