@@ -575,7 +575,7 @@ namespace Lifespan
                 + fireDescriptionCode);
             try
             {
-                return ConvertAdapter.ToInt32(dr[0]);
+                return Convert.ToInt32(dr[0]);
             }
             catch(Exception ex)
             {

@@ -117,7 +117,7 @@ namespace Lifespan
                     ListViewItem item = new ListViewItem(assessment.AssessmentType);
                     item.SubItems.Add(assessment.FloorNumber);
                     item.SubItems.Add(assessment.RoomLocation);
-                    item.SubItems.Add(assessment.AssessmentDate.ToString("dd/MM/yyyy"));
+                    item.SubItems.Add(assessment.AssessmentDate.HasValue ? assessment.AssessmentDate.Value.ToString("dd/MM/yyyy") : string.Empty);
                     item.SubItems.Add(assessment.SurveyorName);
                     item.SubItems.Add(assessment.ConsultantName);
                     item.Tag = assessment.FireAssessmentCode;
@@ -274,6 +274,29 @@ namespace Lifespan
             frm.LoadFormData(propertyCode);
             frm.UpdateParentControl += new FormFireAssessment_UpdateSummary2.UpdateHandler(populateSummary);
             frm.ShowDialog();
+        }
+
+        /// <summary>
+        /// Formats the fire report's merge fields: true/false values as Yes/No, dates as
+        /// dd/MM/yyyy and costs in pounds.
+        /// </summary>
+        private class HandleMergeField : Aspose.Words.Reporting.IFieldMergingCallback
+        {
+            private System.Globalization.CultureInfo culture = new System.Globalization.CultureInfo("en-GB");
+
+            public void FieldMerging(Aspose.Words.Reporting.FieldMergingArgs e)
+            {
+                if (e.FieldValue is bool)
+                    e.Text = ConvertAdapter.BooleanToYesNo((bool)e.FieldValue);
+                else if (e.FieldValue is DateTime)
+                    e.Text = ((DateTime)e.FieldValue).ToString("dd/MM/yyyy");
+                else if (e.FieldName.Contains("Cost") && e.FieldValue != null && !(e.FieldValue is DBNull))
+                    e.Text = Convert.ToDouble(e.FieldValue).ToString("C", culture);
+            }
+
+            public void ImageFieldMerging(Aspose.Words.Reporting.ImageFieldMergingArgs args)
+            {
+            }
         }
 
         protected override void Dispose(bool disposing)
