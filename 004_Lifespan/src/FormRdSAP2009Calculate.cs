@@ -10,8 +10,9 @@ using System.Threading;
 using System.Data.SqlClient;
 
 using RdSAP2009;
-using RdSAP2009.SAP2009Calculations;
-using RdSAP2009.SAP2009Outputs;
+using static RdSAP2009.SAP2009Calculations;
+using static RdSAP2009.SAP2009;
+using static RdSAP2009.SAP2009Outputs;
 
 using Aspose.Cells;
 using SaveFormat = Aspose.Cells.SaveFormat;
@@ -133,11 +134,11 @@ namespace Lifespan
 
         private SAP2009Data feNormal = new SAP2009Data();
         private RdSAP2009Data reNormal = new RdSAP2009Data();
-        private SAP2009Calculations calcNormal = new SAP2009Calculations();
+        private RdSAP2009.SAP2009Calculations.a calcNormal = new RdSAP2009.SAP2009Calculations.a();
 
         private SAP2009Data feImproved = new SAP2009Data();
         private RdSAP2009Data reImproved = new RdSAP2009Data();
-        private SAP2009Calculations calcImproved = new SAP2009Calculations();
+        private RdSAP2009.SAP2009Calculations.a calcImproved = new RdSAP2009.SAP2009Calculations.a();
 
         private SAP2009Improvements im = new SAP2009Improvements();
         private SAP2009EnergyUse EnergyUse = new SAP2009EnergyUse();
@@ -299,11 +300,11 @@ namespace Lifespan
                         // carry into this calculation.
                         reNormal = new RdSAP2009Data();
                         feNormal = new SAP2009Data();
-                        calcNormal = new SAP2009Calculations();
+                        calcNormal = new RdSAP2009.SAP2009Calculations.a();
 
                         reImproved = new RdSAP2009Data();
                         feImproved = new SAP2009Data();
-                        calcImproved = new SAP2009Calculations();
+                        calcImproved = new RdSAP2009.SAP2009Calculations.a();
 
                         im = new SAP2009Improvements();
                         EnergyUse = new SAP2009EnergyUse();

@@ -1,8 +1,8 @@
 using System.Windows.Forms;
 
 using RdSAP2009;
-using RdSAP2009.SAP2009Outputs;
-using RdSAP2009.SAP2009Calculations;
+using static RdSAP2009.SAP2009Outputs;
+using static RdSAP2009.SAP2009Calculations;
 
 namespace Lifespan
 {
@@ -12,7 +12,7 @@ namespace Lifespan
         /// Adds to the altazo totals rather than replacing them, so a caller must reset altazo before the
         /// first call. Calling it twice for one dwelling counts it twice.
         /// </summary>
-        private void CalculateHeatingWaterLighting(ref SAP2009Data objData, ref SAP2009Calculations objCalc)
+        private void CalculateHeatingWaterLighting(ref SAP2009Data objData, ref RdSAP2009.SAP2009Calculations.a objCalc)
         {
             // The individual branch reads the 2xx fields and the other branch reads the 3xx
             // fields, and they never mix. Water in this branch adds the summer values to the main

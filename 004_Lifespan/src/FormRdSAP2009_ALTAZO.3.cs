@@ -3,8 +3,9 @@ using System.Data.SqlClient;
 using System.Windows.Forms;
 using Aspose.Cells;
 using RdSAP2009;
-using RdSAP2009.SAP2009Calculations;
-using RdSAP2009.SAP2009Outputs;
+using static RdSAP2009.SAP2009Calculations;
+using static RdSAP2009.SAP2009;
+using static RdSAP2009.SAP2009Outputs;
 
 namespace Lifespan
 {
@@ -187,11 +188,11 @@ namespace Lifespan
                         // the previous property carries over through them.
                         objRdSAP2009Data = new RdSAP2009Data();
                         objSAP2009Data = new SAP2009Data();
-                        objSAP2009Results = new SAP2009Calculations();
+                        objSAP2009Results = new RdSAP2009.SAP2009Calculations.a();
 
                         objRdSAP2009Data_Enhanced = new RdSAP2009Data();
                         objSAP2009Data_Enhanced = new SAP2009Data();
-                        objSAP2009Results_Enhanced = new SAP2009Calculations();
+                        objSAP2009Results_Enhanced = new RdSAP2009.SAP2009Calculations.a();
 
                         objSAP2009Improvements = new SAP2009Improvements();
 

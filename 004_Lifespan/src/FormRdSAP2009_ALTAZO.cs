@@ -8,7 +8,7 @@ namespace Lifespan
 	using Lifespan.Core;
 	using Lifespan.Custom_Controls;
 	using RdSAP2009;
-	using RdSAP2009.SAP2009Outputs;
+	using static RdSAP2009.SAP2009Outputs;
 
 	public partial class FormRdSAP2009_ALTAZO : Form
 	{

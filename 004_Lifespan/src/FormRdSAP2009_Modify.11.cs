@@ -1,5 +1,5 @@
 using System.Windows.Forms;
-using RdSAP2009.SAP2009Calculations;
+using static RdSAP2009.SAP2009Calculations;
 
 namespace Lifespan
 {

@@ -3,7 +3,7 @@ using System.Drawing;
 using System.Windows.Forms;
 using System.Data.SqlClient;
 using RdSAP983Calculation;
-using RdSAP2009_991;
+using RdSAP2009;
 using Lifespan.Business_Objects;
 
 namespace Lifespan

@@ -2,7 +2,7 @@ using System.Drawing;
 using System.Windows.Forms;
 using System.DirectoryServices;
 using System.Data.SqlServerCe;
-using RdSAP2009_991;
+using RdSAP2009;
 using Aspose.Words;
 
 namespace Lifespan

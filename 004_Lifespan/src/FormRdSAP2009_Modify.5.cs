@@ -2,8 +2,8 @@ using System;
 using System.Drawing;
 using System.Windows.Forms;
 
-using RdSAP2009_991;
-using RdSAP2009_991.SAP2009Calculations;
+using RdSAP2009;
+using static RdSAP2009.SAP2009Calculations;
 using System.Data.SqlServerCe;
 
 namespace Lifespan
@@ -36,7 +36,7 @@ namespace Lifespan
             {
                 // Only normal mode replaces the record. Batch mode must keep the existing reNormal
                 // so that the sections it skips keep their saved values.
-                reNormal = new RdSAP2009.SAP2009Calculations.RdSAP2009Data();
+                reNormal = new RdSAP2009.SAP2009.RdSAP2009Data();
             }
 
             reNormal.PropertyCode = intPropertyCode;

@@ -5,7 +5,8 @@ using System.Data.SqlClient;
 
 using Aspose.Words;
 
-using RdSAP2009.SAP2009Calculations;
+using static RdSAP2009.SAP2009Calculations;
+using static RdSAP2009.SAP2009;
 
 using Lifespan.Business_Objects;
 
@@ -35,19 +36,19 @@ namespace Lifespan
       Project = new SAP2009Project();
 
       feNormal = new SAP2009Data();
-      calcNormal = new SAP2009Calculations();
+      calcNormal = new RdSAP2009.SAP2009Calculations.a();
 
       reNormalRHI = new RdSAP2009Data();
       feNormalRHI = new SAP2009Data();
-      calcNormalRHI = new SAP2009Calculations();
+      calcNormalRHI = new RdSAP2009.SAP2009Calculations.a();
 
       reImproved = new RdSAP2009Data();
       feImproved = new SAP2009Data();
-      calcImproved = new SAP2009Calculations();
+      calcImproved = new RdSAP2009.SAP2009Calculations.a();
 
       reImprovedRHI = new RdSAP2009Data();
       feImprovedRHI = new SAP2009Data();
-      calcImprovedRHI = new SAP2009Calculations();
+      calcImprovedRHI = new RdSAP2009.SAP2009Calculations.a();
 
       im = new SAP2009Improvements();
       eb = new SAP2009EnergyBanding();
@@ -166,7 +167,7 @@ namespace Lifespan
             {
               reImproved = new RdSAP2009Data();
               feImproved = new SAP2009Data();
-              calcImproved = new SAP2009Calculations();
+              calcImproved = new RdSAP2009.SAP2009Calculations.a();
               EnergyUse = new SAP2009EnergyUse();
               fErrorFree = objSAP.RDCalculateImprovementMeasures(reNormal, calcNormal, ref reImproved, ref feImproved, ref calcImproved, ref im, ref EnergyUse, sapCalculationType.Normal, false);
             }

@@ -5,9 +5,9 @@ using System.ComponentModel;
 using System.Drawing;
 using System.Windows.Forms;
 using System.Data.SqlClient;
-using RdSAP2009_991;
 using RdSAP2009;
-using RdSAP2009.SAP2009Calculations;
+using RdSAP2009;
+using static RdSAP2009.SAP2009Calculations;
 using Lifespan.Business_Objects.RdSAP2005BusObj;
 using System.Data.SqlServerCe;
 
@@ -458,21 +458,21 @@ namespace Lifespan {
                     //Reset variables
 					Project = new SAP2009Project();
 
-					reNormal = new RdSAP2009.SAP2009Calculations.RdSAP2009Data();
+					reNormal = new RdSAP2009.SAP2009.RdSAP2009Data();
 					feNormal = new SAP2009Data();
-					calcNormal = new SAP2009Calculations();
+					calcNormal = new RdSAP2009.SAP2009Calculations.a();
 
-					reNormalRHI = new RdSAP2009.SAP2009Calculations.RdSAP2009Data();
+					reNormalRHI = new RdSAP2009.SAP2009.RdSAP2009Data();
 					feNormalRHI = new SAP2009Data();
-					calcNormalRHI = new SAP2009Calculations();
+					calcNormalRHI = new RdSAP2009.SAP2009Calculations.a();
 
-					reImproved = new RdSAP2009.SAP2009Calculations.RdSAP2009Data();
+					reImproved = new RdSAP2009.SAP2009.RdSAP2009Data();
 					feImproved = new SAP2009Data();
-					calcImproved = new SAP2009Calculations();
+					calcImproved = new RdSAP2009.SAP2009Calculations.a();
 
-					reImprovedRHI = new RdSAP2009.SAP2009Calculations.RdSAP2009Data();
+					reImprovedRHI = new RdSAP2009.SAP2009.RdSAP2009Data();
 					feImprovedRHI = new SAP2009Data();
-					calcImprovedRHI = new SAP2009Calculations();
+					calcImprovedRHI = new RdSAP2009.SAP2009Calculations.a();
 
 					im = new SAP2009Improvements();
 					eb = new SAP2009EnergyBanding();

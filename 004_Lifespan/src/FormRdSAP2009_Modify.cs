@@ -12,7 +12,8 @@ using Lifespan.Business_Objects.Utilities;
 
 
 
-using RdSAP2009.SAP2009Calculations;
+using static RdSAP2009.SAP2009Calculations;
+using static RdSAP2009.SAP2009;
 
 
 namespace Lifespan {
@@ -108,13 +109,13 @@ namespace Lifespan {
 
 		// New RHI Object
 		//
-		private RdSAP2009.SAP2009Calculations.HeatingValues objHeatingValues;
+		private RdSAP2009.SAP2009.HeatingValues objHeatingValues;
 		/// <summary>
 		/// Heating values and heating controls are kept as separate objects from the normal and
 		/// improved calculation sets below. They are held at form level so they survive between
 		/// calculations.
 		/// </summary>
-		private RdSAP2009.SAP2009Calculations.HeatingControls objHeatingControls;
+		private RdSAP2009.SAP2009.HeatingControls objHeatingControls;
 
 		/// <summary>
 		/// Set when the improvements calculation produces at least one measure. It starts false for
@@ -197,7 +198,7 @@ namespace Lifespan {
 		/// produce ratings that match neither.
 		/// </summary>
 		private RdSAP2009Data	reNormal;
-		private SAP2009Calculations calcNormal;
+		private RdSAP2009.SAP2009Calculations.a calcNormal;
 
 		/// <summary>
 		/// A second normal set, kept apart from the main one so its runs cannot overwrite the
@@ -212,7 +213,7 @@ namespace Lifespan {
 		/// <summary>
 		/// Holds the calculation for the second normal set only.
 		/// </summary>
-		private SAP2009Calculations calcNormalRHI;
+		private RdSAP2009.SAP2009Calculations.a calcNormalRHI;
 		
 		//
 		// Improved Conditions:
@@ -228,7 +229,7 @@ namespace Lifespan {
 		/// Results for the improved set. The potential and enhanced figures shown on the
 		/// improvements page come from calculations of this kind.
 		/// </summary>
-		private SAP2009Calculations calcImproved;
+		private RdSAP2009.SAP2009Calculations.a calcImproved;
 
 		/// <summary>
 		/// Improved counterpart of the second normal set. It follows the same pairing rule as the
@@ -239,7 +240,7 @@ namespace Lifespan {
 		/// <summary>
 		/// Holds the calculation for the second improved set only.
 		/// </summary>
-		private SAP2009Calculations calcImprovedRHI;
+		private RdSAP2009.SAP2009Calculations.a calcImprovedRHI;
 
 		// Compliance
 		//

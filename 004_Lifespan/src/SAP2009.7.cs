@@ -1,7 +1,7 @@
 using System.Data.SqlServerCe;
 
 using RdSAP2009;
-using RdSAP2009_991;
+using RdSAP2009;
 using RdSAP983Calculation;
 
 #region main.cs

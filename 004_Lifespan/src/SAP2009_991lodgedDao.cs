@@ -1,6 +1,6 @@
 namespace Lifespan
 {
-    using RdSAP2009_991;
+    using RdSAP2009;
     using Lifespan.Data_Access_Objects;
 
     using System;
@@ -258,7 +258,7 @@ namespace Lifespan
                 if (dr == null)
                 {
                     #region Create RdSAP 2009 data rows
-                    RdSAP2009_991.SAP2009Calculations.RdSAP2009Data S2009Data_991 = new RdSAP2009_991.SAP2009Calculations.RdSAP2009Data();
+                    RdSAP2009.SAP2009.RdSAP2009Data S2009Data_991 = new RdSAP2009.SAP2009.RdSAP2009Data();
                     S2009Data_991.PropertyCode = SapLodgedIn.PropertyCode;
                     // TransactionType "X" marks these rows as hand-entered, which is what
                     // AssessmentWasManuallyInserted later looks for; survey, boiler database and

@@ -20,7 +20,7 @@ using Aspose.Cells;
 using Aspose.Words;
 
 using dotnetCHARTING.WinForms;
-using Lifespan.Forms;
+using Label = System.Windows.Forms.Label;
 using System.Data;
 using System.DirectoryServices;
 

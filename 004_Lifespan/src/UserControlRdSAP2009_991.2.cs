@@ -21,7 +21,7 @@ namespace Lifespan
         /// </summary>
         public void LoadImprovementMeasures()
         {
-            RdSAP2009_991.SAP2009sqlInterface sqlProcedures_JSON = new RdSAP2009_991.SAP2009sqlInterface();
+            RdSAP2009.SAP2009sqlInterface sqlProcedures_JSON = new RdSAP2009.SAP2009sqlInterface();
             SqlDataReader drMeasures = null;
             sqlProcedures_JSON.sqlOpenConnection();
 

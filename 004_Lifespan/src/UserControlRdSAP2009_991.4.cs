@@ -9,7 +9,8 @@ using Lifespan.Data_Access_Objects;
 using Lifespan.Transfer_Objects;
 using Lifespan.Core;
 using Lifespan.Common;
-using RdSAP2009_991.SAP2009Calculations;
+using static RdSAP2009.SAP2009Calculations;
+using static RdSAP2009.SAP2009;
 using Lifespan.Properties;
 
 

@@ -7,7 +7,7 @@ using Aspose.Cells;
 using Aspose.Words;
 using dotnetCHARTING.WinForms;
 using RdSAP2009;
-using RdSAP2009_991;
+using RdSAP2009;
 using RdSAP983Calculation;
 
 namespace Lifespan

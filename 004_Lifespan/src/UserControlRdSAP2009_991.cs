@@ -6,12 +6,12 @@ using System.Windows.Forms;
 using Lifespan.Common;
 using Lifespan.Core;
 using Lifespan.Data_Access_Objects;
-using Lifespan.Forms;
 using Lifespan.Properties;
 using Lifespan.Transfer_Objects;
-using RdSAP2009_991;
+using RdSAP2009;
 using Settings = Lifespan.Properties.Settings;
-using static RdSAP2009_991.SAP2009Calculations;
+using static RdSAP2009.SAP2009Calculations;
+using static RdSAP2009.SAP2009;
 
 namespace Lifespan
 {

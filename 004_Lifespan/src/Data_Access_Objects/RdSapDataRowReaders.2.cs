@@ -1,4 +1,4 @@
-using RdSAP2009_991.SAP2009Calculations;
+using static RdSAP2009.SAP2009Calculations;
 using Lifespan.Common;
 using System.Data;
 

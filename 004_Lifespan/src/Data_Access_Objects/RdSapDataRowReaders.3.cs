@@ -1,4 +1,5 @@
-using RdSAP2009_991.SAP2009Calculations;
+using static RdSAP2009.SAP2009Calculations;
+using static RdSAP2009.SAP2009;
 
 namespace Lifespan.Data_Access_Objects
 {

@@ -1,12 +1,13 @@
 using System;
 using System.Data;
 using Lifespan.Common;
-using RdSAP2009_991.SAP2009Calculations;
+using static RdSAP2009.SAP2009Calculations;
+using static RdSAP2009.SAP2009;
 
 namespace Lifespan.Data_Access_Objects
 {
     /// <summary>
-    /// Conversion helpers: DataRow -> RdSAP2009_991.SAP2009Calculations.RdSAP2009Data
+    /// Conversion helpers: DataRow -> RdSAP2009.SAP2009.RdSAP2009Data
     /// 
     /// Notes:
     /// - Column names must match DataTable columns.
