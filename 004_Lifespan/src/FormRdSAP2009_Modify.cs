@@ -8,7 +8,6 @@ using System.Windows.Forms;
 using Lifespan.Core;
 using static Lifespan.Core.Utilities;
 
-using Lifespan.Business_Objects.Utilities;
 
 
 

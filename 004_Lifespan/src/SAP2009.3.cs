@@ -11,7 +11,6 @@ using System.Web.Services;
 using System.DirectoryServices;
 using System.Security.Principal;
 using System.Web;
-using Lifespan.Common.Data.SAP2009;
 using dotnetCHARTING;
 #endregion
 
