@@ -480,7 +480,7 @@ namespace Lifespan
 
                             SAP2009Outputs objSAPOutputs = new SAP2009Outputs();
                             objSAPOutputs.Save(strOutputFile,
-                                            SAP2009Outputs.sapOutputType.RdInputData,
+                                            SAP2009Outputs.sapOutputType.sapOutputType_InputDataRDSAP,
                                             Project,
                                             feNormal,
                                             ref calcNormal,

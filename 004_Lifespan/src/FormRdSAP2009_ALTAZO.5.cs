@@ -211,7 +211,7 @@ namespace Lifespan
                             // CalculateRDSAP2009 call, because objSAP is shared by the actual and
                             // reference passes.
                             objSAP.CalculateRDSAP2009_Initialise2();
-                            blnValid = objSAP.CalculateRDSAP2009(ref red_data_actual, ref sap_data_actual, ref sap_calculations_actual, sapCalculationType.As_Rated, blnSuppressMessages: true);
+                            blnValid = objSAP.CalculateRDSAP2009(ref red_data_actual, ref sap_data_actual, ref sap_calculations_actual, sapCalculationType.As_Rated, fShowErrorMessage: false);
                         }
 
                         // Actual Improvement Measures
@@ -234,14 +234,14 @@ namespace Lifespan
                             // The actual improvements are calculated into sap_improvements. The
                             // mix objects passed here are later overwritten by the reference
                             // improvement call.
-                            blnValid = objSAP.RDCalculateImprovementMeasures(red_data_actual, sap_calculations_actual, ref red_data_mix, ref sap_data_mix, ref sap_calculations_mix, ref sap_improvements, ref sap_energy_use, sapCalculationType.As_Rated, blnSuppressMessages: true);
+                            blnValid = objSAP.RDCalculateImprovementMeasures(red_data_actual, sap_calculations_actual, ref red_data_mix, ref sap_data_mix, ref sap_calculations_mix, ref sap_improvements, ref sap_energy_use, sapCalculationType.As_Rated, fShowErrorMessage: false);
                         }
 
                         // Reference Assessment
                         if (blnValid)
                         {
                             objSAP.CalculateRDSAP2009_Initialise2();
-                            blnValid = objSAP.CalculateRDSAP2009(ref red_data_reference, ref sap_data_reference, ref sap_calculations_reference, sapCalculationType.As_Rated, blnSuppressMessages: true);
+                            blnValid = objSAP.CalculateRDSAP2009(ref red_data_reference, ref sap_data_reference, ref sap_calculations_reference, sapCalculationType.As_Rated, fShowErrorMessage: false);
                         }
 
                         // Reference Improvement Measures
@@ -249,7 +249,7 @@ namespace Lifespan
                         {
                             // The reference improvements fill sap_improvements_mix. This is the
                             // set summed into the totals below.
-                            blnValid = objSAP.RDCalculateImprovementMeasures(red_data_reference, sap_calculations_reference, ref red_data_reference_mix, ref sap_data_reference_mix, ref sap_calculations_reference_mix, ref sap_improvements_mix, ref sap_energy_use_mix, sapCalculationType.As_Rated, blnSuppressMessages: true);
+                            blnValid = objSAP.RDCalculateImprovementMeasures(red_data_reference, sap_calculations_reference, ref red_data_reference_mix, ref sap_data_reference_mix, ref sap_calculations_reference_mix, ref sap_improvements_mix, ref sap_energy_use_mix, sapCalculationType.As_Rated, fShowErrorMessage: false);
                         }
 
                         // Any failure in the four stages counts the property once as an error, and

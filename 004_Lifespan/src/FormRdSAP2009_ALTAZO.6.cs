@@ -318,7 +318,7 @@ namespace Lifespan
             String strBanner = "Assessment Name : " + this.AssessmentName.Text;
             // Passes this.altazo as well as the definition, because the summary PDF also prints the
             // calculated figures.
-            objOutputs.SaveALTAZO(filePath, RdSAP2009.SAP2009Outputs.sapOutputType.sapCarbonInHomes, strBanner, altazoDefinition, this.altazo);
+            objOutputs.SaveALTAZO(filePath, RdSAP2009.SAP2009Outputs.sapOutputType.altazoOutputType_Summary, strBanner, altazoDefinition, this.altazo);
 
             // Display the Output File ...
             //
@@ -447,7 +447,7 @@ namespace Lifespan
             String strBanner = "Assessment Name : " + this.AssessmentName.Text;
             // The output type sapAnalyseCO2savingsMeans selects the CO2 analysis layout rather
             // than the summary layout used by btnViewPDF.
-            objOutputs.SaveALTAZO(filePath, RdSAP2009.SAP2009Outputs.sapOutputType.sapAnalyseCO2savingsMeans, strBanner, altazoDefinition);
+            objOutputs.SaveALTAZO(filePath, RdSAP2009.SAP2009Outputs.sapOutputType.altazoOutputType_AnalysisCO2, strBanner, altazoDefinition);
 
             // Display the Output File ...
             //

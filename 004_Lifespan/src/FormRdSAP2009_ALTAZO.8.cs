@@ -592,7 +592,7 @@ namespace Lifespan
             // affected list is passed and the selected list is sent empty.
             if (AssessmentType.Text == strAssessmentType_Actual)
                 strSelectedPropertyCodes = "";
-            objOutputs.SaveALTAZO(strFile, RdSAP2009.SAP2009Outputs.sapOutputType.Improvement, "Improvement Measure " + strLetter + " (" + strMeasure + ")", strAffectedPropertyCodes, strSelectedPropertyCodes);
+            objOutputs.SaveALTAZO(strFile, RdSAP2009.SAP2009Outputs.sapOutputType.altazoOutputType_PropertyList, "Improvement Measure " + strLetter + " (" + strMeasure + ")", strAffectedPropertyCodes, strSelectedPropertyCodes);
 			// Process.Start opens the file with whatever program the system associates with .pdf.
 			System.Diagnostics.Process.Start(strFile);
 
@@ -619,7 +619,7 @@ namespace Lifespan
 
                 string strFilename = "CiHA_ErrorList.pdf";
                 string strFile = strFolder + "\\" + strFilename;
-                objOutputs.SaveALTAZO(strFile, RdSAP2009.SAP2009Outputs.sapOutputType.Errors, "Dwellings with Calculation Errors", altazo.ErrorPropertyCodes);
+                objOutputs.SaveALTAZO(strFile, RdSAP2009.SAP2009Outputs.sapOutputType.altazoOutputType_ErrorList, "Dwellings with Calculation Errors", altazo.ErrorPropertyCodes);
                 System.Diagnostics.Process.Start(strFile);
 
                 objGeneral.ShowHourglass(false);

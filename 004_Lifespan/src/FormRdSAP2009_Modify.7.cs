@@ -646,41 +646,41 @@ namespace Lifespan {
 
 			strFileName = strPath + @"\EPCData.pdf";
 			objOutput = new SAP2009Outputs();
-			objOutput.Save(strFileName, SAP2009Outputs.sapOutputType.Certificate, Project, feNormal, ref calcNormal, feImproved, im, EnergyUse, eb, HeatDemandRHI);
+			objOutput.Save(strFileName, SAP2009Outputs.sapOutputType.sapOutputType_EPCDataRDSAP, Project, feNormal, ref calcNormal, feImproved, im, EnergyUse, eb, HeatDemandRHI);
 
 			strFileName = strPath + @"\RdInputData.pdf";
 			objOutput = new SAP2009Outputs();
 			// The reduced input reports take the standard inputs and the improved inputs.
-			objOutput.Save(strFileName,	SAP2009Outputs.sapOutputType.RdInputData, Project, feNormal, ref calcNormal, reNormal);
+			objOutput.Save(strFileName,	SAP2009Outputs.sapOutputType.sapOutputType_InputDataRDSAP, Project, feNormal, ref calcNormal, reNormal);
 
             strFileName = strPath + @"\RdInputDataI.pdf";
 			objOutput = new SAP2009Outputs();
-			objOutput.Save(strFileName, SAP2009Outputs.sapOutputType.RdInputDataI, Project, feNormal, ref calcNormal, reImproved);
+			objOutput.Save(strFileName, SAP2009Outputs.sapOutputType.sapOutputType_InputDataIRDSAP, Project, feNormal, ref calcNormal, reImproved);
 
             strFileName = strPath + @"\InputData.pdf";
 			objOutput = new SAP2009Outputs();
-			objOutput.Save(strFileName, SAP2009Outputs.sapOutputType.InputData, Project, feNormal, ref calcNormal);
+			objOutput.Save(strFileName, SAP2009Outputs.sapOutputType.sapOutputType_InputData, Project, feNormal, ref calcNormal);
 
 			strFileName = strPath + @"\InputDataI.pdf";
 			objOutput = new SAP2009Outputs();
-			objOutput.Save(strFileName, SAP2009Outputs.sapOutputType.InputDataI, Project, feImproved, ref calcImproved);
+			objOutput.Save(strFileName, SAP2009Outputs.sapOutputType.sapOutputType_InputDataI, Project, feImproved, ref calcImproved);
 
 			strFileName = strPath + @"\SAP.pdf";
 			objOutput = new SAP2009Outputs();
-			objOutput.Save(strFileName, SAP2009Outputs.sapOutputType.SAP, Project, feNormal, ref calcNormal);
+			objOutput.Save(strFileName, SAP2009Outputs.sapOutputType.sapOutputType_SAP, Project, feNormal, ref calcNormal);
 
 			strFileName = strPath + @"\SAPI.pdf";
 			objOutput = new SAP2009Outputs();
-			objOutput.Save(strFileName, SAP2009Outputs.sapOutputType.SAPI, Project, feImproved, ref calcImproved);
+			objOutput.Save(strFileName, SAP2009Outputs.sapOutputType.sapOutputType_SAPI, Project, feImproved, ref calcImproved);
 			
 			strFileName = strPath + @"\RHI.pdf";
 			objOutput = new SAP2009Outputs();
 			// The heat demand report uses the improved heat loss run.
-			objOutput.Save(strFileName, SAP2009Outputs.sapOutputType.RdRHI, Project, feImprovedRHI, ref calcImprovedRHI);
+			objOutput.Save(strFileName, SAP2009Outputs.sapOutputType.sapOutputType_RHI, Project, feImprovedRHI, ref calcImprovedRHI);
 
 			strFileName = strPath + @"\Improvements.pdf";
 			objOutput = new SAP2009Outputs();
-			objOutput.Save(strFileName, SAP2009Outputs.sapOutputType.ImprovementMeasures, Project, feNormal, ref calcNormal, feImproved, im);
+			objOutput.Save(strFileName, SAP2009Outputs.sapOutputType.sapOutputType_ImprovementsRDSAP, Project, feNormal, ref calcNormal, feImproved, im);
 		}
 
 		/// <summary>
