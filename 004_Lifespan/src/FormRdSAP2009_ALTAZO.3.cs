@@ -30,7 +30,7 @@ namespace Lifespan
                 objSAP2009Data,
                 objSAP2009Data_Enhanced;
 
-            SAP2009Calculations
+            RdSAP2009.SAP2009Calculations.a
                 objSAP2009Results,
                 objSAP2009Results_Enhanced;
 

@@ -321,7 +321,7 @@ namespace Lifespan
                 this.SubsetName.Focus();
                 this.objGeneral.StopMessage("Invalid Subset Name");
 			}
-			else if ((this.AssessmentType.Text == this.strAssessmentType_Actual) && (this.DatasetType.Text == this.strDatasetType_Actual) && (this.DatasetName.Text == ""))
+			else if ((this.AssessmentType.Text == strAssessmentType_Actual) && (this.DatasetType.Text == strDatasetType_Actual) && (this.DatasetName.Text == ""))
 			{
                 // Status................... Check
                 this.DatasetName.Focus();
@@ -511,7 +511,7 @@ namespace Lifespan
 
 			// (1) ..................... DatasetType
 
-			if ((this.AssessmentType.Text == this.strAssessmentType_Actual) && (this.DatasetType.Text == this.strDatasetType_Reference))
+			if ((this.AssessmentType.Text == strAssessmentType_Actual) && (this.DatasetType.Text == strDatasetType_Reference))
 			{
 				// ...................... Notice: this will always be Data_RdSAP_Reference
 				strDataTable = "P_Data_RDSAP_Reference";

@@ -203,7 +203,47 @@ namespace Lifespan
 
 		private void btnPDF_Click(System.Object sender, System.EventArgs e)
 		{
+			RdSAP2009.SAP2009General objGeneral1 = new RdSAP2009.SAP2009General();
 
+			SAP2005General.ShowHourglass(true);
+
+			// Same folder as the other CiHA exports: <application>\RdSAP2009Outputs\CiHA_<project code>
+			String directoryName = objGeneral1.GetApplicationPath() + "RdSAP2009Outputs";
+			objGeneral1.CreateFolder(directoryName);
+			directoryName = directoryName + @"\CiHA_" + objDef.ProjectCode;
+			objGeneral1.CreateFolder(directoryName);
+
+			String filePath = directoryName + "\\CiHA_Charts.pdf";
+
+			// One landscape page a chart, the picture scaled to fit inside 30pt margins
+			PdfSharpCore.Pdf.PdfDocument objDocument = new PdfSharpCore.Pdf.PdfDocument();
+			foreach (Chart objChart in new Chart[] { chartSaved, chartTotal, chartSavedDwelling, chartTotalDwelling, chartSavedM2, chartTotalM2, chartSource, chartSourceDwelling, chartSourceM2, chartCO2Emissions, chartEnergyCost, chartPrimaryEnergy, chartSAPValue, chartEIValue })
+			{
+				byte[] abImage;
+				using (Bitmap objBitmap = objChart.GetChartBitmap())
+				using (System.IO.MemoryStream objStream = new System.IO.MemoryStream())
+				{
+					objBitmap.Save(objStream, System.Drawing.Imaging.ImageFormat.Png);
+					abImage = objStream.ToArray();
+				}
+
+				PdfSharpCore.Pdf.PdfPage objPage = objDocument.AddPage();
+				objPage.Orientation = PdfSharpCore.PageOrientation.Landscape;
+				using (PdfSharpCore.Drawing.XGraphics objGFX = PdfSharpCore.Drawing.XGraphics.FromPdfPage(objPage))
+				using (PdfSharpCore.Drawing.XImage objImage = PdfSharpCore.Drawing.XImage.FromStream(() => new System.IO.MemoryStream(abImage)))
+				{
+					double dblWidth = objPage.Width.Point - 60, dblHeight = objPage.Height.Point - 60;
+					double dblScale = Math.Min(dblWidth / objImage.PixelWidth, dblHeight / objImage.PixelHeight);
+					objGFX.DrawImage(objImage, 30, 30, objImage.PixelWidth * dblScale, objImage.PixelHeight * dblScale);
+				}
+			}
+			objDocument.Save(filePath);
+
+			SAP2005General.ShowHourglass(false);
+
+			// Display the Output File ...
+			//
+			System.Diagnostics.Process.Start(filePath);
 		}
 
 		private void btnClose_Click(System.Object sender, System.EventArgs e)
