@@ -1020,9 +1020,9 @@ Partial Public Module SAP2009
         ''' The three panels group the controls below. Showing or hiding them is done elsewhere, not
         ''' by this structure.
         ''' </summary>
-        Public pBoilerDatabasePanel As Panel
-        Public pBoilerListPanel As Panel
-        Public pMainHeatingPanel As Panel
+        Public tlpBoilerDatabase As Panel
+        Public tlpBoilerList As Panel
+        Public tlpMainHeatingOptions As Panel
 
         ''' <summary>
         ''' The ComboBox and Label fields come in pairs by name, such as cbBoilerModel with

@@ -142,9 +142,9 @@ Partial Public Module SAP2009
         ' Every panel, combo box, check box and label reference starts as Nothing. Each one must
         ' be assigned before it is used.
         InitHeatingControls = New HeatingControls()
-		InitHeatingControls.pBoilerDatabasePanel = Nothing
-		InitHeatingControls.pBoilerListPanel = Nothing
-		InitHeatingControls.pMainHeatingPanel = Nothing
+		InitHeatingControls.tlpBoilerDatabase = Nothing
+		InitHeatingControls.tlpBoilerList = Nothing
+		InitHeatingControls.tlpMainHeatingOptions = Nothing
 		InitHeatingControls.cbPrimaryHeatingType1 = Nothing
 		InitHeatingControls.cbPrimaryHeatingType2 = Nothing
 		InitHeatingControls.cbBoilerSelect = Nothing

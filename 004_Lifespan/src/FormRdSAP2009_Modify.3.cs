@@ -39,7 +39,7 @@ namespace Lifespan
             A_CO2reduction.Text = objIM.A_CO2reduction.ToString();
             A_SAPchange.Text = objIM.A_SAPchange.ToString();
             A_EIchange.Text = objIM.A_EIchange.ToString();
-            A_Cancelled.Text = objIM.A_Cancelled;
+            A_Cancelled.Text = objIM.A_Cancelled.ToString();
             // The row's measure label gets no value from objIM here; it is passed only so
             // ChangeImprovementState can style it with the rest of the row.
             ChangeImprovementState(
@@ -57,7 +57,7 @@ namespace Lifespan
             B_CO2reduction.Text = objIM.B_CO2reduction.ToString();
             B_SAPchange.Text = objIM.B_SAPchange.ToString();
             B_EIchange.Text = objIM.B_EIchange.ToString();
-            B_Cancelled.Text = objIM.B_Cancelled;
+            B_Cancelled.Text = objIM.B_Cancelled.ToString();
             ChangeImprovementState(
                 B_Selected, B_Measure, B_Status, B_IndicativeCost, B_CostSaving,
                 B_CO2reduction, B_SAPchange, B_EIchange, B_Cancelled
@@ -70,7 +70,7 @@ namespace Lifespan
             C_CO2reduction.Text = objIM.C_CO2reduction.ToString();
             C_SAPchange.Text = objIM.C_SAPchange.ToString();
             C_EIchange.Text = objIM.C_EIchange.ToString();
-            C_Cancelled.Text = objIM.C_Cancelled;
+            C_Cancelled.Text = objIM.C_Cancelled.ToString();
             ChangeImprovementState(
                 C_Selected, C_Measure, C_Status, C_IndicativeCost, C_CostSaving,
                 C_CO2reduction, C_SAPchange, C_EIchange, C_Cancelled
@@ -83,7 +83,7 @@ namespace Lifespan
             D_CO2reduction.Text = objIM.D_CO2reduction.ToString();
             D_SAPchange.Text = objIM.D_SAPchange.ToString();
             D_EIchange.Text = objIM.D_EIchange.ToString();
-            D_Cancelled.Text = objIM.D_Cancelled;
+            D_Cancelled.Text = objIM.D_Cancelled.ToString();
             ChangeImprovementState(
                 D_Selected, D_Measure, D_Status, D_IndicativeCost, D_CostSaving,
                 D_CO2reduction, D_SAPchange, D_EIchange, D_Cancelled
@@ -96,7 +96,7 @@ namespace Lifespan
             E_CO2reduction.Text = objIM.E_CO2reduction.ToString();
             E_SAPchange.Text = objIM.E_SAPchange.ToString();
             E_EIchange.Text = objIM.E_EIchange.ToString();
-            E_Cancelled.Text = objIM.E_Cancelled;
+            E_Cancelled.Text = objIM.E_Cancelled.ToString();
             ChangeImprovementState(
                 E_Selected, E_Measure, E_Status, E_IndicativeCost, E_CostSaving,
                 E_CO2reduction, E_SAPchange, E_EIchange, E_Cancelled
@@ -109,7 +109,7 @@ namespace Lifespan
             F_CO2reduction.Text = objIM.F_CO2reduction.ToString();
             F_SAPchange.Text = objIM.F_SAPchange.ToString();
             F_EIchange.Text = objIM.F_EIchange.ToString();
-            F_Cancelled.Text = objIM.F_Cancelled;
+            F_Cancelled.Text = objIM.F_Cancelled.ToString();
             ChangeImprovementState(
                 F_Selected, F_Measure, F_Status, F_IndicativeCost, F_CostSaving,
                 F_CO2reduction, F_SAPchange, F_EIchange, F_Cancelled
@@ -122,7 +122,7 @@ namespace Lifespan
             G_CO2reduction.Text = objIM.G_CO2reduction.ToString();
             G_SAPchange.Text = objIM.G_SAPchange.ToString();
             G_EIchange.Text = objIM.G_EIchange.ToString();
-            G_Cancelled.Text = objIM.G_Cancelled;
+            G_Cancelled.Text = objIM.G_Cancelled.ToString();
             ChangeImprovementState(
                 G_Selected, G_Measure, G_Status, G_IndicativeCost, G_CostSaving,
                 G_CO2reduction, G_SAPchange, G_EIchange, G_Cancelled
@@ -135,7 +135,7 @@ namespace Lifespan
             H_CO2reduction.Text = objIM.H_CO2reduction.ToString();
             H_SAPchange.Text = objIM.H_SAPchange.ToString();
             H_EIchange.Text = objIM.H_EIchange.ToString();
-            H_Cancelled.Text = objIM.H_Cancelled;
+            H_Cancelled.Text = objIM.H_Cancelled.ToString();
             ChangeImprovementState(
                 H_Selected, H_Measure, H_Status, H_IndicativeCost, H_CostSaving,
                 H_CO2reduction, H_SAPchange, H_EIchange, H_Cancelled
@@ -148,7 +148,7 @@ namespace Lifespan
             I_CO2reduction.Text = objIM.I_CO2reduction.ToString();
             I_SAPchange.Text = objIM.I_SAPchange.ToString();
             I_EIchange.Text = objIM.I_EIchange.ToString();
-            I_Cancelled.Text = objIM.I_Cancelled;
+            I_Cancelled.Text = objIM.I_Cancelled.ToString();
             ChangeImprovementState(
                 I_Selected, I_Measure, I_Status, I_IndicativeCost, I_CostSaving,
                 I_CO2reduction, I_SAPchange, I_EIchange, I_Cancelled
@@ -161,7 +161,7 @@ namespace Lifespan
             J_CO2reduction.Text = objIM.J_CO2reduction.ToString();
             J_SAPchange.Text = objIM.J_SAPchange.ToString();
             J_EIchange.Text = objIM.J_EIchange.ToString();
-            J_Cancelled.Text = objIM.J_Cancelled;
+            J_Cancelled.Text = objIM.J_Cancelled.ToString();
             ChangeImprovementState(
                 J_Selected, J_Measure, J_Status, J_IndicativeCost, J_CostSaving,
                 J_CO2reduction, J_SAPchange, J_EIchange, J_Cancelled
@@ -174,7 +174,7 @@ namespace Lifespan
             K_CO2reduction.Text = objIM.K_CO2reduction.ToString();
             K_SAPchange.Text = objIM.K_SAPchange.ToString();
             K_EIchange.Text = objIM.K_EIchange.ToString();
-            K_Cancelled.Text = objIM.K_Cancelled;
+            K_Cancelled.Text = objIM.K_Cancelled.ToString();
             ChangeImprovementState(
                 K_Selected, K_Measure, K_Status, K_IndicativeCost, K_CostSaving,
                 K_CO2reduction, K_SAPchange, K_EIchange, K_Cancelled
@@ -187,7 +187,7 @@ namespace Lifespan
             L_CO2reduction.Text = objIM.L_CO2reduction.ToString();
             L_SAPchange.Text = objIM.L_SAPchange.ToString();
             L_EIchange.Text = objIM.L_EIchange.ToString();
-            L_Cancelled.Text = objIM.L_Cancelled;
+            L_Cancelled.Text = objIM.L_Cancelled.ToString();
             ChangeImprovementState(
                 L_Selected, L_Measure, L_Status, L_IndicativeCost, L_CostSaving,
                 L_CO2reduction, L_SAPchange, L_EIchange, L_Cancelled
@@ -200,7 +200,7 @@ namespace Lifespan
             M_CO2reduction.Text = objIM.M_CO2reduction.ToString();
             M_SAPchange.Text = objIM.M_SAPchange.ToString();
             M_EIchange.Text = objIM.M_EIchange.ToString();
-            M_Cancelled.Text = objIM.M_Cancelled;
+            M_Cancelled.Text = objIM.M_Cancelled.ToString();
             ChangeImprovementState(
                 M_Selected, M_Measure, M_Status, M_IndicativeCost, M_CostSaving,
                 M_CO2reduction, M_SAPchange, M_EIchange, M_Cancelled
@@ -213,7 +213,7 @@ namespace Lifespan
             N_CO2reduction.Text = objIM.N_CO2reduction.ToString();
             N_SAPchange.Text = objIM.N_SAPchange.ToString();
             N_EIchange.Text = objIM.N_EIchange.ToString();
-            N_Cancelled.Text = objIM.N_Cancelled;
+            N_Cancelled.Text = objIM.N_Cancelled.ToString();
             ChangeImprovementState(
                 N_Selected, N_Measure, N_Status, N_IndicativeCost, N_CostSaving,
                 N_CO2reduction, N_SAPchange, N_EIchange, N_Cancelled
@@ -226,7 +226,7 @@ namespace Lifespan
             O_CO2reduction.Text = objIM.O_CO2reduction.ToString();
             O_SAPchange.Text = objIM.O_SAPchange.ToString();
             O_EIchange.Text = objIM.O_EIchange.ToString();
-            O_Cancelled.Text = objIM.O_Cancelled;
+            O_Cancelled.Text = objIM.O_Cancelled.ToString();
             ChangeImprovementState(
                 O_Selected, O_Measure, O_Status, O_IndicativeCost, O_CostSaving,
                 O_CO2reduction, O_SAPchange, O_EIchange, O_Cancelled
@@ -239,7 +239,7 @@ namespace Lifespan
             P_CO2reduction.Text = objIM.P_CO2reduction.ToString();
             P_SAPchange.Text = objIM.P_SAPchange.ToString();
             P_EIchange.Text = objIM.P_EIchange.ToString();
-            P_Cancelled.Text = objIM.P_Cancelled;
+            P_Cancelled.Text = objIM.P_Cancelled.ToString();
             ChangeImprovementState(
                 P_Selected, P_Measure, P_Status, P_IndicativeCost, P_CostSaving,
                 P_CO2reduction, P_SAPchange, P_EIchange, P_Cancelled
@@ -252,7 +252,7 @@ namespace Lifespan
             Q_CO2reduction.Text = objIM.Q_CO2reduction.ToString();
             Q_SAPchange.Text = objIM.Q_SAPchange.ToString();
             Q_EIchange.Text = objIM.Q_EIchange.ToString();
-            Q_Cancelled.Text = objIM.Q_Cancelled;
+            Q_Cancelled.Text = objIM.Q_Cancelled.ToString();
             ChangeImprovementState(
                 Q_Selected, Q_Measure, Q_Status, Q_IndicativeCost, Q_CostSaving,
                 Q_CO2reduction, Q_SAPchange, Q_EIchange, Q_Cancelled
@@ -265,7 +265,7 @@ namespace Lifespan
             R_CO2reduction.Text = objIM.R_CO2reduction.ToString();
             R_SAPchange.Text = objIM.R_SAPchange.ToString();
             R_EIchange.Text = objIM.R_EIchange.ToString();
-            R_Cancelled.Text = objIM.R_Cancelled;
+            R_Cancelled.Text = objIM.R_Cancelled.ToString();
             ChangeImprovementState(
                 R_Selected, R_Measure, R_Status, R_IndicativeCost, R_CostSaving,
                 R_CO2reduction, R_SAPchange, R_EIchange, R_Cancelled
@@ -278,7 +278,7 @@ namespace Lifespan
             S_CO2reduction.Text = objIM.S_CO2reduction.ToString();
             S_SAPchange.Text = objIM.S_SAPchange.ToString();
             S_EIchange.Text = objIM.S_EIchange.ToString();
-            S_Cancelled.Text = objIM.S_Cancelled;
+            S_Cancelled.Text = objIM.S_Cancelled.ToString();
             ChangeImprovementState(
                 S_Selected, S_Measure, S_Status, S_IndicativeCost, S_CostSaving,
                 S_CO2reduction, S_SAPchange, S_EIchange, S_Cancelled
@@ -291,7 +291,7 @@ namespace Lifespan
             T_CO2reduction.Text = objIM.T_CO2reduction.ToString();
             T_SAPchange.Text = objIM.T_SAPchange.ToString();
             T_EIchange.Text = objIM.T_EIchange.ToString();
-            T_Cancelled.Text = objIM.T_Cancelled;
+            T_Cancelled.Text = objIM.T_Cancelled.ToString();
             ChangeImprovementState(
                 T_Selected, T_Measure, T_Status, T_IndicativeCost, T_CostSaving,
                 T_CO2reduction, T_SAPchange, T_EIchange, T_Cancelled
@@ -304,7 +304,7 @@ namespace Lifespan
             U_CO2reduction.Text = objIM.U_CO2reduction.ToString();
             U_SAPchange.Text = objIM.U_SAPchange.ToString();
             U_EIchange.Text = objIM.U_EIchange.ToString();
-            U_Cancelled.Text = objIM.U_Cancelled;
+            U_Cancelled.Text = objIM.U_Cancelled.ToString();
             ChangeImprovementState(
                 U_Selected, U_Measure, U_Status, U_IndicativeCost, U_CostSaving,
                 U_CO2reduction, U_SAPchange, U_EIchange, U_Cancelled
@@ -317,7 +317,7 @@ namespace Lifespan
             V_CO2reduction.Text = objIM.V_CO2reduction.ToString();
             V_SAPchange.Text = objIM.V_SAPchange.ToString();
             V_EIchange.Text = objIM.V_EIchange.ToString();
-            V_Cancelled.Text = objIM.V_Cancelled;
+            V_Cancelled.Text = objIM.V_Cancelled.ToString();
             ChangeImprovementState(
                 V_Selected, V_Measure, V_Status, V_IndicativeCost, V_CostSaving,
                 V_CO2reduction, V_SAPchange, V_EIchange, V_Cancelled

@@ -504,7 +504,7 @@ namespace Lifespan {
 
                         // This takes the survey date from reNormal, which is only read from the
                         // database further down.
-                        Project.SurveyDate = reNormal.SurveyDate;
+                        Project.SurveyDate = Convert.ToString(reNormal.SurveyDate);
                         Project.CertificateDate = DateTime.Today;
 
 						Project.ReplaceReport = false;

@@ -1,0 +1,48 @@
+using System;
+using RdSAP2009;
+
+namespace Lifespan
+{
+	public partial class FormRdSAP2009_Modify
+	{
+		/// <summary>The RdSAP 2009 calculation and its helpers (001).</summary>
+		private RdSAP2009Calculations objSAP = new RdSAP2009Calculations();
+		private SAP2009General objGeneral = new SAP2009General();
+
+		/// <summary>When true, the intermediate calculation documents are written as well.</summary>
+		private bool fTestVersion = false;
+
+		/// <summary>Versions of the product and ED (improvement measures) databases stamped on the survey (Form_Load).</summary>
+		private string strSelectedProductDatabaseVersion = string.Empty;
+		private DateTime? dtSelectedProductDatabaseDate = null;
+		private string strSelectedEDVersion = string.Empty;
+		private DateTime? dtSelectedEDDate = null;
+
+		/// <summary>
+		/// Further water heating exclusion flags (see fExcludeNone): each marks one hot water source
+		/// (a "2" suffix: from main heating system 2) that must not be offered.
+		/// </summary>
+		private bool fExcludeCPSU = false;
+		private bool fExcludeCPSU2 = false;
+		private bool fExcludeCogen = false;
+		private bool fExcludeCogen2 = false;
+		private bool fExcludeCombi = false;
+		private bool fExcludeCombi2 = false;
+		private bool fExcludeCommunityScheme = false;
+		private bool fExcludeElectricCPSU = false;
+		private bool fExcludeElectricCPSU2 = false;
+		private bool fExcludeGasBackBoiler = false;
+		private bool fExcludeGasBackBoiler2 = false;
+		private bool fExcludeHeatPump = false;
+		private bool fExcludeHeatPump2 = false;
+		private bool fExcludeSecondary = false;
+		private bool fExcludeSecondaryBackBoiler = false;
+		private bool fExcludeStorageCombi = false;
+		private bool fExcludeStorageCombi2 = false;
+		private bool fExcludeSystem2 = false;
+		private bool fExcludeThermalStore = false;
+		private bool fExcludeThermalStore2 = false;
+		private bool fExcludeWarmAirCirculator = false;
+		private bool fExcludeWarmAirCirculator2 = false;
+	}
+}
