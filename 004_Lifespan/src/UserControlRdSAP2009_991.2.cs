@@ -23,13 +23,13 @@ namespace Lifespan
         {
             RdSAP2009.SAP2009sqlInterface sqlProcedures_JSON = new RdSAP2009.SAP2009sqlInterface();
             SqlDataReader drMeasures = null;
-            sqlProcedures_JSON.sqlOpenConnection();
+            RdSAP2009.SAP2009sqlInterface.sqlOpenConnection();
 
             // Everything up to sqlCloseDR runs only when this call returns true. The reader is
             // therefore closed only inside that branch, and the connection is closed separately
             // after it. The property code is joined into the filter text as a number, so this
             // depends on intPropertyCode being an integer field.
-            if (sqlProcedures_JSON.sqlOpenDR(ref drMeasures, "991 RdSAP2009-P_Improvements_RdSAP",
+            if (RdSAP2009.SAP2009sqlInterface.sqlOpenDR(ref drMeasures, "991 RdSAP2009-P_Improvements_RdSAP",
                 "", "PropertyCode = " + intPropertyCode, null, 0, 1))
             {
                 // The checkbox is set from the stored selection flag. Its state is passed into
@@ -409,13 +409,13 @@ namespace Lifespan
 
                 // The reader is closed here, before the connection is closed below. It is reached
                 // only when a row was read.
-                sqlProcedures_JSON.sqlCloseDR(ref drMeasures);
+                RdSAP2009.SAP2009sqlInterface.sqlCloseDR(ref drMeasures);
             }
 
 
             // This runs whether or not a row was found, so the connection opened at the start of
             // the method is always released on the normal path.
-            sqlProcedures_JSON.sqlCloseConnection();
+            RdSAP2009.SAP2009sqlInterface.sqlCloseConnection();
         }
     }
 }

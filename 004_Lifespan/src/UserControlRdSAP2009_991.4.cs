@@ -20,6 +20,7 @@ namespace Lifespan
     {
         private void BeginWebEditSession(string mode)
         {
+            Log = new LogFile("RdSAP 9.91 Edit Session");
             Log.WriteLogFileHeader();
             Log.WriteSeparatorToLog();
 
@@ -170,7 +171,7 @@ namespace Lifespan
             // The property code comes from the argument, not from the address record.
             Project.PropertyCode = propCode;
             Project.UPRN = address.UPRN;
-            Project.SurveyDate = address.SurveyDate;
+            Project.SurveyDate = address.SurveyDate?.ToShortDateString();
             Project.County = address.County;
 
             return Project;

@@ -125,7 +125,7 @@ namespace Lifespan
                     Cursor.Current = Cursors.WaitCursor;
                     var rdSapDatum = new RdSAP2009Data();
                     var sapSqlInterface = new SAP2009sqlInterface();
-                    sapSqlInterface.sqlOpenConnection();
+                    SAP2009sqlInterface.sqlOpenConnection();
                     var strWhereClause = "PropertyCode = " + intPropertyCode;
                     var dataRow = ReadRdData(intPropertyCode);
                     // These items are enabled for every loaded property. The manually inserted
@@ -145,7 +145,7 @@ namespace Lifespan
                         // Region is compared by exact string, so any other spelling or case leaves
                         // isScotland false.
                         isScotland = rdSapDatum.Region == "Scotland";
-                        if (sapSqlInterface.sqlHasRecords("991 RdSAP2009-P_Improvements_RdSAP", strWhereClause))
+                        if (SAP2009sqlInterface.sqlHasRecords("991 RdSAP2009-P_Improvements_RdSAP", strWhereClause))
                         {
                             fImprovementsFound = true;
                             LoadImprovementMeasures();
