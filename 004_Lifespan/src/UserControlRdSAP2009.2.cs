@@ -10,6 +10,7 @@ using Lifespan;
 using Lifespan.Core;
 
 using Common = Lifespan.Common;
+using Font = System.Drawing.Font;
 
 namespace Lifespan
 {
