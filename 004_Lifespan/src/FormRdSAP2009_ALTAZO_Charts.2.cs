@@ -365,7 +365,7 @@ namespace Lifespan
             }
             objChart.XAxis.Label.Font = new Font("Arial", 10, FontStyle.Bold);
             // A Range scale fits the axis to the data rather than forcing it to start at zero.
-            objChart.XAxis.Scale = Scale.Range;
+            objChart.XAxis.Scale = dotnetCHARTING.WinForms.Scale.Range;
 
             // General Chart Settings
             objChart.Use3D = Chart3D.Checked;

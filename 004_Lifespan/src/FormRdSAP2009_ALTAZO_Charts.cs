@@ -187,7 +187,7 @@ namespace Lifespan {
                 blnBarChart = false;
                 // Stacked X scale for the SAP and EI pie charts, which carry three single-element
                 // series: Current, Potential and Enhanced.
-                objChart.XAxis.Scale = Scale.Stacked;
+                objChart.XAxis.Scale = dotnetCHARTING.WinForms.Scale.Stacked;
             }
 
             // Display options are read from the check boxes on each refresh, so toggling one only

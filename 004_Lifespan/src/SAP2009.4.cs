@@ -23,8 +23,8 @@ namespace Lifespan
                 E_EIband = ConvertAdapter.ToString(drImprovementMeasures["E_EIband"]),
                 E_IndicativeCost = ConvertAdapter.ToString(drImprovementMeasures["E_IndicativeCost"]),
                 E_CostSaving = ConvertAdapter.ToInt32(drImprovementMeasures["E_CostSaving"]),
-                E_SAPchange = ConvertAdapter.ToDouble(drImprovementMeasures["E_SAPchange"]),
-                E_EIchange = ConvertAdapter.ToDouble(drImprovementMeasures["E_EIchange"]),
+                E_SAPchange = ConvertAdapter.ToInt32(drImprovementMeasures["E_SAPchange"]),
+                E_EIchange = ConvertAdapter.ToInt32(drImprovementMeasures["E_EIchange"]),
                 E_Status = ConvertAdapter.ToString(drImprovementMeasures["E_Status"]),
                 
                 N_RecNumber = ConvertAdapter.ToInt32(drImprovementMeasures["N_RecNumber"]),
@@ -36,8 +36,8 @@ namespace Lifespan
                 N_EIband = ConvertAdapter.ToString(drImprovementMeasures["N_EIband"]),
                 N_IndicativeCost = ConvertAdapter.ToString(drImprovementMeasures["N_IndicativeCost"]),
                 N_CostSaving = ConvertAdapter.ToInt32(drImprovementMeasures["N_CostSaving"]),
-                N_SAPchange = ConvertAdapter.ToDouble(drImprovementMeasures["N_SAPchange"]),
-                N_EIchange = ConvertAdapter.ToDouble(drImprovementMeasures["N_EIchange"]),
+                N_SAPchange = ConvertAdapter.ToInt32(drImprovementMeasures["N_SAPchange"]),
+                N_EIchange = ConvertAdapter.ToInt32(drImprovementMeasures["N_EIchange"]),
                 N_Status = ConvertAdapter.ToString(drImprovementMeasures["N_Status"]),
 
                 U_RecNumber = ConvertAdapter.ToInt32(drImprovementMeasures["U_RecNumber"]),
@@ -49,8 +49,8 @@ namespace Lifespan
                 U_EIband = ConvertAdapter.ToString(drImprovementMeasures["U_EIband"]),
                 U_IndicativeCost = ConvertAdapter.ToString(drImprovementMeasures["U_IndicativeCost"]),
                 U_CostSaving = ConvertAdapter.ToInt32(drImprovementMeasures["U_CostSaving"]),
-                U_SAPchange = ConvertAdapter.ToDouble(drImprovementMeasures["U_SAPchange"]),
-                U_EIchange = ConvertAdapter.ToDouble(drImprovementMeasures["U_EIchange"]),
+                U_SAPchange = ConvertAdapter.ToInt32(drImprovementMeasures["U_SAPchange"]),
+                U_EIchange = ConvertAdapter.ToInt32(drImprovementMeasures["U_EIchange"]),
                 U_Status = ConvertAdapter.ToString(drImprovementMeasures["U_Status"]),
 
                 V_RecNumber = ConvertAdapter.ToInt32(drImprovementMeasures["V_RecNumber"]),
@@ -62,8 +62,8 @@ namespace Lifespan
                 V_EIband = ConvertAdapter.ToString(drImprovementMeasures["V_EIband"]),
                 V_IndicativeCost = ConvertAdapter.ToString(drImprovementMeasures["V_IndicativeCost"]),
                 V_CostSaving = ConvertAdapter.ToInt32(drImprovementMeasures["V_CostSaving"]),
-                V_SAPchange = ConvertAdapter.ToDouble(drImprovementMeasures["V_SAPchange"]),
-                V_EIchange = ConvertAdapter.ToDouble(drImprovementMeasures["V_EIchange"]),
+                V_SAPchange = ConvertAdapter.ToInt32(drImprovementMeasures["V_SAPchange"]),
+                V_EIchange = ConvertAdapter.ToInt32(drImprovementMeasures["V_EIchange"]),
                 V_Status = ConvertAdapter.ToString(drImprovementMeasures["V_Status"]),
 
                 Current_SAPvalue = ConvertAdapter.ToDouble(drImprovementMeasures["Current_SAPvalue"]),
