@@ -5234,6 +5234,9 @@ namespace Lifespan
 			this.PrimaryHeatingType1_2.SelectedIndexChanged += new System.EventHandler(this.PrimaryHeatingType1_2_SelectedIndexChanged);
 			this.PrimaryHeatingType2_2.SelectedIndexChanged += new System.EventHandler(this.PrimaryHeatingType2_2_SelectedIndexChanged);
 			this.tcMain.SelectedIndexChanged += new System.EventHandler(this.tcMain_SelectedIndexChanged);
+			this.PVPresent.CheckedChanged += new System.EventHandler(this.PVpresent_CheckedChanged);
+			this.PVKnown.CheckedChanged += new System.EventHandler(this.PVKnown_CheckedChanged);
+			this.BoilerDHWOnly_2.CheckedChanged += new System.EventHandler(this.BoilerDHWOnly_2_CheckedChanged);
 			this.ClientSize = new System.Drawing.Size(1000, 700);
 			this.Name = "FormRdSAP2009_Modify";
 			this.Text = "FormRdSAP2009_Modify";

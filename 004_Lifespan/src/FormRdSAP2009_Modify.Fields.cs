@@ -44,5 +44,42 @@ namespace Lifespan
 		private bool fExcludeThermalStore2 = false;
 		private bool fExcludeWarmAirCirculator = false;
 		private bool fExcludeWarmAirCirculator2 = false;
+
+		/// <summary>
+		/// Photovoltaics: "known" (PVKnown) is offered only when PV is present; its handler then
+		/// chooses between the known-array fields and the percentage of roof area.
+		/// </summary>
+		private void PVpresent_CheckedChanged(object sender, EventArgs e)
+		{
+			lblPVKnown.Enabled = PVPresent.Checked; PVKnown.Enabled = PVPresent.Checked;
+			PVKnown_CheckedChanged(sender, e);
+		}
+
+		/// <summary>
+		/// A known array is described by its power, angle, orientation and shading; otherwise by the
+		/// percentage of roof area (the fields ValidateData asks for in each case).
+		/// </summary>
+		private void PVKnown_CheckedChanged(object sender, EventArgs e)
+		{
+			bool fKnown = PVPresent.Checked && PVKnown.Checked;
+			bool fPercentage = PVPresent.Checked && !PVKnown.Checked;
+			lblPVPower.Enabled = fKnown; PVPower.Enabled = fKnown;
+			lblPVAngle.Enabled = fKnown; PVAngle.Enabled = fKnown;
+			lblPVOrientation.Enabled = fKnown; PVOrientation.Enabled = fKnown;
+			lblPVShading.Enabled = fKnown; PVShading.Enabled = fKnown;
+			lblPVPercentage.Enabled = fPercentage; PVPercentage.Enabled = fPercentage; PVPercentage100.Enabled = fPercentage;
+		}
+
+		/// <summary>
+		/// A second main system that heats water only supplies no share of the space heating: its
+		/// fraction is then 0 and not asked for (as ValidateData expects).
+		/// </summary>
+		private void BoilerDHWOnly_2_CheckedChanged(object sender, EventArgs e)
+		{
+			bool fFraction = PrimaryHeatingType1_2.Text != "None" && !BoilerDHWOnly_2.Checked;
+			lblBoilerFraction_2.Enabled = fFraction; BoilerFraction_2.Enabled = fFraction;
+			if (!fFraction)
+				BoilerFraction_2.Text = "0";
+		}
 	}
 }
