@@ -81,5 +81,24 @@ namespace Lifespan
 			if (!fFraction)
 				BoilerFraction_2.Text = "0";
 		}
+
+		/// <summary>
+		/// Puts the current region's glazing changeover year (England and Wales 2002, Scotland 2003,
+		/// Northern Ireland 2006, otherwise 2002) in place of any region's year in a list entry, so
+		/// a choice such as "B] 2002 or Later" survives a change of region.
+		/// </summary>
+		private string ChangeYear(string strInstalled)
+		{
+			string strYear;
+
+			if (RegionTextBox.Text == "Scotland")
+				strYear = "2003";
+			else if (RegionTextBox.Text == "Northern Ireland")
+				strYear = "2006";
+			else
+				strYear = "2002";
+
+			return strInstalled.Replace("2002", strYear).Replace("2003", strYear).Replace("2006", strYear);
+		}
 	}
 }
