@@ -2,7 +2,8 @@ using System;
 using System.Data.SqlClient;
 using System.Windows.Forms;
 
-using RdSAP2009.SAP2009Calculations;
+using static RdSAP2009.SAP2009Calculations;
+using static RdSAP2009.SAP2009;
 using Lifespan.Custom_Controls;
 
 namespace Lifespan
@@ -20,20 +21,20 @@ namespace Lifespan
 		{
             RdSAP2009Data red_data_reference = new RdSAP2009Data();
             SAP2009Data sap_data_reference = new SAP2009Data();
-            SAP2009Calculations sap_calculations_reference = new SAP2009Calculations();
+            RdSAP2009.SAP2009Calculations.a sap_calculations_reference = new RdSAP2009.SAP2009Calculations.a();
             RdSAP2009Data red_data_reference_mix = new RdSAP2009Data();
             SAP2009Data sap_data_reference_mix = new SAP2009Data();
-            SAP2009Calculations sap_calculations_reference_mix = new SAP2009Calculations();
+            RdSAP2009.SAP2009Calculations.a sap_calculations_reference_mix = new RdSAP2009.SAP2009Calculations.a();
 
             RdSAP2009Data red_data_actual = new RdSAP2009Data();
             SAP2009Data sap_data_actual = new SAP2009Data();
-            SAP2009Calculations sap_calculations_actual = new SAP2009Calculations();
+            RdSAP2009.SAP2009Calculations.a sap_calculations_actual = new RdSAP2009.SAP2009Calculations.a();
             SAP2009Improvements sap_improvements = new SAP2009Improvements();
             SAP2009EnergyUse sap_energy_use = new SAP2009EnergyUse();
 
             RdSAP2009Data red_data_mix = new RdSAP2009Data();
             SAP2009Data sap_data_mix = new SAP2009Data();
-            SAP2009Calculations sap_calculations_mix = new SAP2009Calculations();
+            RdSAP2009.SAP2009Calculations.a sap_calculations_mix = new RdSAP2009.SAP2009Calculations.a();
             SAP2009Improvements sap_improvements_mix = new SAP2009Improvements();
             SAP2009EnergyUse sap_energy_use_mix = new SAP2009EnergyUse();
 
@@ -164,24 +165,24 @@ namespace Lifespan
                         // Actual Assessment
                         red_data_actual = new RdSAP2009Data();
                         sap_data_actual = new SAP2009Data();
-                        sap_calculations_actual = new SAP2009Calculations();
+                        sap_calculations_actual = new RdSAP2009.SAP2009Calculations.a();
                         sap_improvements = new SAP2009Improvements();
                         sap_energy_use = new SAP2009EnergyUse();
 
                         // Global Mix Assessment
                         red_data_mix = new RdSAP2009Data();
                         sap_data_mix = new SAP2009Data();
-                        sap_calculations_mix = new SAP2009Calculations();
+                        sap_calculations_mix = new RdSAP2009.SAP2009Calculations.a();
                         sap_improvements_mix = new SAP2009Improvements();
                         sap_energy_use_mix = new SAP2009EnergyUse();
 
                         // Reference Assessment
                         red_data_reference = new RdSAP2009Data();
                         sap_data_reference = new SAP2009Data();
-                        sap_calculations_reference = new SAP2009Calculations();
+                        sap_calculations_reference = new RdSAP2009.SAP2009Calculations.a();
                         red_data_reference_mix = new RdSAP2009Data();
                         sap_data_reference_mix = new SAP2009Data();
-                        sap_calculations_reference_mix = new SAP2009Calculations();
+                        sap_calculations_reference_mix = new RdSAP2009.SAP2009Calculations.a();
 
                         // PropertyCode is joined into the reference query unquoted, so it is
                         // treated as numeric SQL text.
@@ -210,7 +211,7 @@ namespace Lifespan
                             // CalculateRDSAP2009 call, because objSAP is shared by the actual and
                             // reference passes.
                             objSAP.CalculateRDSAP2009_Initialise2();
-                            blnValid = objSAP.CalculateRDSAP2009(ref red_data_actual, ref sap_data_actual, ref sap_calculations_actual, sapCalculationType.As_Rated, blnSuppressMessages: true);
+                            blnValid = objSAP.CalculateRDSAP2009(ref red_data_actual, ref sap_data_actual, ref sap_calculations_actual, sapCalculationType.As_Rated, fShowErrorMessage: false);
                         }
 
                         // Actual Improvement Measures
@@ -233,14 +234,14 @@ namespace Lifespan
                             // The actual improvements are calculated into sap_improvements. The
                             // mix objects passed here are later overwritten by the reference
                             // improvement call.
-                            blnValid = objSAP.RDCalculateImprovementMeasures(red_data_actual, sap_calculations_actual, ref red_data_mix, ref sap_data_mix, ref sap_calculations_mix, ref sap_improvements, ref sap_energy_use, sapCalculationType.As_Rated, blnSuppressMessages: true);
+                            blnValid = objSAP.RDCalculateImprovementMeasures(red_data_actual, sap_calculations_actual, ref red_data_mix, ref sap_data_mix, ref sap_calculations_mix, ref sap_improvements, ref sap_energy_use, sapCalculationType.As_Rated, fShowErrorMessage: false);
                         }
 
                         // Reference Assessment
                         if (blnValid)
                         {
                             objSAP.CalculateRDSAP2009_Initialise2();
-                            blnValid = objSAP.CalculateRDSAP2009(ref red_data_reference, ref sap_data_reference, ref sap_calculations_reference, sapCalculationType.As_Rated, blnSuppressMessages: true);
+                            blnValid = objSAP.CalculateRDSAP2009(ref red_data_reference, ref sap_data_reference, ref sap_calculations_reference, sapCalculationType.As_Rated, fShowErrorMessage: false);
                         }
 
                         // Reference Improvement Measures
@@ -248,7 +249,7 @@ namespace Lifespan
                         {
                             // The reference improvements fill sap_improvements_mix. This is the
                             // set summed into the totals below.
-                            blnValid = objSAP.RDCalculateImprovementMeasures(red_data_reference, sap_calculations_reference, ref red_data_reference_mix, ref sap_data_reference_mix, ref sap_calculations_reference_mix, ref sap_improvements_mix, ref sap_energy_use_mix, sapCalculationType.As_Rated, blnSuppressMessages: true);
+                            blnValid = objSAP.RDCalculateImprovementMeasures(red_data_reference, sap_calculations_reference, ref red_data_reference_mix, ref sap_data_reference_mix, ref sap_calculations_reference_mix, ref sap_improvements_mix, ref sap_energy_use_mix, sapCalculationType.As_Rated, fShowErrorMessage: false);
                         }
 
                         // Any failure in the four stages counts the property once as an error, and

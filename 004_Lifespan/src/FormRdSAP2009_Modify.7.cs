@@ -5,10 +5,10 @@ using System.ComponentModel;
 using System.Drawing;
 using System.Windows.Forms;
 using System.Data.SqlClient;
-using RdSAP2009_991;
 using RdSAP2009;
-using RdSAP2009.SAP2009Calculations;
-using Lifespan.Business_Objects.RdSAP2005BusObj;
+using RdSAP2009;
+using static RdSAP2009.SAP2009Calculations;
+using static Lifespan.Business_Objects.RdSAP2005BusObj;
 using System.Data.SqlServerCe;
 
 namespace Lifespan {
@@ -458,21 +458,21 @@ namespace Lifespan {
                     //Reset variables
 					Project = new SAP2009Project();
 
-					reNormal = new RdSAP2009.SAP2009Calculations.RdSAP2009Data();
+					reNormal = new RdSAP2009.SAP2009.RdSAP2009Data();
 					feNormal = new SAP2009Data();
-					calcNormal = new SAP2009Calculations();
+					calcNormal = new RdSAP2009.SAP2009Calculations.a();
 
-					reNormalRHI = new RdSAP2009.SAP2009Calculations.RdSAP2009Data();
+					reNormalRHI = new RdSAP2009.SAP2009.RdSAP2009Data();
 					feNormalRHI = new SAP2009Data();
-					calcNormalRHI = new SAP2009Calculations();
+					calcNormalRHI = new RdSAP2009.SAP2009Calculations.a();
 
-					reImproved = new RdSAP2009.SAP2009Calculations.RdSAP2009Data();
+					reImproved = new RdSAP2009.SAP2009.RdSAP2009Data();
 					feImproved = new SAP2009Data();
-					calcImproved = new SAP2009Calculations();
+					calcImproved = new RdSAP2009.SAP2009Calculations.a();
 
-					reImprovedRHI = new RdSAP2009.SAP2009Calculations.RdSAP2009Data();
+					reImprovedRHI = new RdSAP2009.SAP2009.RdSAP2009Data();
 					feImprovedRHI = new SAP2009Data();
-					calcImprovedRHI = new SAP2009Calculations();
+					calcImprovedRHI = new RdSAP2009.SAP2009Calculations.a();
 
 					im = new SAP2009Improvements();
 					eb = new SAP2009EnergyBanding();
@@ -504,7 +504,7 @@ namespace Lifespan {
 
                         // This takes the survey date from reNormal, which is only read from the
                         // database further down.
-                        Project.SurveyDate = reNormal.SurveyDate;
+                        Project.SurveyDate = Convert.ToString(reNormal.SurveyDate);
                         Project.CertificateDate = DateTime.Today;
 
 						Project.ReplaceReport = false;
@@ -646,41 +646,41 @@ namespace Lifespan {
 
 			strFileName = strPath + @"\EPCData.pdf";
 			objOutput = new SAP2009Outputs();
-			objOutput.Save(strFileName, SAP2009Outputs.sapOutputType.Certificate, Project, feNormal, ref calcNormal, feImproved, im, EnergyUse, eb, HeatDemandRHI);
+			objOutput.Save(strFileName, SAP2009Outputs.sapOutputType.sapOutputType_EPCDataRDSAP, Project, feNormal, ref calcNormal, feImproved, im, EnergyUse, eb, HeatDemandRHI);
 
 			strFileName = strPath + @"\RdInputData.pdf";
 			objOutput = new SAP2009Outputs();
 			// The reduced input reports take the standard inputs and the improved inputs.
-			objOutput.Save(strFileName,	SAP2009Outputs.sapOutputType.RdInputData, Project, feNormal, ref calcNormal, reNormal);
+			objOutput.Save(strFileName,	SAP2009Outputs.sapOutputType.sapOutputType_InputDataRDSAP, Project, feNormal, ref calcNormal, reNormal);
 
             strFileName = strPath + @"\RdInputDataI.pdf";
 			objOutput = new SAP2009Outputs();
-			objOutput.Save(strFileName, SAP2009Outputs.sapOutputType.RdInputDataI, Project, feNormal, ref calcNormal, reImproved);
+			objOutput.Save(strFileName, SAP2009Outputs.sapOutputType.sapOutputType_InputDataIRDSAP, Project, feNormal, ref calcNormal, reImproved);
 
             strFileName = strPath + @"\InputData.pdf";
 			objOutput = new SAP2009Outputs();
-			objOutput.Save(strFileName, SAP2009Outputs.sapOutputType.InputData, Project, feNormal, ref calcNormal);
+			objOutput.Save(strFileName, SAP2009Outputs.sapOutputType.sapOutputType_InputData, Project, feNormal, ref calcNormal);
 
 			strFileName = strPath + @"\InputDataI.pdf";
 			objOutput = new SAP2009Outputs();
-			objOutput.Save(strFileName, SAP2009Outputs.sapOutputType.InputDataI, Project, feImproved, ref calcImproved);
+			objOutput.Save(strFileName, SAP2009Outputs.sapOutputType.sapOutputType_InputDataI, Project, feImproved, ref calcImproved);
 
 			strFileName = strPath + @"\SAP.pdf";
 			objOutput = new SAP2009Outputs();
-			objOutput.Save(strFileName, SAP2009Outputs.sapOutputType.SAP, Project, feNormal, ref calcNormal);
+			objOutput.Save(strFileName, SAP2009Outputs.sapOutputType.sapOutputType_SAP, Project, feNormal, ref calcNormal);
 
 			strFileName = strPath + @"\SAPI.pdf";
 			objOutput = new SAP2009Outputs();
-			objOutput.Save(strFileName, SAP2009Outputs.sapOutputType.SAPI, Project, feImproved, ref calcImproved);
+			objOutput.Save(strFileName, SAP2009Outputs.sapOutputType.sapOutputType_SAPI, Project, feImproved, ref calcImproved);
 			
 			strFileName = strPath + @"\RHI.pdf";
 			objOutput = new SAP2009Outputs();
 			// The heat demand report uses the improved heat loss run.
-			objOutput.Save(strFileName, SAP2009Outputs.sapOutputType.RdRHI, Project, feImprovedRHI, ref calcImprovedRHI);
+			objOutput.Save(strFileName, SAP2009Outputs.sapOutputType.sapOutputType_RHI, Project, feImprovedRHI, ref calcImprovedRHI);
 
 			strFileName = strPath + @"\Improvements.pdf";
 			objOutput = new SAP2009Outputs();
-			objOutput.Save(strFileName, SAP2009Outputs.sapOutputType.ImprovementMeasures, Project, feNormal, ref calcNormal, feImproved, im);
+			objOutput.Save(strFileName, SAP2009Outputs.sapOutputType.sapOutputType_ImprovementsRDSAP, Project, feNormal, ref calcNormal, feImproved, im);
 		}
 
 		/// <summary>

@@ -2,7 +2,6 @@ using System;
 using System.Data.SqlClient;
 using System.Drawing;
 using System.Windows.Forms;
-using DWGTOPDFXLib;
 using Aspose.Cells;
 using Aspose.Words;
 
@@ -11,6 +10,7 @@ using Lifespan;
 using Lifespan.Core;
 
 using Common = Lifespan.Common;
+using Font = System.Drawing.Font;
 
 namespace Lifespan
 {

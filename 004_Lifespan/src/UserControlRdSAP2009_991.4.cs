@@ -9,7 +9,8 @@ using Lifespan.Data_Access_Objects;
 using Lifespan.Transfer_Objects;
 using Lifespan.Core;
 using Lifespan.Common;
-using RdSAP2009_991.SAP2009Calculations;
+using static RdSAP2009.SAP2009Calculations;
+using static RdSAP2009.SAP2009;
 using Lifespan.Properties;
 
 
@@ -19,6 +20,7 @@ namespace Lifespan
     {
         private void BeginWebEditSession(string mode)
         {
+            Log = new LogFile("RdSAP 9.91 Edit Session");
             Log.WriteLogFileHeader();
             Log.WriteSeparatorToLog();
 
@@ -169,7 +171,7 @@ namespace Lifespan
             // The property code comes from the argument, not from the address record.
             Project.PropertyCode = propCode;
             Project.UPRN = address.UPRN;
-            Project.SurveyDate = address.SurveyDate;
+            Project.SurveyDate = address.SurveyDate?.ToShortDateString();
             Project.County = address.County;
 
             return Project;
