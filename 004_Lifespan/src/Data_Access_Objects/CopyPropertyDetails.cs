@@ -6,7 +6,7 @@ using System.Collections.Generic;
 using Lifespan.Transfer_Objects;
 using Lifespan.Common;
 
-using RdSAP2009_991;
+using RdSAP2009;
 
 namespace Lifespan.Data_Access_Objects
 {
@@ -889,8 +889,8 @@ namespace Lifespan.Data_Access_Objects
 
 			private struct SAP2009Store
 			{
-				public RdSAP2009_991.SAP2009Calculations.RdSAP2009Data ReducedData;
-				public RdSAP2009_991.SAP2009Calculations.SAP2009Improvements Improvements;
+				public RdSAP2009.SAP2009.RdSAP2009Data ReducedData;
+				public RdSAP2009.SAP2009Calculations.SAP2009Improvements Improvements;
 				public RdSap2009DataExtraFields_1 extra1;
 				public RdSap2009DataExtraFields_2 extra2;
 				public RdSap2009DataExtraFields_3 extra3;
@@ -948,7 +948,7 @@ where [991 RdSAP2009-P_Improvements_RDSAP].[PropertyCode] = " + PropertyCode;
 				Data.extra3.CloneType = 3;
 
 				string table, fields, values;
-				RdSAP2009_991.RdSAP2009Calculations calc = new RdSAP2009_991.RdSAP2009Calculations();
+				RdSAP2009.RdSAP2009Calculations calc = new RdSAP2009.RdSAP2009Calculations();
 				//Segment one
 				table = "991 RdSAP2009-P_Data_RDSAP_991_1";
 				// The same segment number is passed to the field-name and field-value formatters

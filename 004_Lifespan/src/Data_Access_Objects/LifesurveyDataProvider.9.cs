@@ -6,7 +6,7 @@ using System.Windows.Forms;
 using Lifespan.Business_Objects;
 using Lifespan.Common;
 using Lifespan.Transfer_Objects;
-using RdSAP2009_991;
+using RdSAP2009;
 
 namespace Lifespan.Data_Access_Objects
 {

@@ -9649,6 +9649,7 @@ CREATE TABLE [dbo].[Surveys - Energy Survey - Improvements] (
 GO
 
 CREATE TABLE [dbo].[Surveys - Energy Survey - Improvements Intermediate] (
+  [EnergyCode] int NULL,
   [PropertyCode] int NULL,
   [SAPvalue] float NULL
 )
