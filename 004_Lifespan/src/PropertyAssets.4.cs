@@ -292,7 +292,7 @@ namespace Lifespan
             // This handler fills the RdSAP2009_991 product tables, which
             // toolStripRdSAP2009_991_Click later checks for rows, while the handler above fills
             // the tables behind the plain RdSAP2009 module.
-            RdSAP2009_991.SAP2009Calculations loSAPCalc = new RdSAP2009_991.SAP2009Calculations();
+            RdSAP2009.SAP2009Calculations loSAPCalc = new RdSAP2009.SAP2009Calculations();
             loSAPCalc.UpdateProductTables();
 
             Cursor.Current = Cursors.Default;

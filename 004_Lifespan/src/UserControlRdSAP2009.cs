@@ -111,7 +111,7 @@ namespace Lifespan
                 
 
                 AddressDao objAddressDao = new AddressDao();
-                Lifespan.Transfer_Objects.Address objAddress = objAddressDao.SelectAddress((long)intPropertyCode, objSQLServer);
+                Lifespan.Transfer_Objects.Address objAddress = objAddressDao.SelectAddress(intPropertyCode, objSQLServer);
 
                 // A deleted property stops the load here. Because this return is inside the try,
                 // the finally block still resets the cursor and disposes objSQLServer.

@@ -51,7 +51,7 @@ namespace Lifespan.Core
             Add(control, InputType.FreeText, null, maxLength);
         }
 
-        public static bool ValidateString(InputType type, string value)
+        public bool ValidateString(InputType type, string value)
         {
             switch (type)
             {
