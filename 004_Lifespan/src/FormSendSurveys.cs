@@ -102,7 +102,7 @@ namespace Lifespan
             provider.FinishedEvent += silent => OnUi(() => Finished(silent));
         }
 
-        private void OnUi(MethodInvoker call)
+        protected void OnUi(MethodInvoker call)
         {
             if (InvokeRequired)
                 BeginInvoke(call);
@@ -110,7 +110,7 @@ namespace Lifespan
                 call();
         }
 
-        private void Finished(bool silent)
+        protected void Finished(bool silent)
         {
             buttonStart.Enabled = buttonClose.Enabled = true;
             if (!silent)
