@@ -178,6 +178,36 @@ namespace Lifespan.Common
             }
         }
 
+        /// <summary>
+        /// Forms of Execute, ExecuteScalar and GetDataTable for SQL that takes its values as
+        /// parameters (@name); they join the current transaction like the others.
+        /// </summary>
+        private SqlCommand CreateCommand(string sql, SqlParameter[] parameters)
+        {
+            this.SafelyOpenConnection();
+            SqlCommand myCommand = new SqlCommand(sql, this.connection, transaction);
+            myCommand.CommandTimeout = 0;
+            myCommand.Parameters.AddRange(parameters);
+            return myCommand;
+        }
+
+        public void Execute(string sql, params SqlParameter[] parameters)
+        {
+            this.CreateCommand(sql, parameters).ExecuteNonQuery();
+        }
+
+        public object ExecuteScalar(string sql, params SqlParameter[] parameters)
+        {
+            return this.CreateCommand(sql, parameters).ExecuteScalar();
+        }
+
+        public DataTable GetDataTable(string sql, params SqlParameter[] parameters)
+        {
+            DataTable resultTable = new DataTable();
+            new SqlDataAdapter(this.CreateCommand(sql, parameters)).Fill(resultTable);
+            return resultTable;
+        }
+
         public void BeginTransaction()
         {
             this.SafelyOpenConnection();

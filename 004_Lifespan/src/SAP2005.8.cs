@@ -1,4 +1,3 @@
-using System.Data.SqlClient;
 using RdSAP983Calculation;
 
 namespace Lifespan
@@ -34,34 +33,5 @@ namespace Lifespan
             return (strDwellingType1 == "Flat" || strDwellingType1 == "Maisonette");
         }
 
-        /// <summary>
-        /// Reads the version and date of the boiler efficiency tables in use. As with the other
-        /// version readers, the outputs change only when a row is found.
-        /// </summary>
-        public static bool GetBoilerDatabaseVersion(ref string strBoilerDatabaseVersion, ref object objBoilerDatabaseDate)
-        {
-            SqlDataReader dr = null;
-            SAP2005SqlInterface si = new SAP2005SqlInterface();
-            bool isOK = si.sqlOpenDR(ref dr, "983 RdSAP2005-SAP - Boiler Database Information", "", "", "", 0);
-            if (isOK)
-            {
-                strBoilerDatabaseVersion = dr["BoilerDatabaseVersion"].ToString();
-                objBoilerDatabaseDate = dr["BoilerDatabaseDate"];
-            }
-            si.sqlCloseDR(ref dr);
-
-            return isOK;
-        }
-
-        public static bool GetBoilerDatabaseVersion(ref string strBoilerDatabaseVersion, ref string strBoilerDatabaseDate)
-        {
-            object objDate = null;
-            bool isOK = GetBoilerDatabaseVersion(ref strBoilerDatabaseVersion, ref objDate);
-            if (isOK)
-            {
-                strBoilerDatabaseDate = Common.ConvertAdapter.ToNullableDateTime(objDate)?.ToShortDateString() ?? "";
-            }
-            return isOK;
-        }
     }
 }

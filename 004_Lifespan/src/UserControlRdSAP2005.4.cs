@@ -796,7 +796,7 @@ namespace Lifespan
                 }
 
                 SAP2005ImprovementMeasures sap2005improvementmeasures = new SAP2005ImprovementMeasures();
-                SAP2005ImprovementsWS sap2005improvementswF = sap2005improvementmeasures.SelectSAP2005Improvements(this.PropertyCode);
+                Lifespan.RdSAP2005WS.SAP2005Improvements sap2005improvementswF = sap2005improvementmeasures.SelectSAP2005Improvements(this.PropertyCode);
                 
 
                 string RRnEPC = this.SAP2005WSEdit.RdSAP2005_Improvement_EPCReport(this.SAP2005DataReduced, Address, sap2005improvementswF);
