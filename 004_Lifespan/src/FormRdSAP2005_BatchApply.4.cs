@@ -8,6 +8,7 @@ namespace Lifespan
     using Lifespan.Common;
     using Lifespan.Core;
     using static Lifespan.Core.Utilities;
+    using EditMode = Lifespan.Core.Utilities.EditMode;
 
     /// <summary>
     /// <para>

@@ -6,7 +6,7 @@ using System.Windows.Forms;
 using dotnetCHARTING.WinForms;
 using Lifespan.Common;
 using Lifespan.Core;
-using Lifespan.Ext.SAP2005WS;
+using Lifespan.RdSAP2005WS;
 
 namespace Lifespan
 {
