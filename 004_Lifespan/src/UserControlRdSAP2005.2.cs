@@ -1,6 +1,7 @@
 using System;
 using System.Data;
 using System.Drawing;
+using Font = System.Drawing.Font;
 using System.Linq;
 using System.Resources;
 using System.Windows.Forms;
@@ -13,7 +14,6 @@ using DataTable = System.Data.DataTable;
 using System.Data.SqlClient;
 using Aspose.Words;
 using Lifespan.Transfer_Objects;
-using Lifespan.Transfer_Objects.SAP2005;
 
 namespace Lifespan
 {

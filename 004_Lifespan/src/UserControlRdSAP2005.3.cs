@@ -5,7 +5,6 @@ using System.Windows.Forms;
 using System.Data.SqlClient;
 using System.Collections.Generic;
 using Lifespan.Custom_Controls;
-using Lifespan.SQLInterface;
 using Lifespan.Common;
 using static Lifespan.Core.Utilities;
 

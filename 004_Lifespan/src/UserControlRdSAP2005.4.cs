@@ -98,8 +98,7 @@ namespace Lifespan
             try
             {
                 cmd.BeginTransaction();
-                cmd.Command.Parameters.AddWithValue("@PropertyCode", this.PropertyCode);
-                cmd.Execute(cmdText);
+                cmd.Execute(cmdText, new System.Data.SqlClient.SqlParameter("@PropertyCode", this.PropertyCode));
                 cmd.CommitTransaction();
 
                 // The control is cleared and reloaded only after a successful commit. Reloading
