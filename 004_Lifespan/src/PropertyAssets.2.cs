@@ -10,7 +10,6 @@ using Lifespan.Common;
 using System.Configuration;
 using Lifespan.Core;
 using System.Web.Services.Protocols;
-using Lifespan.Forms.SAP2009;
 using System.Collections.Generic;
 using Lifespan.Data_Access_Objects;
 
@@ -138,6 +137,7 @@ namespace Lifespan
             }
             else
             {
+                new UpdateDatabase().Run(server);
                 Utilities.PropertyFilter = new PropertyListFilter(server, ref AddressList);
                 Utilities.PropertyFilter.UpdateAddressListEvent += PropertyFilter_UpdateAddressListEvent;
                 Utilities.PropertyFilter.PropertyRatingsThreadExceptionEvent += PropertyFilter_PropertyRatingsThreadEvent;

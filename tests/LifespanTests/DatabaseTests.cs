@@ -11,7 +11,7 @@ using Xunit;
 namespace LifespanTests
 {
     /// <summary>Starts the SQL Server stand-in (stubs/SqlServer, built beforehand) on a free loopback port with a temp data folder.</summary>
-    public sealed class StandInServer : IDisposable
+    public class StandInServer : IDisposable
     {
         readonly Process process;
         readonly string folder = Path.Combine(Path.GetTempPath(), "lsdb-" + Guid.NewGuid().ToString("N"));
@@ -34,11 +34,14 @@ CREATE PROCEDURE dbo.p_add_item @item nvarchar(50), @cost float = 10 AS BEGIN
 END
 ";
 
-        public StandInServer()
+        public StandInServer() : this(null) { }
+
+        /// <summary>With the program's own schema (004_Lifespan/src/Database) when shipped is set.</summary>
+        protected StandInServer(string shipped)
         {
             Directory.CreateDirectory(folder);
             File.WriteAllText(Path.Combine(folder, "schema.sql"), Schema);
-            var dir = new DirectoryInfo(AppDomain.CurrentDomain.BaseDirectory);
+            var dir = new DirectoryInfo(Path.GetDirectoryName(typeof(StandInServer).Assembly.Location));
             while (dir != null && !Directory.Exists(Path.Combine(dir.FullName, "stubs", "SqlServer"))) dir = dir.Parent;
             if (dir == null) throw new DirectoryNotFoundException("stubs/SqlServer");
             string project = Path.Combine(dir.FullName, "stubs", "SqlServer");
@@ -46,7 +49,7 @@ END
             if (!File.Exists(exe)) Process.Start(new ProcessStartInfo("dotnet", "build \"" + project + "\"") { UseShellExecute = false }).WaitForExit();
             var l = new TcpListener(IPAddress.Loopback, 0); l.Start();
             int port = ((IPEndPoint)l.LocalEndpoint).Port; l.Stop();
-            process = Process.Start(new ProcessStartInfo("mono", "\"" + exe + "\" --port " + port + " --data \"" + Path.Combine(folder, "data") + "\" --schema \"" + Path.Combine(folder, "schema.sql") + "\"")
+            process = Process.Start(new ProcessStartInfo("mono", "\"" + exe + "\" --port " + port + " --data \"" + Path.Combine(folder, "data") + "\" --schema \"" + (shipped == null ? Path.Combine(folder, "schema.sql") : Path.Combine(dir.FullName, shipped)) + "\"")
             { UseShellExecute = false, RedirectStandardOutput = true });
             if (!(process.StandardOutput.ReadLine() ?? "").StartsWith("listening")) throw new Exception("stand-in did not start");
             ConnectionString = "Data Source=127.0.0.1," + port + ";user=lifespan;pwd=x;Initial Catalog=lsTest;Pooling=false;";
@@ -125,11 +128,12 @@ END
             using (var db = new SQLServer(server.ConnectionString))
             {
                 DataRow r = db.GetDataRow("select top 1 convert(varchar, [ServiceDate], 103) as D, dbo.fnLabel([Item], [Cost]) as L, [Item] + ' (' + [Item] + ')' as C, " +
-                    "ISNULL(null, 5) as N, datediff(day, [ServiceDate], dateadd(Day, 2, [ServiceDate])) as Days from [Lookup - Items] order by [Cost] desc");
+                    "ISNULL(null, 5) as N, case when [Cost] > 1 then 'big' else 'small' end AS [Size], datediff(day, [ServiceDate], dateadd(Day, 2, [ServiceDate])) as Days from [Lookup - Items] order by [Cost] desc");
                 Assert.Equal("30/06/2021", r["D"]);
                 Assert.Equal("Roof - 5000.5", r["L"]);
                 Assert.Equal("Roof (Roof)", r["C"]);
                 Assert.Equal(2, r["Days"]);
+                Assert.Equal("big", r["Size"]);
                 db.Execute("IF NOT EXISTS (select [Item] from [Lookup - Items] where [Item] = 'Drain') BEGIN EXEC p_add_item @item = N'Drain' END");
                 db.Execute("IF NOT EXISTS (select [Item] from [Lookup - Items] where [Item] = 'Drain') BEGIN EXEC p_add_item @item = N'Drain' END");
                 Assert.Equal(1, db.ExecuteScalar("select count(*) from [Lookup - Items] where [Item] = 'Drain'"));

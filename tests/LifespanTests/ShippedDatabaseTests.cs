@@ -1,0 +1,100 @@
+using Lifespan.Business_Objects;
+using Lifespan.Common;
+using Lifespan.Core;
+using Lifespan.Data_Access_Objects;
+using Lifespan.Transfer_Objects;
+using Xunit;
+
+namespace LifespanTests
+{
+    /// <summary>The stand-in with the database the program ships (004_Lifespan/src/Database/Lifespan.sql).</summary>
+    public sealed class ShippedDatabase : StandInServer
+    {
+        public ShippedDatabase() : base("004_Lifespan/src/Database/Lifespan.sql") { }
+    }
+
+    public class ShippedDatabaseTests : IClassFixture<ShippedDatabase>
+    {
+        readonly ShippedDatabase database;
+        public ShippedDatabaseTests(ShippedDatabase database) { this.database = database; }
+
+        [Fact]
+        public void UpgradeStepFindsTheShippedDatabaseUpToDate()
+        {
+            using (var server = new SQLServer(database.ConnectionString))
+            {
+                new UpdateDatabase().Run(server);
+                new UpdateDatabase().Run(server);
+                Assert.Equal(8, ConvertAdapter.ToInt32(server.ExecuteScalar("select count(*) from [Lookup - Water Measures]")));
+            }
+        }
+
+        [Fact]
+        public void FirstLoginAccountTakesItsPasswordOnly()
+        {
+            using (var server = new SQLServer(database.ConnectionString))
+            {
+                UserAccount admin = new UserAccountDao().SelectUserAccount("admin", server);
+                var accounts = new UserAccountBusObj();
+                Assert.True(accounts.DoesPasswordMatch(admin.Password, "admin"));
+                Assert.False(accounts.DoesPasswordMatch(admin.Password, "wrong"));
+                Assert.Null(new UserAccountDao().SelectUserAccount("nobody", server));
+            }
+        }
+
+        [Fact]
+        public void AddressIsCreatedReadChangedAndDeletedThroughItsDao()
+        {
+            using (var server = new SQLServer(database.ConnectionString))
+            {
+                var dao = new AddressDao();
+                dao.CreateAddress(new Address { UPRN = "T-1", Address1 = "1 O'Neill Street", Town = "Cardiff", Postcode = "CF1 1AA" }, server);
+                Address stored = dao.SelectAddress("T-1", server);
+                Assert.Equal("1 O'Neill Street", stored.Address1);
+                stored.Town = "Newport";
+                dao.UpdateAddress(stored, server);
+                Assert.Equal("Newport", dao.SelectAddress(stored.PropertyCode, server).Town);
+                dao.DeleteAddress(stored.PropertyCode, server);
+                Assert.Equal(0, ConvertAdapter.ToInt32(server.ExecuteScalar("select count(*) from [Surveys - Properties] where UPRN = 'T-1'")));
+            }
+        }
+    }
+}
+
+namespace LifespanTests
+{
+    using System;
+    using System.IO;
+    using System.Reflection;
+
+    public class CompactDatabaseTests
+    {
+        [Fact]
+        public void StaffToolsListsTheSurveysOfEachHandheldFile()
+        {
+            string folder = Path.Combine(Path.GetTempPath(), "sdf-" + Guid.NewGuid().ToString("N"));
+            string device = Path.Combine(folder, "device1");
+            Directory.CreateDirectory(device);
+            using (var surveys = new SQLCeServer("Data Source=" + Path.Combine(device, "surveys.sdf")))
+            {
+                surveys.Execute("create table [lsSurveysAddresses] ([PropertyCode] int, [UPRN] nvarchar(20), [SurveyTemplate] bit, [address1] nvarchar(50), [address2] nvarchar(50))");
+                surveys.Execute("insert into [lsSurveysAddresses] values (7, 'U7', 0, '7 High St', 'Town')");
+                surveys.Execute("insert into [lsSurveysAddresses] values (8, 'U8', 0, '8 High St', 'Town')");
+            }
+            using (var epc = new SQLCeServer("Data Source=" + Path.Combine(device, "lsEPC.sdf")))
+            {
+                epc.Execute("create table [Surveys - Properties] ([PropertyCode] int)");
+                epc.Execute("insert into [Surveys - Properties] values (8)");
+            }
+            using (var tools = new Lifespan.StaffTools())
+            {
+                typeof(Lifespan.StaffTools).GetMethod("SDFDirSearch", BindingFlags.NonPublic | BindingFlags.Instance).Invoke(tools, new object[] { folder });
+                string[] lines = typeof(Lifespan.StaffTools).GetField("SDFExportList", BindingFlags.NonPublic | BindingFlags.Instance).GetValue(tools).ToString().Trim().Split('\n');
+                Assert.Equal(2, lines.Length);
+                Assert.StartsWith("False\tU7\t7\t7 High St\tTown\tFalse\t", lines[0]);
+                Assert.StartsWith("False\tU8\t8\t8 High St\tTown\tTrue\t", lines[1]);
+            }
+            Directory.Delete(folder, true);
+        }
+    }
+}
