@@ -83,7 +83,7 @@ namespace Lifespan
                 // Create mode: every field gets a starting value. Lists that depend on an empty
                 // parent are cleared, and lists for parts that do not exist yet are set to Not
                 // Applicable.
-                if (editmode == EditModes.create)
+                if (editmode == Lifespan.Core.Utilities.EditMode.Create)
                 {
                     mLogs.WriteToLog("EditMode is CREATE");
                     this.Text = "New RdSAP2005";

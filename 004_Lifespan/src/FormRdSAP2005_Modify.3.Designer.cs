@@ -35,6 +35,13 @@ namespace Lifespan
         private System.Windows.Forms.FlowLayoutPanel flow14;
         private System.Windows.Forms.FlowLayoutPanel flow15;
         private System.Windows.Forms.FlowLayoutPanel flow16;
+        // Design sizes the tab strip is scaled from (ClientSize below), and the years from which
+        // double glazing counts as "or Later" in each region.
+        private int intDesignFormHeight = 640;
+        private int intDesignTabHeight = 20;
+        private string lsYearEW = "2002";
+        private string lsYearScotland = "2003";
+        private string lsYearNI = "2006";
         private System.Windows.Forms.MainMenu mainMenu;
         private System.ComponentModel.IContainer components = null;
         private System.Windows.Forms.TextBox Address1;
@@ -54,6 +61,7 @@ namespace Lifespan
         private System.Windows.Forms.TextBox Comments;
         private System.Windows.Forms.CheckBox ConservatoryDoubleGlazed;
         private System.Windows.Forms.ComboBox CylinderInsulationThickness;
+        private System.Windows.Forms.ComboBox CylinderInsulationType;
         private System.Windows.Forms.ComboBox CylinderSize;
         private System.Windows.Forms.CheckBox CylinderStatPresent;
         private System.Windows.Forms.CheckBox DoubleGlazingMultipleMain;
@@ -181,6 +189,7 @@ namespace Lifespan
         private System.Windows.Forms.TextBox VentilationType;
         private System.Windows.Forms.CheckBox WTPresent;
         private System.Windows.Forms.TextBox WaterHeatingFuel;
+        private System.Windows.Forms.ComboBox WaterHeatingType;
         private System.Windows.Forms.CheckBox WelshEPC;
         private System.Windows.Forms.TextBox WindowArea1;
         private System.Windows.Forms.TextBox WindowArea10;
@@ -219,11 +228,35 @@ namespace Lifespan
         private System.Windows.Forms.TextBox WindowType7;
         private System.Windows.Forms.TextBox WindowType8;
         private System.Windows.Forms.TextBox WindowType9;
+        private string BoilerCode;
         private string BoilerDatabaseDate;
         private string BoilerDatabaseVersion;
+        private string BoilerTableName;
         private string FuelCodePrimary;
         private string HeatingCodePrimary;
+        private int PropertyCode;
+        private SAP2005.SAP2005DataReduced SAP2005DataReducedEdit;
+        private string SaveMeterType;
+        private double dblSelectedBoilerEfficiency;
+        private double dblSelectedStoreVolume;
         private Lifespan.Core.Utilities.EditMode editmode;
+        private UpdateHandler eg;
+        private bool fSelectedAutoCombi;
+        private bool fSelectedAutoFanAssisted;
+        private int fSelectedBoilerECase;
+        private int fSelectedBoilerEWater;
+        private bool fSelectedCombi;
+        private bool fSelectedCondensing;
+        private bool fSelectedFanAssisted;
+        private bool fSelectedStorageCombi;
+        private bool fSelectedWarmAir;
+        private int intActualFormHeight;
+        private int intActualPenWidth;
+        private int intActualTabHeight;
+        private int intSelectedGroup;
+        private short intSelectedStoreInsulationThickness;
+        private long lngSelectedBoilerCode;
+        private long lngSelectedManufacturerCode;
         private object objSelectedBoilerDatabaseDate;
 
         /// <summary>
@@ -272,6 +305,7 @@ namespace Lifespan
             this.ConservatoryPerimeter = new System.Windows.Forms.NumericUpDown();
             this.ConservatoryType = new System.Windows.Forms.ComboBox();
             this.CylinderInsulationThickness = new System.Windows.Forms.ComboBox();
+            this.CylinderInsulationType = new System.Windows.Forms.ComboBox();
             this.CylinderSize = new System.Windows.Forms.ComboBox();
             this.CylinderStatPresent = new System.Windows.Forms.CheckBox();
             this.DimensionType = new System.Windows.Forms.ComboBox();
@@ -489,6 +523,7 @@ namespace Lifespan
             this.WallInsulationMain = new System.Windows.Forms.ComboBox();
             this.WallLocationAlt = new System.Windows.Forms.ComboBox();
             this.WaterHeatingFuel = new System.Windows.Forms.TextBox();
+            this.WaterHeatingType = new System.Windows.Forms.ComboBox();
             this.WaterHeatingTypeRDSAP = new System.Windows.Forms.ComboBox();
             this.WelshEPC = new System.Windows.Forms.CheckBox();
             this.WindowArea1 = new System.Windows.Forms.TextBox();
@@ -717,6 +752,7 @@ namespace Lifespan
             this.flow1.Controls.Add(this.ConservatoryPerimeter);
             this.flow1.Controls.Add(this.ConservatoryType);
             this.flow13.Controls.Add(this.CylinderInsulationThickness);
+            this.flow13.Controls.Add(this.CylinderInsulationType);
             this.flow13.Controls.Add(this.CylinderSize);
             this.flow13.Controls.Add(this.CylinderStatPresent);
             this.flow0.Controls.Add(this.DimensionType);
@@ -908,6 +944,7 @@ namespace Lifespan
             this.flow2.Controls.Add(this.WallInsulationMain);
             this.flow2.Controls.Add(this.WallLocationAlt);
             this.flow13.Controls.Add(this.WaterHeatingFuel);
+            this.flow13.Controls.Add(this.WaterHeatingType);
             this.flow13.Controls.Add(this.WaterHeatingTypeRDSAP);
             this.flow0.Controls.Add(this.WelshEPC);
             this.flow4.Controls.Add(this.WindowArea1);

@@ -438,7 +438,7 @@ namespace Lifespan
 					strTableName = "983 RdSAP2005-Surveys - Energy Survey - Data Reduced";
 
 					// Update unless adding a record that does not exist yet
-					if (editmode != Lifespan.Core.FormParent.enumEditMode.AddRecord
+					if (editmode != Lifespan.Core.Utilities.EditMode.Create
                         || Utilities.CreateSqlServer().GetDataRow("select [EnergyCode] from [" + strTableName + "] where [PropertyCode] = " + PropertyCode) != null)
                     {
                         // Reached in Edit mode, and also in Add mode when a row for PropertyCode
