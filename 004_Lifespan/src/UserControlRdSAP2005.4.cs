@@ -98,8 +98,7 @@ namespace Lifespan
             try
             {
                 cmd.BeginTransaction();
-                cmd.Command.Parameters.AddWithValue("@PropertyCode", this.PropertyCode);
-                cmd.Execute(cmdText);
+                cmd.Execute(cmdText, new System.Data.SqlClient.SqlParameter("@PropertyCode", this.PropertyCode));
                 cmd.CommitTransaction();
 
                 // The control is cleared and reloaded only after a successful commit. Reloading
@@ -796,7 +795,7 @@ namespace Lifespan
                 }
 
                 SAP2005ImprovementMeasures sap2005improvementmeasures = new SAP2005ImprovementMeasures();
-                SAP2005ImprovementsWS sap2005improvementswF = sap2005improvementmeasures.SelectSAP2005Improvements(this.PropertyCode);
+                Lifespan.RdSAP2005WS.SAP2005Improvements sap2005improvementswF = sap2005improvementmeasures.SelectSAP2005Improvements(this.PropertyCode);
                 
 
                 string RRnEPC = this.SAP2005WSEdit.RdSAP2005_Improvement_EPCReport(this.SAP2005DataReduced, Address, sap2005improvementswF);
