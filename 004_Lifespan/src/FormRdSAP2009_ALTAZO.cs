@@ -579,7 +579,7 @@ namespace Lifespan
 				strFrom = strFrom + strDataTable + " ON [Surveys - Properties].PropertyCode = " + strDataTable + ".PropertyCode ";
 				// Selected Properties is filtered by the SQL username, not the subset name, so
 				// each user sees only their own selection list.
-				strWhere = "WHERE ([Property Details - Selected Properties - List].UserName = " + objSql.sqlText(this.SystemSettings.SQLUsername) + ")";
+				strWhere = "WHERE ([Property Details - Selected Properties - List].UserName = " + objSql.sqlText(SystemSettings.SQLUsername) + ")";
 			}
 
 			// (3) ..................... Generate

@@ -165,7 +165,7 @@ namespace Lifespan {
 		/// <summary>
 		/// Scope that edits are applied to. The default is the single property.
 		/// </summary>
-		private Lifespan.Core.Utilities.paApply intApply = Lifespan.Core.Utilities.paApply.Property;
+		private Lifespan.Core.Utilities.paApply intApply = Lifespan.Core.Utilities.paApply.paApplyHighlightedOnly;
 		/// <summary>
 		/// Starts at 99 until a real property code is assigned. Code that selects behaviour by
 		/// property code will take the 99 path when no code has been set.
