@@ -4,7 +4,7 @@ namespace Lifespan
     using System.Collections;
     using System.ComponentModel;
     using System.Windows.Forms;
-    using Lifespan.Business_Objects.RdSAP2005BusObj;
+    using static Lifespan.Business_Objects.RdSAP2005BusObj;
     using Lifespan.Common;
     using Lifespan.Core;
     using static Lifespan.Core.Utilities;

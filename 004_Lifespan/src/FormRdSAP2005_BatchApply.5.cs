@@ -1,7 +1,7 @@
 using System;
 using System.Windows.Forms;
 using System.Data.SqlClient;
-using Lifespan.Business_Objects.RdSAP2005BusObj;
+using static Lifespan.Business_Objects.RdSAP2005BusObj;
 
 namespace Lifespan
 {

@@ -1,7 +1,7 @@
 using System.Collections;
 using System.ComponentModel;
 using System.Windows.Forms;
-using Lifespan.Business_Objects.RdSAP2005BusObj;
+using static Lifespan.Business_Objects.RdSAP2005BusObj;
 using static Lifespan.Core.Utilities;
 
 namespace Lifespan

@@ -8,7 +8,7 @@ using System.Data.SqlClient;
 using RdSAP2009;
 using RdSAP2009;
 using static RdSAP2009.SAP2009Calculations;
-using Lifespan.Business_Objects.RdSAP2005BusObj;
+using static Lifespan.Business_Objects.RdSAP2005BusObj;
 using System.Data.SqlServerCe;
 
 namespace Lifespan {
