@@ -43,7 +43,7 @@ namespace Lifespan
         }
 
         /// <summary>Replaces the choices of the list and lets the user choose again.</summary>
-        public static void FillListPA<T>(ref T cb, string[] aItems) where T : ComboBox
+        public static void FillListPA<T>(ref T cb, params string[] aItems) where T : ComboBox
         {
             cb.BeginUpdate();
             cb.Items.Clear();
@@ -53,7 +53,7 @@ namespace Lifespan
         }
 
         /// <summary>As FillListPA, for a list that may not apply: "Not Applicable" comes first.</summary>
-        public static void FillListPA2<T>(ref T cb, string[] aItems) where T : ComboBox
+        public static void FillListPA2<T>(ref T cb, params string[] aItems) where T : ComboBox
         {
             FillListPA(ref cb, aItems);
             cb.Items.Insert(0, NotApplicable);
@@ -71,6 +71,19 @@ namespace Lifespan
         public static void MakeListNA<T>(ref T cb) where T : ComboBox
         {
             MakeListNonSelectable(ref cb, NotApplicable);
+        }
+
+        /// <summary>The forms that pass the list's label keep the label enabled with the list.</summary>
+        public static void MakeListNA<T, L>(ref T cb, ref L lbl) where T : ComboBox where L : Control
+        {
+            MakeListNA(ref cb);
+            lbl.Enabled = cb.Enabled;
+        }
+
+        public static void MakeListNonSelectable<T, L>(ref T cb, string strValue, ref L lbl) where T : ComboBox where L : Control
+        {
+            MakeListNonSelectable(ref cb, strValue);
+            lbl.Enabled = cb.Enabled;
         }
 
         /// <summary>Empties the list and its text; the list keeps its enabled state.</summary>
