@@ -561,7 +561,7 @@ namespace Lifespan
 
             // Build filter and apply it
             String FieldValue = filterBySelectionHolder.FieldValue;
-            Utilities.PropertyFilter.CustomFilters.Add(new ConventionalFilter(FilterLogic.And, surveyModuleItem, surveyModuleItem.GetFieldItem(FieldName), FilterOperator.EqualTo, surveyModuleItem.GetFieldItem(FieldName).GetFieldValue(FieldValue)));
+            Utilities.PropertyFilter.CustomFilters.Add(new ConventionalFilter(DataDictionary.And, surveyModuleItem, surveyModuleItem.GetFieldItem(FieldName), DataDictionary.EqualTo, surveyModuleItem.GetFieldItem(FieldName).GetFieldValue(FieldValue)));
             ReloadAddressList();
         }
 
