@@ -1243,11 +1243,11 @@ Partial Public Class SAP2009Calculations
         Public A_IndicativeCost As String
         Public A_CostSaving As Double
         Public A_CO2reduction As Double
-        Public A_SAPchange As Integer
-        Public A_EIchange As Integer
+        Public A_SAPchange As Double
+        Public A_EIchange As Double
         Public A_Selected As Boolean
         Public A_Status As String
-        Public A_Cancelled As Boolean
+        Public A_Cancelled As String
         Public A_Measure As String
         Public A_Affects As String
         Public B_RecNumber As Integer
@@ -1262,11 +1262,11 @@ Partial Public Class SAP2009Calculations
         Public B_IndicativeCost As String
         Public B_CostSaving As Double
         Public B_CO2reduction As Double
-        Public B_SAPchange As Integer
-        Public B_EIchange As Integer
+        Public B_SAPchange As Double
+        Public B_EIchange As Double
         Public B_Selected As Boolean
         Public B_Status As String
-        Public B_Cancelled As Boolean
+        Public B_Cancelled As String
         Public B_Measure As String
         Public B_Affects As String
         Public C_RecNumber As Integer
@@ -1281,11 +1281,11 @@ Partial Public Class SAP2009Calculations
         Public C_IndicativeCost As String
         Public C_CostSaving As Double
         Public C_CO2reduction As Double
-        Public C_SAPchange As Integer
-        Public C_EIchange As Integer
+        Public C_SAPchange As Double
+        Public C_EIchange As Double
         Public C_Selected As Boolean
         Public C_Status As String
-        Public C_Cancelled As Boolean
+        Public C_Cancelled As String
         Public C_Measure As String
         Public D_RecNumber As Integer
         Public D_SAPvalue As Double
@@ -1299,11 +1299,11 @@ Partial Public Class SAP2009Calculations
         Public D_IndicativeCost As String
         Public D_CostSaving As Double
         Public D_CO2reduction As Double
-        Public D_SAPchange As Integer
-        Public D_EIchange As Integer
+        Public D_SAPchange As Double
+        Public D_EIchange As Double
         Public D_Selected As Boolean
         Public D_Status As String
-        Public D_Cancelled As Boolean
+        Public D_Cancelled As String
         Public D_Measure As String
         Public E_RecNumber As Integer
         Public E_SAPvalue As Double
@@ -1317,11 +1317,11 @@ Partial Public Class SAP2009Calculations
         Public E_IndicativeCost As String
         Public E_CostSaving As Double
         Public E_CO2reduction As Double
-        Public E_SAPchange As Integer
-        Public E_EIchange As Integer
+        Public E_SAPchange As Double
+        Public E_EIchange As Double
         Public E_Selected As Boolean
         Public E_Status As String
-        Public E_Cancelled As Boolean
+        Public E_Cancelled As String
         Public E_Measure As String
         Public F_RecNumber As Integer
         Public F_SAPvalue As Double
@@ -1335,11 +1335,11 @@ Partial Public Class SAP2009Calculations
         Public F_IndicativeCost As String
         Public F_CostSaving As Double
         Public F_CO2reduction As Double
-        Public F_SAPchange As Integer
-        Public F_EIchange As Integer
+        Public F_SAPchange As Double
+        Public F_EIchange As Double
         Public F_Selected As Boolean
         Public F_Status As String
-        Public F_Cancelled As Boolean
+        Public F_Cancelled As String
         Public F_Measure As String
         Public G_RecNumber As Integer
         Public G_SAPvalue As Double
@@ -1353,11 +1353,11 @@ Partial Public Class SAP2009Calculations
         Public G_IndicativeCost As String
         Public G_CostSaving As Double
         Public G_CO2reduction As Double
-        Public G_SAPchange As Integer
-        Public G_EIchange As Integer
+        Public G_SAPchange As Double
+        Public G_EIchange As Double
         Public G_Selected As Boolean
         Public G_Status As String
-        Public G_Cancelled As Boolean
+        Public G_Cancelled As String
         Public G_Measure As String
         Public H_RecNumber As Integer
         Public H_SAPvalue As Double
@@ -1371,11 +1371,11 @@ Partial Public Class SAP2009Calculations
         Public H_IndicativeCost As String
         Public H_CostSaving As Double
         Public H_CO2reduction As Double
-        Public H_SAPchange As Integer
-        Public H_EIchange As Integer
+        Public H_SAPchange As Double
+        Public H_EIchange As Double
         Public H_Selected As Boolean
         Public H_Status As String
-        Public H_Cancelled As Boolean
+        Public H_Cancelled As String
         Public H_Measure As String
         Public I_RecNumber As Integer
         Public I_SAPvalue As Double
@@ -1389,11 +1389,11 @@ Partial Public Class SAP2009Calculations
         Public I_IndicativeCost As String
         Public I_CostSaving As Double
         Public I_CO2reduction As Double
-        Public I_SAPchange As Integer
-        Public I_EIchange As Integer
+        Public I_SAPchange As Double
+        Public I_EIchange As Double
         Public I_Selected As Boolean
         Public I_Status As String
-        Public I_Cancelled As Boolean
+        Public I_Cancelled As String
         Public I_Measure As String
         Public J_RecNumber As Integer
         Public J_SAPvalue As Double
@@ -1407,11 +1407,11 @@ Partial Public Class SAP2009Calculations
         Public J_IndicativeCost As String
         Public J_CostSaving As Double
         Public J_CO2reduction As Double
-        Public J_SAPchange As Integer
-        Public J_EIchange As Integer
+        Public J_SAPchange As Double
+        Public J_EIchange As Double
         Public J_Selected As Boolean
         Public J_Status As String
-        Public J_Cancelled As Boolean
+        Public J_Cancelled As String
         Public J_Measure As String
         Public K_RecNumber As Integer
         Public K_SAPvalue As Double
@@ -1425,11 +1425,11 @@ Partial Public Class SAP2009Calculations
         Public K_IndicativeCost As String
         Public K_CostSaving As Double
         Public K_CO2reduction As Double
-        Public K_SAPchange As Integer
-        Public K_EIchange As Integer
+        Public K_SAPchange As Double
+        Public K_EIchange As Double
         Public K_Selected As Boolean
         Public K_Status As String
-        Public K_Cancelled As Boolean
+        Public K_Cancelled As String
         Public K_Measure As String
         Public L_RecNumber As Integer
         Public L_SAPvalue As Double
@@ -1443,11 +1443,11 @@ Partial Public Class SAP2009Calculations
         Public L_IndicativeCost As String
         Public L_CostSaving As Double
         Public L_CO2reduction As Double
-        Public L_SAPchange As Integer
-        Public L_EIchange As Integer
+        Public L_SAPchange As Double
+        Public L_EIchange As Double
         Public L_Selected As Boolean
         Public L_Status As String
-        Public L_Cancelled As Boolean
+        Public L_Cancelled As String
         Public L_Measure As String
         Public M_RecNumber As Integer
         Public M_SAPvalue As Double
@@ -1461,11 +1461,11 @@ Partial Public Class SAP2009Calculations
         Public M_IndicativeCost As String
         Public M_CostSaving As Double
         Public M_CO2reduction As Double
-        Public M_SAPchange As Integer
-        Public M_EIchange As Integer
+        Public M_SAPchange As Double
+        Public M_EIchange As Double
         Public M_Selected As Boolean
         Public M_Status As String
-        Public M_Cancelled As Boolean
+        Public M_Cancelled As String
         Public M_Measure As String
         Public N_RecNumber As Integer
         Public N_SAPvalue As Double
@@ -1479,11 +1479,11 @@ Partial Public Class SAP2009Calculations
         Public N_IndicativeCost As String
         Public N_CostSaving As Double
         Public N_CO2reduction As Double
-        Public N_SAPchange As Integer
-        Public N_EIchange As Integer
+        Public N_SAPchange As Double
+        Public N_EIchange As Double
         Public N_Selected As Boolean
         Public N_Status As String
-        Public N_Cancelled As Boolean
+        Public N_Cancelled As String
         Public N_Measure As String
         Public O_RecNumber As Integer
         Public O_SAPvalue As Double
@@ -1497,11 +1497,11 @@ Partial Public Class SAP2009Calculations
         Public O_IndicativeCost As String
         Public O_CostSaving As Double
         Public O_CO2reduction As Double
-        Public O_SAPchange As Integer
-        Public O_EIchange As Integer
+        Public O_SAPchange As Double
+        Public O_EIchange As Double
         Public O_Selected As Boolean
         Public O_Status As String
-        Public O_Cancelled As Boolean
+        Public O_Cancelled As String
         Public O_Measure As String
         Public P_RecNumber As Integer
         Public P_SAPvalue As Double
@@ -1515,11 +1515,11 @@ Partial Public Class SAP2009Calculations
         Public P_IndicativeCost As String
         Public P_CostSaving As Double
         Public P_CO2reduction As Double
-        Public P_SAPchange As Integer
-        Public P_EIchange As Integer
+        Public P_SAPchange As Double
+        Public P_EIchange As Double
         Public P_Selected As Boolean
         Public P_Status As String
-        Public P_Cancelled As Boolean
+        Public P_Cancelled As String
         Public P_Measure As String
         Public Q_RecNumber As Integer
         Public Q_SAPvalue As Double
@@ -1533,11 +1533,11 @@ Partial Public Class SAP2009Calculations
         Public Q_IndicativeCost As String
         Public Q_CostSaving As Double
         Public Q_CO2reduction As Double
-        Public Q_SAPchange As Integer
-        Public Q_EIchange As Integer
+        Public Q_SAPchange As Double
+        Public Q_EIchange As Double
         Public Q_Selected As Boolean
         Public Q_Status As String
-        Public Q_Cancelled As Boolean
+        Public Q_Cancelled As String
         Public Q_Measure As String
         Public Q_Affects As String
         Public R_RecNumber As Integer
@@ -1552,11 +1552,11 @@ Partial Public Class SAP2009Calculations
         Public R_IndicativeCost As String
         Public R_CostSaving As Double
         Public R_CO2reduction As Double
-        Public R_SAPchange As Integer
-        Public R_EIchange As Integer
+        Public R_SAPchange As Double
+        Public R_EIchange As Double
         Public R_Selected As Boolean
         Public R_Status As String
-        Public R_Cancelled As Boolean
+        Public R_Cancelled As String
         Public R_Measure As String
         Public S_RecNumber As Integer
         Public S_SAPvalue As Double
@@ -1570,11 +1570,11 @@ Partial Public Class SAP2009Calculations
         Public S_IndicativeCost As String
         Public S_CostSaving As Double
         Public S_CO2reduction As Double
-        Public S_SAPchange As Integer
-        Public S_EIchange As Integer
+        Public S_SAPchange As Double
+        Public S_EIchange As Double
         Public S_Selected As Boolean
         Public S_Status As String
-        Public S_Cancelled As Boolean
+        Public S_Cancelled As String
         Public S_Measure As String
         Public T_RecNumber As Integer
         Public T_SAPvalue As Double
@@ -1588,11 +1588,11 @@ Partial Public Class SAP2009Calculations
         Public T_IndicativeCost As String
         Public T_CostSaving As Double
         Public T_CO2reduction As Double
-        Public T_SAPchange As Integer
-        Public T_EIchange As Integer
+        Public T_SAPchange As Double
+        Public T_EIchange As Double
         Public T_Selected As Boolean
         Public T_Status As String
-        Public T_Cancelled As Boolean
+        Public T_Cancelled As String
         Public T_Measure As String
         Public U_RecNumber As Integer
         Public U_SAPvalue As Double
@@ -1606,11 +1606,11 @@ Partial Public Class SAP2009Calculations
         Public U_IndicativeCost As String
         Public U_CostSaving As Double
         Public U_CO2reduction As Double
-        Public U_SAPchange As Integer
-        Public U_EIchange As Integer
+        Public U_SAPchange As Double
+        Public U_EIchange As Double
         Public U_Selected As Boolean
         Public U_Status As String
-        Public U_Cancelled As Boolean
+        Public U_Cancelled As String
         Public U_Measure As String
         Public V_RecNumber As Integer
         Public V_SAPvalue As Double
@@ -1624,11 +1624,11 @@ Partial Public Class SAP2009Calculations
         Public V_IndicativeCost As String
         Public V_CostSaving As Double
         Public V_CO2reduction As Double
-        Public V_SAPchange As Integer
-        Public V_EIchange As Integer
+        Public V_SAPchange As Double
+        Public V_EIchange As Double
         Public V_Selected As Boolean
         Public V_Status As String
-        Public V_Cancelled As Boolean
+        Public V_Cancelled As String
         Public V_Measure As String
         Public Current_SAPvalue As Double
         Public Current_SAPrating As Integer
@@ -1662,6 +1662,409 @@ Partial Public Class SAP2009Calculations
         Public S_Potential_EIband As String
         Public S_Potential_CO2emissions As Double
         Public S_Potential_EnergyCost As Double
+        ' Members the program (004) reads and writes; the unprefixed ones read the measure chosen by SelectedIndex.
+        Public B_GDFinance As String
+        Public Q_GDFinance As String
+        Public W_RecNumber As Integer
+        Public W_SAPvalue As Double
+        Public W_EIvalue As Double
+        Public W_SAPrating As Integer
+        Public W_EIrating As Integer
+        Public W_SAPband As String
+        Public W_EIband As String
+        Public W_CO2emissions As Double
+        Public W_EnergyCost As Double
+        Public W_IndicativeCost As String
+        Public W_CostSaving As Integer
+        Public W_CO2reduction As Double
+        Public W_SAPchange As Double
+        Public W_EIchange As Double
+        Public W_Selected As Boolean
+        Public W_Status As String
+        Public W_Cancelled As String
+        Public W_GDFinance As String
+        Public W_Affects As String
+        Public C_GDFinance As String
+        Public D_GDFinance As String
+        Public E_GDFinance As String
+        Public F_GDFinance As String
+        Public G_GDFinance As String
+        Public H_GDFinance As String
+        Public J_GDFinance As String
+        Public EnergyCode As Integer
+        Public K_GDFinance As String
+        Public I_GDFinance As String
+        Public R_GDFinance As String
+        Public S_GDFinance As String
+        Public T_GDFinance As String
+        Public T2_RecNumber As Integer
+        Public T2_SAPvalue As Double
+        Public T2_EIvalue As Double
+        Public T2_SAPrating As Integer
+        Public T2_EIrating As Integer
+        Public T2_SAPband As String
+        Public T2_EIband As String
+        Public T2_CO2emissions As Double
+        Public T2_EnergyCost As Double
+        Public T2_IndicativeCost As String
+        Public T2_CostSaving As Integer
+        Public T2_CO2reduction As Double
+        Public T2_SAPchange As Double
+        Public T2_EIchange As Double
+        Public T2_Selected As Boolean
+        Public T2_Status As String
+        Public T2_Cancelled As String
+        Public T2_GDFinance As String
+        Public L_GDFinance As String
+        Public M_GDFinance As String
+        Public N_GDFinance As String
+        Public Y_RecNumber As Integer
+        Public Y_SAPvalue As Double
+        Public Y_EIvalue As Double
+        Public Y_SAPrating As Integer
+        Public Y_EIrating As Integer
+        Public Y_SAPband As String
+        Public Y_EIband As String
+        Public Y_CO2emissions As Double
+        Public Y_EnergyCost As Double
+        Public Y_IndicativeCost As String
+        Public Y_CostSaving As Integer
+        Public Y_CO2reduction As Double
+        Public Y_SAPchange As Double
+        Public Y_EIchange As Double
+        Public Y_Selected As Boolean
+        Public Y_Status As String
+        Public Y_Cancelled As String
+        Public Y_GDFinance As String
+        Public O_GDFinance As String
+        Public P_GDFinance As String
+        Public X_RecNumber As Integer
+        Public X_SAPvalue As Double
+        Public X_EIvalue As Double
+        Public X_SAPrating As Integer
+        Public X_EIrating As Integer
+        Public X_SAPband As String
+        Public X_EIband As String
+        Public X_CO2emissions As Double
+        Public X_EnergyCost As Double
+        Public X_IndicativeCost As String
+        Public X_CostSaving As Integer
+        Public X_CO2reduction As Double
+        Public X_SAPchange As Double
+        Public X_EIchange As Double
+        Public X_Selected As Boolean
+        Public X_Status As String
+        Public X_Cancelled As String
+        Public X_GDFinance As String
+        Public U_GDFinance As String
+        Public V_GDFinance As String
+        Public Q2_RecNumber As Integer
+        Public Q2_SAPvalue As Double
+        Public Q2_EIvalue As Double
+        Public Q2_SAPrating As Integer
+        Public Q2_EIrating As Integer
+        Public Q2_SAPband As String
+        Public Q2_EIband As String
+        Public Q2_CO2emissions As Double
+        Public Q2_EnergyCost As Double
+        Public Q2_IndicativeCost As String
+        Public Q2_CostSaving As Integer
+        Public Q2_CO2reduction As Double
+        Public Q2_SAPchange As Double
+        Public Q2_EIchange As Double
+        Public Q2_Selected As Boolean
+        Public A_GDFinance As String
+        Public Q2_Status As String
+        Public Q2_Cancelled As String
+        Public Q2_GDFinance As String
+        Public Q2_Affects As String
+        Public J2_RecNumber As Integer
+        Public J2_SAPvalue As Double
+        Public J2_EIvalue As Double
+        Public J2_SAPrating As Integer
+        Public J2_EIrating As Integer
+        Public J2_SAPband As String
+        Public J2_EIband As String
+        Public J2_CO2emissions As Double
+        Public J2_EnergyCost As Double
+        Public J2_IndicativeCost As String
+        Public J2_CostSaving As Integer
+        Public J2_CO2reduction As Double
+        Public J2_SAPchange As Double
+        Public J2_EIchange As Double
+        Public J2_Selected As Boolean
+        Public J2_Status As String
+        Public J2_Cancelled As String
+        Public J2_GDFinance As String
+        Public Z1_RecNumber As Integer
+        Public Z1_SAPvalue As Double
+        Public Z1_EIvalue As Double
+        Public Z1_SAPrating As Integer
+        Public Z1_EIrating As Integer
+        Public Z1_SAPband As String
+        Public Z1_EIband As String
+        Public Z1_CO2emissions As Double
+        Public Z1_EnergyCost As Double
+        Public Z1_IndicativeCost As String
+        Public Z1_CostSaving As Integer
+        Public Z1_CO2reduction As Double
+        Public Z1_SAPchange As Double
+        Public Z1_EIchange As Double
+        Public Z1_Selected As Boolean
+        Public Z1_Status As String
+        Public Z1_Cancelled As String
+        Public Z1_GDFinance As String
+        Public Z2_RecNumber As Integer
+        Public Z2_SAPvalue As Double
+        Public Z2_EIvalue As Double
+        Public Z2_SAPrating As Integer
+        Public Z2_EIrating As Integer
+        Public Z2_SAPband As String
+        Public Z2_EIband As String
+        Public Z2_CO2emissions As Double
+        Public Z2_EnergyCost As Double
+        Public Z2_IndicativeCost As String
+        Public A2_RecNumber As Integer
+        Public Z2_CostSaving As Integer
+        Public Z2_CO2reduction As Double
+        Public Z2_SAPchange As Double
+        Public Z2_EIchange As Double
+        Public Z2_Selected As Boolean
+        Public Z2_Status As String
+        Public Z2_Cancelled As String
+        Public Z2_GDFinance As String
+        Public Z3_RecNumber As Integer
+        Public Z3_SAPvalue As Double
+        Public A2_SAPvalue As Double
+        Public Z3_EIvalue As Double
+        Public Z3_SAPrating As Integer
+        Public Z3_EIrating As Integer
+        Public Z3_SAPband As String
+        Public Z3_EIband As String
+        Public Z3_CO2emissions As Double
+        Public Z3_EnergyCost As Double
+        Public Z3_IndicativeCost As String
+        Public Z3_CostSaving As Integer
+        Public Z3_CO2reduction As Double
+        Public A2_EIvalue As Double
+        Public Z3_SAPchange As Double
+        Public Z3_EIchange As Double
+        Public Z3_Selected As Boolean
+        Public Z3_Status As String
+        Public Z3_Cancelled As String
+        Public Z3_GDFinance As String
+        Public A2_SAPrating As Integer
+        Public Current_PrimaryEnergy As Double
+        Public A2_EIrating As Integer
+        Public Potential_PrimaryEnergy As Double
+        Public A2_SAPband As String
+        Public Enhanced_PrimaryEnergy As Double
+        Public A2_EIband As String
+        Public A2_CO2emissions As Double
+        Public A2_EnergyCost As Double
+        Public A2_IndicativeCost As String
+        Public A2_CostSaving As Integer
+        Public A2_CO2reduction As Double
+        Public A2_SAPchange As Double
+        Public A2_EIchange As Double
+        Public A2_Selected As Boolean
+        Public A2_Status As String
+        Public A2_Cancelled As String
+        Public A2_GDFinance As String
+        Public A2_Affects As String
+        Public A3_RecNumber As Integer
+        Public A3_SAPvalue As Double
+        Public A3_EIvalue As Double
+        Public A3_SAPrating As Integer
+        Public A3_EIrating As Integer
+        Public A3_SAPband As String
+        Public A3_EIband As String
+        Public A3_CO2emissions As Double
+        Public A3_EnergyCost As Double
+        Public A3_IndicativeCost As String
+        Public A3_CostSaving As Integer
+        Public A3_CO2reduction As Double
+        Public A3_SAPchange As Double
+        Public A3_EIchange As Double
+        Public A3_Selected As Boolean
+        Public A3_Status As String
+        Public A3_Cancelled As String
+        Public A3_GDFinance As String
+        Public A3_Affects As String
+        Public Current_CO2emissionsKG As Double
+        Public Potential_CO2emissionsKG As Double
+        Public Enhanced_CO2emissionsKG As Double
+        Public A_Area As Double
+        Public B_Area As Double
+        Public D_Area As Double
+        Public O_Area As Double
+        Public P_Area As Double
+        Public Q_Area As Double
+        Public A_PrimaryEnergy As Double
+        Public B_PrimaryEnergy As Double
+        Public C_PrimaryEnergy As Double
+        Public D_PrimaryEnergy As Double
+        Public E_PrimaryEnergy As Double
+        Public F_PrimaryEnergy As Double
+        Public G_PrimaryEnergy As Double
+        Public H_PrimaryEnergy As Double
+        Public I_PrimaryEnergy As Double
+        Public J_PrimaryEnergy As Double
+        Public K_PrimaryEnergy As Double
+        Public L_PrimaryEnergy As Double
+        Public M_PrimaryEnergy As Double
+        Public N_PrimaryEnergy As Double
+        Public O_PrimaryEnergy As Double
+        Public P_PrimaryEnergy As Double
+        Public Q_PrimaryEnergy As Double
+        Public R_PrimaryEnergy As Double
+        Public S_PrimaryEnergy As Double
+        Public T_PrimaryEnergy As Double
+        Public U_PrimaryEnergy As Double
+        Public V_PrimaryEnergy As Double
+        Public A_CO2emissionsKG As Double
+        Public B_CO2emissionsKG As Double
+        Public C_CO2emissionsKG As Double
+        Public D_CO2emissionsKG As Double
+        Public E_CO2emissionsKG As Double
+        Public F_CO2emissionsKG As Double
+        Public G_CO2emissionsKG As Double
+        Public H_CO2emissionsKG As Double
+        Public I_CO2emissionsKG As Double
+        Public J_CO2emissionsKG As Double
+        Public K_CO2emissionsKG As Double
+        Public L_CO2emissionsKG As Double
+        Public M_CO2emissionsKG As Double
+        Public N_CO2emissionsKG As Double
+        Public O_CO2emissionsKG As Double
+        Public P_CO2emissionsKG As Double
+        Public Q_CO2emissionsKG As Double
+        Public R_CO2emissionsKG As Double
+        Public S_CO2emissionsKG As Double
+        Public T_CO2emissionsKG As Double
+        Public U_CO2emissionsKG As Double
+        Public V_CO2emissionsKG As Double
+        Public A_SelectedALTAZO As Boolean
+        Public B_SelectedALTAZO As Boolean
+        Public C_SelectedALTAZO As Boolean
+        Public D_SelectedALTAZO As Boolean
+        Public E_SelectedALTAZO As Boolean
+        Public F_SelectedALTAZO As Boolean
+        Public G_SelectedALTAZO As Boolean
+        Public H_SelectedALTAZO As Boolean
+        Public I_SelectedALTAZO As Boolean
+        Public J_SelectedALTAZO As Boolean
+        Public K_SelectedALTAZO As Boolean
+        Public L_SelectedALTAZO As Boolean
+        Public M_SelectedALTAZO As Boolean
+        Public N_SelectedALTAZO As Boolean
+        Public O_SelectedALTAZO As Boolean
+        Public P_SelectedALTAZO As Boolean
+        Public Q_SelectedALTAZO As Boolean
+        Public R_SelectedALTAZO As Boolean
+        Public S_SelectedALTAZO As Boolean
+        Public T_SelectedALTAZO As Boolean
+        Public U_SelectedALTAZO As Boolean
+        Public V_SelectedALTAZO As Boolean
+        ''' <summary>
+        ''' Chooses the measure (0 to 21, A to V) that SAPvalue, EIvalue, CO2emissions, CO2emissionsKG, EnergyCost,
+        ''' PrimaryEnergy, Status and SelectedALTAZO read; outside that range they give 0, Nothing or False.
+        ''' </summary>
+        Public SelectedIndex As Integer
+        Public ReadOnly Property SAPvalue() As Double
+            Get
+                Return SelectedValue("SAPvalue")
+            End Get
+        End Property
+        Public ReadOnly Property EIvalue() As Double
+            Get
+                Return SelectedValue("EIvalue")
+            End Get
+        End Property
+        Public ReadOnly Property CO2emissions() As Double
+            Get
+                Return SelectedValue("CO2emissions")
+            End Get
+        End Property
+        Public ReadOnly Property CO2emissionsKG() As Double
+            Get
+                Return SelectedValue("CO2emissionsKG")
+            End Get
+        End Property
+        Public ReadOnly Property EnergyCost() As Double
+            Get
+                Return SelectedValue("EnergyCost")
+            End Get
+        End Property
+        Public ReadOnly Property PrimaryEnergy() As Double
+            Get
+                Return SelectedValue("PrimaryEnergy")
+            End Get
+        End Property
+        Public ReadOnly Property Status() As String
+            Get
+                Return SelectedValue("Status")
+            End Get
+        End Property
+        Public Property SelectedALTAZO() As Boolean
+            Get
+                Select Case SelectedIndex
+                    Case 0 : Return A_SelectedALTAZO
+                    Case 1 : Return B_SelectedALTAZO
+                    Case 2 : Return C_SelectedALTAZO
+                    Case 3 : Return D_SelectedALTAZO
+                    Case 4 : Return E_SelectedALTAZO
+                    Case 5 : Return F_SelectedALTAZO
+                    Case 6 : Return G_SelectedALTAZO
+                    Case 7 : Return H_SelectedALTAZO
+                    Case 8 : Return I_SelectedALTAZO
+                    Case 9 : Return J_SelectedALTAZO
+                    Case 10 : Return K_SelectedALTAZO
+                    Case 11 : Return L_SelectedALTAZO
+                    Case 12 : Return M_SelectedALTAZO
+                    Case 13 : Return N_SelectedALTAZO
+                    Case 14 : Return O_SelectedALTAZO
+                    Case 15 : Return P_SelectedALTAZO
+                    Case 16 : Return Q_SelectedALTAZO
+                    Case 17 : Return R_SelectedALTAZO
+                    Case 18 : Return S_SelectedALTAZO
+                    Case 19 : Return T_SelectedALTAZO
+                    Case 20 : Return U_SelectedALTAZO
+                    Case 21 : Return V_SelectedALTAZO
+                End Select
+                Return False
+            End Get
+            Set(ByVal value As Boolean)
+                Select Case SelectedIndex
+                    Case 0 : A_SelectedALTAZO = value
+                    Case 1 : B_SelectedALTAZO = value
+                    Case 2 : C_SelectedALTAZO = value
+                    Case 3 : D_SelectedALTAZO = value
+                    Case 4 : E_SelectedALTAZO = value
+                    Case 5 : F_SelectedALTAZO = value
+                    Case 6 : G_SelectedALTAZO = value
+                    Case 7 : H_SelectedALTAZO = value
+                    Case 8 : I_SelectedALTAZO = value
+                    Case 9 : J_SelectedALTAZO = value
+                    Case 10 : K_SelectedALTAZO = value
+                    Case 11 : L_SelectedALTAZO = value
+                    Case 12 : M_SelectedALTAZO = value
+                    Case 13 : N_SelectedALTAZO = value
+                    Case 14 : O_SelectedALTAZO = value
+                    Case 15 : P_SelectedALTAZO = value
+                    Case 16 : Q_SelectedALTAZO = value
+                    Case 17 : R_SelectedALTAZO = value
+                    Case 18 : S_SelectedALTAZO = value
+                    Case 19 : T_SelectedALTAZO = value
+                    Case 20 : U_SelectedALTAZO = value
+                    Case 21 : V_SelectedALTAZO = value
+                End Select
+            End Set
+        End Property
+        Private Function SelectedValue(ByVal strField As String) As Object
+            If SelectedIndex < 0 OrElse SelectedIndex > 21 Then Return Nothing
+            Return GetType(SAP2009Improvements).GetField(Chr(65 + SelectedIndex) & "_" & strField).GetValue(Me)
+        End Function
     End Structure
 
     Public Structure SAP2009EnergyBanding
