@@ -152,4 +152,21 @@ Public Class RdSAP2009Tests
         Assert.True(r._fReductionNoInterlock)
     End Sub
 
+    <Fact>
+    Public Sub Improvements_SelectedIndexChoosesTheMeasure()
+        Dim im As New SAP2009Calculations.SAP2009Improvements
+        im.B_SAPvalue = 61.5 : im.B_Status = "R" : im.V_PrimaryEnergy = 9000
+        im.SelectedIndex = 1
+        im.SelectedALTAZO = True
+        Assert.Equal(61.5, im.SAPvalue)
+        Assert.Equal("R", im.Status)
+        Assert.True(im.B_SelectedALTAZO)
+        im.SelectedIndex = 21
+        Assert.Equal(9000.0, im.PrimaryEnergy)
+        Assert.False(im.SelectedALTAZO)
+        im.SelectedIndex = 22
+        Assert.Equal(0.0, im.SAPvalue)
+        Assert.Null(im.Status)
+    End Sub
+
 End Class
