@@ -130,6 +130,14 @@ namespace Lifespan.Data_Access_Objects
             return FirstCode(server, "select top 1 [ConditionCode] from [Lookup - Condition Codes] where [LongLife] = 1 order by [MenuOrder]");
         }
 
+        /// <summary>
+        /// The DETR component marked Default that new rates take; 0 when none is.
+        /// </summary>
+        public int GetDefaultDetrComponentCode(SQLServer server)
+        {
+            return FirstCode(server, "select top 1 [DetrComponentCode] from [Lookup - DETR Components] where [Default] = 1 order by [Order]");
+        }
+
         public int GetFirstPriorityCode(SQLServer server)
         {
             return FirstCode(server, "select top 1 [PriorityCode] from [Lookup - Priority Codes] order by [MenuOrder]");

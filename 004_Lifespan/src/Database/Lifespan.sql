@@ -2777,6 +2777,14 @@ CREATE TABLE [dbo].[Lookup - DETR Archetypes] (
 )
 GO
 
+CREATE TABLE [dbo].[Lookup - DETR Components] (
+  [DetrComponentCode] int NOT NULL IDENTITY(1,1) PRIMARY KEY,
+  [Component] nvarchar(255) NULL,
+  [Default] bit NULL,
+  [Order] int NULL
+)
+GO
+
 CREATE TABLE [dbo].[Lookup - Elements] (
   [ElementCode] int NOT NULL IDENTITY(1,1) PRIMARY KEY,
   [ElementName] nvarchar(255) NULL,
@@ -2934,6 +2942,8 @@ CREATE TABLE [dbo].[Lookup - Rates Data] (
   [DH4_2] nvarchar(255) NULL,
   [DH4_3] nvarchar(255) NULL,
   [Description] nvarchar(max) NULL,
+  [DetrComponentCode] int NULL,
+  [DetrPriority] smallint NULL,
   [Life] nvarchar(255) NULL,
   [R1_1] bit NULL,
   [R1_10] bit NULL,
