@@ -58,6 +58,26 @@ namespace LifespanTests
                 Assert.Equal(0, ConvertAdapter.ToInt32(server.ExecuteScalar("select count(*) from [Surveys - Properties] where UPRN = 'T-1'")));
             }
         }
+
+        [Fact]
+        public void NotesAreSavedAndReadBackAndNewRatesTakeTheDefaultDetrComponent()
+        {
+            using (var server = new SQLServer(database.ConnectionString))
+            {
+                var addresses = new AddressDao();
+                addresses.CreateAddress(new Address { UPRN = "T-2", Address1 = "2 High Street" }, server);
+                int code = addresses.SelectAddress("T-2", server).PropertyCode;
+                var notes = new NotesDao();
+                notes.UpdateNotes(code, "Key with neighbour", "Loft not 'accessible'", server);
+                Assert.Equal("Key with neighbour", notes.SelectPropertyNotes(code, server));
+                Assert.Equal("Loft not 'accessible'", notes.SelectSurveyorsNotes(code, server));
+
+                Assert.Equal(0, new RatesDao().GetDefaultDetrComponentCode(server));
+                server.Execute("insert into [Lookup - DETR Components] ([Component],[Default],[Order]) values ('Roof', 0, 1)");
+                int marked = ConvertAdapter.ToInt32(server.ExecuteScalar("insert into [Lookup - DETR Components] ([Component],[Default],[Order]) values ('Windows', 1, 2); select @@IDENTITY"));
+                Assert.Equal(marked, new RatesDao().GetDefaultDetrComponentCode(server));
+            }
+        }
     }
 }
 
