@@ -810,8 +810,6 @@ namespace Lifespan
 
 					ElectricImmersionSeparateCylinder.Checked = System.Convert.ToBoolean(objDataReader["ElectricImmersionSeparateCylinder"]);
 					ElectricImmersionOffPeak.Checked = System.Convert.ToBoolean(objDataReader["ElectricImmersionOffPeak"]);
-					// Beware - must force this since if ElectricImmersionOffPeak is checked, an event runs to set the CylinderInsulationExtraType
-					ElectricImmersionOffPeak_CheckedChanged(new Object(), new EventArgs());
 
 					WaterHeatingFuel.Text = System.Convert.ToString(objDataReader["WaterHeatingFuel"]);
 					CylinderSize.Text = System.Convert.ToString(objDataReader["CylinderSize"]);
