@@ -55,6 +55,7 @@ namespace Lifespan
         private System.Windows.Forms.ComboBox BlockNoOfStoreys;
         private System.Windows.Forms.TextBox BlockWallLength;
         private System.Windows.Forms.Panel BoilerDatabasePanel;
+        private System.Windows.Forms.Label BoilerDatabaseTitle;
         private System.Windows.Forms.TextBox BoilerEfficiency;
         private System.Windows.Forms.Panel BoilerListPanel;
         private System.Windows.Forms.Label BoilerTypeTitle;
@@ -287,6 +288,7 @@ namespace Lifespan
             this.BlockNoOfStoreys = new System.Windows.Forms.ComboBox();
             this.BlockWallLength = new System.Windows.Forms.TextBox();
             this.BoilerDatabasePanel = new System.Windows.Forms.Panel();
+            this.BoilerDatabaseTitle = new System.Windows.Forms.Label();
             this.BoilerEfficiency = new System.Windows.Forms.TextBox();
             this.BoilerListPanel = new System.Windows.Forms.Panel();
             this.BoilerManufacturer = new System.Windows.Forms.ComboBox();
@@ -734,6 +736,8 @@ namespace Lifespan
             this.flow15.Controls.Add(this.BlockFloorType);
             this.flow15.Controls.Add(this.BlockNoOfStoreys);
             this.flow15.Controls.Add(this.BlockWallLength);
+            this.BoilerDatabaseTitle.AutoSize = true;
+            this.flow11.Controls.Add(this.BoilerDatabaseTitle);
             this.flow11.Controls.Add(this.BoilerDatabasePanel);
             this.flow11.Controls.Add(this.BoilerEfficiency);
             this.flow11.Controls.Add(this.BoilerListPanel);
@@ -1082,6 +1086,23 @@ namespace Lifespan
             this.PrimaryHeatingControlType.SelectedIndexChanged += this.PrimaryHeatingControlType_SelectedIndexChanged;
             this.SecondaryHeatingType2.SelectedIndexChanged += this.SecondaryHeatingType2_SelectedIndexChanged;
             this.Postcode.TextChanged += this.Postcode_TextChanged;
+            this.PrimaryHeatingType1.SelectedIndexChanged += this.PrimaryHeatingType1_SelectedIndexChanged;
+            this.PrimaryHeatingType2RDSAP.SelectedIndexChanged += this.PrimaryHeatingType2RDSAP_SelectedIndexChanged;
+            this.BoilerSelect.SelectedIndexChanged += this.BoilerSelect_SelectedIndexChanged;
+            this.BoilerManufacturer.SelectedIndexChanged += this.BoilerManufacturer_SelectedIndexChanged;
+            this.BoilerModel.SelectedIndexChanged += this.BoilerModel_SelectedIndexChanged;
+            this.NoOfStoreys.SelectedIndexChanged += this.NoOfStoreys_SelectedIndexChanged;
+            this.NoOfStoreysExtension.SelectedIndexChanged += this.NoOfStoreysExtension_SelectedIndexChanged;
+            this.NoOfStoreysExtension2.SelectedIndexChanged += this.NoOfStoreysExtension2_SelectedIndexChanged;
+            this.AgeBandRoof.SelectedIndexChanged += this.AgeBandRoof_SelectedIndexChanged;
+            this.AgeBandRoofExtension.SelectedIndexChanged += this.AgeBandRoofExtension_SelectedIndexChanged;
+            this.AgeBandRoofExtension2.SelectedIndexChanged += this.AgeBandRoofExtension2_SelectedIndexChanged;
+            this.RoofConstructionExtension.SelectedIndexChanged += this.RoofConstructionExtension_SelectedIndexChanged;
+            this.RoofConstructionExtension2.SelectedIndexChanged += this.RoofConstructionExtension2_SelectedIndexChanged;
+            this.RoofInsulationTypeExtension.SelectedIndexChanged += this.RoofInsulationTypeExtension_SelectedIndexChanged;
+            this.RoofInsulationTypeExtension2.SelectedIndexChanged += this.RoofInsulationTypeExtension2_SelectedIndexChanged;
+            this.BasementPresent.CheckStateChanged += this.BasementPresent_CheckStateChanged;
+            this.PVpresent.CheckStateChanged += this.PVpresent_CheckStateChanged;
             this.DoubleGlazingTypeMain.SelectedIndexChanged += this.DoubleGlazingTypeMain_SelectedIndexChanged;
             this.WallInsulationMain.SelectedIndexChanged += this.WallInsulationMain_SelectedIndexChanged;
             this.WallInsulationAlt.SelectedIndexChanged += this.WallInsulationAlt_SelectedIndexChanged;
