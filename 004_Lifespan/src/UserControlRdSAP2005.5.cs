@@ -74,7 +74,7 @@ namespace Lifespan {
 				license.SetLicense(Utilities.AsposeLicense);
 
 				//Load Resource
-				MemoryStream resource = Utilities.GetManifestResource("RdSAP2005 Assessment.docx");
+				Stream resource = Utilities.GetManifestResource("RdSAP2005 Assessment.docx");
 				
 				//Instantiate Template
                 Aspose.Words.Document template = new Aspose.Words.Document(resource);
@@ -261,7 +261,7 @@ namespace Lifespan {
 			FormRdSAP2005CloneType frmRdSAP2005CloneType = new FormRdSAP2005CloneType();
 			// The current clone type is passed in so the form opens on it; the survey is reloaded
 			// only when the user confirms a change.
-			frmRdSAP2005CloneType.LoadFormData(this.SAP2005DataReduced.CloneType);
+			frmRdSAP2005CloneType.LoadFormData(this.PropertyCode, this.SAP2005DataReduced.CloneType);
 			if (frmRdSAP2005CloneType.ShowDialog() == DialogResult.OK) {
 				this.LoadFormData(this.PropertyCode);
 			}
