@@ -494,7 +494,7 @@ namespace Lifespan
 		}
 
 		/// <summary>Floors up to the storey count are asked for; the rest are 0 and locked.</summary>
-		private static void EnableStoreys(ComboBox cbStoreys, params Control[] aFloors)
+		internal static void EnableStoreys(ComboBox cbStoreys, params Control[] aFloors)
 		{
 			int intStoreys = 0;
 			int.TryParse(cbStoreys.Text, out intStoreys);
@@ -535,7 +535,7 @@ namespace Lifespan
 		/// A roof age band of "Not Applicable" means no rooms in the roof: their lists are Not Applicable and the
 		/// room-in-roof floor area is 0. Otherwise the insulation types the rooms-in-roof handler knows are offered.
 		/// </summary>
-		private void AgeBandRoofChanged(ComboBox cbAgeBandRoof, ComboBox cbType, ComboBox cbThickness, ComboBox cbEvidence, Control tbRoofFloorArea)
+		internal static void AgeBandRoofChanged(ComboBox cbAgeBandRoof, ComboBox cbType, ComboBox cbThickness, ComboBox cbEvidence, Control tbRoofFloorArea)
 		{
 			if (cbAgeBandRoof.Text == "Not Applicable")
 			{
@@ -573,7 +573,7 @@ namespace Lifespan
 		}
 
 		/// <summary>The extensions' roofs follow the same rules as the main roof (RoofConstructionMain_SelectedIndexChanged).</summary>
-		private void RoofConstructionChanged(ComboBox cbConstruction, CheckBox chAccess, ComboBox cbInsulationType)
+		internal static void RoofConstructionChanged(ComboBox cbConstruction, CheckBox chAccess, ComboBox cbInsulationType)
 		{
 			if (cbConstruction.Text == "Pitched (Slates or Tiles)")
 			{
@@ -594,7 +594,7 @@ namespace Lifespan
 		}
 
 		/// <summary>The extensions' roof insulation follows RoofInsulationTypeMain_SelectedIndexChanged.</summary>
-		private void RoofInsulationTypeChanged(ComboBox cbInsulationType, ComboBox cbThickness, ComboBox cbEvidence, CheckBox chExtra)
+		internal static void RoofInsulationTypeChanged(ComboBox cbInsulationType, ComboBox cbThickness, ComboBox cbEvidence, CheckBox chExtra)
 		{
 			string strType = cbInsulationType.Text;
 			if (strType == "Between Joists")

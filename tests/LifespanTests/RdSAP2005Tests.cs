@@ -24,5 +24,43 @@ namespace LifespanTests
             Assert.True(SAP2005General.IsValidNumber("0.5", "0.01", "0.99"));
             Assert.False(SAP2005General.IsValidNumber("1.5", "0.01", "0.99"));
         }
+
+        [Fact]
+        public void FloorsBeyondTheStoreyCountAreZeroAndLocked()
+        {
+            var storeys = new System.Windows.Forms.ComboBox { Text = "1" };
+            var floors = new System.Windows.Forms.Control[6];
+            for (int i = 0; i < 6; i++) floors[i] = new System.Windows.Forms.TextBox { Text = "5" };
+            FormRdSAP2005_Modify.EnableStoreys(storeys, floors);
+            Assert.True(floors[2].Enabled);
+            Assert.Equal("5", floors[2].Text);
+            Assert.False(floors[3].Enabled);
+            Assert.Equal("0", floors[3].Text);
+        }
+
+        [Fact]
+        public void ExtensionRoofListsFollowConstructionAndAgeBand()
+        {
+            var construction = new System.Windows.Forms.ComboBox { Text = "Flat" };
+            var access = new System.Windows.Forms.CheckBox { Checked = true };
+            var type = new System.Windows.Forms.ComboBox();
+            FormRdSAP2005_Modify.RoofConstructionChanged(construction, access, type);
+            Assert.False(access.Checked);
+            Assert.Equal(new object[] { "None", "Flat Roof Insulation", "Unknown" }, new System.Collections.ArrayList(type.Items).ToArray());
+
+            var ageBand = new System.Windows.Forms.ComboBox { Text = "Not Applicable" };
+            var rirType = new System.Windows.Forms.ComboBox(); var rirThickness = new System.Windows.Forms.ComboBox(); var rirEvidence = new System.Windows.Forms.ComboBox();
+            var roofFloorArea = new System.Windows.Forms.TextBox { Text = "20" };
+            FormRdSAP2005_Modify.AgeBandRoofChanged(ageBand, rirType, rirThickness, rirEvidence, roofFloorArea);
+            Assert.Equal("0", roofFloorArea.Text);
+            Assert.False(rirType.Enabled);
+        }
+
+        [Fact]
+        public void AddressMatchingSplitsTheHouseNumberFromTheStreet()
+        {
+            Assert.Equal(new[] { "12a", "High Street" }, FormAddress_Lookup.SplitNumber(" 12a High Street"));
+            Assert.Equal(new[] { "", "Rose Cottage" }, FormAddress_Lookup.SplitNumber("Rose Cottage"));
+        }
     }
 }
