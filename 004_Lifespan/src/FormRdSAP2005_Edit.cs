@@ -2,7 +2,6 @@ using System;
 using System.Data;
 using System.Data.SqlClient;
 using System.Drawing;
-using System.Text.RegularExpressions;
 using System.Windows.Forms;
 using Lifespan.Core;
 
@@ -10,7 +9,7 @@ namespace Lifespan
 {
 	/// <summary>
 	/// Edits one field of a property's RdSAP 2005 survey. The field is named by the control the user clicked on the
-	/// energy tab (its name, or its name without a lower-case control prefix such as "textBox").
+	/// energy tab (its name, or its name without a control prefix such as "textBox").
 	/// </summary>
 	public class FormRdSAP2005_Edit : Form
 	{
@@ -34,7 +33,11 @@ namespace Lifespan
 		{
 			this.PropertyCode = PropertyCode;
 			DataTable table = Utilities.CreateSqlServer().GetDataTable("select * from " + TableName + " where [PropertyCode] = @PropertyCode", new SqlParameter("@PropertyCode", PropertyCode));
-			string strField = table.Columns.Contains(FieldName) ? FieldName : Regex.Replace(FieldName ?? "", "^[a-z]+(?=[A-Z])", "");
+			// "textBoxNoOfRooms" names NoOfRooms: the first tail starting at a capital that is a column.
+			string strField = FieldName ?? "";
+			for (int i = 0; i < strField.Length && !table.Columns.Contains(strField); i++)
+				if (char.IsUpper(FieldName[i]) && table.Columns.Contains(FieldName.Substring(i)))
+					strField = FieldName.Substring(i);
 			if (table.Rows.Count == 0 || !table.Columns.Contains(strField) || strField == "PropertyCode")
 			{
 				labelField.Text = "This field cannot be edited here.";
@@ -81,6 +84,8 @@ namespace Lifespan
 			buttonSave = new Button();
 			buttonCancel = new Button();
 			SuspendLayout();
+			Value.Name = "Value";
+			buttonSave.Name = "buttonSave";
 			labelField.Location = new Point(12, 12);
 			labelField.Size = new Size(300, 20);
 			Value.Location = new Point(12, 36);

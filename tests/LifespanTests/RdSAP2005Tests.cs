@@ -63,4 +63,33 @@ namespace LifespanTests
             Assert.Equal(new[] { "", "Rose Cottage" }, FormAddress_Lookup.SplitNumber("Rose Cottage"));
         }
     }
+
+    public class RdSAP2005DatabaseTests : IClassFixture<ShippedDatabase>
+    {
+        readonly ShippedDatabase database;
+        public RdSAP2005DatabaseTests(ShippedDatabase database) { this.database = database; }
+
+        [Fact]
+        public void SurveyFieldIsEditedByTheNameOfTheClickedControl()
+        {
+            var builder = new System.Data.SqlClient.SqlConnectionStringBuilder(database.ConnectionString);
+            SystemSettings.SQLServer = builder.DataSource;
+            SystemSettings.SQLDatabase = builder.InitialCatalog;
+            using (var server = new Lifespan.Common.SQLServer(database.ConnectionString))
+            using (var form = new FormRdSAP2005_Edit())
+            {
+                server.Execute("insert into [983 RdSAP2005-Surveys - Energy Survey - Data Reduced] ([PropertyCode], [NoOfRooms]) values (900001, 3)");
+                int updated = 0;
+                form.UpdateParentControl += code => updated = code;
+                form.LoadFormData(900001, "textBoxNoOfRooms");
+                form.Show();
+                Assert.Equal("NoOfRooms", form.Controls[0].Text);
+                Assert.Equal("3", form.Controls["Value"].Text);
+                form.Controls["Value"].Text = "7";
+                ((System.Windows.Forms.Button)form.Controls["buttonSave"]).PerformClick();
+                Assert.Equal(900001, updated);
+                Assert.Equal(7, Lifespan.Common.ConvertAdapter.ToInt32(server.ExecuteScalar("select [NoOfRooms] from [983 RdSAP2005-Surveys - Energy Survey - Data Reduced] where [PropertyCode] = 900001")));
+            }
+        }
+    }
 }
