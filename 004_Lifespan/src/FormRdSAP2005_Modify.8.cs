@@ -547,7 +547,7 @@ namespace Lifespan
 			}
 			else if (cbAgeBandRoof.Text != "")
 			{
-				if (!cbType.Enabled)
+				if (!cbType.Enabled || cbType.Items.Count == 0)
 				{
 					SAP2005General.FillListPA(ref cbType, new string[] {"None", "Flat Ceiling Only", "All Elements", "Unknown"});
 					SAP2005General.ClearList(ref cbThickness);
@@ -659,7 +659,7 @@ namespace Lifespan
 				SAP2005General.MakeListNA(ref BasementFloorInsulation);
 				SAP2005General.MakeListNA(ref BasementFloorInsulationEvidence);
 			}
-			else if (!BasementFloorInsulation.Enabled)
+			else if (!BasementFloorInsulation.Enabled || BasementFloorInsulation.Items.Count == 0)
 			{
 				SAP2005General.FillListPA(ref BasementFloorInsulation, new string[] {"As Built", "Retro Fitted", "Unknown"});
 				SAP2005General.ClearList(ref BasementFloorInsulationEvidence);
