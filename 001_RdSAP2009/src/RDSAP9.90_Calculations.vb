@@ -15,7 +15,7 @@ Partial Public Class RdSAP2009Calculations
     ''' moves it to column 54 and moves Updated from 478 to 479. Names are written unquoted, so a
     ''' name that contained a comma would split into two columns.
     ''' </summary>
-    Public Function FormatReducedEnergyFieldNames() As String
+    Public Function FormatReducedEnergyFieldNames(Optional ByVal intSegment As Integer = 0) As String
         ' Starting from Nothing is harmless because VB treats Nothing as an empty string in &. The
         ' first append therefore gives "PropertyCode" with no leading separator.
         Dim strOUT As String = Nothing

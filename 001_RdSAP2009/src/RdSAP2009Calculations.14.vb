@@ -20,7 +20,8 @@ Partial Public Class RdSAP2009Calculations
     ''' member access throws.
     ''' </summary>
     Function FormatReducedEnergyFieldValues( _
-                                             ByVal Energy As RdSAP2009Data _
+                                             ByVal Energy As RdSAP2009Data, _
+                                             Optional ByVal intSegment As Integer = 0 _
                                              ) As String
 
         ' Starting from Nothing is harmless, because VB's & treats Nothing as an empty string. The

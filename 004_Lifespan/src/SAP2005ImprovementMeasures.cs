@@ -29,19 +29,7 @@ namespace Lifespan
             {
                 DataTable table = Utilities.CreateSqlServer().GetDataTable("select * from " + TableName + " where [PropertyCode] = @PropertyCode", new SqlParameter("@PropertyCode", PropertyCode));
                 if (table.Rows.Count == 0) return null;
-                DataRow row = table.Rows[0];
-                SAP2005Improvements improvements = new SAP2005Improvements();
-                foreach (PropertyInfo column in Columns)
-                {
-                    if (!row.Table.Columns.Contains(column.Name)) continue;
-                    object value = row[column.Name];
-                    if (column.PropertyType == typeof(string)) column.SetValue(improvements, ConvertAdapter.ToString(value), null);
-                    else if (column.PropertyType == typeof(bool)) column.SetValue(improvements, ConvertAdapter.ToBoolean(value), null);
-                    else if (column.PropertyType == typeof(int)) column.SetValue(improvements, ConvertAdapter.ToInt32(value), null);
-                    else if (column.PropertyType == typeof(long)) column.SetValue(improvements, ConvertAdapter.ToInt64(value), null);
-                    else if (column.PropertyType == typeof(double)) column.SetValue(improvements, ConvertAdapter.ToDouble(value), null);
-                }
-                return improvements;
+                return SAP2005Improvements_Return(table.Rows[0]);
             }
             catch (Exception exception)
             {
@@ -49,11 +37,38 @@ namespace Lifespan
             }
         }
 
-        public void CreateSAP2005Improvements(SAP2005Improvements improvementsIn)
+        /// <summary>
+        /// The measures held in one row of the table; columns the row lacks keep their defaults.
+        /// </summary>
+        public SAP2005Improvements SAP2005Improvements_Return(DataRow row)
+        {
+            SAP2005Improvements improvements = new SAP2005Improvements();
+            foreach (PropertyInfo column in Columns)
+            {
+                if (!row.Table.Columns.Contains(column.Name)) continue;
+                object value = row[column.Name];
+                if (column.PropertyType == typeof(string)) column.SetValue(improvements, ConvertAdapter.ToString(value), null);
+                else if (column.PropertyType == typeof(bool)) column.SetValue(improvements, ConvertAdapter.ToBoolean(value), null);
+                else if (column.PropertyType == typeof(int)) column.SetValue(improvements, ConvertAdapter.ToInt32(value), null);
+                else if (column.PropertyType == typeof(long)) column.SetValue(improvements, ConvertAdapter.ToInt64(value), null);
+                else if (column.PropertyType == typeof(double)) column.SetValue(improvements, ConvertAdapter.ToDouble(value), null);
+            }
+            return improvements;
+        }
+
+        /// <summary>
+        /// The insert of one row; its values are the parameters Parameters(improvementsIn) gives.
+        /// </summary>
+        public string CreateSAP2005Improvements_SQL(SAP2005Improvements improvementsIn)
         {
             string names = string.Join(", ", Columns.Select(c => "[" + c.Name + "]"));
             string values = string.Join(", ", Columns.Select(c => "@" + c.Name));
-            Utilities.CreateSqlServer().Execute("insert into " + TableName + " (" + names + ") values (" + values + ")", Parameters(improvementsIn));
+            return "insert into " + TableName + " (" + names + ") values (" + values + ")";
+        }
+
+        public void CreateSAP2005Improvements(SAP2005Improvements improvementsIn)
+        {
+            Utilities.CreateSqlServer().Execute(CreateSAP2005Improvements_SQL(improvementsIn), Parameters(improvementsIn));
         }
 
         /// <summary>
@@ -65,7 +80,7 @@ namespace Lifespan
             Utilities.CreateSqlServer().Execute("update " + TableName + " set " + sets + " where [PropertyCode] = @PropertyCode", Parameters(improvementsIn));
         }
 
-        private static SqlParameter[] Parameters(SAP2005Improvements improvements)
+        internal static SqlParameter[] Parameters(SAP2005Improvements improvements)
         {
             return Columns.Select(c => new SqlParameter("@" + c.Name, c.GetValue(improvements, null) ?? DBNull.Value)).ToArray();
         }

@@ -819,7 +819,7 @@ namespace Lifespan.Data_Access_Objects
 				// The improvement row is optional. Without it only the reduced data is copied.
 				if (this.Data.Improvements == null) return;
 				this.Data.Improvements.PropertyCode = PropertyCode;
-				server.Execute(this.improvement_dao.CreateSAP2005Improvements_SQL(Data.Improvements));
+				server.Execute(this.improvement_dao.CreateSAP2005Improvements_SQL(Data.Improvements), SAP2005ImprovementMeasures.Parameters(Data.Improvements));
 			}
 
 			public bool IsNull

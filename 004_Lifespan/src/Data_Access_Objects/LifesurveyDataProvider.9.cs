@@ -537,7 +537,7 @@ namespace Lifespan.Data_Access_Objects
                         var readerPropertyCode =
                             server.GetDataReader(
                                 @"select * from [P_Data_RDSAP] where [PropertyCode]='" + propertyCode + "'");
-                        SAP2009Calculations.RdSAP2009Data newData = new SAP2009Calculations.RdSAP2009Data();
+                        RdSAP2009.SAP2009.RdSAP2009Data newData = new RdSAP2009.SAP2009.RdSAP2009Data();
                         //check if row exists
                         if (readerPropertyCode.HasRows)
                         {

@@ -63,6 +63,7 @@ namespace Lifespan.Transfer_Objects
         public string Analysis2Name;
         public string Analysis3Name;
         public string Analysis4Name;
+        public string PropertyNotes;
 
         public Address()
         {
@@ -126,6 +127,7 @@ namespace Lifespan.Transfer_Objects
             this.Analysis2Name = o.Analysis2Name;
             this.Analysis3Name = o.Analysis3Name;
             this.Analysis4Name = o.Analysis4Name;
+            this.PropertyNotes = o.PropertyNotes;
         }
 
         public object Clone()

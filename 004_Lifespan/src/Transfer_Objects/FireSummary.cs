@@ -5,7 +5,7 @@ namespace Lifespan.Transfer_Objects
     /// <summary>
     /// One row of [Surveys - Fire - Summary2]: the fire summary of a property.
     /// </summary>
-    public class FireSummary
+    public class FireSummary : ICloneable
     {
         public int FireSummaryCode;
         public int PropertyCode;
@@ -40,5 +40,10 @@ namespace Lifespan.Transfer_Objects
         public string FireRisk;
         public string FireRiskAdditionalComments;
         public string ExternalAreas;
+
+        public object Clone()
+        {
+            return this.MemberwiseClone();
+        }
     }
 }
