@@ -127,8 +127,8 @@ namespace Lifespan
         /// Holds the ListViewItem Tag values. Each must convert with Convert.ToInt32 when it is
         /// processed.
         /// </summary>
-        System.Collections.ArrayList aPropertyCodes = new ArrayList();
-        private PropertyAssetsProgressBar frmProgress;
+        protected System.Collections.ArrayList aPropertyCodes = new ArrayList();
+        protected PropertyAssetsProgressBar frmProgress;
 
         // Calculation Objects
 
@@ -147,7 +147,7 @@ namespace Lifespan
         /// Filled by the worker thread and read by Completed on the UI thread once the loop has
         /// ended.
         /// </summary>
-        private ArrayList CalculationErrors = new ArrayList();
+        protected ArrayList CalculationErrors = new ArrayList();
 
         #endregion
 
@@ -231,7 +231,7 @@ namespace Lifespan
         /// the rating, write or delete the improvements, then write the input-data PDF. Each read
         /// only happens if the one before it found a row.
         /// </summary>
-        private void BatchCalculateRdSAP()
+        protected virtual void BatchCalculateRdSAP()
         {
             SAP2005SqlInterface Sql = new SAP2005SqlInterface();
             RdSAP2009Calculations objRdSAP2009Calculation = new RdSAP2009Calculations();
