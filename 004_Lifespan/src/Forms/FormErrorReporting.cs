@@ -13,6 +13,7 @@ namespace Lifespan.Forms
         private Label labelMessage;
         private TextBox textDetails;
         private Button buttonCopy;
+        private Button buttonSend;
         private Button buttonClose;
 
         public FormErrorReporting()
@@ -20,6 +21,7 @@ namespace Lifespan.Forms
             labelMessage = new Label();
             textDetails = new TextBox();
             buttonCopy = new Button();
+            buttonSend = new Button();
             buttonClose = new Button();
             SuspendLayout();
             labelMessage.Dock = DockStyle.Top;
@@ -38,7 +40,10 @@ namespace Lifespan.Forms
             buttonClose.DialogResult = DialogResult.OK;
             buttonCopy.Text = "Copy";
             buttonCopy.Click += buttonCopy_Click;
+            buttonSend.Text = "Send";
+            buttonSend.Click += buttonSend_Click;
             buttons.Controls.Add(buttonClose);
+            buttons.Controls.Add(buttonSend);
             buttons.Controls.Add(buttonCopy);
             Controls.Add(textDetails);
             Controls.Add(labelMessage);
@@ -61,6 +66,19 @@ namespace Lifespan.Forms
         {
             try { Clipboard.SetText(textDetails.Text); }
             catch (Exception) { textDetails.SelectAll(); }
+        }
+
+        // Files the report with the error-reporting service (address from its setting).
+        private void buttonSend_Click(object sender, EventArgs e)
+        {
+            try
+            {
+                string user = SystemSettings.CurrentUser == null ? Environment.UserName : SystemSettings.CurrentUser.UserName;
+                int job = new Lifespan.BrireRelErrorReporting.ErrorReporting().ApplicationPostJob(Application.ProductName, Application.ProductVersion, user, string.Empty, labelMessage.Text, textDetails.Text);
+                buttonSend.Enabled = false;
+                MessageBox.Show(this, "The error report was sent as job " + job + ".", Text);
+            }
+            catch (Exception ex) { MessageBox.Show(this, "The error report could not be sent: " + ex.Message, Text); }
         }
     }
 }
