@@ -16,6 +16,14 @@ namespace LifespanTests
         }
 
         [Fact]
+        public void CostModellingWindowBuildsItsCharts()
+        {
+            // The designer brackets each chart with ISupportInitialize.BeginInit/EndInit.
+            using (CostModelling form = new CostModelling())
+                Assert.NotNull(form);
+        }
+
+        [Fact]
         public void AddressCloneCopiesTheFields()
         {
             Address address = new Address { UPRN = "100001", DistrictName = "North", SurveyDate = new DateTime(2010, 5, 1) };
