@@ -1578,7 +1578,7 @@ namespace Lifespan
             this.ClientSize = new System.Drawing.Size(784, 739);
             this.Controls.Add(this.tlpMain);
             this.HelpButton = true;
-            this.Icon = ((System.Drawing.Icon)(resources.GetObject("$this.Icon")));
+            this.Icon = Lifespan.Properties.Resources.LifespanHousing;
             this.MinimizeBox = false;
             this.Name = "FormRdSAP2009_ALTAZO_Charts";
             this.StartPosition = System.Windows.Forms.FormStartPosition.Manual;

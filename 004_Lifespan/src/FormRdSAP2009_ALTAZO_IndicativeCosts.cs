@@ -2278,7 +2278,7 @@ namespace Lifespan
 			this.ClientSize = new System.Drawing.Size(684, 694);
 			this.Controls.Add(this.tlpMain);
 			this.HelpButton = true;
-			this.Icon = ((System.Drawing.Icon)(resources.GetObject("$this.Icon")));
+			this.Icon = Lifespan.Properties.Resources.LifespanHousing;
 			this.MaximizeBox = false;
 			this.MinimizeBox = false;
 			this.Name = "FormRdSAP2009_ALTAZO_IndicativeCosts";

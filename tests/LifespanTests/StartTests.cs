@@ -16,11 +16,11 @@ namespace LifespanTests
         }
 
         [Fact]
-        public void CostModellingWindowBuildsItsCharts()
+        public void CarbonInHomesChartsWindowBuilds()
         {
-            // The designer brackets each chart with ISupportInitialize.BeginInit/EndInit.
-            using (CostModelling form = new CostModelling())
-                Assert.NotNull(form);
+            // The designer brackets each chart with ISupportInitialize.BeginInit/EndInit and sets the icon.
+            using (FormRdSAP2009_ALTAZO_Charts form = new FormRdSAP2009_ALTAZO_Charts())
+                Assert.NotNull(form.Icon);
         }
 
         [Fact]
