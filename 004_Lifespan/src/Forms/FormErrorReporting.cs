@@ -74,7 +74,9 @@ namespace Lifespan.Forms
             try
             {
                 string user = SystemSettings.CurrentUser == null ? Environment.UserName : SystemSettings.CurrentUser.UserName;
-                int job = new Lifespan.BrireRelErrorReporting.ErrorReporting().ApplicationPostJob(Application.ProductName, Application.ProductVersion, user, string.Empty, labelMessage.Text, textDetails.Text);
+                Lifespan.BrireRelErrorReporting.ErrorReporting service = new Lifespan.BrireRelErrorReporting.ErrorReporting();
+                service.Proxy = Lifespan.Core.Utilities.SetupProxyAccessAsRequired(service.Url);
+                int job = service.ApplicationPostJob(Application.ProductName, Application.ProductVersion, user, string.Empty, labelMessage.Text, textDetails.Text);
                 buttonSend.Enabled = false;
                 MessageBox.Show(this, "The error report was sent as job " + job + ".", Text);
             }
