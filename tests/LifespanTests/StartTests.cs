@@ -16,6 +16,14 @@ namespace LifespanTests
         }
 
         [Fact]
+        public void CarbonInHomesChartsWindowBuilds()
+        {
+            // The designer brackets each chart with ISupportInitialize.BeginInit/EndInit and sets the icon.
+            using (FormRdSAP2009_ALTAZO_Charts form = new FormRdSAP2009_ALTAZO_Charts())
+                Assert.NotNull(form.Icon);
+        }
+
+        [Fact]
         public void AddressCloneCopiesTheFields()
         {
             Address address = new Address { UPRN = "100001", DistrictName = "North", SurveyDate = new DateTime(2010, 5, 1) };
