@@ -14,6 +14,7 @@ namespace Lifespan
     {
         private int PropertyCode;
         private Utilities.EditMode editMode;
+        private bool rdSAP2009, rdSAP2009_991;
 
         public FormRdSAP2005AssignRRN()
         {
@@ -22,11 +23,24 @@ namespace Lifespan
 
         public void LoadFormData(int PropertyCode, Utilities.EditMode editModeIn)
         {
+            LoadFormData(PropertyCode, editModeIn, false, false);
+        }
+
+        /// <summary>
+        /// The flags pick the lodged-record tables: RdSAP 2009, RdSAP 2009 9.91, or else RdSAP 2005.
+        /// </summary>
+        public void LoadFormData(int PropertyCode, Utilities.EditMode editModeIn, bool rdSAP2009, bool rdSAP2009_991)
+        {
             this.PropertyCode = PropertyCode;
             this.editMode = editModeIn;
+            this.rdSAP2009 = rdSAP2009;
+            this.rdSAP2009_991 = rdSAP2009_991;
             if (editMode != Utilities.EditMode.Update) return;
 
-            SAP2005lodged lodged = new SAP2005lodgedDao().SelectSapLodged(PropertyCode, Utilities.CreateSqlServer());
+            SQLServer server = Utilities.CreateSqlServer();
+            SAP2005lodged lodged = rdSAP2009_991 ? new SAP2009_991lodgedDao().SelectSapLodged(PropertyCode, server)
+                : rdSAP2009 ? new SAP2009lodgedDao().SelectSapLodged(PropertyCode, server)
+                : new SAP2005lodgedDao().SelectSapLodged(PropertyCode, server);
             if (lodged == null) { editMode = Utilities.EditMode.Create; return; }
             RRN.Text = lodged.RRN;
             if (lodged.LodgedDate.HasValue) LodgedDate.Value = lodged.LodgedDate.Value;
@@ -62,7 +76,17 @@ namespace Lifespan
             try
             {
                 SQLServer server = Utilities.CreateSqlServer();
-                if (editMode == Utilities.EditMode.Update)
+                if (rdSAP2009_991)
+                {
+                    if (editMode == Utilities.EditMode.Update) new SAP2009_991lodgedDao().UpdateSapLodged(lodged, server);
+                    else new SAP2009_991lodgedDao().CreateSapLodged(lodged, server);
+                }
+                else if (rdSAP2009)
+                {
+                    if (editMode == Utilities.EditMode.Update) new SAP2009lodgedDao().UpdateSapLodged(lodged, server);
+                    else new SAP2009lodgedDao().CreateSapLodged(lodged, server);
+                }
+                else if (editMode == Utilities.EditMode.Update)
                     new SAP2005lodgedDao().UpdateSapLodged(lodged, server);
                 else
                     new SAP2005lodgedDao().CreateSapLodged(lodged, server);

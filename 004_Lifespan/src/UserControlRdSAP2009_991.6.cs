@@ -221,7 +221,7 @@ namespace Lifespan
             // 
             // postAssessmentToCompanyAccountToolStripMenuItem
             // 
-            this.postAssessmentToCompanyAccountToolStripMenuItem.Image = ((System.Drawing.Image)(resources.GetObject("postAssessmentToCompanyAccountToolStripMenuItem.Image")));
+            this.postAssessmentToCompanyAccountToolStripMenuItem.Image = ((System.Drawing.Image)(Lifespan.Properties.Resources.GetObject("postAssessmentToCompanyAccountToolStripMenuItem.Image")));
             this.postAssessmentToCompanyAccountToolStripMenuItem.ImageTransparentColor = System.Drawing.Color.White;
             this.postAssessmentToCompanyAccountToolStripMenuItem.Name = "postAssessmentToCompanyAccountToolStripMenuItem";
             this.postAssessmentToCompanyAccountToolStripMenuItem.Size = new System.Drawing.Size(452, 22);
@@ -235,7 +235,7 @@ namespace Lifespan
             // 
             // viewLastLodgedEPCToolStripMenuItem
             // 
-            this.viewLastLodgedEPCToolStripMenuItem.Image = ((System.Drawing.Image)(resources.GetObject("viewLastLodgedEPCToolStripMenuItem.Image")));
+            this.viewLastLodgedEPCToolStripMenuItem.Image = ((System.Drawing.Image)(Lifespan.Properties.Resources.GetObject("viewLastLodgedEPCToolStripMenuItem.Image")));
             this.viewLastLodgedEPCToolStripMenuItem.ImageTransparentColor = System.Drawing.Color.Black;
             this.viewLastLodgedEPCToolStripMenuItem.Name = "viewLastLodgedEPCToolStripMenuItem";
             this.viewLastLodgedEPCToolStripMenuItem.Size = new System.Drawing.Size(452, 22);
@@ -244,7 +244,7 @@ namespace Lifespan
             // 
             // synchroniseToolStripMenuItem
             // 
-            this.synchroniseToolStripMenuItem.Image = ((System.Drawing.Image)(resources.GetObject("synchroniseToolStripMenuItem.Image")));
+            this.synchroniseToolStripMenuItem.Image = ((System.Drawing.Image)(Lifespan.Properties.Resources.GetObject("synchroniseToolStripMenuItem.Image")));
             this.synchroniseToolStripMenuItem.ImageTransparentColor = System.Drawing.Color.Black;
             this.synchroniseToolStripMenuItem.Name = "synchroniseToolStripMenuItem";
             this.synchroniseToolStripMenuItem.Size = new System.Drawing.Size(452, 22);

@@ -25,6 +25,9 @@ namespace Lifespan.Properties
             }
         }
 
+        /// <summary>A form's own image by its resource name (a designer's resources.GetObject).</summary>
+        internal static object GetObject(string name) { return Blank(name); }
+
         internal static Icon LifespanHousing
         {
             get
