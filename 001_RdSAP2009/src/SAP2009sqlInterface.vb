@@ -5,7 +5,7 @@ Option Explicit On
 ''' Database access for the SAP 2009 classes (System.Data.SqlClient). The connection is shared by
 ''' every instance, so Module SAP2009 can call these members through the type name. The connection
 ''' string is set by sqlSetConnectionString; until then it is built from the program's settings
-''' (HKCU\Software\AldaVia: SQLServer, SQLDatabase).
+''' (HKCU\Software\AldaVia: SQLServer, SQLDatabase; the program's catalog is "ls" and that name).
 ''' </summary>
 Public Class SAP2009sqlInterface
     Inherits SAP2009General
@@ -29,7 +29,7 @@ Public Class SAP2009sqlInterface
             If strServer IsNot Nothing Then
                 Dim csb As New SqlClient.SqlConnectionStringBuilder
                 csb.DataSource = CStr(strServer)
-                If strDatabase IsNot Nothing Then csb.InitialCatalog = CStr(strDatabase)
+                If strDatabase IsNot Nothing Then csb.InitialCatalog = "ls" & CStr(strDatabase)
                 Return csb.ConnectionString
             End If
         End If
