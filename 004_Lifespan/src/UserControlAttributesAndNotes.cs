@@ -106,6 +106,9 @@ namespace Lifespan
         {
             // This call is required by the Windows Form Designer.
             InitializeComponent();
+            // Mono's text boxes keep their own edit menu ahead of a ContextMenuStrip; clearing it lets the notes menu show.
+            PropertyNotes.ContextMenu = null;
+            Comments.ContextMenu = null;
         }
 
         public void LoadFormData(int PropertyCode)
