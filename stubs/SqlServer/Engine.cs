@@ -74,6 +74,8 @@ CREATE TEMP VIEW [syscolumns] AS SELECT m.rootpage AS id, (p.name || '') COLLATE
 CREATE TEMP VIEW [sys.objects] AS SELECT name, id AS object_id, xtype AS type, 1 AS schema_id FROM [sysobjects];
 CREATE TEMP VIEW [sys.tables] AS SELECT name, id AS object_id, 1 AS schema_id FROM [sysobjects] WHERE xtype = 'U';
 CREATE TEMP VIEW [sys.columns] AS SELECT id AS object_id, name, colid AS column_id FROM [syscolumns];
+CREATE TEMP VIEW [sys.indexes] AS SELECT substr(i.name, length(i.tbl_name) + 2) COLLATE NOCASE AS name, m.rootpage AS object_id FROM main.sqlite_master i JOIN main.sqlite_master m ON m.name = i.tbl_name AND m.type = 'table' WHERE i.type = 'index' AND i.name NOT LIKE 'sqlite%';
+CREATE TEMP VIEW [sys.foreign_keys] AS SELECT NULL AS name, NULL AS object_id WHERE 0;
 CREATE TEMP VIEW [INFORMATION_SCHEMA.TABLES] AS SELECT '<catalog>' AS TABLE_CATALOG, 'dbo' AS TABLE_SCHEMA, name AS TABLE_NAME, CASE xtype WHEN 'V' THEN 'VIEW' ELSE 'BASE TABLE' END AS TABLE_TYPE FROM [sysobjects] WHERE xtype IN ('U','V');
 CREATE TEMP VIEW [INFORMATION_SCHEMA.COLUMNS] AS SELECT '<catalog>' AS TABLE_CATALOG, 'dbo' AS TABLE_SCHEMA, (m.name || '') COLLATE NOCASE AS TABLE_NAME, (p.name || '') COLLATE NOCASE AS COLUMN_NAME, p.cid + 1 AS ORDINAL_POSITION, p.dflt_value AS COLUMN_DEFAULT, CASE WHEN p.""notnull"" THEN 'NO' ELSE 'YES' END AS IS_NULLABLE, lower(CASE WHEN instr(p.type,'(') > 0 THEN substr(p.type, 1, instr(p.type,'(') - 1) WHEN upper(p.type) = 'INTEGER' THEN 'int' ELSE p.type END) AS DATA_TYPE, CASE WHEN instr(p.type,'(') > 0 AND lower(p.type) LIKE '%char%' THEN CAST(substr(p.type, instr(p.type,'(') + 1) AS INTEGER) END AS CHARACTER_MAXIMUM_LENGTH FROM main.sqlite_master m JOIN pragma_table_info(m.name) p WHERE m.type IN ('table','view') AND m.name NOT LIKE 'sqlite%' AND substr(m.name,1,2) <> '__'";
 
@@ -340,6 +342,7 @@ CREATE TEMP VIEW [INFORMATION_SCHEMA.COLUMNS] AS SELECT '<catalog>' AS TABLE_CAT
                 case "save":
                     savepoints.Add(t[2].S); Run(Lex.Tokenize("SAVEPOINT [" + t[2].S + "]")); Done(0, false); return;
                 case "print": case "go": case "else": case "end": return;
+                case "dbcc": Done(0, false); return; // CHECKIDENT: SQLite numbers on from the highest key by itself
                 case "return": throw new ReturnSignal();
                 case "raiserror": case "throw":
                     {

@@ -250,6 +250,14 @@ namespace SqlServerStandIn
                                 o.AddRange(inner); o.AddRange(Lex.Tokenize("))"));
                                 i = close; continue;
                             }
+                        case "columnproperty": // only 'IsIdentity' is asked: 1 for the table's identity (INTEGER PRIMARY KEY) column
+                            {
+                                int close = Lex.Match(t, i + 1);
+                                var args = Lex.Commas(t.GetRange(i + 2, close - i - 2));
+                                o.AddRange(Lex.Tokenize("(SELECT CASE WHEN p.pk = 1 AND upper(p.type) = 'INTEGER' THEN 1 ELSE 0 END FROM main.sqlite_master m JOIN pragma_table_info(m.name) p WHERE m.rootpage = ("));
+                                o.AddRange(Expr(args[0], cx)); o.AddRange(Lex.Tokenize(") AND p.name = (")); o.AddRange(Expr(args[1], cx)); o.AddRange(Lex.Tokenize(") COLLATE NOCASE)"));
+                                i = close; continue;
+                            }
                     }
                 }
                 if (k.K == TK.Word && k.S.StartsWith("#")) { o.Add(new Tok(TK.Id, k.S)); continue; }

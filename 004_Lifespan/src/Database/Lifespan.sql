@@ -12626,3 +12626,8 @@ INSERT INTO [dbo].[983 RdSAP2005-SAP - RPD] ([Code],[EnglishText]) VALUES
 (6,N'Employed by the professional dealing with the property transaction'),
 (7,N'Relative of the professional dealing with the property transaction')
 GO
+
+-- Lookup - Specialist Surveys - 2: the '(Undefined)' row new rates items take (GetDefaultSpecialistCode)
+INSERT INTO [dbo].[Lookup - Specialist Surveys - 2] ([Specialist],[MenuOrder]) VALUES
+(N'(Undefined)',0)
+GO
