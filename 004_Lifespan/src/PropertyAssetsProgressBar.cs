@@ -75,6 +75,7 @@ namespace Lifespan
 
         public void ResetProgress(int maximum, int step)
         {
+            if (IsDisposed) return;
             if (InvokeRequired) { BeginInvoke(new Action<int, int>(ResetProgress), maximum, step); return; }
             progressBar.Minimum = 0;
             progressBar.Maximum = Math.Max(maximum, 1);
@@ -84,6 +85,7 @@ namespace Lifespan
 
         public void UpdateProgress(string progressText, bool performAStep)
         {
+            if (IsDisposed) return;
             if (InvokeRequired) { BeginInvoke(new Action<string, bool>(UpdateProgress), progressText, performAStep); return; }
             labelProgress.Text = progressText;
             if (performAStep && progressBar.Value + progressBar.Step <= progressBar.Maximum) progressBar.PerformStep();
@@ -91,6 +93,7 @@ namespace Lifespan
 
         public void UpdateProgressBar(int progressValue, string progressText)
         {
+            if (IsDisposed) return;
             if (InvokeRequired) { BeginInvoke(new Action<int, string>(UpdateProgressBar), progressValue, progressText); return; }
             labelProgress.Text = progressText;
             progressBar.Value = Math.Max(progressBar.Minimum, Math.Min(progressValue, progressBar.Maximum));
