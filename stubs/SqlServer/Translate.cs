@@ -90,12 +90,20 @@ namespace SqlServerStandIn
                 switch (t.K)
                 {
                     case TK.Id: sb.Append(t.S.Contains("]") ? "\"" + t.S.Replace("\"", "\"\"") + "\"" : "[" + t.S + "]"); break;
-                    case TK.Str: sb.Append('\'').Append(t.S.Replace("'", "''")).Append('\''); break;
+                    case TK.Str: sb.Append(t.S.IndexOf('\0') < 0 ? "'" + t.S.Replace("'", "''") + "'" : NulText(t.S)); break;
                     default: sb.Append(t.S); break;
                 }
                 prev = t;
             }
             return sb.ToString();
+        }
+
+        /// <summary>SQL Server keeps NUL characters inside a string literal; SQLite's parser stops at one, so each run of them is built with replace(hex(zeroblob(n)), '00', char(0)).</summary>
+        static string NulText(string s)
+        {
+            var parts = System.Text.RegularExpressions.Regex.Split(s, "(\0+)").Where(p => p.Length > 0)
+                .Select(p => p[0] == '\0' ? "replace(hex(zeroblob(" + p.Length + ")), '00', char(0))" : "'" + p.Replace("'", "''") + "'");
+            return "(" + string.Join(" || ", parts) + ")";
         }
 
         static readonly HashSet<string> Objects = new HashSet<string> { "table", "index", "view", "function", "procedure", "proc", "trigger", "unique", "clustered", "nonclustered", "database", "schema", "type" };
