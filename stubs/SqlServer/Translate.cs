@@ -90,12 +90,20 @@ namespace SqlServerStandIn
                 switch (t.K)
                 {
                     case TK.Id: sb.Append(t.S.Contains("]") ? "\"" + t.S.Replace("\"", "\"\"") + "\"" : "[" + t.S + "]"); break;
-                    case TK.Str: sb.Append('\'').Append(t.S.Replace("'", "''")).Append('\''); break;
+                    case TK.Str: sb.Append(t.S.IndexOf('\0') < 0 ? "'" + t.S.Replace("'", "''") + "'" : NulText(t.S)); break;
                     default: sb.Append(t.S); break;
                 }
                 prev = t;
             }
             return sb.ToString();
+        }
+
+        /// <summary>SQL Server keeps NUL characters inside a string literal; SQLite's parser stops at one, so each run of them is built with replace(hex(zeroblob(n)), '00', char(0)).</summary>
+        static string NulText(string s)
+        {
+            var parts = System.Text.RegularExpressions.Regex.Split(s, "(\0+)").Where(p => p.Length > 0)
+                .Select(p => p[0] == '\0' ? "replace(hex(zeroblob(" + p.Length + ")), '00', char(0))" : "'" + p.Replace("'", "''") + "'");
+            return "(" + string.Join(" || ", parts) + ")";
         }
 
         static readonly HashSet<string> Objects = new HashSet<string> { "table", "index", "view", "function", "procedure", "proc", "trigger", "unique", "clustered", "nonclustered", "database", "schema", "type" };
@@ -248,6 +256,14 @@ namespace SqlServerStandIn
                                 var inner = Expr(t.GetRange(i + 2, close - i - 2), cx);
                                 o.AddRange(Lex.Tokenize("(SELECT id FROM [sysobjects] WHERE name = tsql_objname("));
                                 o.AddRange(inner); o.AddRange(Lex.Tokenize("))"));
+                                i = close; continue;
+                            }
+                        case "columnproperty": // only 'IsIdentity' is asked: 1 for the table's identity (INTEGER PRIMARY KEY) column
+                            {
+                                int close = Lex.Match(t, i + 1);
+                                var args = Lex.Commas(t.GetRange(i + 2, close - i - 2));
+                                o.AddRange(Lex.Tokenize("(SELECT CASE WHEN p.pk = 1 AND upper(p.type) = 'INTEGER' THEN 1 ELSE 0 END FROM main.sqlite_master m JOIN pragma_table_info(m.name) p WHERE m.rootpage = ("));
+                                o.AddRange(Expr(args[0], cx)); o.AddRange(Lex.Tokenize(") AND p.name = (")); o.AddRange(Expr(args[1], cx)); o.AddRange(Lex.Tokenize(") COLLATE NOCASE)"));
                                 i = close; continue;
                             }
                     }
