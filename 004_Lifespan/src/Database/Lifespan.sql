@@ -5283,7 +5283,9 @@ CREATE TABLE [dbo].[Product_FuelPrices] (
   [GasOilBoiler] bit NULL,
   [HeatingCode] int NULL,
   [HetasEfficiency] nvarchar(255) NULL,
-  [ServiceProvision] nvarchar(255) NULL
+  [ServiceProvision] nvarchar(255) NULL,
+  [UnitPrice] float NULL,
+  [AdditionalPrice] float NULL
 )
 GO
 
@@ -5746,7 +5748,12 @@ CREATE TABLE [dbo].[SAP_HeatingSystems] (
   [ShadingCode] int NULL,
   [StorageCombi] bit NULL,
   [WarmAir] bit NULL,
-  [pipes] nvarchar(255) NULL
+  [pipes] nvarchar(255) NULL,
+  [ElectricBoiler] bit NOT NULL DEFAULT ((0)),
+  [SolidFuelBoiler] bit NOT NULL DEFAULT ((0)),
+  [GasOilBoiler] bit NOT NULL DEFAULT ((0)),
+  [EmitterType] bit NOT NULL DEFAULT ((0)),
+  [HETASEfficiency] float NOT NULL DEFAULT ((0))
 )
 GO
 
@@ -12284,6 +12291,18 @@ INSERT INTO [dbo].[983 RdSAP2005-RDSAP - Wall U-Values] ([Region],[WallConstruct
 (N'England and Wales',N'Cob',N'External',0.4,0.4,0.4,0.4,0.4,0.4,0.35,0.35,0.3,0.25,0.21)
 GO
 
+-- RDSAP_WallThickness: RdSAP 2009 Table S3 wall thickness (m) by age band
+INSERT INTO [dbo].[RDSAP_WallThickness] ([WallConstruction],[WallInsulation],[AgeBandA],[AgeBandB],[AgeBandC],[AgeBandD],[AgeBandE],[AgeBandF],[AgeBandG],[AgeBandH],[AgeBandI],[AgeBandJ],[AgeBandK]) VALUES
+(N'Stone (Granite or Whin)',N'As Built',0.5,0.5,0.5,0.5,0.5,0.45,0.42,0.42,0.45,0.45,0.45),
+(N'Stone (Sandstone)',N'As Built',0.5,0.5,0.5,0.5,0.5,0.45,0.42,0.42,0.45,0.45,0.45),
+(N'Solid Brick',N'As Built',0.22,0.22,0.22,0.22,0.22,0.24,0.25,0.27,0.3,0.3,0.3),
+(N'Cavity',N'As Built',0.25,0.25,0.25,0.25,0.25,0.26,0.27,0.27,0.3,0.3,0.3),
+(N'Timber Frame',N'As Built',0.15,0.15,0.15,0.15,0.15,0.25,0.27,0.27,0.3,0.3,0.3),
+(N'Cob',N'As Built',0.54,0.54,0.54,0.54,0.54,0.54,0.56,0.56,0.59,0.59,0.59),
+(N'System Build',N'As Built',0.25,0.25,0.25,0.25,0.25,0.25,0.3,0.3,0.3,0.3,0.3),
+(N'Cavity',N'Filled Cavity',0.25,0.25,0.25,0.25,0.25,0.26,0.27,0.27,0.3,0.3,0.3)
+GO
+
 -- RDSAP_WallUValues: RdSAP 2009 Table S6, England and Wales (W/m2K)
 INSERT INTO [dbo].[RDSAP_WallUValues] ([Region],[WallConstruction],[WallInsulation],[AgeBandA],[AgeBandB],[AgeBandC],[AgeBandD],[AgeBandE],[AgeBandF],[AgeBandG],[AgeBandH],[AgeBandI],[AgeBandJ],[AgeBandK]) VALUES
 (N'England and Wales',N'Stone (Granite or Whin)',N'As Built',2.3,2.3,2.3,2.3,1.7,1,0.6,0.6,0.45,0.35,0.3),
@@ -12493,6 +12512,13 @@ INSERT INTO [dbo].[SAP_HeatingSystems] ([PrimaryHeatingType],[PrimaryHeatingFuel
 (N'Individual heating system',N'Electricity',N'Ceiling htg',N'Electric ceiling htg',701,7,100,0,0,0,0,0,0,0,0,N'None',0)
 GO
 
+-- SAP_HeatingSystems: the kind of boiler (Table 4a: 151-161 solid fuel, electric in group 1) and wet emitters (boilers, heat pumps)
+UPDATE [dbo].[SAP_HeatingSystems] SET [SolidFuelBoiler] = 1 WHERE [HeatingCode] BETWEEN 151 AND 161
+UPDATE [dbo].[SAP_HeatingSystems] SET [ElectricBoiler] = 1 WHERE [Group] = 1 AND [PrimaryHeatingFuel] = N'Electricity'
+UPDATE [dbo].[SAP_HeatingSystems] SET [GasOilBoiler] = 1 WHERE [Group] = 1 AND [SolidFuelBoiler] = 0 AND [ElectricBoiler] = 0
+UPDATE [dbo].[SAP_HeatingSystems] SET [EmitterType] = 1 WHERE [Group] IN (1, 2)
+GO
+
 -- SAP_HeatingSystemControls: SAP 2009 Table 4e codes, energy rating 1-5
 INSERT INTO [dbo].[SAP_HeatingSystemControls] ([Group],[ControlType],[ControlOrder],[HeatingCode],[EnglishText],[EnergyRating],[ExcludeRDSAP]) VALUES
 (1,N'No time or thermostatic control of room temperature',1,2101,N'No time or thermostatic control of room temperature',1,0),
@@ -12594,26 +12620,26 @@ INSERT INTO [dbo].[SAP_Windows] ([ConstructionCode],[ConstructionType]) VALUES
 (513,N'Triple glazed, PVC-U frame')
 GO
 
--- Product_FuelPrices: SAP 2009 Table 12 fuel codes and CO2 emission factors (kg/kWh)
-INSERT INTO [dbo].[Product_FuelPrices] ([FuelType],[FuelCode],[CO2Emissions]) VALUES
-(N'Gas',1,0.198),
-(N'LPG',2,0.245),
-(N'Bottled LPG',3,0.245),
-(N'Oil',4,0.274),
-(N'Dual fuel (mineral and wood)',10,0.206),
-(N'House coal',11,0.301),
-(N'Smokeless fuel',12,0.347),
-(N'Anthracite',15,0.318),
-(N'Wood logs',20,0.008),
-(N'Wood chips',21,0.009),
-(N'Wood pellets',23,0.028),
-(N'Electricity (Standard Tariff)',30,0.517),
-(N'Electricity (7-Hour Off-Peak)',31,0.517),
-(N'Electricity (7-Hour On-Peak)',32,0.517),
-(N'Electricity (10-Hour Off-Peak)',33,0.517),
-(N'Electricity (10-Hour On-Peak)',34,0.517),
-(N'Electricity (24 Hour Heating Tariff)',35,0.517),
-(N'Electricity (unspecified tariff)',39,0.517)
+-- Product_FuelPrices: SAP 2009 Table 12 fuel codes, CO2 emission factors (kg/kWh), unit prices (p/kWh) and standing charges (GBP)
+INSERT INTO [dbo].[Product_FuelPrices] ([FuelType],[FuelCode],[CO2Emissions],[UnitPrice],[AdditionalPrice]) VALUES
+(N'Gas',1,0.198,3.1,106),
+(N'LPG',2,0.245,5.73,70),
+(N'Bottled LPG',3,0.245,7.21,0),
+(N'Oil',4,0.274,4.06,0),
+(N'Dual fuel (mineral and wood)',10,0.206,3.61,0),
+(N'House coal',11,0.301,2.97,0),
+(N'Smokeless fuel',12,0.347,3.96,0),
+(N'Anthracite',15,0.318,2.86,0),
+(N'Wood logs',20,0.008,4.23,0),
+(N'Wood chips',21,0.009,2.68,0),
+(N'Wood pellets',23,0.028,5.23,0),
+(N'Electricity (Standard Tariff)',30,0.517,11.46,0),
+(N'Electricity (7-Hour Off-Peak)',31,0.517,4.46,24),
+(N'Electricity (7-Hour On-Peak)',32,0.517,12.67,24),
+(N'Electricity (10-Hour Off-Peak)',33,0.517,6.95,23),
+(N'Electricity (10-Hour On-Peak)',34,0.517,12.2,23),
+(N'Electricity (24 Hour Heating Tariff)',35,0.517,6.17,70),
+(N'Electricity (unspecified tariff)',39,0.517,11.46,0)
 GO
 
 -- 983 RdSAP2005-SAP - RPD: related party disclosure choices of the energy certificate
