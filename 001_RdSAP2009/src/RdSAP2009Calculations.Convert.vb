@@ -229,6 +229,12 @@ Partial Public Class RdSAP2009Calculations
                 Dim dblRoofU As Double = RDCalculateRoofUValue(part.RoofFloorArea > 0, "Ceiling", part.RoofConstruction, part.RoofInsulationType, part.RoofInsulationThickness, part.AgeBand, r.Region, part.RoofExtraInsulation)
                 RdAddRoof(objData, intIndex, part.Name & " Roof", RDAdjustRoofArea(r, objData, dblRoofArea, part.Name), dblRoofU)
                 If Contains(part.RoofConstruction, "Pitched") Then objData.Envelopes(intIndex).EnvelopeTypeCode = sapEnvelopeType.sapEnvelopeType_PitchedRoof
+                ' The banding describes each roof from its area and U-value in the reduced data.
+                Select Case part.Name
+                    Case "Main Property" : objRdData._RoofArea = objData.Envelopes(intIndex).Area : objRdData._RoofUValue = dblRoofU
+                    Case "Extension 1" : objRdData._RoofAreaExtension = objData.Envelopes(intIndex).Area : objRdData._RoofUValueExtension = dblRoofU
+                    Case "Extension 2" : objRdData._RoofAreaExtension2 = objData.Envelopes(intIndex).Area : objRdData._RoofUValueExtension2 = dblRoofU
+                End Select
             End If
         Next
 
