@@ -99,6 +99,14 @@ Partial Public Class RdSAP2009Calculations
         ' E, N, U, V and the current/potential totals, on the SAP data.
         Dim Calculations_Enhanced2 As a = Nothing
         Dim fOK As Boolean = CalculateImprovementMeasures(Energy_Normal, Energy_Enhanced, Calculations_Enhanced, IM, EnergyUse, Calculations_Enhanced2)
+        ' The measures are rated with the short statuses; the forms and outputs read the full ones.
+        For Each strLetter As String In "ABCDEFGHIJKLMNOPQRSTUV".Select(Function(c) CStr(c))
+            Select Case CStr(GetType(SAP2009Improvements).GetField(strLetter & "_Status").GetValue(IM))
+                Case "R" : SetMeasure(IM, strLetter, "Status", s_R)
+                Case "NA" : SetMeasure(IM, strLetter, "Status", s_NA)
+                Case "AI" : SetMeasure(IM, strLetter, "Status", "Already Installed")
+            End Select
+        Next
         IM.Current_SAPvalue = Energy_Normal.SAPValue
         IM.Current_SAPrating = Energy_Normal.SAPrating
         IM.Current_SAPband = Energy_Normal.SAPBand
@@ -153,7 +161,7 @@ Partial Public Class RdSAP2009Calculations
 
     ''' <summary>Sets field Letter_Name of the improvements (a structure, so it is boxed and unboxed).</summary>
     Private Shared Sub SetMeasure(ByRef IM As SAP2009Improvements, ByVal strLetter As String, ByVal strName As String, ByVal objValue As Object)
-        Dim objBoxed As Object = IM
+        Dim objBoxed As ValueType = IM   ' not Object: Visual Basic copies a boxed structure passed as Object
         Dim objField = GetType(SAP2009Improvements).GetField(strLetter & "_" & strName)
         objField.SetValue(objBoxed, Convert.ChangeType(objValue, objField.FieldType))
         IM = CType(objBoxed, SAP2009Improvements)

@@ -2435,7 +2435,15 @@ CREATE TABLE [dbo].[ED_ImprovementMeasures] (
   [RecAction_Scotland] nvarchar(255) NULL,
   [RecAction_Welsh] nvarchar(255) NULL,
   [RecNumber] nvarchar(255) NULL,
-  [RecType] nvarchar(255) NULL
+  [RecType] nvarchar(255) NULL,
+  [RecTitle] nvarchar(255) NULL,
+  [RecText] nvarchar(1000) NULL,
+  [RecTitle_Welsh] nvarchar(255) NULL,
+  [RecText_Welsh] nvarchar(1000) NULL,
+  [RecTitle_Scotland] nvarchar(255) NULL,
+  [RecText_Scotland] nvarchar(1000) NULL,
+  [RecTitle_NI] nvarchar(255) NULL,
+  [RecText_NI] nvarchar(1000) NULL
 )
 GO
 
@@ -12618,6 +12626,23 @@ INSERT INTO [dbo].[SAP_Windows] ([ConstructionCode],[ConstructionType]) VALUES
 (506,N'Single glazed, wood frame'),
 (511,N'Double glazed, PVC-U frame'),
 (513,N'Triple glazed, PVC-U frame')
+GO
+
+-- ED_ImprovementMeasures: the recommendation wording of the RdSAP 2009 improvement measures (by recommendation number)
+INSERT INTO [dbo].[ED_ImprovementMeasures] ([RecNumber],[RecType],[RecTitle],[RecText],[RecAction],[RecTitle_Scotland],[RecText_Scotland],[RecAction_Scotland],[RecTitle_NI],[RecText_NI],[RecAction_NI]) VALUES
+(N'1',N'C',N'Increase hot water cylinder insulation',N'Add an 80 mm cylinder jacket to the hot water cylinder to cut the heat it loses.',N'Increase hot water cylinder insulation',N'Increase hot water cylinder insulation',N'Add an 80 mm cylinder jacket to the hot water cylinder to cut the heat it loses.',N'Increase hot water cylinder insulation',N'Increase hot water cylinder insulation',N'Add an 80 mm cylinder jacket to the hot water cylinder to cut the heat it loses.',N'Increase hot water cylinder insulation'),
+(N'4',N'F',N'Hot water cylinder thermostat',N'Fit a cylinder thermostat so that the boiler stops heating the water once it is hot enough.',N'Install a hot water cylinder thermostat',N'Hot water cylinder thermostat',N'Fit a cylinder thermostat so that the boiler stops heating the water once it is hot enough.',N'Install a hot water cylinder thermostat',N'Hot water cylinder thermostat',N'Fit a cylinder thermostat so that the boiler stops heating the water once it is hot enough.',N'Install a hot water cylinder thermostat'),
+(N'5',N'A',N'Increase loft insulation to 270 mm',N'Top up the loft insulation to 270 mm to cut the heat lost through the roof.',N'Increase loft insulation to 270 mm',N'Increase loft insulation to 270 mm',N'Top up the loft insulation to 270 mm to cut the heat lost through the roof.',N'Increase loft insulation to 270 mm',N'Increase loft insulation to 270 mm',N'Top up the loft insulation to 270 mm to cut the heat lost through the roof.',N'Increase loft insulation to 270 mm'),
+(N'6',N'B',N'Cavity wall insulation',N'Fill the wall cavity with insulation to cut the heat lost through the walls.',N'Cavity wall insulation',N'Cavity wall insulation',N'Fill the wall cavity with insulation to cut the heat lost through the walls.',N'Cavity wall insulation',N'Cavity wall insulation',N'Fill the wall cavity with insulation to cut the heat lost through the walls.',N'Cavity wall insulation'),
+(N'7',N'Q',N'Internal or external wall insulation',N'Insulate the solid walls on the inside or the outside to cut the heat lost through them.',N'Internal or external wall insulation',N'Internal or external wall insulation',N'Insulate the solid walls on the inside or the outside to cut the heat lost through them.',N'Internal or external wall insulation',N'Internal or external wall insulation',N'Insulate the solid walls on the inside or the outside to cut the heat lost through them.',N'Internal or external wall insulation'),
+(N'8',N'O',N'Replace single glazed windows with low-E double glazing',N'Replace the single glazed windows with low-emissivity double glazing.',N'Replace single glazed windows with low-E double glazing',N'Replace single glazed windows with low-E double glazing',N'Replace the single glazed windows with low-emissivity double glazing.',N'Replace single glazed windows with low-E double glazing',N'Replace single glazed windows with low-E double glazing',N'Replace the single glazed windows with low-emissivity double glazing.',N'Replace single glazed windows with low-E double glazing'),
+(N'10',N'D',N'Draughtproofing',N'Draughtproof the windows and doors to cut the heat lost through gaps.',N'Draughtproof single-glazed windows',N'Draughtproofing',N'Draughtproof the windows and doors to cut the heat lost through gaps.',N'Draughtproof single-glazed windows',N'Draughtproofing',N'Draughtproof the windows and doors to cut the heat lost through gaps.',N'Draughtproof single-glazed windows'),
+(N'13',N'G',N'Upgrade heating controls',N'Fit a programmer, a room thermostat and thermostatic radiator valves.',N'Upgrade heating controls',N'Upgrade heating controls',N'Fit a programmer, a room thermostat and thermostatic radiator valves.',N'Upgrade heating controls',N'Upgrade heating controls',N'Fit a programmer, a room thermostat and thermostatic radiator valves.',N'Upgrade heating controls'),
+(N'19',N'N',N'Solar water heating',N'Fit solar panels on the roof to heat the hot water.',N'Solar water heating',N'Solar water heating',N'Fit solar panels on the roof to heat the hot water.',N'Solar water heating',N'Solar water heating',N'Fit solar panels on the roof to heat the hot water.',N'Solar water heating'),
+(N'20',N'I',N'Replace boiler with new condensing boiler',N'Replace the boiler with a new condensing boiler of the same fuel.',N'Replace boiler with new condensing boiler',N'Replace boiler with new condensing boiler',N'Replace the boiler with a new condensing boiler of the same fuel.',N'Replace boiler with new condensing boiler',N'Replace boiler with new condensing boiler',N'Replace the boiler with a new condensing boiler of the same fuel.',N'Replace boiler with new condensing boiler'),
+(N'34',N'U',N'Solar photovoltaic panels, 2.5 kWp',N'Fit solar photovoltaic panels on the roof to make electricity.',N'Solar photovoltaic panels, 2.5 kWp',N'Solar photovoltaic panels, 2.5 kWp',N'Fit solar photovoltaic panels on the roof to make electricity.',N'Solar photovoltaic panels, 2.5 kWp',N'Solar photovoltaic panels, 2.5 kWp',N'Fit solar photovoltaic panels on the roof to make electricity.',N'Solar photovoltaic panels, 2.5 kWp'),
+(N'35',N'E',N'Low energy lighting for all fixed outlets',N'Replace the remaining bulbs in fixed outlets with low energy ones.',N'Low energy lighting for all fixed outlets',N'Low energy lighting for all fixed outlets',N'Replace the remaining bulbs in fixed outlets with low energy ones.',N'Low energy lighting for all fixed outlets',N'Low energy lighting for all fixed outlets',N'Replace the remaining bulbs in fixed outlets with low energy ones.',N'Low energy lighting for all fixed outlets'),
+(N'44',N'V',N'Wind turbine',N'Fit a small wind turbine to make electricity.',N'Wind turbine',N'Wind turbine',N'Fit a small wind turbine to make electricity.',N'Wind turbine',N'Wind turbine',N'Fit a small wind turbine to make electricity.',N'Wind turbine')
 GO
 
 -- Product_FuelPrices: SAP 2009 Table 12 fuel codes, CO2 emission factors (kg/kWh), unit prices (p/kWh) and standing charges (GBP)
