@@ -140,8 +140,15 @@ Partial Public Class RdSAP2009Calculations
             ' External wall, less any alternative wall of the main part.
             RDAddExternalWall(objData, intIndex, part.Name & " Walls", r.Region, part.AgeBand, part.WallConstruction, part.WallInsulation)
             Dim intWall As Integer = intIndex
+            ' The banding finds each wall and ground floor through its envelope index.
+            Select Case part.Name
+                Case "Main Property" : intWall1Index = intWall
+                Case "Extension 1" : intWall1ExtensionIndex = intWall
+                Case "Extension 2" : intWall1Extension2Index = intWall
+            End Select
             If part.Name = "Main Property" And r.WallAreaAlt > 0 Then
-                RDAddExternalWall(objData, intIndex, "Alternative Wall", r.Region, part.AgeBand, r.WallConstructionAlt, r.WallInsulationAlt)
+                RDAddExternalWall(objData, intWall1AltIndex, "Alternative Wall", r.Region, part.AgeBand, r.WallConstructionAlt, r.WallInsulationAlt)
+                intIndex = intWall1AltIndex
                 objData.Envelopes(intIndex).Area = Math.Min(r.WallAreaAlt, dblWallArea)
                 dblWallArea -= objData.Envelopes(intIndex).Area
             End If
@@ -163,6 +170,11 @@ Partial Public Class RdSAP2009Calculations
                 objFloor.UValue = dblFloorU
                 RDAddEnvelope(objData, objFloor)
                 If part.Name = "Main Property" Then objData.FloorType = strFloorType
+                Select Case part.Name
+                    Case "Main Property" : intGroundFloorIndex = intEnvCount
+                    Case "Extension 1" : intGroundFloorExtensionIndex = intEnvCount
+                    Case "Extension 2" : intGroundFloorExtension2Index = intEnvCount
+                End Select
             End If
         Next
         If dblTFA <= 0 Then
