@@ -1,0 +1,92 @@
+' 001's database access is shared by every instance, so the tests of this assembly run one at a time.
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
+''' <summary>The SQL Server stand-in with the database the program ships (004_Lifespan/src/Database/Lifespan.sql).</summary>
+Public Class ShippedDatabase
+    Implements IDisposable
+
+    ReadOnly process As Diagnostics.Process
+    ReadOnly folder As String = IO.Path.Combine(IO.Path.GetTempPath(), "lsdb-" & Guid.NewGuid().ToString("N"))
+
+    Public Sub New()
+        Dim dir As New IO.DirectoryInfo(IO.Path.GetDirectoryName(GetType(ShippedDatabase).Assembly.Location))
+        While dir IsNot Nothing AndAlso Not IO.Directory.Exists(IO.Path.Combine(dir.FullName, "stubs", "SqlServer"))
+            dir = dir.Parent
+        End While
+        Dim exe As String = IO.Path.Combine(dir.FullName, "stubs", "SqlServer", "bin", "Debug", "net48", "SqlServerStandIn.exe")
+        Dim l As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
+        l.Start() : Dim port As Integer = CType(l.LocalEndpoint, Net.IPEndPoint).Port : l.Stop()
+        Dim psi As New Diagnostics.ProcessStartInfo("mono", """" & exe & """ --port " & port & " --data """ & IO.Path.Combine(folder, "data") & """ --schema """ & IO.Path.Combine(dir.FullName, "004_Lifespan", "src", "Database", "Lifespan.sql") & """")
+        psi.UseShellExecute = False : psi.RedirectStandardOutput = True
+        process = Diagnostics.Process.Start(psi)
+        If Not (If(process.StandardOutput.ReadLine(), "")).StartsWith("listening") Then Throw New Exception("stand-in did not start")
+        SAP2009sqlInterface.sqlSetConnectionString("Data Source=127.0.0.1," & port & ";user=lifespan;pwd=x;Initial Catalog=lsTest;Pooling=false;")
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        SAP2009sqlInterface.sqlSetConnectionString(Nothing)
+        Try : process.Kill() : process.WaitForExit(5000) : Catch ex As InvalidOperationException : End Try
+        Try : IO.Directory.Delete(folder, True) : Catch ex As IO.IOException : End Try
+    End Sub
+End Class
+
+Public Class RdSAP2009DatabaseTests
+    Implements IClassFixture(Of ShippedDatabase)
+
+    Public Sub New(db As ShippedDatabase)
+    End Sub
+
+    Private Shared Function Dwelling(fGasSemi As Boolean) As RdSAP2009Data
+        Dim r As New RdSAP2009Data
+        r.Region = "England and Wales" : r.WindowAreaMain = "Typical" : r.DoubleGlazingPercentageMain = 100
+        r.RoofConstructionMain = "Pitched (Slates or Tiles)" : r.RoofInsulationTypeMain = "Between Joists" : r.GroundFloorInsulation = "As Built" : r.WallInsulationMain = "As Built"
+        r.CylinderSize = "Normal (90-130 litres)" : r.PrimaryHeatingType1 = "Individual heating system" : r.BoilerSelect = BOILER_SOURCE_LIST
+        If fGasSemi Then
+            r.DwellingType1 = "House" : r.DwellingType2 = "Semi-Detached" : r.AgeBandMain = "C" : r.WallConstructionMain = "Cavity"
+            r.GroundFloorArea = 40 : r.FirstFloorArea = 40 : r.GroundFloorPerimeter = 26 : r.FirstFloorPerimeter = 26 : r.GroundFloorHeight = 2.4 : r.FirstFloorHeight = 2.4
+            r.RoofInsulationThicknessMain = "100mm" : r.GroundFloorConstruction = "Suspended Timber" : r.NoOfRooms = 5 : r.NoOfStoreys = 2
+            r.PrimaryHeatingType2 = "Gas" : r.PrimaryHeatingType3 = "Gas boilers post 1998" : r.PrimaryHeatingType4 = "Condensing, auto ignition" : r.HeatingCodePrimary = 102 : r.PrimaryHeatingGroup = 1
+            r.PrimaryHeatingControlType = "Programmer, room thermostat and TRVs" : r.MeterType = "Single"
+            r.WaterHeatingType = "From main heating system" : r.WaterHeatingFuel = "Gas" : r.CylinderStatPresent = True : r.CylinderInsulationType = "Foam" : r.CylinderInsulationThickness = "25mm"
+        Else
+            r.DwellingType1 = "Bungalow" : r.DwellingType2 = "Detached" : r.AgeBandMain = "F" : r.WallConstructionMain = "Solid Brick"
+            r.GroundFloorArea = 75 : r.GroundFloorPerimeter = 36 : r.GroundFloorHeight = 2.5
+            r.RoofInsulationThicknessMain = "200mm" : r.GroundFloorConstruction = "Solid" : r.NoOfRooms = 4 : r.NoOfStoreys = 1
+            r.PrimaryHeatingType2 = "Electricity" : r.PrimaryHeatingType3 = "Storage rads off peak" : r.PrimaryHeatingType4 = "Modern storage htrs" : r.HeatingCodePrimary = 402 : r.PrimaryHeatingGroup = 4
+            r.PrimaryHeatingControlType = "Automatic charge control" : r.MeterType = "Dual"
+            r.WaterHeatingType = "Electric immersion" : r.WaterHeatingFuel = "Electricity" : r.CylinderInsulationType = "Jacket" : r.CylinderInsulationThickness = "50mm"
+        End If
+        Return r
+    End Function
+
+    ' Each dwelling is rated with the prices, boiler flags and wall tables of the shipped database,
+    ' and its improvement measures follow its own walls and heating.
+    <Fact>
+    Public Sub TwoDwellingsRateAndGetTheirOwnMeasures()
+        Dim calc As New RdSAP2009Calculations
+        Dim ratings As New List(Of SAP2009Calculations.SAP2009Improvements)
+        For Each fGasSemi As Boolean In {True, False}
+            Dim re = Dwelling(fGasSemi), reI As RdSAP2009Data = Nothing
+            Dim fe As SAP2009Calculations.SAP2009Data = Nothing, feI As SAP2009Calculations.SAP2009Data = Nothing
+            Dim c As SAP2009Calculations.a = Nothing, cI As SAP2009Calculations.a = Nothing
+            Dim im As New SAP2009Calculations.SAP2009Improvements, eu As New SAP2009Calculations.SAP2009EnergyUse
+            calc.CalculateRDSAP2009_Initialise2()
+            Assert.True(calc.CalculateRDSAP2009(re, fe, c, SAP2009Calculations.sapCalculationType.sapCalculationType_SAP, False), calc.ErrorMessage)
+            Assert.True(calc.RDCalculateImprovementMeasures(re, c, reI, feI, cI, im, eu, SAP2009Calculations.sapCalculationType.sapCalculationType_SAP, False), calc.ErrorMessage)
+            Assert.Equal(re.SAPrating, im.Current_SAPrating)
+            Assert.True(im.Potential_SAPrating > im.Current_SAPrating)
+            ratings.Add(im)
+        Next
+        Assert.InRange(ratings(0).Current_SAPrating, 39, 68)
+        Assert.True(ratings(0).Current_EIrating > ratings(1).Current_EIrating)
+        Assert.Equal(SAP2009Calculations.s_R, ratings(0).B_Status)
+        Assert.Equal(SAP2009Calculations.s_NA, ratings(1).B_Status)
+
+        ' A dwelling without floor area is refused with the field to correct.
+        Dim empty = Dwelling(True)
+        empty.GroundFloorArea = 0 : empty.FirstFloorArea = 0
+        Assert.False(calc.CalculateRDSAP2009(empty, Nothing, Nothing, SAP2009Calculations.sapCalculationType.sapCalculationType_SAP, False))
+        Assert.Equal("GroundFloorArea", calc.ErrorFieldNameRDSAP)
+    End Sub
+
+End Class
