@@ -4800,6 +4800,8 @@ namespace Lifespan
 			this.Controls.Add(this.lvMain);
 			this.columnHeader1.Name = "columnHeader1";
 			this.lvMain.Columns.Add(this.columnHeader1);
+			// One entry per page of tcMain, in page order: the form selects pages through lvMain's indexes.
+			foreach (System.Windows.Forms.TabPage tp in this.tcMain.TabPages) this.lvMain.Items.Add(tp.Text);
 			this.tlpMainHeating1.Name = "tlpMainHeating1";
 			this.tlpMainHeating1.Size = new System.Drawing.Size(1, 1);
 			flp_tpImprovementMeasures.Controls.Add(this.tlpMainHeating1);

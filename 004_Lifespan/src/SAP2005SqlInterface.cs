@@ -380,6 +380,11 @@ namespace Lifespan
                 functionReturnValue = dr.Read();
             }
 
+            // A reader without rows is closed here: the fill helpers return without closing it,
+            // and the connection takes one open reader at a time.
+            if (!functionReturnValue && dr != null)
+                dr.Close();
+
             return functionReturnValue;
         }
 

@@ -5660,6 +5660,7 @@ CREATE TABLE [dbo].[Sap - Energy Survey - Pages] (
 GO
 
 CREATE TABLE [dbo].[Sap - Lodged] (
+  [LodgedID] int IDENTITY(1,1) NOT NULL,
   [AddedByUser] bit NULL,
   [CertificateNumber] nvarchar(255) NULL,
   [FirstName] nvarchar(255) NULL,
