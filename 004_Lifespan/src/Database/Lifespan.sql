@@ -5863,7 +5863,8 @@ CREATE TABLE [dbo].[SAP_WaterHeatingSystems] (
   [Efficiency] float NULL,
   [Fuel] nvarchar(50) NULL,
   [ExcludeRDSAP] bit NULL,
-  [Order] int NULL
+  [Order] int NULL,
+  [SubCategory] nvarchar(100) NOT NULL DEFAULT (N'')
 )
 GO
 
@@ -12618,6 +12619,8 @@ INSERT INTO [dbo].[SAP_WaterHeatingSystems] ([WaterHeatingType],[Category],[Effi
 (N'Oil boiler/circulator',N'Boiler/circulator for water heating only',70,N'Oil',0,34),
 (N'Solid fuel boiler/circulator',N'Boiler/circulator for water heating only',55,N'House coal',0,35),
 (N'Community scheme - hot water only',N'Community scheme - hot water only',NULL,NULL,0,36)
+GO
+UPDATE [dbo].[SAP_WaterHeatingSystems] SET [SubCategory] = N'From circulator' WHERE [Category] = N'Warm air circulator'
 GO
 
 -- SAP_Windows: the glazing codes the RdSAP 2009 calculation assigns
