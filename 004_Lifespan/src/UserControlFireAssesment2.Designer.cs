@@ -225,6 +225,7 @@ namespace Lifespan
         private void newAssessmentType_Click(object sender, EventArgs e)
         {
             FormFireAssessment_Modify frm = new FormFireAssessment_Modify(ConvertAdapter.ToInt32(((ToolStripItem)sender).Tag), propertyCode);
+            frm.LoadFormData();
             frm.UpdateParentControl += new FormFireAssessment_Modify.UpdateHandler(reloadControl);
             frm.ShowDialog();
         }
