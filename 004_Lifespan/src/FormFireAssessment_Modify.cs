@@ -1316,9 +1316,9 @@ namespace Lifespan
                 // the DialogResult, leaving the dialog open.
                 UpdateParentControl();
 
-                this.DialogResult = DialogResult.OK;
-                // Set before Close, so Form_Closing skips the unsaved-changes check.
+                // Set before DialogResult and Close (either may raise Form_Closing), so Form_Closing skips the unsaved-changes check.
                 this.ForceClosing = true;
+                this.DialogResult = DialogResult.OK;
                 this.Close();
             }
             catch (Exception ex)
@@ -1404,10 +1404,10 @@ namespace Lifespan
 
         private void btnCancelFireAssesment_Click(object sender, EventArgs e)
         {
-            this.DialogResult = DialogResult.Cancel;
             // Cancel also sets ForceClosing, so it discards edits without the warning that the
             // title-bar close shows.
             this.ForceClosing = true;
+            this.DialogResult = DialogResult.Cancel;
             this.Close();
         }
 

@@ -47,5 +47,13 @@ namespace LifespanTests
             Assert.Equal(2, asbestos.PAScore2);
             Assert.Null(asbestos.NextReviewDate);
         }
+
+        [Fact]
+        public void FireProtectorPriorityLockedUnderNotApplicableDoesNotBlockSaving()
+        {
+            var validator = new Lifespan.Core.Validator();
+            validator.Add(new System.Windows.Forms.ComboBox { Enabled = false }, Lifespan.Core.Validator.InputType.FreeText, "Priority", 1);
+            Assert.True(validator.ValidateControls());
+        }
     }
 }

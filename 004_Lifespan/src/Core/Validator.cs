@@ -8,7 +8,8 @@ namespace Lifespan.Core
 {
     /// <summary>
     /// The form validator the edit dialogs register their boxes with: a box added with a name must
-    /// hold a value of its input type; a maximum length, where given, caps the text. ValidateControls
+    /// hold a value of its input type; a maximum length, where given, caps the text; a disabled box is
+    /// not checked. ValidateControls
     /// names every failing box in one message and focuses the first.
     /// </summary>
     public class Validator
@@ -72,6 +73,8 @@ namespace Lifespan.Core
             Control first = null;
             foreach (Rule rule in rules)
             {
+                if (!rule.Control.Enabled)
+                    continue; // a locked box (e.g. a priority under N\A) cannot be filled in
                 string text = rule.Control.Text ?? "";
                 string problem = null;
                 if (rule.MaxLength > 0 && text.Length > rule.MaxLength)
