@@ -120,6 +120,8 @@ namespace Lifespan
 			this.listViewAppraisal.ContextMenuStrip = this.contextMenuStripAppraisal;
 			this.pictureBoxProperty.Dock = DockStyle.Fill;
 			this.pictureBoxProperty.SizeMode = PictureBoxSizeMode.Zoom;
+			this.splitContainerAppraisal.Size = new System.Drawing.Size(800, 600);
+			this.splitContainerAppraisal.SplitterDistance = 520; // room for the Value column
 			this.splitContainerAppraisal.Dock = DockStyle.Fill;
 			this.splitContainerAppraisal.Panel1.Controls.Add(this.listViewAppraisal);
 			this.splitContainerAppraisal.Panel2.Controls.Add(this.pictureBoxProperty);
