@@ -489,6 +489,12 @@ namespace Lifespan
             loForm.ShowDialog();
         }
 
+        private void staffToolsToolStripMenuItem_Click(object sender, EventArgs e)
+        {
+            StaffTools loForm = new StaffTools();
+            loForm.ShowDialog();
+        }
+
         private void pMAuditComparisonToolStripMenuItem_Click(object sender, EventArgs e)
         {
             try

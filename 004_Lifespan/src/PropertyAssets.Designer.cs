@@ -223,6 +223,7 @@ namespace Lifespan
             this.omniledgerToolStripMenuItem = new System.Windows.Forms.ToolStripMenuItem();
             this.ratesUpliftToolStripMenuItem = new System.Windows.Forms.ToolStripMenuItem();
             this.pMAuditComparisonToolStripMenuItem = new System.Windows.Forms.ToolStripMenuItem();
+            this.staffToolsToolStripMenuItem = new System.Windows.Forms.ToolStripMenuItem();
             this.orchardArcHouseToolStripMenuItem = new System.Windows.Forms.ToolStripMenuItem();
             this.toolStripRdSAP2009 = new System.Windows.Forms.ToolStripButton();
             this.rdSAP2009ToolStripMenuItem = new System.Windows.Forms.ToolStripMenuItem();
@@ -302,7 +303,7 @@ namespace Lifespan
             this.rdSAP2009ToolStripMenuItem.DropDownItems.AddRange(new System.Windows.Forms.ToolStripItem[] { this.Update2009BoilerDatabaseToolStripMenuItem });
             this.toolStripMenuItem3.DropDownItems.AddRange(new System.Windows.Forms.ToolStripItem[] { this.omniledgerToolStripMenuItem, this.orchardArcHouseToolStripMenuItem });
             this.CiHAToolStripMenuItem.DropDownItems.AddRange(new System.Windows.Forms.ToolStripItem[] { this.CiHA1ToolStripMenuItem });
-            this.toolsToolStripMenuItem.DropDownItems.AddRange(new System.Windows.Forms.ToolStripItem[] { this.progressUpdatingToolStripMenuItem, this.dataTrackerToolStripMenuItem, this.genericInterfaceToolStripMenuItem, this.rdSAP2005ToolStripMenuItem, this.rdSAP2009ToolStripMenuItem, this.updateBoilerDatabase991ToolStripMenuItem, this.pMAuditComparisonToolStripMenuItem, this.toolStripMenuItem3, this.CiHAToolStripMenuItem });
+            this.toolsToolStripMenuItem.DropDownItems.AddRange(new System.Windows.Forms.ToolStripItem[] { this.progressUpdatingToolStripMenuItem, this.dataTrackerToolStripMenuItem, this.genericInterfaceToolStripMenuItem, this.rdSAP2005ToolStripMenuItem, this.rdSAP2009ToolStripMenuItem, this.updateBoilerDatabase991ToolStripMenuItem, this.pMAuditComparisonToolStripMenuItem, this.staffToolsToolStripMenuItem, this.toolStripMenuItem3, this.CiHAToolStripMenuItem });
             this.helpToolStripMenuItem.DropDownItems.AddRange(new System.Windows.Forms.ToolStripItem[] { this.lifespanUserManualToolStripMenuItem, this.aboutLifespanToolStripMenuItem, this.iTDataSupportToolStripMenuItem });
             this.menuStrip1.Dock = System.Windows.Forms.DockStyle.None;
             this.menuStrip1.Location = new System.Drawing.Point(0, 0);
@@ -558,6 +559,8 @@ namespace Lifespan
             this.ratesUpliftToolStripMenuItem.Text = "Rates Uplift";
             this.pMAuditComparisonToolStripMenuItem.Name = "pMAuditComparisonToolStripMenuItem";
             this.pMAuditComparisonToolStripMenuItem.Text = "PM Audit Comparison";
+            this.staffToolsToolStripMenuItem.Name = "staffToolsToolStripMenuItem";
+            this.staffToolsToolStripMenuItem.Text = "Staff Tools";
             this.orchardArcHouseToolStripMenuItem.Name = "orchardArcHouseToolStripMenuItem";
             this.orchardArcHouseToolStripMenuItem.Text = "Orchard arcHouse";
             this.toolStripRdSAP2009.Name = "toolStripRdSAP2009";
@@ -918,6 +921,7 @@ namespace Lifespan
             this.omniledgerToolStripMenuItem.Click += new System.EventHandler(this.omniledgerToolStripMenuItem_Click);
             this.orchardArcHouseToolStripMenuItem.Click += new System.EventHandler(this.orchardArcHouseToolStripMenuItem_Click);
             this.pMAuditComparisonToolStripMenuItem.Click += new System.EventHandler(this.pMAuditComparisonToolStripMenuItem_Click);
+            this.staffToolsToolStripMenuItem.Click += new System.EventHandler(this.staffToolsToolStripMenuItem_Click);
             this.projectManagementSettingsToolStripMenuItem.Click += new System.EventHandler(this.projectManagementSettingsToolStripMenuItem_Click);
             this.projectManagementToolStripMenuItem.Click += new System.EventHandler(this.projectManagementToolStripMenuItem_Click);
             this.propertyAttributesToolStripMenuItem.Click += new System.EventHandler(this.propertyAttributesToolStripMenuItem_Click);
@@ -1031,5 +1035,7 @@ namespace Lifespan
                 table.Controls.Add(values[i], 1, i);
             }
         }
+
+        private System.Windows.Forms.ToolStripMenuItem staffToolsToolStripMenuItem;
     }
 }
