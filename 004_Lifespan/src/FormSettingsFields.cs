@@ -28,7 +28,9 @@ namespace Lifespan
             Label label = new Label();
             label.Text = caption;
             label.AutoSize = true;
-            label.Anchor = AnchorStyles.Left;
+            // Top, not centred: the last row takes the table's spare height, which would put its caption below its box.
+            label.Anchor = AnchorStyles.Left | AnchorStyles.Top;
+            label.Margin = new Padding(3, 6, 3, 0);
             box.Dock = DockStyle.Fill;
             int row = tableFields.RowCount++;
             tableFields.RowStyles.Add(new RowStyle(SizeType.AutoSize));
