@@ -10658,7 +10658,7 @@ CREATE TABLE [dbo].[Surveys - Property Attributes] (
   [SurveyorName] varchar(40) NULL,
   [SurveyDate] datetime NULL,
   [Attribute] nvarchar(255) NULL,
-  [AttributeCode] int NULL,
+  [AttributeCode] int NOT NULL IDENTITY(1,1) PRIMARY KEY,
   [MenuOrder] int NULL,
   [PropertyCode] int NULL,
   [Updated] bit NULL,
