@@ -44,7 +44,7 @@ Public Class CalculateRdSAP983
 
             ' When the calculator holds an error message, a new exception carrying it replaces the
             ' caught one; otherwise the original is rethrown unchanged.
-            If objSAPCalc.ErrorMessage.Trim.Length > 0 Then
+            If Trim(objSAPCalc.ErrorMessage).Length > 0 Then
                 Throw New Exception(objSAPCalc.ErrorMessage)
             Else
                 Throw
@@ -75,7 +75,7 @@ Public Class CalculateRdSAP983
 
         Catch ex As Exception
 
-            If objSAPCalc.ErrorMessage.Trim.Length > 0 Then
+            If Trim(objSAPCalc.ErrorMessage).Length > 0 Then
                 Throw New Exception(objSAPCalc.ErrorMessage)
             Else
                 Throw

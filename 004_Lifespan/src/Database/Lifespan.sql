@@ -64,7 +64,8 @@ CREATE TABLE [dbo].[983 RdSAP2005-SAP - Addenda] (
 GO
 
 CREATE TABLE [dbo].[983 RdSAP2005-SAP - Boiler Database Information] (
-  [BoilerDatabaseVersion] nvarchar(255) NULL
+  [BoilerDatabaseVersion] nvarchar(255) NULL,
+  [BoilerDatabaseDate] datetime NULL
 )
 GO
 
