@@ -13,7 +13,7 @@ mono stubs/SqlServer/bin/Debug/net48/SqlServerStandIn.exe --port "$sqlport" --da
 pids=$!
 trap 'kill $pids 2>/dev/null' EXIT
 until grep -q listening "$data/sqlserver.log"; do sleep 0.5; kill -0 $pids 2>/dev/null || { cat "$data/sqlserver.log"; exit 1; }; done
-mono stubs/Services/bin/Debug/net48/LifespanServices.exe "$svcport" "$data/services" \
+DISPLAY= mono stubs/Services/bin/Debug/net48/LifespanServices.exe "$svcport" "$data/services" \
     "Server=127.0.0.1,$sqlport;Database=lsLifespan;User ID=lifespan;Password=x" > "$data/services.log" 2>&1 &
 pids="$pids $!"
 mono stubs/ProjectManagementService/bin/Debug/net48/ProjectManagementService.exe "${PMPORT:-8093}" "$data/projectmanagement" > "$data/projectmanagement.log" 2>&1 &
