@@ -531,6 +531,8 @@ namespace Lifespan
                     cboTypes.Items.Add(type.Type);
                 }
                 cboTypes.EndUpdate();
+                // New needs an assessment type to attach the description to.
+                btnNew.Enabled = types.Count > 0;
                 cboTypes.SelectedIndex = 0;
             }
             catch(Exception ex)

@@ -12182,7 +12182,14 @@ INSERT INTO [dbo].[HHSRS - ATTRIBUTES] ([Attribute],[AttributeFieldName],[Group1
 (N'Position and operability of amenities etc',N'R4_10',N'Protection Against Accidents',N'Protection Against Accidents',4,28),
 (N'Structural collapse and falling elements',N'R4_11',N'Protection Against Accidents',N'Protection Against Accidents',4,29)
 GO
+-- HHSRS risk bands as the code reads them ("5 - Severe" is the Category 1 band, HhsrsBusObj): the published
+-- hazard bands grouped by score, DefaultScore the lowest score of the group: 1 = bands H-J (under 50),
+-- 2 = F-G (50-199), 3 = E (200-499), 4 = D (500-999), 5 = A-C (Category 1, 1000 or more)
 INSERT INTO [dbo].[HHSRS - Risks] ([Risk],[DefaultScore],[Compliant]) VALUES
+(N'1 - Minimal',0,1),
+(N'2 - Low',50,1),
+(N'3 - Moderate',200,1),
+(N'4 - High',500,1),
 (N'5 - Severe',1000,0)
 GO
 
