@@ -153,6 +153,9 @@ namespace Lifespan
             RepairYear.Text = DateTime.Now.Year.ToString();
             RepairQuantity.Text = "1";
             ReplaceQuantity.Text = "1";
+            // The scaffold code starts at "0.00.0" (no scaffold), whose figures are zero.
+            foreach (TextBox box in new TextBox[] { RepairScaffoldQuantity, RepairScaffoldCost, ReplaceScaffoldUnitCost, ReplaceScaffoldQuantity, ReplaceScaffoldCost })
+                box.Text = "0";
             Select(RepairCondition, 1, new RatesDao().GetDefaultConditionCode(server));
             Select(ReplaceCondition, 1, new RatesDao().GetDefaultConditionCode(server));
             Select(RepairPriority, 1, new RatesDao().GetFirstPriorityCode(server));

@@ -226,9 +226,10 @@ namespace Lifespan
                 // call all interested parties to refresh
                 eh(PropertyCode);
 
-                // The form disposes itself only after a successful save and the refresh callback;
-                // on failure it stays open for correction.
-                this.Dispose();
+                // The form closes itself only after a successful save and the refresh callback;
+                // on failure it stays open for correction. (Disposing a modal form under Mono
+                // leaves the main window disabled; closing ends the dialog on both.)
+                this.Close();
             }
         }
     }

@@ -3645,9 +3645,13 @@ CREATE TABLE [dbo].[Lookup - Rates Header] (
   [RatesHeaderCode] int NOT NULL IDENTITY(1,1) PRIMARY KEY,
   [ActionType] nvarchar(255) NULL,
   [Default] bit NULL,
+  [ElementCode] int NULL,
+  [Marked] bit NULL,
   [Material] nvarchar(255) NULL,
+  [Mechanical] bit NULL,
   [RatesGroupCode] int NULL,
-  [RatesItemCode] int NULL
+  [RatesItemCode] int NULL,
+  [SubelementCode] int NULL
 )
 GO
 
