@@ -536,6 +536,7 @@ Partial Public Class RdSAP2009Calculations
 
         ' The returned string has no line break at the end. Any line ending belongs to whatever
         ' writes this row out.
+        If intSegment > 0 Then Return SelectSegment(strOUT, intSegment)
         Return strOUT
     End Function
 

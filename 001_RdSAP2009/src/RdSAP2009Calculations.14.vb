@@ -598,6 +598,7 @@ Partial Public Class RdSAP2009Calculations
 
         ' The result holds values only, with no column names or enclosing parentheses. The caller
         ' supplies both.
+        If intSegment > 0 Then Return SelectSegment(s, intSegment)
         Return s
 
     End Function

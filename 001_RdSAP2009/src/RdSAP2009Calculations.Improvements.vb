@@ -74,11 +74,54 @@ Partial Public Class RdSAP2009Calculations
                 RE.PrimaryHeatingControlType = "Programmer, room thermostat and TRVs"
                 Return True
             End Function)
+        ' H: programmer and room thermostat for a warm air system.
+        TryMeasure("H", 12, RE_Enhanced, Energy_Enhanced, Calculations_Enhanced, Energy_Normal, IM, intCalculationType,
+            Function(ByRef RE As RdSAP2009Data, ByVal En As SAP2009Data)
+                If RE.PrimaryHeatingGroup <> 5 Or RE.PrimaryHeatingControlType = "Programmer and room thermostat" Or Contains(RE.PrimaryHeatingControlType, "zone control") Then Return False
+                RE.PrimaryHeatingControlType = "Programmer and room thermostat"
+                RE.HeatingCodeControls = 2504
+                Return True
+            End Function)
         ' I: replace a non-condensing gas boiler with a condensing one.
         TryMeasure("I", 20, RE_Enhanced, Energy_Enhanced, Calculations_Enhanced, Energy_Normal, IM, intCalculationType,
             Function(ByRef RE As RdSAP2009Data, ByVal En As SAP2009Data)
                 If RE.PrimaryHeatingGroup <> 1 Or RE.CondensingBoiler Or Not IsMH_Fuel_Gas(RE.PrimaryHeatingType2) Then Return False
                 Return InstallGasCondensingBoiler(RE, En)
+            End Function)
+        ' J: replace a mineral solid fuel boiler with a biomass boiler, where there is no mains gas.
+        TryMeasure("J", 21, RE_Enhanced, Energy_Enhanced, Calculations_Enhanced, Energy_Normal, IM, intCalculationType,
+            Function(ByRef RE As RdSAP2009Data, ByVal En As SAP2009Data)
+                If RE.PrimaryHeatingGroup <> 1 Or Not IsMH_Fuel_Solid(RE.PrimaryHeatingType2) Or IsMH_Fuel_Wood(RE.PrimaryHeatingType2) Or RE.MainsGasAvailable Then Return False
+                InstallBiomassBoiler(RE)
+                RE.HeatingCodePrimary = 151
+                Return True
+            End Function)
+        ' K: replace solid fuel room heaters with a wood pellet stove with boiler and radiators, where there is no mains gas.
+        TryMeasure("K", 22, RE_Enhanced, Energy_Enhanced, Calculations_Enhanced, Energy_Normal, IM, intCalculationType,
+            Function(ByRef RE As RdSAP2009Data, ByVal En As SAP2009Data)
+                If RE.PrimaryHeatingGroup <> 6 Or Not IsMH_Fuel_Solid(RE.PrimaryHeatingType2) Or RE.MainsGasAvailable Then Return False
+                InstallWoodPelletStove(RE)
+                RE.HeatingCodePrimary = 155
+                Return True
+            End Function)
+        ' L: fan storage heaters (and a dual immersion where the water has an immersion) in place of
+        ' electric room heaters or storage heaters without fan, where there is no mains gas.
+        Dim fDualImmersion As Boolean = IsWH_ElectricImmersion(RE_Enhanced.WaterHeatingType)
+        TryMeasure("L", If(fDualImmersion, 24, 25), RE_Enhanced, Energy_Enhanced, Calculations_Enhanced, Energy_Normal, IM, intCalculationType,
+            Function(ByRef RE As RdSAP2009Data, ByVal En As SAP2009Data)
+                If Not IsMH_Fuel_Electric(RE.PrimaryHeatingType2) Or RE.MainsGasAvailable Or Not ((RE.HeatingCodePrimary >= 401 And RE.HeatingCodePrimary <= 403) Or (RE.HeatingCodePrimary >= 691 And RE.HeatingCodePrimary <= 694)) Then Return False
+                InstallStorageHeaters(RE, En, True, fDualImmersion)
+                RE.HeatingCodePrimary = 404
+                RE.HeatingCodeControls = 2402
+                Return True
+            End Function)
+        ' M: replace a pre-1998 gas warm air unit with a new fan assisted one.
+        TryMeasure("M", 26, RE_Enhanced, Energy_Enhanced, Calculations_Enhanced, Energy_Normal, IM, intCalculationType,
+            Function(ByRef RE As RdSAP2009Data, ByVal En As SAP2009Data)
+                If RE.PrimaryHeatingGroup <> 5 Or Not IsMH_Fuel_Gas(RE.PrimaryHeatingType2) Or IsMH_HeatPump(RE.PrimaryHeatingType3) Or Not Contains(RE.PrimaryHeatingType4, "pre-1998") Then Return False
+                InstallWarmAirUnit(RE)
+                RE.HeatingCodePrimary = 502
+                Return True
             End Function)
         ' O: double glazing of the single-glazed windows.
         TryMeasure("O", 8, RE_Enhanced, Energy_Enhanced, Calculations_Enhanced, Energy_Normal, IM, intCalculationType,
@@ -88,12 +131,38 @@ Partial Public Class RdSAP2009Calculations
                 RE.DoubleGlazingInstalledMain = "2002 or later"
                 Return True
             End Function)
+        ' P: secondary glazing of the single-glazed windows, where double glazing was not kept.
+        TryMeasure("P", 9, RE_Enhanced, Energy_Enhanced, Calculations_Enhanced, Energy_Normal, IM, intCalculationType,
+            Function(ByRef RE As RdSAP2009Data, ByVal En As SAP2009Data)
+                If RE.DoubleGlazingPercentageMain >= 100 Or RE.ApplySecondaryGlazing Or RE.WindowAreaMain = "Much Less than Typical" Or RE.WindowAreaMain = "Much Greater than Typical" Then Return False
+                RE.ApplySecondaryGlazing = True
+                Return True
+            End Function)
         ' Q: solid wall insulation.
         TryMeasure("Q", 7, RE_Enhanced, Energy_Enhanced, Calculations_Enhanced, Energy_Normal, IM, intCalculationType,
             Function(ByRef RE As RdSAP2009Data, ByVal En As SAP2009Data)
                 If RE.WallConstructionMain = "Cavity" Or RE.WallConstructionMain = "Timber Frame" Or RE.WallInsulationMain <> "As Built" Then Return False
                 RE.WallInsulationMain = "External"
                 Return True
+            End Function)
+        ' R: oil warm air or oil room heaters replaced by an oil condensing boiler, where there is no mains gas.
+        TryMeasure("R", 29, RE_Enhanced, Energy_Enhanced, Calculations_Enhanced, Energy_Normal, IM, intCalculationType,
+            Function(ByRef RE As RdSAP2009Data, ByVal En As SAP2009Data)
+                If (RE.PrimaryHeatingGroup <> 5 And RE.PrimaryHeatingGroup <> 6) Or Not IsMH_Fuel_Oil(RE.PrimaryHeatingType2) Or RE.MainsGasAvailable Then Return False
+                InstallOilCondensingBoiler(RE, En)
+                Return True
+            End Function)
+        ' S: gas room heaters replaced by a gas condensing boiler.
+        TryMeasure("S", 27, RE_Enhanced, Energy_Enhanced, Calculations_Enhanced, Energy_Normal, IM, intCalculationType,
+            Function(ByRef RE As RdSAP2009Data, ByVal En As SAP2009Data)
+                If RE.PrimaryHeatingGroup <> 6 Or Not IsMH_Fuel_Gas(RE.PrimaryHeatingType2) Then Return False
+                Return InstallGasCondensingBoiler(RE, En)
+            End Function)
+        ' T: any other individual heating but a heat pump changed to a mains gas condensing boiler.
+        TryMeasure("T", 28, RE_Enhanced, Energy_Enhanced, Calculations_Enhanced, Energy_Normal, IM, intCalculationType,
+            Function(ByRef RE As RdSAP2009Data, ByVal En As SAP2009Data)
+                If Not RE.MainsGasAvailable Or IsMH_Fuel_Gas(RE.PrimaryHeatingType2) Or Not IsMH_Individual(RE.PrimaryHeatingType1) Or IsMH_HeatPump(RE.PrimaryHeatingType3) Then Return False
+                Return InstallGasCondensingBoiler(RE, En, True, True, False, True)
             End Function)
 
         ' E, N, U, V and the current/potential totals, on the SAP data.
@@ -117,6 +186,12 @@ Partial Public Class RdSAP2009Calculations
         IM.Current_EnergyCost = Energy_Normal.EnergyCost
         IM.Potential_CO2emissions = Energy_Enhanced.CO2Emissions
         IM.Potential_EnergyCost = Energy_Enhanced.EnergyCost
+        IM.Current_PrimaryEnergy = Energy_Normal.PrimaryEnergy
+        IM.Current_CO2emissionsKG = Energy_Normal.CO2Emissions * 1000
+        IM.Potential_PrimaryEnergy = Energy_Enhanced.PrimaryEnergy
+        IM.Potential_CO2emissionsKG = Energy_Enhanced.CO2Emissions * 1000
+        IM.Enhanced_PrimaryEnergy = Energy_Enhanced.PrimaryEnergy
+        IM.Enhanced_CO2emissionsKG = Energy_Enhanced.CO2Emissions * 1000
         fCalculateImprovements = False
         Return fOK
     End Function
@@ -151,6 +226,8 @@ Partial Public Class RdSAP2009Calculations
         SetMeasure(IM, strLetter, "EIchange", Energy_Try.EIRating - Energy_Enhanced.EIRating)
         SetMeasure(IM, strLetter, "CO2emissions", Energy_Try.CO2Emissions)
         SetMeasure(IM, strLetter, "CO2reduction", Energy_Enhanced.CO2Emissions - Energy_Try.CO2Emissions)
+        SetMeasure(IM, strLetter, "CO2emissionsKG", Energy_Try.CO2Emissions * 1000)
+        SetMeasure(IM, strLetter, "PrimaryEnergy", Energy_Try.PrimaryEnergy)
         SetMeasure(IM, strLetter, "EnergyCost", Energy_Try.EnergyCost)
         SetMeasure(IM, strLetter, "CostSaving", Energy_Enhanced.EnergyCost - Energy_Try.EnergyCost)
         SetMeasure(IM, strLetter, "IndicativeCost", GetIndicativeCost(strLetter, 0, 0, RE_Try.NoOfRooms))

@@ -158,6 +158,8 @@ Partial Public Class SAP2009Outputs
             IM.E_CostSaving = Energy_Type1_After.EnergyCost - Energy_Normal2.EnergyCost
             IM.E_SAPchange = RoundUp(Energy_Enhanced.SAPValue - Energy_Type1_Before.SAPValue, 2)
             IM.E_EIchange = RoundUp(Energy_Enhanced.EIValue - Energy_Type1_Before.EIValue, 2)
+            IM.E_PrimaryEnergy = Energy_Enhanced.PrimaryEnergy
+            IM.E_CO2emissionsKG = Energy_Enhanced.CO2Emissions * 1000
 
             ' Record the energy efficiency results and CO2 emissions of the measures.
 
@@ -191,6 +193,8 @@ Partial Public Class SAP2009Outputs
             IM.E_CostSaving = 0
             IM.E_SAPchange = 0
             IM.E_EIchange = 0
+            IM.E_PrimaryEnergy = 0
+            IM.E_CO2emissionsKG = 0
 
         End If
 
@@ -369,6 +373,8 @@ Partial Public Class SAP2009Outputs
             IM.N_CostSaving = Energy_Type1_After.EnergyCost - Energy_Normal2.EnergyCost
             IM.N_SAPchange = RoundUp(Energy_Enhanced.SAPValue - Energy_Type1_Before.SAPValue, 2)
             IM.N_EIchange = RoundUp(Energy_Enhanced.EIValue - Energy_Type1_Before.EIValue, 2)
+            IM.N_PrimaryEnergy = Energy_Enhanced.PrimaryEnergy
+            IM.N_CO2emissionsKG = Energy_Enhanced.CO2Emissions * 1000
 
             ' Record the energy efficiency results and CO2 emissions of the measures.
 
@@ -393,6 +399,8 @@ Partial Public Class SAP2009Outputs
             IM.N_CostSaving = 0
             IM.N_SAPchange = 0
             IM.N_EIchange = 0
+            IM.N_PrimaryEnergy = 0
+            IM.N_CO2emissionsKG = 0
         End If
 
         ' report U001, Photvoltaic System.
@@ -454,6 +462,8 @@ Partial Public Class SAP2009Outputs
             IM.U_CostSaving = Energy_Type1_After.EnergyCost - Energy_Normal2.EnergyCost
             IM.U_SAPchange = RoundUp(Energy_Enhanced.SAPValue - Energy_Type1_Before.SAPValue, 2)
             IM.U_EIchange = RoundUp(Energy_Enhanced.EIValue - Energy_Type1_Before.EIValue, 2)
+            IM.U_PrimaryEnergy = Energy_Enhanced.PrimaryEnergy
+            IM.U_CO2emissionsKG = Energy_Enhanced.CO2Emissions * 1000
 
             ' Record the energy efficiency results and CO2 emissions of the measures.
 
@@ -478,6 +488,8 @@ Partial Public Class SAP2009Outputs
             IM.U_CostSaving = 0
             IM.U_SAPchange = 0
             IM.U_EIchange = 0
+            IM.U_PrimaryEnergy = 0
+            IM.U_CO2emissionsKG = 0
         End If
 
         ' report V003, Wind turbine.
@@ -537,6 +549,8 @@ Partial Public Class SAP2009Outputs
             IM.V_CostSaving = Energy_Type1_After.EnergyCost - Energy_Normal2.EnergyCost
             IM.V_SAPchange = RoundUp(Energy_Enhanced.SAPValue - Energy_Type1_Before.SAPValue, 2)
             IM.V_EIchange = RoundUp(Energy_Enhanced.EIValue - Energy_Type1_Before.EIValue, 2)
+            IM.V_PrimaryEnergy = Energy_Enhanced.PrimaryEnergy
+            IM.V_CO2emissionsKG = Energy_Enhanced.CO2Emissions * 1000
 
             ' Record the energy efficiency results and CO2 emissions of the measures.
 
@@ -561,6 +575,8 @@ Partial Public Class SAP2009Outputs
             IM.V_CostSaving = 0
             IM.V_SAPchange = 0
             IM.V_EIchange = 0
+            IM.V_PrimaryEnergy = 0
+            IM.V_CO2emissionsKG = 0
         End If
 
         ' Left False on return, so later calculations by the caller use standard prices.

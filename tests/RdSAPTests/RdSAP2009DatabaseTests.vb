@@ -89,4 +89,32 @@ Public Class RdSAP2009DatabaseTests
         Assert.Equal("GroundFloorArea", calc.ErrorFieldNameRDSAP)
     End Sub
 
+    ' The heating measures follow the heating: gas room heaters get a gas condensing boiler (S),
+    ' electric room heaters off the gas main get fan storage heaters with a dual immersion (L).
+    <Fact>
+    Public Sub RoomHeatersGetTheirOwnHeatingMeasure()
+        Dim calc As New RdSAP2009Calculations
+        Dim ims As New List(Of SAP2009Calculations.SAP2009Improvements)
+        For Each fGas As Boolean In {True, False}
+            Dim re = Dwelling(False), reI As RdSAP2009Data = Nothing
+            re.MainsGasAvailable = fGas : re.MeterType = "Single" : re.PrimaryHeatingGroup = 6 : re.PrimaryHeatingControlType = "Appliance thermostats"
+            re.PrimaryHeatingType2 = If(fGas, "Gas", "Electricity") : re.PrimaryHeatingType3 = If(fGas, "Gas fired room htrs", "Electric room htrs")
+            re.PrimaryHeatingType4 = If(fGas, "Gas fire, open flue, 1980 or later", "Panel, conv or radiant emitters") : re.HeatingCodePrimary = If(fGas, 602, 691)
+            Dim feI As SAP2009Calculations.SAP2009Data = Nothing, cI As SAP2009Calculations.a = Nothing
+            Dim im As New SAP2009Calculations.SAP2009Improvements, eu As New SAP2009Calculations.SAP2009EnergyUse
+            calc.CalculateRDSAP2009_Initialise2()
+            Assert.True(calc.RDCalculateImprovementMeasures(re, Nothing, reI, feI, cI, im, eu, SAP2009Calculations.sapCalculationType.sapCalculationType_SAP, False), calc.ErrorMessage)
+            ims.Add(im)
+        Next
+        Assert.Equal(SAP2009Calculations.s_R, ims(0).S_Status)
+        Assert.Equal(27, ims(0).S_RecNumber)
+        Assert.Equal(SAP2009Calculations.s_NA, ims(0).L_Status)
+        Assert.Equal(ims(0).S_CO2emissions * 1000, ims(0).S_CO2emissionsKG, 6)
+        Assert.InRange(ims(0).S_PrimaryEnergy, 1.0, ims(0).Current_PrimaryEnergy)
+        Assert.Equal(SAP2009Calculations.s_R, ims(1).L_Status)
+        Assert.Equal(24, ims(1).L_RecNumber)
+        Assert.Equal(SAP2009Calculations.s_NA, ims(1).S_Status)
+        Assert.Equal(SAP2009Calculations.s_NA, ims(1).T_Status)
+    End Sub
+
 End Class

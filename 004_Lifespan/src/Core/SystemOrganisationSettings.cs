@@ -896,6 +896,8 @@ namespace Lifespan.Core
             _SignaturePath = GetSystemSettingValue("SignaturePath");
             _DrawingPath = GetSystemSettingValue("DrawingPath");
             _TempPath = GetSystemSettingValue("TempPath");
+            // With no folder set, temporary files go to the system's temporary folder.
+            if (_TempPath.Length == 0) _TempPath = Path.GetTempPath().TrimEnd(Path.DirectorySeparatorChar);
             _LogoName = GetSystemSettingValue("LogoName");
             _LifesurveyCustomPrompt = GetSystemSettingValue("LifesurveyCustomPrompt");
             _AreaDetailsPrompt = GetSystemSettingValue("AreaDetailsPrompt");

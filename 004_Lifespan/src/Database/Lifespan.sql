@@ -13252,7 +13252,48 @@ INSERT INTO [dbo].[ED_ImprovementMeasures] ([RecNumber],[RecType],[RecTitle],[Re
 (N'20',N'I',N'Replace boiler with new condensing boiler',N'Replace the boiler with a new condensing boiler of the same fuel.',N'Replace boiler with new condensing boiler',N'Replace boiler with new condensing boiler',N'Replace the boiler with a new condensing boiler of the same fuel.',N'Replace boiler with new condensing boiler',N'Replace boiler with new condensing boiler',N'Replace the boiler with a new condensing boiler of the same fuel.',N'Replace boiler with new condensing boiler'),
 (N'34',N'U',N'Solar photovoltaic panels, 2.5 kWp',N'Fit solar photovoltaic panels on the roof to make electricity.',N'Solar photovoltaic panels, 2.5 kWp',N'Solar photovoltaic panels, 2.5 kWp',N'Fit solar photovoltaic panels on the roof to make electricity.',N'Solar photovoltaic panels, 2.5 kWp',N'Solar photovoltaic panels, 2.5 kWp',N'Fit solar photovoltaic panels on the roof to make electricity.',N'Solar photovoltaic panels, 2.5 kWp'),
 (N'35',N'E',N'Low energy lighting for all fixed outlets',N'Replace the remaining bulbs in fixed outlets with low energy ones.',N'Low energy lighting for all fixed outlets',N'Low energy lighting for all fixed outlets',N'Replace the remaining bulbs in fixed outlets with low energy ones.',N'Low energy lighting for all fixed outlets',N'Low energy lighting for all fixed outlets',N'Replace the remaining bulbs in fixed outlets with low energy ones.',N'Low energy lighting for all fixed outlets'),
-(N'44',N'V',N'Wind turbine',N'Fit a small wind turbine to make electricity.',N'Wind turbine',N'Wind turbine',N'Fit a small wind turbine to make electricity.',N'Wind turbine',N'Wind turbine',N'Fit a small wind turbine to make electricity.',N'Wind turbine')
+(N'44',N'V',N'Wind turbine',N'Fit a small wind turbine to make electricity.',N'Wind turbine',N'Wind turbine',N'Fit a small wind turbine to make electricity.',N'Wind turbine',N'Wind turbine',N'Fit a small wind turbine to make electricity.',N'Wind turbine'),
+(N'9',N'P',N'Secondary glazing to single glazed windows',N'Fit secondary glazing inside the single glazed windows.',N'Secondary glazing to single glazed windows',N'Secondary glazing to single glazed windows',N'Fit secondary glazing inside the single glazed windows.',N'Secondary glazing to single glazed windows',N'Secondary glazing to single glazed windows',N'Fit secondary glazing inside the single glazed windows.',N'Secondary glazing to single glazed windows'),
+(N'12',N'H',N'Upgrade heating controls',N'Fit a programmer and a room thermostat to the warm air system.',N'Upgrade heating controls',N'Upgrade heating controls',N'Fit a programmer and a room thermostat to the warm air system.',N'Upgrade heating controls',N'Upgrade heating controls',N'Fit a programmer and a room thermostat to the warm air system.',N'Upgrade heating controls'),
+(N'21',N'J',N'Replace boiler with biomass boiler',N'Replace the solid fuel boiler with a biomass boiler.',N'Replace boiler with biomass boiler',N'Replace boiler with biomass boiler',N'Replace the solid fuel boiler with a biomass boiler.',N'Replace boiler with biomass boiler',N'Replace boiler with biomass boiler',N'Replace the solid fuel boiler with a biomass boiler.',N'Replace boiler with biomass boiler'),
+(N'22',N'K',N'Wood pellet stove with boiler and radiators',N'Replace the solid fuel room heaters with a wood pellet stove with a boiler and radiators.',N'Wood pellet stove with boiler and radiators',N'Wood pellet stove with boiler and radiators',N'Replace the solid fuel room heaters with a wood pellet stove with a boiler and radiators.',N'Wood pellet stove with boiler and radiators',N'Wood pellet stove with boiler and radiators',N'Replace the solid fuel room heaters with a wood pellet stove with a boiler and radiators.',N'Wood pellet stove with boiler and radiators'),
+(N'24',N'L',N'Fan assisted storage heaters and dual immersion cylinder',N'Replace the heaters with fan assisted storage heaters and heat the water by a dual immersion cylinder on the off-peak tariff.',N'Fan assisted storage heaters and dual immersion cylinder',N'Fan assisted storage heaters and dual immersion cylinder',N'Replace the heaters with fan assisted storage heaters and heat the water by a dual immersion cylinder on the off-peak tariff.',N'Fan assisted storage heaters and dual immersion cylinder',N'Fan assisted storage heaters and dual immersion cylinder',N'Replace the heaters with fan assisted storage heaters and heat the water by a dual immersion cylinder on the off-peak tariff.',N'Fan assisted storage heaters and dual immersion cylinder'),
+(N'25',N'L',N'Fan assisted storage heaters',N'Replace the heaters with fan assisted storage heaters on the off-peak tariff.',N'Fan assisted storage heaters',N'Fan assisted storage heaters',N'Replace the heaters with fan assisted storage heaters on the off-peak tariff.',N'Fan assisted storage heaters',N'Fan assisted storage heaters',N'Replace the heaters with fan assisted storage heaters on the off-peak tariff.',N'Fan assisted storage heaters'),
+(N'26',N'M',N'Replacement warm air unit',N'Replace the warm air unit with a new fan assisted unit.',N'Replacement warm air unit',N'Replacement warm air unit',N'Replace the warm air unit with a new fan assisted unit.',N'Replacement warm air unit',N'Replacement warm air unit',N'Replace the warm air unit with a new fan assisted unit.',N'Replacement warm air unit'),
+(N'27',N'S',N'Change room heaters to condensing boiler',N'Replace the gas room heaters with a condensing gas boiler and radiators.',N'Change room heaters to condensing boiler',N'Change room heaters to condensing boiler',N'Replace the gas room heaters with a condensing gas boiler and radiators.',N'Change room heaters to condensing boiler',N'Change room heaters to condensing boiler',N'Replace the gas room heaters with a condensing gas boiler and radiators.',N'Change room heaters to condensing boiler'),
+(N'28',N'T',N'Change heating to gas condensing boiler',N'Replace the heating with a mains gas condensing boiler and radiators.',N'Change heating to gas condensing boiler',N'Change heating to gas condensing boiler',N'Replace the heating with a mains gas condensing boiler and radiators.',N'Change heating to gas condensing boiler',N'Change heating to gas condensing boiler',N'Replace the heating with a mains gas condensing boiler and radiators.',N'Change heating to gas condensing boiler'),
+(N'29',N'R',N'Condensing oil boiler with radiators',N'Replace the oil heating with a condensing oil boiler and radiators.',N'Condensing oil boiler with radiators',N'Condensing oil boiler with radiators',N'Replace the oil heating with a condensing oil boiler and radiators.',N'Condensing oil boiler with radiators',N'Condensing oil boiler with radiators',N'Replace the oil heating with a condensing oil boiler and radiators.',N'Condensing oil boiler with radiators')
+GO
+
+-- Product_IndicativeCosts: RdSAP 2009 indicative costs of the improvement measures (GBP; E per light, L per habitable room)
+INSERT INTO [dbo].[Product_IndicativeCosts] ([RecType],[Description],[CostRange],[CostType],[CostA_BottomOfRange],[CostA_TopOfRange],[CostB_BottomOfRange],[CostB_TopOfRange],[RecNumber]) VALUES
+(N'A',N'Loft insulation',N'Range',N'Cost data A applicable',100,350,100,350,N'5'),
+(N'B',N'Cavity wall insulation',N'Range',N'Cost data A applicable',500,1500,500,1500,N'6'),
+(N'C',N'Hot water cylinder insulation',N'Range',N'Cost data A applicable',15,30,15,30,N'1'),
+(N'D',N'Draughtproofing',N'Range',N'Cost data A applicable',80,120,80,120,N'10'),
+(N'E',N'Low energy lighting (per light)',N'Single',N'Cost data A applicable',5,NULL,5,NULL,N'35'),
+(N'F',N'Hot water cylinder thermostat',N'Range',N'Cost data A applicable',200,400,200,400,N'4'),
+(N'G',N'Heating controls (wet system)',N'Range',N'Cost data A applicable',350,450,350,450,N'13'),
+(N'H',N'Heating controls (warm air system)',N'Range',N'Cost data A applicable',350,450,350,450,N'12'),
+(N'I',N'Condensing boiler',N'Range',N'Cost data A applicable',2200,3000,2200,3000,N'20'),
+(N'J',N'Biomass boiler',N'Range',N'Cost data A applicable',7000,13000,7000,13000,N'21'),
+(N'K',N'Wood pellet stove with boiler',N'Range',N'Cost data A applicable',4000,6000,4000,6000,N'22'),
+(N'L',N'Fan assisted storage heaters (per habitable room)',N'Range',N'Cost data A applicable',300,450,300,450,N'24'),
+(N'M',N'Replacement warm air unit',N'Range',N'Cost data A applicable',1250,2500,1250,2500,N'26'),
+(N'N',N'Solar water heating',N'Range',N'Cost data A applicable',4000,6000,4000,6000,N'19'),
+(N'O',N'Double glazing',N'Range',N'Cost data A applicable',3300,6500,3300,6500,N'8'),
+(N'P',N'Secondary glazing',N'Range',N'Cost data A applicable',1000,1500,1000,1500,N'9'),
+(N'Q',N'Solid wall insulation',N'Range',N'Cost data A applicable',4000,14000,4000,14000,N'7'),
+(N'R',N'Condensing oil boiler',N'Range',N'Cost data A applicable',3000,7000,3000,7000,N'29'),
+(N'S',N'Condensing gas boiler (room heaters)',N'Range',N'Cost data A applicable',3000,7000,3000,7000,N'27'),
+(N'T',N'Condensing gas boiler (fuel change)',N'Range',N'Cost data A applicable',3000,7000,3000,7000,N'28'),
+(N'U',N'Solar photovoltaic panels, 2.5 kWp',N'Range',N'Cost data A applicable',11000,20000,11000,20000,N'34'),
+(N'V',N'Wind turbine',N'Range',N'Cost data A applicable',1500,4000,1500,4000,N'44')
+GO
+
+-- Product_DatabaseVersion and ED_DatabaseVersion: the revision of the product and energy data rows of this script
+INSERT INTO [dbo].[Product_DatabaseVersion] ([ProductDatabaseVersion],[ProductDatabaseDate]) VALUES (N'1','2026-12-14')
+INSERT INTO [dbo].[ED_DatabaseVersion] ([EDVersion],[EDDate]) VALUES (N'1','2026-12-14')
 GO
 
 -- Product_FuelPrices: SAP 2009 Table 12 fuel codes, CO2 emission factors (kg/kWh), unit prices (p/kWh) and standing charges (GBP)
