@@ -117,4 +117,22 @@ Public Class RdSAP2009DatabaseTests
         Assert.Equal(SAP2009Calculations.s_NA, ims(1).T_Status)
     End Sub
 
+    ' Walls are looked up by country (RdSAP 2009 Tables S6-S8): a band H solid brick bungalow in
+    ' Scotland gets its own, lower wall U-value, so it rates differently from the same one in England.
+    <Fact>
+    Public Sub ScottishWallsComeFromTheirOwnTable()
+        Dim calc As New RdSAP2009Calculations
+        Dim wallU As New List(Of Double), sap As New List(Of Integer)
+        For Each strRegion As String In {"England and Wales", "Scotland"}
+            Dim re = Dwelling(False), fe As SAP2009Calculations.SAP2009Data = Nothing, c As SAP2009Calculations.a = Nothing
+            re.Region = strRegion : re.AgeBandMain = "H"
+            calc.CalculateRDSAP2009_Initialise2()
+            Assert.True(calc.CalculateRDSAP2009(re, fe, c, SAP2009Calculations.sapCalculationType.sapCalculationType_SAP, False), calc.ErrorMessage)
+            wallU.Add(Array.Find(fe.Envelopes, Function(e) e.EnvelopeTypeCode = SAP2009Calculations.sapEnvelopeType.sapEnvelopeType_ExternalWall).UValue)
+            sap.Add(re.SAPrating)
+        Next
+        Assert.Equal({0.6, 0.45}, wallU.ToArray())
+        Assert.NotEqual(sap(0), sap(1))
+    End Sub
+
 End Class
