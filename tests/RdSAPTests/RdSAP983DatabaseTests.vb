@@ -98,4 +98,20 @@ Public Class RdSAP983DatabaseTests
         Dim ex As Exception = Assert.ThrowsAny(Of Exception)(Function() New CalculateRdSAP983(objDatabase.ConnectionString).RdSAP2005_Improvement(re))
         Assert.Contains("Invalid column name 'AgeBand'", ex.Message)
     End Sub
+
+    ' Walls are looked up by country (RdSAP Tables S6-S8): a band H cavity house in Scotland or
+    ' Northern Ireland gets its own, lower wall U-value, so it rates differently from one in England.
+    <Fact>
+    Public Sub ScottishAndNorthernIrishWallsComeFromTheirOwnRows()
+        Dim calc As New SAP2005Calculations(objDatabase.ConnectionString)
+        Dim wallU As New List(Of Double), sap As New List(Of Integer)
+        For Each strRegion As String In {"England and Wales", "Scotland", "Northern Ireland"}
+            Dim re As SAP2005Calculations.SAP2005DataReduced = House(), rd As New SAP2005Calculations.SAP2005Data, ri As New SAP2005Calculations.PhaseOutputs
+            re.Region = strRegion : re.AgeBandMain = "H"
+            Assert.True(calc.CalculateRDSAP2005(re, rd, ri), calc.ErrorMessage)
+            wallU.Add(rd.WallType1UValue) : sap.Add(rd.SAPrating)
+        Next
+        Assert.Equal({0.6, 0.45, 0.45}, wallU.ToArray())
+        Assert.NotEqual(sap(0), sap(1))
+    End Sub
 End Class

@@ -12918,6 +12918,54 @@ INSERT INTO [dbo].[983 RdSAP2005-RDSAP - Wall U-Values] ([Region],[WallConstruct
 (N'England and Wales',N'Cob',N'External',0.4,0.4,0.4,0.4,0.4,0.4,0.35,0.35,0.3,0.25,0.21)
 GO
 
+-- 983 RdSAP2005-RDSAP - Wall U-Values: RdSAP Table S7, Scotland (W/m2K)
+INSERT INTO [dbo].[983 RdSAP2005-RDSAP - Wall U-Values] ([Region],[WallConstruction],[WallInsulation],[AgeBandA],[AgeBandB],[AgeBandC],[AgeBandD],[AgeBandE],[AgeBandF],[AgeBandG],[AgeBandH],[AgeBandI],[AgeBandJ],[AgeBandK]) VALUES
+(N'Scotland',N'Stone (Granite or Whin)',N'As Built',2.3,2.3,2.3,2.3,1.7,1,0.6,0.45,0.45,0.3,0.25),
+(N'Scotland',N'Stone (Sandstone)',N'As Built',2,2,2,2,1.7,1,0.6,0.45,0.45,0.3,0.25),
+(N'Scotland',N'Solid Brick',N'As Built',2.1,2.1,2.1,2.1,1.7,1,0.6,0.45,0.45,0.3,0.25),
+(N'Scotland',N'Cob',N'As Built',0.8,0.8,0.8,0.8,0.8,0.8,0.6,0.45,0.45,0.3,0.25),
+(N'Scotland',N'Cavity',N'As Built',2.1,1.6,1.6,1.6,1.6,1,0.6,0.45,0.45,0.3,0.25),
+(N'Scotland',N'Cavity',N'Filled Cavity',0.7,0.5,0.5,0.5,0.5,0.4,0.35,0.45,0.45,0.3,0.25),
+(N'Scotland',N'Timber Frame',N'As Built',2.5,1.9,1.9,1,0.8,0.45,0.4,0.4,0.4,0.3,0.25),
+(N'Scotland',N'System Build',N'As Built',2,2,2,2,1.7,1,0.6,0.45,0.45,0.3,0.25),
+(N'Scotland',N'Stone (Granite or Whin)',N'Internal',0.6,0.6,0.6,0.6,0.55,0.45,0.35,0.3,0.3,0.21,0.19),
+(N'Scotland',N'Stone (Granite or Whin)',N'External',0.6,0.6,0.6,0.6,0.55,0.45,0.35,0.3,0.3,0.21,0.19),
+(N'Scotland',N'Stone (Sandstone)',N'Internal',0.6,0.6,0.6,0.6,0.55,0.45,0.35,0.3,0.3,0.21,0.19),
+(N'Scotland',N'Stone (Sandstone)',N'External',0.6,0.6,0.6,0.6,0.55,0.45,0.35,0.3,0.3,0.21,0.19),
+(N'Scotland',N'Solid Brick',N'Internal',0.6,0.6,0.6,0.6,0.55,0.45,0.35,0.3,0.3,0.21,0.19),
+(N'Scotland',N'Solid Brick',N'External',0.6,0.6,0.6,0.6,0.55,0.45,0.35,0.3,0.3,0.21,0.19),
+(N'Scotland',N'System Build',N'Internal',0.6,0.6,0.6,0.6,0.55,0.45,0.35,0.3,0.3,0.21,0.19),
+(N'Scotland',N'System Build',N'External',0.6,0.6,0.6,0.6,0.55,0.45,0.35,0.3,0.3,0.21,0.19),
+(N'Scotland',N'Timber Frame',N'Internal',0.6,0.55,0.55,0.4,0.4,0.4,0.4,0.4,0.4,0.3,0.25),
+(N'Scotland',N'Cob',N'Internal',0.4,0.4,0.4,0.4,0.4,0.4,0.35,0.3,0.3,0.21,0.19),
+(N'Scotland',N'Timber Frame',N'External',0.6,0.55,0.55,0.4,0.4,0.4,0.4,0.4,0.4,0.3,0.25),
+(N'Scotland',N'Cob',N'External',0.4,0.4,0.4,0.4,0.4,0.4,0.35,0.3,0.3,0.21,0.19)
+GO
+
+-- 983 RdSAP2005-RDSAP - Wall U-Values: RdSAP Table S8, Northern Ireland (no band J) (W/m2K)
+INSERT INTO [dbo].[983 RdSAP2005-RDSAP - Wall U-Values] ([Region],[WallConstruction],[WallInsulation],[AgeBandA],[AgeBandB],[AgeBandC],[AgeBandD],[AgeBandE],[AgeBandF],[AgeBandG],[AgeBandH],[AgeBandI],[AgeBandJ],[AgeBandK]) VALUES
+(N'Northern Ireland',N'Stone (Granite or Whin)',N'As Built',2.3,2.3,2.3,2.3,1.7,1,0.6,0.45,0.45,NULL,0.3),
+(N'Northern Ireland',N'Stone (Sandstone)',N'As Built',2,2,2,2,1.7,1,0.6,0.45,0.45,NULL,0.3),
+(N'Northern Ireland',N'Solid Brick',N'As Built',2.1,2.1,2.1,2.1,1.7,1,0.6,0.45,0.45,NULL,0.3),
+(N'Northern Ireland',N'Cob',N'As Built',0.8,0.8,0.8,0.8,0.8,0.8,0.6,0.45,0.45,NULL,0.3),
+(N'Northern Ireland',N'Cavity',N'As Built',2.1,1.6,1.6,1.6,1.6,1,0.6,0.45,0.45,NULL,0.3),
+(N'Northern Ireland',N'Cavity',N'Filled Cavity',0.7,0.5,0.5,0.5,0.5,0.4,0.35,0.45,0.45,NULL,0.3),
+(N'Northern Ireland',N'Timber Frame',N'As Built',2.5,1.9,1.9,1,0.8,0.45,0.4,0.4,0.4,NULL,0.3),
+(N'Northern Ireland',N'System Build',N'As Built',2,2,2,2,1.7,1,0.6,0.45,0.45,NULL,0.3),
+(N'Northern Ireland',N'Stone (Granite or Whin)',N'Internal',0.6,0.6,0.6,0.6,0.55,0.45,0.35,0.3,0.3,NULL,0.21),
+(N'Northern Ireland',N'Stone (Granite or Whin)',N'External',0.6,0.6,0.6,0.6,0.55,0.45,0.35,0.3,0.3,NULL,0.21),
+(N'Northern Ireland',N'Stone (Sandstone)',N'Internal',0.6,0.6,0.6,0.6,0.55,0.45,0.35,0.3,0.3,NULL,0.21),
+(N'Northern Ireland',N'Stone (Sandstone)',N'External',0.6,0.6,0.6,0.6,0.55,0.45,0.35,0.3,0.3,NULL,0.21),
+(N'Northern Ireland',N'Solid Brick',N'Internal',0.6,0.6,0.6,0.6,0.55,0.45,0.35,0.3,0.3,NULL,0.21),
+(N'Northern Ireland',N'Solid Brick',N'External',0.6,0.6,0.6,0.6,0.55,0.45,0.35,0.3,0.3,NULL,0.21),
+(N'Northern Ireland',N'System Build',N'Internal',0.6,0.6,0.6,0.6,0.55,0.45,0.35,0.3,0.3,NULL,0.21),
+(N'Northern Ireland',N'System Build',N'External',0.6,0.6,0.6,0.6,0.55,0.45,0.35,0.3,0.3,NULL,0.21),
+(N'Northern Ireland',N'Timber Frame',N'Internal',0.6,0.55,0.55,0.4,0.4,0.4,0.4,0.4,0.4,NULL,0.3),
+(N'Northern Ireland',N'Cob',N'Internal',0.4,0.4,0.4,0.4,0.4,0.4,0.35,0.3,0.3,NULL,0.21),
+(N'Northern Ireland',N'Timber Frame',N'External',0.6,0.55,0.55,0.4,0.4,0.4,0.4,0.4,0.4,NULL,0.3),
+(N'Northern Ireland',N'Cob',N'External',0.4,0.4,0.4,0.4,0.4,0.4,0.35,0.3,0.3,NULL,0.21)
+GO
+
 -- RDSAP_WallThickness: RdSAP 2009 Table S3 wall thickness (m) by age band
 INSERT INTO [dbo].[RDSAP_WallThickness] ([WallConstruction],[WallInsulation],[AgeBandA],[AgeBandB],[AgeBandC],[AgeBandD],[AgeBandE],[AgeBandF],[AgeBandG],[AgeBandH],[AgeBandI],[AgeBandJ],[AgeBandK]) VALUES
 (N'Stone (Granite or Whin)',N'As Built',0.5,0.5,0.5,0.5,0.5,0.45,0.42,0.42,0.45,0.45,0.45),
