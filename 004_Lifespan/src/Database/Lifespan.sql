@@ -12966,6 +12966,18 @@ INSERT INTO [dbo].[983 RdSAP2005-RDSAP - Wall U-Values] ([Region],[WallConstruct
 (N'Northern Ireland',N'Cob',N'External',0.4,0.4,0.4,0.4,0.4,0.4,0.35,0.3,0.3,NULL,0.21)
 GO
 
+-- 983 RdSAP2005-RDSAP - Wall Thickness: RdSAP Table S3 wall thickness (m) by age band, as RDSAP_WallThickness
+INSERT INTO [dbo].[983 RdSAP2005-RDSAP - Wall Thickness] ([WallConstruction],[WallInsulation],[AgeBandA],[AgeBandB],[AgeBandC],[AgeBandD],[AgeBandE],[AgeBandF],[AgeBandG],[AgeBandH],[AgeBandI],[AgeBandJ],[AgeBandK]) VALUES
+(N'Stone (Granite or Whin)',N'As Built',0.5,0.5,0.5,0.5,0.5,0.45,0.42,0.42,0.45,0.45,0.45),
+(N'Stone (Sandstone)',N'As Built',0.5,0.5,0.5,0.5,0.5,0.45,0.42,0.42,0.45,0.45,0.45),
+(N'Solid Brick',N'As Built',0.22,0.22,0.22,0.22,0.22,0.24,0.25,0.27,0.3,0.3,0.3),
+(N'Cavity',N'As Built',0.25,0.25,0.25,0.25,0.25,0.26,0.27,0.27,0.3,0.3,0.3),
+(N'Timber Frame',N'As Built',0.15,0.15,0.15,0.15,0.15,0.25,0.27,0.27,0.3,0.3,0.3),
+(N'Cob',N'As Built',0.54,0.54,0.54,0.54,0.54,0.54,0.56,0.56,0.59,0.59,0.59),
+(N'System Build',N'As Built',0.25,0.25,0.25,0.25,0.25,0.25,0.3,0.3,0.3,0.3,0.3),
+(N'Cavity',N'Filled Cavity',0.25,0.25,0.25,0.25,0.25,0.26,0.27,0.27,0.3,0.3,0.3)
+GO
+
 -- RDSAP_WallThickness: RdSAP 2009 Table S3 wall thickness (m) by age band
 INSERT INTO [dbo].[RDSAP_WallThickness] ([WallConstruction],[WallInsulation],[AgeBandA],[AgeBandB],[AgeBandC],[AgeBandD],[AgeBandE],[AgeBandF],[AgeBandG],[AgeBandH],[AgeBandI],[AgeBandJ],[AgeBandK]) VALUES
 (N'Stone (Granite or Whin)',N'As Built',0.5,0.5,0.5,0.5,0.5,0.45,0.42,0.42,0.45,0.45,0.45),
