@@ -57,6 +57,8 @@ namespace Lifespan
                 if (items[i] == null) continue;
                 foreach (ListViewItem.ListViewSubItem sub in items[i].SubItems)
                 {
+                    // Column 2 holds module tags ("Ad PA"), not property data.
+                    if (items[i].SubItems.IndexOf(sub) == 2) continue;
                     if (CultureInfo.CurrentCulture.CompareInfo.IndexOf(sub.Text ?? string.Empty, text, CompareOptions.IgnoreCase) >= 0)
                     {
                         lastFound = i;

@@ -9,9 +9,9 @@ namespace Lifespan
     /// </summary>
     public class FormSortCondition : FormSettingsFields
     {
-        private static readonly string[] captions = { "UPRN", "Address", "Town", "Postcode", "Ranking" };
-        private static readonly string[] columns = { "[Surveys - Properties].[UPRN]", "[Surveys - Properties].[Address1], [Surveys - Properties].[Address2]",
-            "[Surveys - Properties].[Town]", "[Surveys - Properties].[Postcode]", null };
+        private static readonly string[] captions = { "UPRN", "Postcode", "Address", "Town", "Ranking" };
+        private static readonly string[] columns = { "[Surveys - Properties].[UPRN]", "[Surveys - Properties].[Postcode]",
+            "[Surveys - Properties].[Address1], [Surveys - Properties].[Address2]", "[Surveys - Properties].[Town]", null };
 
         private ComboBox comboSortBy;
         private RadioButton radioAscending, radioDescending;

@@ -718,12 +718,12 @@ namespace Lifespan
             //
             this.columnHeader1.Text = "UPRN";
             this.columnHeader1.Width = 80;
-            this.columnHeader2.Text = "Address";
-            this.columnHeader2.Width = 180;
-            this.columnHeader3.Text = "Town";
+            this.columnHeader2.Text = "Postcode";
+            this.columnHeader2.Width = 70;
+            this.columnHeader3.Text = "Surveys";
             this.columnHeader3.Width = 90;
-            this.columnHeader4.Text = "Postcode";
-            this.columnHeader4.Width = 70;
+            this.columnHeader4.Text = "Address";
+            this.columnHeader4.Width = 260;
             this.propertyRankingColumnHeader.Text = "Ranking";
             this.propertyRankingColumnHeader.Width = 60;
             this.dynamicPropertyList.Columns.AddRange(new System.Windows.Forms.ColumnHeader[] { this.columnHeader1, this.columnHeader2, this.columnHeader3, this.columnHeader4, this.propertyRankingColumnHeader });

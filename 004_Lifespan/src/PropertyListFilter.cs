@@ -100,7 +100,8 @@ namespace Lifespan
                 PropertyListQuery query = Build();
                 DataTable table = server.GetDataTable(
                     "select distinct [Surveys - Properties].[PropertyCode], [Surveys - Properties].[UPRN], " +
-                    "[Surveys - Properties].[Address1], [Surveys - Properties].[Address2], [Surveys - Properties].[Town], [Surveys - Properties].[Postcode], " +
+                    "[Surveys - Properties].[Address1], [Surveys - Properties].[Address2], [Surveys - Properties].[Town], [Surveys - Properties].[County], [Surveys - Properties].[Postcode], " +
+                    ModuleTagColumns() +
                     "[Property Details - Selected Properties - List].[PropertyCode] as [SelectedCode] " +
                     "from [Surveys - Properties] left outer join [Property Details - Selected Properties - List] " +
                     "on [Property Details - Selected Properties - List].[PropertyCode] = [Surveys - Properties].[PropertyCode] " +
@@ -112,11 +113,16 @@ namespace Lifespan
                 {
                     DataRow row = table.Rows[i];
                     string address = ConvertAdapter.ToString(row["Address1"]);
-                    string address2 = ConvertAdapter.ToString(row["Address2"]);
-                    if (!String.IsNullOrEmpty(address2)) address += ", " + address2;
+                    foreach (string part in new string[] { "Address2", "Town", "County" })
+                        if (!String.IsNullOrEmpty(ConvertAdapter.ToString(row[part]))) address += ", " + ConvertAdapter.ToString(row[part]);
+                    // Columns: UPRN, postcode, the module tags that SmartSearch marks (column 2),
+                    // the property address (column 3, PropertyAddressPrompt) and the ranking.
+                    string tags = "Ad";
+                    foreach (string tag in ModuleTags)
+                        if (row[tag] != DBNull.Value) tags += " " + tag;
                     ListViewItem item = new ListViewItem(new string[] {
-                        ConvertAdapter.ToString(row["UPRN"]), address, ConvertAdapter.ToString(row["Town"]),
-                        ConvertAdapter.ToString(row["Postcode"]), string.Empty });
+                        ConvertAdapter.ToString(row["UPRN"]), ConvertAdapter.ToString(row["Postcode"]), tags,
+                        address, string.Empty });
                     item.Tag = ConvertAdapter.ToInt32(row["PropertyCode"]);
                     item.Checked = row["SelectedCode"] != DBNull.Value;
                     items[i] = item;
@@ -150,6 +156,23 @@ namespace Lifespan
                 OnHumanReadableQuery("Painting user layout");
                 Utilities.LogGeneralException(ex);
             }
+        }
+
+        /// <summary>The tags of column 2 after "Ad", in SmartSearch's order: a module with data for the property.</summary>
+        private static readonly string[] ModuleTags = { "PA", "SN", "DH", "SS", "PM", "Asb", "HH", "Appl" };
+
+        /// <summary>One column per tag of ModuleTags: the property's code when the module holds data for it, else NULL.</summary>
+        private static string ModuleTagColumns()
+        {
+            string exists = "(select top 1 [{0}].[PropertyCode] from [{0}] where [{0}].[PropertyCode] = [Surveys - Properties].[PropertyCode]) as [{1}], ";
+            return string.Format(exists, "Surveys - Property Attributes", "PA")
+                + "(select top 1 [Z].[PropertyCode] from [Surveys - Properties] as Z where [Z].[PropertyCode] = [Surveys - Properties].[PropertyCode] and [Z].[Comments] <> '') as [SN], "
+                + string.Format(exists, SystemSettings.DecentHomesVersion == SystemSettings.ApplicationMode.DH2 ? "Surveys - Decent Homes 2" : "Surveys - WHQS", "DH")
+                + string.Format(exists, "Surveys - Specialist Surveys", "SS")
+                + string.Format(exists, "Surveys - Maintenance - Header", "PM")
+                + string.Format(exists, "Surveys - Asbestos - Header", "Asb")
+                + string.Format(exists, "Surveys - HHSRS", "HH")
+                + string.Format(exists, "Surveys - Appliances", "Appl");
         }
 
         private void OnHumanReadableQuery(string message)

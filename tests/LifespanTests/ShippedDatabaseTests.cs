@@ -1,3 +1,4 @@
+using System.Linq;
 using Lifespan.Business_Objects;
 using Lifespan.Common;
 using Lifespan.Core;
@@ -26,6 +27,33 @@ namespace LifespanTests
                 new UpdateDatabase().Run(server);
                 new UpdateDatabase().Run(server);
                 Assert.Equal(8, ConvertAdapter.ToInt32(server.ExecuteScalar("select count(*) from [Lookup - Water Measures]")));
+            }
+        }
+
+        [Fact]
+        public void SmartSearchMarksTheModuleTagOfTheMatchingProperty()
+        {
+            var builder = new System.Data.SqlClient.SqlConnectionStringBuilder(database.ConnectionString);
+            Lifespan.SystemSettings.SQLServer = builder.DataSource;
+            Lifespan.SystemSettings.SQLDatabase = builder.InitialCatalog;
+            using (var server = new SQLServer(database.ConnectionString))
+            {
+                Lifespan.SystemSettings.OrganisationSettings = new SystemOrganisationSettings();
+                new AddressDao().CreateAddress(new Address { UPRN = "S-1", Address1 = "1 Mill Lane", Town = "York", Postcode = "YO1 1AA", Comments = "damp in kitchen" }, server);
+                new AddressDao().CreateAddress(new Address { UPRN = "S-2", Address1 = "2 Mill Lane", Town = "York" }, server);
+                System.Windows.Forms.ListViewItem[] list = null;
+                Utilities.PropertyFilter = new Lifespan.PropertyListFilter(server, ref list);
+                Utilities.PropertyFilter.CustomFilters.Add(new ConventionalFilter(new DataDictionary.SurveyModuleItem(DataDictionary.LifespanDataSets.PropertyAddress), "[Surveys - Properties].[UPRN] like 'S-%'", "S-"));
+                Utilities.PropertyFilter.GetProperties();
+                list = Utilities.PropertyFilter.AddressItemArray;
+                Assert.Equal(new[] { "S-1", "YO1 1AA", "Ad SN", "1 Mill Lane, York", "" }, new[] { 0, 1, 2, 3, 4 }.Select(i => list[0].SubItems[i].Text));
+                using (var search = new Lifespan.SmartSearch())
+                {
+                    search.Show();
+                    search.Controls.Find("SearchString", true)[0].Text = "damp";
+                    ((System.Windows.Forms.Button)search.Controls.Find("buttonSearch", true)[0]).PerformClick();
+                }
+                Assert.Equal(new[] { "Ad SN*", "Ad" }, list.Select(item => item.SubItems[2].Text));
             }
         }
 
