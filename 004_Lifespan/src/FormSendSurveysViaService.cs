@@ -57,37 +57,34 @@ namespace Lifespan
         }
 
         /// <summary>
-        /// Runs once the export is done (before the provider reports it finished): uploads each
-        /// local database in pieces small enough for the service's request limit.
+        /// Runs once the export is done (before the provider reports it finished): queues each
+        /// local database for upload to the surveyor and sends them in the file transfer window,
+        /// which passes each chunk to the service.
         /// </summary>
         protected void Upload()
         {
             if (!checkSecond.Checked)
                 return;
             TransferService service = Connect();
-            // Base64 in a SOAP envelope takes a third more than the bytes sent.
-            int chunk = Math.Max(1024, service.GetMaxRequestLength() / 2);
+            string user = textUser.Text.Trim(), password = textPassword.Text, surveyor = textDevice.Text.Trim();
+            FormFileTransfer.FileTransfer queue = new FormFileTransfer.FileTransfer();
             foreach (string name in new[] { "surveys.sdf", "lsEPC.sdf" })
             {
                 string path = Path.Combine(provider.LocalPath, name);
-                if (!File.Exists(path))
-                    continue;
-                OnUi(() => labelProgress.Text = "Sending " + name);
-                using (FileStream stream = File.OpenRead(path))
-                {
-                    long offset = 0;
-                    do
+                if (File.Exists(path))
+                    queue.AppendUpload(delegate(string file, byte[] buffer, long offset)
                     {
-                        byte[] buffer = new byte[Math.Min(chunk, stream.Length - offset)];
-                        int read = 0;
-                        while (read < buffer.Length)
-                            read += stream.Read(buffer, read, buffer.Length - read);
-                        if (!service.LifespanUploadRequest(textUser.Text.Trim(), textPassword.Text, textDevice.Text.Trim(), name, buffer, offset))
-                            throw new IOException("The Lifesurvey service did not accept " + name + ".");
-                        offset += buffer.Length;
-                    } while (offset < stream.Length);
-                }
+                        if (!service.LifespanUploadRequest(user, password, surveyor, file, buffer, offset))
+                            throw new IOException("The Lifesurvey service did not accept " + file + ".");
+                    }, path);
             }
+            if (queue.Count > 0)
+                Invoke((MethodInvoker)delegate
+                {
+                    FormFileTransfer transfer = new FormFileTransfer();
+                    transfer.LoadFormData("Sending surveys to " + surveyor, queue, true);
+                    transfer.ShowDialog(this);
+                });
         }
     }
 }

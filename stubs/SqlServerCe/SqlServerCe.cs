@@ -58,7 +58,10 @@ namespace System.Data.SqlServerCe
         {
             if (Connection == null) throw new InvalidOperationException("ExecuteReader: Connection property has not been initialized.");
             var c = Connection.Inner.CreateCommand();
-            c.CommandText = CommandText;
+            // SQL Server Compact names an index within its table, SQLite within the file: "PropertyCode" on two tables
+            // becomes [table_PropertyCode].
+            c.CommandText = System.Text.RegularExpressions.Regex.Replace(CommandText ?? "", @"^(\s*create\s+(?:unique\s+)?index\s+)\[?(\w+)\]?(\s+on\s+)\[?([^\]\s(]+)\]?",
+                m => m.Groups[1].Value + "[" + m.Groups[4].Value + "_" + m.Groups[2].Value + "]" + m.Groups[3].Value + "[" + m.Groups[4].Value + "]", System.Text.RegularExpressions.RegexOptions.IgnoreCase);
             foreach (SqlCeParameter p in parameters)
                 c.Parameters.Add(new SqliteParameter(p.ParameterName.StartsWith("@") ? p.ParameterName : "@" + p.ParameterName, p.Value ?? DBNull.Value));
             return c;
