@@ -588,6 +588,9 @@ namespace Lifespan
                 this.server = Core.Utilities.CreateSqlServer();
 
                 PropertyAssets_Load(this, new EventArgs());
+                // At start the list loads when the Decent Homes version is first chosen; on a new
+                // log on the version is unchanged, so the list is loaded here.
+                LoadPropertyAddressList();
                 Show();
                 Thread t = new Thread(ShowReviewNotification);
                 t.Name = "ShowReviewNotification";
