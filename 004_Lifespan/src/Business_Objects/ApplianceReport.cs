@@ -151,16 +151,14 @@ namespace Lifespan.Business_Objects
                         GenerateGroupingRow(dt.Rows[i]);
                     }
 
-                    // Update the Hashtable to hold GRAND totals.
-                    ht["Maintenance Cost"] = ConvertAdapter.ToDouble(ht["Maintenance Cost"]) + ConvertAdapter.ToDouble(dt.Rows[i]["Maintenance Cost"]);
-                    if (!string.IsNullOrEmpty(ConvertAdapter.ToString(dt.Rows[i]["HHSRS Non-Compliant"])))
+                    // Count the appliance into the bucket of its next service date.
+                    DateTime NextService;
+                    if (DateTime.TryParseExact(ConvertAdapter.ToString(dt.Rows[i]["NextServiceDate"]), "dd/MM/yyyy", null, System.Globalization.DateTimeStyles.None, out NextService))
                     {
-                        ht["HHSRS Non-Compliant"] = ConvertAdapter.ToInt32(ht["HHSRS Non-Compliant"]) + 1;
+                        int Days = (NextService - DateTime.Today).Days;
+                        string Bucket = Days < 0 ? "Overdue" : Days <= 7 ? "7 Days" : Days <= 14 ? "8-14 Days" : Days <= 21 ? "15-21 Days" : Days <= 28 ? "22-28 Days" : "Future";
+                        ht[Bucket] = ConvertAdapter.ToInt32(ht[Bucket]) + 1;
                     }
-                    ht["HHSRS Cost"] = ConvertAdapter.ToDouble(ht["HHSRS Cost"]) + ConvertAdapter.ToDouble(dt.Rows[i]["HHSRS Cost"]);
-                    ht["Ecohomes Score"] = ConvertAdapter.ToDouble(ht["Ecohomes Score"]) + ConvertAdapter.ToDouble(dt.Rows[i]["Ecohomes Score"]);
-                    ht["Current SAP"] = ConvertAdapter.ToDouble(ht["Current SAP"]) + ConvertAdapter.ToDouble(dt.Rows[i]["Current SAP"]);
-                    ht["Potential SAP"] = ConvertAdapter.ToDouble(ht["Potential SAP"]) + ConvertAdapter.ToDouble(dt.Rows[i]["Potential SAP"]);
                 }
 
                 // Build the Totals row.
@@ -171,24 +169,16 @@ namespace Lifespan.Business_Objects
                     // least one conventional grouping exists.
                     dr[0] = "Totals/Averages and Rank Weightings";
 
-                    // Reset the Hashtable to perform the Totals Analysis.
-                    ht["Maintenance Cost"] = 0;
-                    ht["HHSRS Non-Compliant"] = 0;
-                    ht["HHSRS Cost"] = 0;
-                    ht["Ecohomes Score"] = 0;
-                    ht["Current SAP"] = 0;
-                    ht["Potential SAP"] = 0;
-
-                    for (int i = 0; i < ReportTable.Rows.Count; i++)
+                    // Complete the last grouping row, then total each bucket.
+                    foreach (string Bucket in new string[] { "Overdue", "7 Days", "8-14 Days", "15-21 Days", "22-28 Days", "Future" })
                     {
-                        // Totals for Maintenance Cost, HHSRS Cost
-                        ht["Maintenance Cost"] = ConvertAdapter.ToDouble(ht["Maintenance Cost"]) + ConvertAdapter.ToDouble(ReportTable.Rows[i]["Maintenance Cost"]);
-                        ht["HHSRS Non-Compliant"] = ConvertAdapter.ToInt32(ht["HHSRS Non-Compliant"]) + ConvertAdapter.ToInt32(ReportTable.Rows[i]["HHSRS Non-Compliant"]);
-                        ht["HHSRS Cost"] = ConvertAdapter.ToDouble(ht["HHSRS Cost"]) + ConvertAdapter.ToDouble(ReportTable.Rows[i]["HHSRS Cost"]);
-                        ht["Ecohomes Score"] = ConvertAdapter.ToDouble(ht["Ecohomes Score"]) + ConvertAdapter.ToDouble(ReportTable.Rows[i]["Ecohomes Score"]);
-                        ht["Current SAP"] = ConvertAdapter.ToDouble(ht["Current SAP"]) + ConvertAdapter.ToDouble(ReportTable.Rows[i]["Current SAP"]);
-                        ht["Potential SAP"] = ConvertAdapter.ToDouble(ht["Potential SAP"]) + ConvertAdapter.ToDouble(ReportTable.Rows[i]["Potential SAP"]);
+                        ReportTable.Rows[ReportTable.Rows.Count - 1][Bucket] = ConvertAdapter.ToInt32(ht[Bucket]);
+                        int Total = 0;
+                        foreach (DataRow row in ReportTable.Rows)
+                            Total += ConvertAdapter.ToInt32(row[Bucket]);
+                        dr[Bucket] = Total;
                     }
+                    ReportTable.Rows.InsertAt(dr, 0);
                 }
 
                 ReportFinished();
@@ -284,9 +274,11 @@ namespace Lifespan.Business_Objects
             InitialiseDataGridGroupings(dgv);
             // These grid columns are added after the grouping columns that
             // InitialiseDataGridGroupings sets up.
-            dgv.Columns.Add("TotalCost", "Total Cost");
-            dgv.Columns.Add("MinimumCost", "Minimum Cost");
-            dgv.Columns.Add("TotalCompliant", "Total Compliant");
+            dgv.Columns.Add("Overdue", "Overdue");
+            dgv.Columns.Add("7 Days", "7 Days");
+            dgv.Columns.Add("8-14 Days", "8-14 Days");
+            dgv.Columns.Add("15-21 Days", "15-21 Days");
+            dgv.Columns.Add("22-28 Days", "22-28 Days");
             dgv.Columns.Add("Future", "Future");
 
             HideUnwantedColumns(dgv);
