@@ -947,7 +947,7 @@ namespace Lifespan
             this.Controls.Add(this.panel1);
             this.Controls.Add(this.groupBox1);
             this.Controls.Add(this.MenuStripTop);
-            this.Icon = ((System.Drawing.Icon)(resources.GetObject("$this.Icon")));
+            this.Icon = Lifespan.Properties.Resources.LifespanHousing; // no .resx in the repository: the icon the other windows use
             this.MainMenuStrip = this.MenuStripTop;
             this.Name = "CustomReports_ProjectManagement";
             this.Text = "Project Management Package";

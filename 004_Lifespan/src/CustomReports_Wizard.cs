@@ -94,7 +94,12 @@ namespace Lifespan
             }
             CustomReportFactory.ReportType type = CustomReportFactory.GetComputerReportType((string)comboReportType.SelectedItem);
             if (OriginalReport != null && OriginalReport.ReportType == type.ToString())
+            {
                 CurrentReport = OriginalReport.Clone();
+                // A blank report handed in (the package window's new report) gets the default groupings.
+                if (CurrentReport.ReportGroupings.Count == 0)
+                    CurrentReport.ReportGroupings = CurrentReport.GetDefaultCustomGroupings();
+            }
             else
             {
                 CurrentReport = CustomReportFactory.CreateCustomReport(type);

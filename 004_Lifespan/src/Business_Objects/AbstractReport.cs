@@ -34,7 +34,7 @@ namespace Lifespan.Business_Objects
         public List<string> DrillDownColumnsShown = new List<string>();
 
         [XmlIgnore]
-        public DataTable ReportTable;
+        public DataTable ReportTable = new DataTable(); // a report not yet run is cloned (ProjectManagementPackageReport.Clone copies the table)
         [XmlIgnore]
         public DataRow LastGroupingRow;
         [XmlIgnore]
