@@ -19,5 +19,7 @@ pids="$pids $!"
 mono stubs/ProjectManagementService/bin/Debug/net48/ProjectManagementService.exe "${PMPORT:-8093}" "$data/projectmanagement" > "$data/projectmanagement.log" 2>&1 &
 pids="$pids $!"
 csharp -e "var k = Microsoft.Win32.Registry.CurrentUser.CreateSubKey(@\"Software\AldaVia\"); k.SetValue(\"SQLServer\", \"127.0.0.1,$sqlport\"); k.SetValue(\"SQLDatabase\", \"Lifespan\"); k.Close();"
+# The program writes dates through the culture's ToString for SQL style 103 (dd/mm/yyyy): a British culture.
+export LANG=en_GB.UTF-8
 exe=004_Lifespan/src/bin/Debug/net48/Lifespan.exe
 if [ -n "$DISPLAY" ]; then mono "$exe" "$@"; else xvfb-run -a -s "-screen 0 1280x1024x24" mono "$exe" "$@"; fi
