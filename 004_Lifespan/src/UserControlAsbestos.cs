@@ -1,4 +1,6 @@
 using System;
+using System.Collections.Generic;
+using System.ComponentModel;
 using System.Windows.Forms;
 using Lifespan.AsbestosModule;
 using Lifespan.Common;
@@ -168,8 +170,11 @@ namespace Lifespan
         /// Shows the record in a property grid; OK is refused (the dialog stays open with the
         /// message) while validate fails.
         /// </summary>
-        private bool EditRecord(string title, object record, Func<bool> validate, Func<string> message)
+        private bool EditRecord(string title, object record, Func<bool> validate, Func<string> message, object lists, Action<string> changed)
         {
+            ListConverter.Lists = lists;
+            ListProvider provider = new ListProvider(record);
+            TypeDescriptor.AddProvider(provider, record);
             using (Form f = new Form())
             {
                 PropertyGrid grid = new PropertyGrid();
@@ -179,6 +184,13 @@ namespace Lifespan
                 grid.SelectedObject = record;
                 grid.PropertySort = PropertySort.Alphabetical;
                 grid.ToolbarVisible = false;
+                // Each change runs the module's own rules (sample ID, results, scores, costs) and shows their outcome.
+                grid.PropertyValueChanged += delegate (object sender, PropertyValueChangedEventArgs e)
+                {
+                    try { changed(e.ChangedItem.PropertyDescriptor.Name); }
+                    catch (Exception ex) { MessageBox.Show(ex.Message, title, MessageBoxButtons.OK, MessageBoxIcon.Warning); }
+                    grid.Refresh();
+                };
                 ok.Text = "OK";
                 ok.DialogResult = DialogResult.OK;
                 cancel.Text = "Cancel";
@@ -202,13 +214,68 @@ namespace Lifespan
                         e.Cancel = true;
                     }
                 };
-                return f.ShowDialog(this) == DialogResult.OK;
+                try { return f.ShowDialog(this) == DialogResult.OK; }
+                finally { TypeDescriptor.RemoveProvider(provider, record); }
+            }
+        }
+
+        /// <summary>
+        /// Offers the business object's list for a field (its public field "&lt;name&gt;List"; the actions
+        /// use ActionList) as the grid's drop-down values.
+        /// </summary>
+        private class ListProvider : TypeDescriptionProvider
+        {
+            public ListProvider(object record) : base(TypeDescriptor.GetProvider(record)) { }
+            public override ICustomTypeDescriptor GetTypeDescriptor(Type objectType, object instance)
+            {
+                return new ListDescriptor(base.GetTypeDescriptor(objectType, instance));
+            }
+        }
+
+        private class ListDescriptor : CustomTypeDescriptor
+        {
+            public ListDescriptor(ICustomTypeDescriptor parent) : base(parent) { }
+            public override PropertyDescriptorCollection GetProperties(Attribute[] attributes)
+            {
+                List<PropertyDescriptor> properties = new List<PropertyDescriptor>();
+                foreach (PropertyDescriptor p in base.GetProperties(attributes))
+                {
+                    properties.Add(ListConverter.Field(p.Name) == null ? p : TypeDescriptor.CreateProperty(p.ComponentType, p, new TypeConverterAttribute(typeof(ListConverter))));
+                }
+                return new PropertyDescriptorCollection(properties.ToArray());
+            }
+            public override PropertyDescriptorCollection GetProperties() { return GetProperties(null); }
+        }
+
+        private class ListConverter : StringConverter
+        {
+            public static object Lists;
+            public static System.Reflection.FieldInfo Field(string property)
+            {
+                return Lists.GetType().GetField((property.StartsWith("Action") ? "Action" : property == "ElementType" ? "Element" : property) + "List", System.Reflection.BindingFlags.Public | System.Reflection.BindingFlags.Instance | System.Reflection.BindingFlags.IgnoreCase);
+            }
+            public override bool GetStandardValuesSupported(ITypeDescriptorContext context) { return true; }
+            public override StandardValuesCollection GetStandardValues(ITypeDescriptorContext context)
+            {
+                List<string> values = new List<string>();
+                foreach (ListItem item in (List<ListItem>)Field(context.PropertyDescriptor.Name).GetValue(Lists))
+                    values.Add(item.Text);
+                return new StandardValuesCollection(values);
             }
         }
 
         private void EditAsbestos(Asbestos a, EditMode mode)
         {
-            if (EditRecord("Asbestos", a, () => asbestosBiz.Validate(a), () => asbestosBiz.ValidationMessage))
+            SQLServer server = Utilities.CreateSqlServer();
+            asbestosBiz.PopulateStaticLists(server);
+            if (mode == EditMode.Update)
+                asbestosBiz.PopulateDynamicLists(a, server);
+            if (EditRecord("Asbestos", a, () => asbestosBiz.Validate(a), () => asbestosBiz.ValidationMessage, asbestosBiz, delegate (string field)
+            {
+                if (field == "SampleType") asbestosBiz.SampleType_Changed(a, server, mode);
+                else if (field == "SampleResults") asbestosBiz.SampleResults_Changed(a, server);
+                else asbestosBiz.State_Changed(a, server);
+            }))
             {
                 asbestosBiz.Save(a, mode, Utilities.CreateSqlServer());
                 LoadFormData(PropertyCode);
@@ -217,7 +284,8 @@ namespace Lifespan
 
         private void EditEvent(AsbestosEvent ev, EditMode mode)
         {
-            if (EditRecord("Asbestos Event", ev, () => eventBiz.Validate(ev), () => eventBiz.ValidationMessage))
+            eventBiz.PopulateStaticLists(Utilities.CreateSqlServer());
+            if (EditRecord("Asbestos Event", ev, () => eventBiz.Validate(ev), () => eventBiz.ValidationMessage, eventBiz, delegate (string field) { }))
             {
                 eventBiz.Save(ev, mode, Utilities.CreateSqlServer());
                 LoadEvents();
@@ -230,6 +298,7 @@ namespace Lifespan
             a.PropertyCode = PropertyCode;
             a.Active = true;
             a.AssessmentDate = DateTime.Today;
+            a.SampleResults = a.ActionTaken = string.Empty;
             EditAsbestos(a, EditMode.Create);
         }
 

@@ -198,7 +198,7 @@ namespace Lifespan.AsbestosModule {
 		public List<ListItem> GetElementList(SQLServer server) { return DescriptionList("Lookup - Asbestos - Element", server); }
 
 		public List<ListItem> GetActionList(SQLServer server) {
-			return ListOf(server, "select [Description], [Description] from [Lookup - Asbestos - Action] where [Active] = 1 order by [Order]");
+			return ListOf(server, "select [Description], [Active] from [Lookup - Asbestos - Action] order by [Order]");
 		}
 
 		/// <summary>

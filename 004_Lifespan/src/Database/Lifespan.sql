@@ -12237,10 +12237,10 @@ INSERT INTO [dbo].[Lookup - Asbestos - Material] ([Code],[Name],[NameOrder],[Sho
 (18,N'Asbestos type',4,N'Chrysotile, Amosite and Crocidolite',NULL,6,3,0,0,N'Not Applicable')
 GO
 INSERT INTO [dbo].[Lookup - Asbestos - Priority] ([Name],[NameOrder],[SubName],[SubNameOrder],[ShortDescription],[LongDescription],[DescriptionOrder],[Score]) VALUES
-(N'Normal occupant activity',1,N'Main type of activity in area',1,N'Rare disturbance activity (e.g. little used store room)',N'Rare disturbance activity (e.g. little used store room)',1,0),
-(N'Normal occupant activity',1,N'Main type of activity in area',1,N'Low disturbance activities (e.g. office type activity)',N'Low disturbance activities (e.g. office type activity)',2,1),
-(N'Normal occupant activity',1,N'Main type of activity in area',1,N'Periodic disturbance (e.g. industrial or vehicular activity which may contact ACMs)',N'Periodic disturbance (e.g. industrial or vehicular activity which may contact ACMs)',3,2),
-(N'Normal occupant activity',1,N'Main type of activity in area',1,N'High levels of disturbance (e.g. fire door with asbestos insulating board sheet in constant use)',N'High levels of disturbance (e.g. fire door with asbestos insulating board sheet in constant use)',4,3),
+(N'Normal occupant activity',1,N'Main type of activity in area',1,N'Rare disturbance (e.g. little used store room)',N'Rare disturbance activity (e.g. little used store room)',1,0),
+(N'Normal occupant activity',1,N'Main type of activity in area',1,N'Low disturbance (e.g. office type activity)',N'Low disturbance activities (e.g. office type activity)',2,1),
+(N'Normal occupant activity',1,N'Main type of activity in area',1,N'Periodic disturbance (e.g. vehicular activity)',N'Periodic disturbance (e.g. industrial or vehicular activity which may contact ACMs)',3,2),
+(N'Normal occupant activity',1,N'Main type of activity in area',1,N'High disturbance (e.g. fire door in constant use)',N'High levels of disturbance (e.g. fire door with asbestos insulating board sheet in constant use)',4,3),
 (N'Likelihood of disturbance',2,N'Location',1,N'Outdoors',N'Outdoors',1,0),
 (N'Likelihood of disturbance',2,N'Location',1,N'Large rooms or well-ventilated areas',N'Large rooms or well-ventilated areas',2,1),
 (N'Likelihood of disturbance',2,N'Location',1,N'Rooms up to 100 m2',N'Rooms up to 100 m2',3,2),
@@ -12251,7 +12251,7 @@ INSERT INTO [dbo].[Lookup - Asbestos - Priority] ([Name],[NameOrder],[SubName],[
 (N'Likelihood of disturbance',2,N'Accessibility',2,N'Routinely disturbed',N'Routinely disturbed',4,3),
 (N'Likelihood of disturbance',2,N'Extent/amount',3,N'Small amounts or items (e.g. strings, gaskets)',N'Small amounts or items (e.g. strings, gaskets)',1,0),
 (N'Likelihood of disturbance',2,N'Extent/amount',3,N'Up to 10 m2 or 10 m pipe run',N'Up to 10 m2 or 10 m pipe run',2,1),
-(N'Likelihood of disturbance',2,N'Extent/amount',3,N'More than 10 m2 to 50 m2 or more than 10 m to 50 m pipe run',N'More than 10 m2 to 50 m2 or more than 10 m to 50 m pipe run',3,2),
+(N'Likelihood of disturbance',2,N'Extent/amount',3,N'10 m2 to 50 m2 or 10 m to 50 m pipe run',N'More than 10 m2 to 50 m2 or more than 10 m to 50 m pipe run',3,2),
 (N'Likelihood of disturbance',2,N'Extent/amount',3,N'More than 50 m2 or more than 50 m pipe run',N'More than 50 m2 or more than 50 m pipe run',4,3),
 (N'Human exposure potential',3,N'Number of occupants',1,N'None',N'None',1,0),
 (N'Human exposure potential',3,N'Number of occupants',1,N'1 to 3',N'1 to 3',2,1),
@@ -12265,10 +12265,10 @@ INSERT INTO [dbo].[Lookup - Asbestos - Priority] ([Name],[NameOrder],[SubName],[
 (N'Human exposure potential',3,N'Average time area is in use',3,N'1 to 3 hours',N'1 to 3 hours',2,1),
 (N'Human exposure potential',3,N'Average time area is in use',3,N'3 to 6 hours',N'3 to 6 hours',3,2),
 (N'Human exposure potential',3,N'Average time area is in use',3,N'More than 6 hours',N'More than 6 hours',4,3),
-(N'Maintenance activity',4,N'Type of maintenance activity',1,N'Minor disturbance (e.g. possibility of contact when gaining access)',N'Minor disturbance (e.g. possibility of contact when gaining access)',1,0),
-(N'Maintenance activity',4,N'Type of maintenance activity',1,N'Low disturbance (e.g. changing light bulbs in asbestos insulating board ceiling)',N'Low disturbance (e.g. changing light bulbs in asbestos insulating board ceiling)',2,1),
-(N'Maintenance activity',4,N'Type of maintenance activity',1,N'Medium disturbance (e.g. lifting one or two asbestos insulating board ceiling tiles to access a valve)',N'Medium disturbance (e.g. lifting one or two asbestos insulating board ceiling tiles to access a valve)',3,2),
-(N'Maintenance activity',4,N'Type of maintenance activity',1,N'High levels of disturbance (e.g. removing a number of asbestos insulating board ceiling tiles to replace a valve or for recabling)',N'High levels of disturbance (e.g. removing a number of asbestos insulating board ceiling tiles to replace a valve or for recabling)',4,3),
+(N'Maintenance activity',4,N'Type of maintenance activity',1,N'Minor disturbance (e.g. contact gaining access)',N'Minor disturbance (e.g. possibility of contact when gaining access)',1,0),
+(N'Maintenance activity',4,N'Type of maintenance activity',1,N'Low disturbance (e.g. changing light bulbs)',N'Low disturbance (e.g. changing light bulbs in asbestos insulating board ceiling)',2,1),
+(N'Maintenance activity',4,N'Type of maintenance activity',1,N'Medium disturbance (e.g. lifting ceiling tiles)',N'Medium disturbance (e.g. lifting one or two asbestos insulating board ceiling tiles to access a valve)',3,2),
+(N'Maintenance activity',4,N'Type of maintenance activity',1,N'High disturbance (e.g. removing ceiling tiles)',N'High levels of disturbance (e.g. removing a number of asbestos insulating board ceiling tiles to replace a valve or for recabling)',4,3),
 (N'Maintenance activity',4,N'Frequency of maintenance activity',2,N'Asbestos unlikely to be disturbed for maintenance',N'Asbestos unlikely to be disturbed for maintenance',1,0),
 (N'Maintenance activity',4,N'Frequency of maintenance activity',2,N'Once a year or less',N'Once a year or less',2,1),
 (N'Maintenance activity',4,N'Frequency of maintenance activity',2,N'More than once a year',N'More than once a year',3,2),
@@ -12280,7 +12280,7 @@ INSERT INTO [dbo].[Lookup - Asbestos - Action] ([Description],[Order],[Active]) 
 (N'Repair',3,1),
 (N'Encapsulate',4,1),
 (N'Enclose',5,1),
-(N'Remove',6,1),
+(N'Remove',6,0),
 (N'Not Applicable',7,1),
 (N'No Access',10,1)
 GO
