@@ -378,6 +378,8 @@ namespace Lifespan
             this.textBoxSummary.ReadOnly = true;
             this.textBoxSummary.ScrollBars = ScrollBars.Vertical;
             this.textBoxSummary.ContextMenuStrip = this.contextMenuStripSummary;
+            // Mono's text boxes keep their own edit menu ahead of a ContextMenuStrip; clearing it lets the summary menu show.
+            this.textBoxSummary.ContextMenu = null;
             this.tabPageSummary.Controls.Add(this.textBoxSummary);
 
             this.listViewEvents.Dock = DockStyle.Fill;
