@@ -11303,7 +11303,7 @@ CREATE TABLE [dbo].[Surveys - Specialist Surveys] (
   [Problem] nvarchar(255) NULL,
   [PropertyCode] int NULL,
   [Specialist] nvarchar(255) NULL,
-  [SpecialistCode] int NULL
+  [SpecialistCode] int NOT NULL IDENTITY(1,1) PRIMARY KEY
 )
 GO
 
