@@ -207,7 +207,16 @@ namespace Lifespan
 
 		private void toolStripMenuItemView_Click(object sender, EventArgs e)
 		{
-			if (Selected != null) Utilities.OpenInProgram(FilePath(Selected));
+			if (Selected == null) return;
+			// Images open in the built-in viewer, as the fire attachments do; other files go to their program.
+			if (Utilities.IsImageFile(Selected.Filename))
+			{
+				FormViewPhotograph frm = new FormViewPhotograph();
+				frm.LoadFormData(FilePath(Selected));
+				frm.ShowDialog();
+			}
+			else
+				Utilities.OpenInProgram(FilePath(Selected));
 		}
 
 		private void InitializeComponent()
