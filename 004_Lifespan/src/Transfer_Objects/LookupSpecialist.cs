@@ -7,8 +7,9 @@ namespace Lifespan.Transfer_Objects
     /// </summary>
     public class LookupSpecialist
     {
-        public int SpecialistCode;
-        public string Specialist;
+        // Properties: the document form binds its combo to these by name (DisplayMember/ValueMember).
+        public int SpecialistCode { get; set; }
+        public string Specialist { get; set; }
         public short MenuOrder;
         public bool Default;
         public bool NotSpecialist;
