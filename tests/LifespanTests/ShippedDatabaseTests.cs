@@ -78,6 +78,39 @@ namespace LifespanTests
                 Assert.Equal(marked, new RatesDao().GetDefaultDetrComponentCode(server));
             }
         }
+
+        [Fact]
+        public void AsbestosSampleOnTheShippedLookupsIsScoredValidAndStaysActiveWhenLabelled()
+        {
+            using (var server = new SQLServer(database.ConnectionString))
+            {
+                new AddressDao().CreateAddress(new Address { UPRN = "T-3", Address1 = "3 Mill Lane" }, server);
+                var biz = new Lifespan.AsbestosModule.AsbestosBiz();
+                var a = new Lifespan.AsbestosModule.Asbestos { PropertyCode = new AddressDao().SelectAddress("T-3", server).PropertyCode, AssessmentDate = System.DateTime.Today,
+                    SurveyType = "Management", SurveyorName = "S", ConsultantName = "C", ElementType = "Wall", Location1 = "Internal", Location2 = "Kitchen", SampleType = "Sampled" };
+                biz.SampleType_Changed(a, server, EditMode.Create);
+                a.SampleResults = "Positive";
+                biz.SampleResults_Changed(a, server);
+                // Every description takes the longest text its list offers.
+                foreach (string list in new[] { "MADescription1", "MADescription2", "MADescription3", "MADescription4", "PADescription1", "PADescription2", "PADescription3",
+                    "PADescription4", "PADescription5", "PADescription6", "PADescription7", "PADescription8", "PADescription9" })
+                {
+                    string longest = "";
+                    foreach (ListItem item in (System.Collections.Generic.List<ListItem>)biz.GetType().GetField(list + "List").GetValue(biz))
+                        if (item.Text.Length > longest.Length) longest = item.Text;
+                    a.GetType().GetProperty(list).SetValue(a, longest);
+                }
+                a.ActionRequired = "Monitor condition";
+                a.ActionTaken = "Label";
+                a.Quantity = 3;
+                biz.State_Changed(a, server);
+                Assert.True(a.Active);
+                Assert.Equal(a.MATotal + a.PATotal, a.RATotal);
+                Assert.True(a.RATotal > 0);
+                Assert.True(biz.Validate(a), biz.ValidationMessage);
+                Assert.Equal("T-3-S-1", a.SampleID);
+            }
+        }
     }
 }
 
