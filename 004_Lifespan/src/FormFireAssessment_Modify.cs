@@ -1398,6 +1398,9 @@ namespace Lifespan
                 this.AutoSize = true;
                 this.CellBorderStyle = TableLayoutPanelCellBorderStyle.Single;
                 this.Size = new Size(740, 40);
+                // Mono widens an auto-sized panel until every percent column fits its content (3,500 pixels for
+                // the nine protector columns, most of them off the tab); the cap keeps the percentages of 740.
+                this.MaximumSize = new Size(740, 0);
                 this.Location = new Point(5, 3);
             }
         }
