@@ -98,7 +98,9 @@ namespace Lifespan
             {
                 public RatesData Data;
                 public TextBox Description, Uom;
-                public NumericUpDown Cost, Life;
+                public NumericUpDown Cost, Life, CyclicalCost, CyclicalFrequency;
+                public CheckBox Cyclical;
+                public CheckedListBox DecentHomes;
             }
 
             public Details(RatesHeader headerIn)
@@ -134,6 +136,29 @@ namespace Lifespan
                 boxes.Life.Maximum = 200;
                 boxes.Life.Value = Math.Max((short)0, data.Life);
                 AddField(action + " life (years):", boxes.Life);
+                boxes.Cyclical = new CheckBox();
+                boxes.Cyclical.Text = "Requires cyclical maintenance";
+                boxes.Cyclical.Checked = data.RequiresCyclicalMaintenance;
+                AddField(action + " cyclical:", boxes.Cyclical);
+                boxes.CyclicalCost = new NumericUpDown();
+                boxes.CyclicalCost.DecimalPlaces = 2;
+                boxes.CyclicalCost.Maximum = 10000000;
+                boxes.CyclicalCost.Value = (decimal)Math.Max(0, data.CyclicalCost);
+                AddField(action + " cyclical cost:", boxes.CyclicalCost);
+                boxes.CyclicalFrequency = new NumericUpDown();
+                boxes.CyclicalFrequency.Maximum = 1000;
+                boxes.CyclicalFrequency.Value = Math.Max(0, data.CyclicalFrequency);
+                AddField(action + " cyclical frequency:", boxes.CyclicalFrequency);
+                // The Decent Homes state of repair components this work renews (DH2Key1..11, DH2Other1..3).
+                boxes.DecentHomes = new CheckedListBox();
+                boxes.DecentHomes.CheckOnClick = true;
+                boxes.DecentHomes.Height = 80;
+                foreach (DataRow row in Utilities.CreateSqlServer().GetDataTable("select [AttributeFieldName], [Attribute] from [Decent Homes 2 - Costs] where [AttributeFieldName] like 'DH2%' order by [MenuOrder1], [MenuOrder2]").Rows)
+                {
+                    string field = row["AttributeFieldName"].ToString();
+                    boxes.DecentHomes.Items.Add(new ListItem(row["Attribute"].ToString(), field), (bool)typeof(RatesData).GetField(field).GetValue(data));
+                }
+                AddField(action + " Decent Homes components:", boxes.DecentHomes);
                 return boxes;
             }
 
@@ -168,6 +193,11 @@ namespace Lifespan
                 data.UOM = boxes.Uom.Text;
                 data.Cost = (double)boxes.Cost.Value;
                 data.Life = (short)boxes.Life.Value;
+                data.RequiresCyclicalMaintenance = boxes.Cyclical.Checked;
+                data.CyclicalCost = (double)boxes.CyclicalCost.Value;
+                data.CyclicalFrequency = (int)boxes.CyclicalFrequency.Value;
+                for (int i = 0; i < boxes.DecentHomes.Items.Count; i++)
+                    typeof(RatesData).GetField((string)((ListItem)boxes.DecentHomes.Items[i]).Value).SetValue(data, boxes.DecentHomes.GetItemChecked(i));
                 if (boxes.Data == null)
                 {
                     data.OriginalCost = data.Cost;

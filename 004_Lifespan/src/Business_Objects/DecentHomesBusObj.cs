@@ -48,9 +48,23 @@ namespace Lifespan.Business_Objects
             Hashtable unitCosts = new Hashtable();
             if (!keepCosts)
             {
-                foreach (DataRow row in server.GetDataTable("select [AttributeFieldName], [Cost] from [Decent Homes 2 - Costs]").Rows)
+                // A thermal comfort item (DH4_n) costs what its chosen type (Value) costs; a type
+                // costing nothing complies. The other items have one row each.
+                foreach (DataRow row in server.GetDataTable("select [AttributeFieldName], [Value], [Cost] from [Decent Homes 2 - Costs]").Rows)
                 {
-                    unitCosts[ConvertAdapter.ToString(row["AttributeFieldName"])] = ConvertAdapter.ToDouble(row["Cost"]);
+                    string item = ConvertAdapter.ToString(row["AttributeFieldName"]);
+                    if (!item.StartsWith("DH4_") || ConvertAdapter.ToString(row["Value"]) == (string)Get(dh, item))
+                        unitCosts[item] = ConvertAdapter.ToDouble(row["Cost"]);
+                }
+                foreach (string item in Items("DH4_", 3))
+                    Set(dh, item + "Compliant", !unitCosts.ContainsKey(item) || (double)unitCosts[item] == 0);
+                // A state of repair component fails when it is past its lifetime and in poor condition.
+                DecentHomesDao dao = new DecentHomesDao();
+                foreach (string item in Items("DH2Key", 11).Concat(Items("DH2Other", 3)))
+                {
+                    string ageField = item.StartsWith("DH2Key") ? "DH2KeyAge" + item.Substring(6) : "DH2OtherAge" + item.Substring(8);
+                    Set(dh, item, !(IsOld((string)Get(dh, ageField), dao.GetDecentHomesLifetime(dh.DwellingType, item, server))
+                        && (bool)Get(dh, ageField.Replace("Age", "Poor"))));
                 }
             }
 
@@ -69,6 +83,9 @@ namespace Lifespan.Business_Objects
             bool dh3 = Criterion(dh, Items("DH3_", 6), "", 2, keepCosts, unitCosts, ref total, ref minimum, "DH3");
             bool dh4 = Criterion(dh, Items("DH4_", 3), "Compliant", 0, keepCosts, unitCosts, ref total, ref minimum, "DH4");
 
+            dh.DH2NonCompliantAttributes = (short)(dh.DH2KeyNonCompliantAttributes + dh.DH2OtherNonCompliantAttributes);
+            dh.TotalNonCompliantAttributes = (short)(dh.DH1NonCompliantAttributes + dh.DH2NonCompliantAttributes + dh.DH3NonCompliantAttributes + dh.DH4NonCompliantAttributes);
+            dh.TotalNonCompliantCategories = (short)((dh1 ? 0 : 1) + (dh.DH2Compliant ? 0 : 1) + (dh3 ? 0 : 1) + (dh4 ? 0 : 1));
             dh.Compliant = dh.CompliantOverride || (dh1 && dh.DH2Compliant && dh3 && dh4);
             dh.TotalCost = total;
             dh.MinimumCost = minimum;
@@ -118,9 +135,19 @@ namespace Lifespan.Business_Objects
             Set(dh, criterion + "Compliant", compliant);
             Set(dh, criterion + "TotalCost", criterionTotal);
             Set(dh, criterion + "MinimumCost", criterionMinimum);
+            Set(dh, criterion + "NonCompliantAttributes", (short)failing.Count);
             total += criterionTotal;
             minimum += criterionMinimum;
             return compliant;
+        }
+
+        /// <summary>
+        /// "Old", or an age in years beyond the component's lifetime (-1: none given).
+        /// </summary>
+        private static bool IsOld(string Age, int lifetime)
+        {
+            int years;
+            return Age == "Old" || (int.TryParse(Age, out years) && lifetime >= 0 && years > lifetime);
         }
 
         /// <summary>
@@ -146,12 +173,9 @@ namespace Lifespan.Business_Objects
                     if (!(bool)typeof(RatesData).GetField(item).GetValue(rates)) continue;
                     string ageField = item.StartsWith("DH2Key") ? "DH2KeyAge" + item.Substring(6) : "DH2OtherAge" + item.Substring(8);
                     string poorField = ageField.Replace("Age", "Poor");
-                    int lifetime = dao.GetDecentHomesLifetime(dh.DwellingType, item, server);
-                    int years;
-                    bool old = Age == "Old" || (int.TryParse(Age, out years) && lifetime >= 0 && years > lifetime);
                     Set(dh, ageField, Age);
                     Set(dh, poorField, Worse);
-                    Set(dh, item, Ignored || !(old && Worse));
+                    Set(dh, item, Ignored || !(IsOld(Age, dao.GetDecentHomesLifetime(dh.DwellingType, item, server)) && Worse));
                     changed = true;
                 }
                 if (!changed) continue;

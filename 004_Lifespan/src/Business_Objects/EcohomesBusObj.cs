@@ -3211,7 +3211,9 @@ namespace Lifespan.Business_Objects
 
 		public string CustomReportName;
 		public bool LaunchAfterExport;
-		public AsposeCellsWrapper cells = new AsposeCellsWrapper();
+		// Made (and its licence checked) when a report first uses it, not with every calculation.
+		private AsposeCellsWrapper cellsWrapper;
+		public AsposeCellsWrapper cells { get { return cellsWrapper ?? (cellsWrapper = new AsposeCellsWrapper()); } }
 		public SaveFormat format;
 		public string PropertyCodeInCriteria;
 		public DataTable CurrentEcohomesAssessments;
