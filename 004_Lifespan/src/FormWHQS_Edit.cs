@@ -26,7 +26,8 @@ namespace Lifespan
 		public void LoadFormData(Whqs whqsIn, string itemName)
 		{
 			whqs = whqsIn;
-			item = itemName;
+			// The override tick boxes open the editor of their item too (R3_10Override is item R3_10).
+			item = itemName = itemName.Replace("Override", string.Empty);
 			SetChoices(itemName + "Class", Classifications);
 			LoadFormData("WHQS " + itemName, whqs, itemName + "Class", itemName + "Override", itemName + "Cost");
 			this.FormClosed += new FormClosedEventHandler(this.FormWHQS_Edit_FormClosed);

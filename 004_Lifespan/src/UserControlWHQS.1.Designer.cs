@@ -859,11 +859,22 @@ namespace Lifespan
             this.panelWHQSButton.Dock = System.Windows.Forms.DockStyle.Bottom;
             this.panel1.Dock = System.Windows.Forms.DockStyle.Top;
             this.panel4.Dock = System.Windows.Forms.DockStyle.Top;
-            this.Controls.Add(this.tabControlWHQS);
-            this.Controls.Add(this.tableLayoutPanelHeader);
-            this.Controls.Add(this.panelWHQSButton);
-            this.Controls.Add(this.panel1);
-            this.Controls.Add(this.panel4);
+            this.panelWHQS.Dock = System.Windows.Forms.DockStyle.Fill;
+            this.panelWHQS.ContextMenuStrip = this.contextMenuStripWHQS;
+            this.panelWHQS.Controls.Add(this.tabControlWHQS);
+            this.panelWHQS.Controls.Add(this.tableLayoutPanelHeader);
+            this.panelWHQS.Controls.Add(this.panelWHQSButton);
+            this.panelWHQS.Controls.Add(this.panel1);
+            this.panelWHQS.Controls.Add(this.panel4);
+            // Controls whose settings were in the missing parts are named after their fields (the editor reads the item from the name).
+            foreach (System.Reflection.FieldInfo field in typeof(UserControlWHQS).GetFields(System.Reflection.BindingFlags.NonPublic | System.Reflection.BindingFlags.Instance))
+            {
+                System.Windows.Forms.Control control = field.GetValue(this) as System.Windows.Forms.Control;
+                if (control != null && string.IsNullOrEmpty(control.Name)) control.Name = field.Name;
+            }
+            // Items whose settings were in the missing parts open the item editor like the others.
+            foreach (System.Windows.Forms.Control control in new System.Windows.Forms.Control[] { this.R1_10Cost, this.R1_4Cost, this.R1_5Cost, this.R1_6Cost, this.R1_7Cost, this.R1_8Cost, this.R1_9Cost, this.R2_7aClass, this.R3_10Cost, this.R3_10aClass, this.R3_1Cost, this.R3_5Cost, this.R3_9Cost, this.R4_10Class, this.R4_11Class, this.R4_1Class, this.R4_1Cost, this.R4_2Class, this.R4_2Cost, this.R4_3Class, this.R4_3Cost, this.R4_4Class, this.R4_5Class, this.R4_6Class, this.R4_7Class, this.R4_8Class, this.R4_9Class, this.R6_1Class, this.R6_1Cost, this.R6_2Class, this.R6_2Cost, this.R6_3Class, this.R6_3Cost, this.R6_4Class, this.R6_4Cost, this.R6_5Class, this.R6_5Cost, this.R6_6Class, this.R6_6Cost, this.R6_7Class, this.R6_7Cost, this.R6_8Class, this.R6_8Cost, this.R7_4Cost, this.R7_5Cost, this.R7_6Cost, this.R7_7Cost, this.R7_8Cost, this.R7_9Cost })
+                control.Click += new System.EventHandler(this.FormWHQS_Edit_Show_Click);
         }
     }
 }
