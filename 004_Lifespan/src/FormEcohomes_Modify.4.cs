@@ -264,7 +264,7 @@ namespace Lifespan
 				
 
 				// Request the ecohomes list content be refreshed
-				ah(this.PropertyCode);
+				if (UpdateParentControl != null) UpdateParentControl(this.PropertyCode);
 
                 // close the form without confirmation from the user
 				this.ForceClosing = true;

@@ -1803,11 +1803,9 @@ namespace Lifespan
             this.Save.Name = "Save";
             this.Save.Text = "Save";
             this.Save.AutoSize = true;
-            this.tableLayoutPanel3.Controls.Add(this.Save);
             this.Cancel.Name = "Cancel";
             this.Cancel.Text = "Cancel";
             this.Cancel.AutoSize = true;
-            this.tableLayoutPanel3.Controls.Add(this.Cancel);
             this.label3.Name = "label3";
             this.label3.AutoSize = true;
             this.label3.Text = "3";
@@ -2172,7 +2170,10 @@ namespace Lifespan
             this.flowLayoutPanelLayout = new System.Windows.Forms.FlowLayoutPanel();
             this.flowLayoutPanelLayout.AutoSize = true;
             this.flowLayoutPanelLayout.Dock = System.Windows.Forms.DockStyle.Bottom;
+            this.tableLayoutPanel3.Size = new System.Drawing.Size(880, 160);
             this.flowLayoutPanelLayout.Controls.Add(this.tableLayoutPanel3);
+            this.flowLayoutPanelLayout.Controls.Add(this.Save);
+            this.flowLayoutPanelLayout.Controls.Add(this.Cancel);
             this.Controls.Add(this.tabControl1);
             this.Controls.Add(this.flowLayoutPanelLayout);
             this.ClientSize = new System.Drawing.Size(900, 650);
