@@ -549,7 +549,7 @@ namespace Lifespan
 							short replaceLife = System.Convert.ToInt16(ReplaceLife.Text);
 							short aveYear = System.Convert.ToInt16(ReplaceYear.Text);
 
-							ss = "RatesHeaderCodeReplacement = " + combo0.DataObject[1] + ", " +
+							ss = "RatesHeaderCodeReplacement = " + combo0.DataObject[0] + ", " +
 								"[InstallationDate] = " + SqlHelpers.ConvertDateSqlString(InstallationDate.NullableValue);
 
 							strwhere = "MaintenanceHeaderCode = " + mpResults[0]["MaintenanceHeaderCode"];
@@ -560,7 +560,7 @@ namespace Lifespan
 							// material's rates data.
 							if (RatesDataCode == 0)
 							{
-								RatesDataCode = System.Convert.ToInt32(combo0.DataObject[0]);
+								RatesDataCode = System.Convert.ToInt32(combo0.DataObject[1]);
 							}
 
 							
@@ -572,8 +572,8 @@ namespace Lifespan
                             replaceMaintenanceData.Category3Code = System.Convert.ToInt32(combo0.DataObject[4]);
                             replaceMaintenanceData.Category4Code = System.Convert.ToInt32(combo0.DataObject[5]);
 							replaceMaintenanceData.RatesItemCode = FilterRatesItemCode;
-							replaceMaintenanceData.RatesHeaderCode = System.Convert.ToInt32(combo0.DataObject[1]);
-							replaceMaintenanceData.RatesDataCode = System.Convert.ToInt32(combo0.DataObject[0]);
+							replaceMaintenanceData.RatesHeaderCode = System.Convert.ToInt32(combo0.DataObject[0]);
+							replaceMaintenanceData.RatesDataCode = System.Convert.ToInt32(combo0.DataObject[1]);
 							// The element and subelement sit at indexes 9 and 10 in the material
 							// combo, but at 8 and 9 in the repair list combo.
 							replaceMaintenanceData.ElementCode = System.Convert.ToInt32(combo0.DataObject[9]);
@@ -630,8 +630,8 @@ namespace Lifespan
                                     replaceMaintenanceData.Category3Code = System.Convert.ToInt32(combo0.DataObject[4]);
                                     replaceMaintenanceData.Category4Code = System.Convert.ToInt32(combo0.DataObject[5]);
 									replaceMaintenanceData.RatesItemCode = FilterRatesItemCode;
-									replaceMaintenanceData.RatesHeaderCode = System.Convert.ToInt32(combo0.DataObject[1]);
-									replaceMaintenanceData.RatesDataCode = System.Convert.ToInt32(combo0.DataObject[0]);
+									replaceMaintenanceData.RatesHeaderCode = System.Convert.ToInt32(combo0.DataObject[0]);
+									replaceMaintenanceData.RatesDataCode = System.Convert.ToInt32(combo0.DataObject[1]);
 									replaceMaintenanceData.ElementCode = System.Convert.ToInt32(combo0.DataObject[9]);
 									replaceMaintenanceData.SubelementCode = System.Convert.ToInt32(combo0.DataObject[10]);
 									// Later cycles get the default condition and first priority
