@@ -78,6 +78,32 @@ namespace LifespanTests
                 Assert.Equal(marked, new RatesDao().GetDefaultDetrComponentCode(server));
             }
         }
+
+        [Fact]
+        public void DecentHomesFailsOldPoorComponentAndInefficientHeatingAndKeepsAnOverride()
+        {
+            using (var server = new SQLServer(database.ConnectionString))
+            {
+                var dh = new DecentHomes { PropertyCode = 901, DwellingType = "House or Bungalow", DH2KeyAge6 = "Old", DH2KeyPoor6 = true, DH2KeyAge1 = "Old", DH4_1 = "No Efficient Heating",
+                    DH1_1 = true, DH1_2 = true, DH1_3 = true, DH1_4 = true, DH1_5 = true, DH1_6 = true, DH1_7 = true, DH1_8 = true, DH1_9 = true,
+                    DH3_1 = true, DH3_2 = true, DH3_3 = true, DH3_4 = true, DH3_5 = true, DH3_6 = true };
+                var busObj = new DecentHomesBusObj();
+                busObj.CalculateDecentHomes(dh, server, false);
+                Assert.False(dh.DH2Key6);
+                Assert.True(dh.DH2Key1);
+                Assert.False(dh.Compliant);
+                Assert.Equal(7000.0, dh.TotalCost);
+                Assert.Equal(2, dh.TotalNonCompliantCategories);
+                dh.DH2Key6Override = true;
+                dh.DH2Key6Cost = 2000;
+                busObj.CalculateDecentHomes(dh, server, true);
+                new DecentHomesDao().CreateDecentHomes(dh, server);
+                DecentHomes stored = new DecentHomesDao().SelectDecentHomes(901, server);
+                Assert.True(stored.DH2Key6Override);
+                Assert.Equal(2000.0, stored.DH2Key6MinimumCost);
+                Assert.Equal(5500.0, stored.TotalCost);
+            }
+        }
     }
 }
 
