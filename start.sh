@@ -1,12 +1,12 @@
 #!/bin/bash
 # The README's start command: builds, starts the stand-ins on loopback (SQL Server, the remote
-# services, project management), points the program's registry settings at them and runs Lifespan.exe on Mono
+# services, project management, RdSAP 9.91 editing sessions), points the program's registry settings at them and runs Lifespan.exe on Mono
 # (under Xvfb when there is no display). Data stays in $LIFESPAN_DATA (default ~/.lifespan).
 cd "$(dirname "$0")" || exit 1
 export MONO_IOMAP=all
 data=${LIFESPAN_DATA:-$HOME/.lifespan}; sqlport=${SQLPORT:-14330}; svcport=${SERVICESPORT:-8096}
 dotnet build Lifespan.sln -nologo -v q -clp:ErrorsOnly || exit 1
-mkdir -p "$data/db" "$data/services" "$data/projectmanagement"
+mkdir -p "$data/db" "$data/services" "$data/projectmanagement" "$data/rdsapdatatransfer"
 mono stubs/SqlServer/bin/Debug/net48/SqlServerStandIn.exe --port "$sqlport" --data "$data/db" \
     --schema '*lsEPC*=004_Lifespan/src/Database/lsEPC.sql' --schema 004_Lifespan/src/Database/Lifespan.sql \
     --catalog lsLifespan > "$data/sqlserver.log" 2>&1 &
@@ -17,6 +17,8 @@ DISPLAY= mono stubs/Services/bin/Debug/net48/LifespanServices.exe "$svcport" "$d
     "Server=127.0.0.1,$sqlport;Database=lsLifespan;User ID=lifespan;Password=x" > "$data/services.log" 2>&1 &
 pids="$pids $!"
 mono stubs/ProjectManagementService/bin/Debug/net48/ProjectManagementService.exe "${PMPORT:-8093}" "$data/projectmanagement" > "$data/projectmanagement.log" 2>&1 &
+pids="$pids $!"
+mono stubs/RdSAPDataTransfer/bin/Debug/net48/RdSAPDataTransferService.exe "${RDSAPPORT:-8094}" "$data/rdsapdatatransfer" > "$data/rdsapdatatransfer.log" 2>&1 &
 pids="$pids $!"
 csharp -e "var k = Microsoft.Win32.Registry.CurrentUser.CreateSubKey(@\"Software\AldaVia\"); k.SetValue(\"SQLServer\", \"127.0.0.1,$sqlport\"); k.SetValue(\"SQLDatabase\", \"Lifespan\"); k.Close();"
 exe=004_Lifespan/src/bin/Debug/net48/Lifespan.exe

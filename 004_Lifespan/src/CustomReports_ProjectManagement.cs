@@ -947,7 +947,7 @@ namespace Lifespan
             this.Controls.Add(this.panel1);
             this.Controls.Add(this.groupBox1);
             this.Controls.Add(this.MenuStripTop);
-            this.Icon = ((System.Drawing.Icon)(resources.GetObject("$this.Icon")));
+            this.Icon = ((System.Drawing.Icon)(Lifespan.Properties.Resources.GetObject("$this.Icon")));
             this.MainMenuStrip = this.MenuStripTop;
             this.Name = "CustomReports_ProjectManagement";
             this.Text = "Project Management Package";

@@ -268,6 +268,22 @@ namespace Lifespan {
 			frmRdSAP2005CloneType.Close();
 		}
 		
+		private void batchApplyToolStripMenuItem_Click(object sender, EventArgs e) {
+			// The user picks the properties (highlighted, selected or all), then the values of the
+			// clicked group of fields, which the batch form writes to each of their surveys.
+			FormGenericPropertySelection property = new FormGenericPropertySelection();
+			if (property.ShowDialog() == DialogResult.OK) {
+				System.Collections.ArrayList propertyList = Utilities.GetSelectedProperties(property.ApplySetting, this.PropertyCode);
+				if (propertyList.Count == 0) {
+					return;
+				}
+				FormRdSAP2005_BatchApply frm = new FormRdSAP2005_BatchApply();
+				frm.LoadFormData(propertyList, (Lifespan.Business_Objects.RdSAP2005BusObj.BatchApplyMode)((ToolStripItem)sender).Tag, property.ApplySetting);
+				frm.ShowDialog();
+				this.LoadFormData(this.PropertyCode);
+			}
+		}
+
 		private void BatchUpdateableField_Click(object sender, EventArgs e) {
 			// Editing is allowed only for users whose energy efficiency module setting equals 1;
 			// for anyone else the click does nothing.

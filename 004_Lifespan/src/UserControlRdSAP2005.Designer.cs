@@ -474,6 +474,7 @@ namespace Lifespan
         private System.Windows.Forms.ToolStripMenuItem calculateOutstandingsurveysToolStripMenuItem;
         private System.Windows.Forms.ContextMenuStrip contextMenuStripRdSAP2005;
         private System.Windows.Forms.ToolStripMenuItem copyToolStripMenuItem;
+        private System.Windows.Forms.ToolStripMenuItem batchApplyToolStripMenuItem;
         private System.Windows.Forms.GroupBox groupBox1;
         private System.Windows.Forms.GroupBox groupBox2;
         private System.Windows.Forms.ToolStripMenuItem helpToolStripMenuItem;
@@ -995,7 +996,11 @@ namespace Lifespan
             this.toolStripMenuItemEditSAP2005ImprovementMeasures.Text = "Edit SAP2005Improvement Measures";
             this.viewLastLodgedEPCToolStripMenuItem.Text = "view Last Lodged EPCTool Strip Menu Item";
             this.visitIxbevexcomToolStripMenuItem.Text = "visit Ixbevexcom Tool Strip Menu Item";
-            this.contextMenuStripRdSAP2005.Items.AddRange(new System.Windows.Forms.ToolStripItem[] { this.AddressMatchingToolStripMenuItem, this.ToolStripMenuItemCopy, this.ToolStripMenuItemDelete, this.ToolStripMenuItemEPCReport, this.ToolStripMenuItemEdit, this.ToolStripMenuItemFilterBySelection, this.ToolStripMenuItemNew, this.calculateOutstandingsurveysToolStripMenuItem, this.copyToolStripMenuItem, this.helpToolStripMenuItem, this.manuallyAssignRRNToolStripMenuItem, this.postAssessmentToCompanyAccountToolStripMenuItem, this.rdSAP2005AssessmentToolStripMenuItem, this.rdSAPConversionToolStripMenuItem, this.synchroniseToolStripMenuItem, this.toolStripMenuItemEditSAP2005ImprovementMeasures, this.viewLastLodgedEPCToolStripMenuItem, this.visitIxbevexcomToolStripMenuItem });
+            // Batch apply: one item per group of fields FormRdSAP2005_BatchApply can apply (RdSAP2005BusObj.BatchApplyMode).
+            this.batchApplyToolStripMenuItem = new System.Windows.Forms.ToolStripMenuItem("Batch Apply");
+            foreach (Lifespan.Business_Objects.RdSAP2005BusObj.BatchApplyMode mode in new[] { Lifespan.Business_Objects.RdSAP2005BusObj.BatchApplyMode.Walls, Lifespan.Business_Objects.RdSAP2005BusObj.BatchApplyMode.Roof, Lifespan.Business_Objects.RdSAP2005BusObj.BatchApplyMode.Windows, Lifespan.Business_Objects.RdSAP2005BusObj.BatchApplyMode.GroundFloor, Lifespan.Business_Objects.RdSAP2005BusObj.BatchApplyMode.MainHeating, Lifespan.Business_Objects.RdSAP2005BusObj.BatchApplyMode.SecondaryHeating })
+                this.batchApplyToolStripMenuItem.DropDownItems.Add(new System.Windows.Forms.ToolStripMenuItem(mode.ToString(), null, this.batchApplyToolStripMenuItem_Click) { Tag = mode });
+            this.contextMenuStripRdSAP2005.Items.AddRange(new System.Windows.Forms.ToolStripItem[] { this.AddressMatchingToolStripMenuItem, this.batchApplyToolStripMenuItem, this.ToolStripMenuItemCopy, this.ToolStripMenuItemDelete, this.ToolStripMenuItemEPCReport, this.ToolStripMenuItemEdit, this.ToolStripMenuItemFilterBySelection, this.ToolStripMenuItemNew, this.calculateOutstandingsurveysToolStripMenuItem, this.copyToolStripMenuItem, this.helpToolStripMenuItem, this.manuallyAssignRRNToolStripMenuItem, this.postAssessmentToCompanyAccountToolStripMenuItem, this.rdSAP2005AssessmentToolStripMenuItem, this.rdSAPConversionToolStripMenuItem, this.synchroniseToolStripMenuItem, this.toolStripMenuItemEditSAP2005ImprovementMeasures, this.viewLastLodgedEPCToolStripMenuItem, this.visitIxbevexcomToolStripMenuItem });
             this.ContextMenuStrip = this.contextMenuStripRdSAP2005;
             this.flowTabPage1 = new System.Windows.Forms.FlowLayoutPanel();
             this.flowTabPage1.Dock = System.Windows.Forms.DockStyle.Fill;

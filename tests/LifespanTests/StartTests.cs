@@ -24,6 +24,13 @@ namespace LifespanTests
         }
 
         [Fact]
+        public void ProjectManagementPackageWindowBuildsWithoutItsIconFile()
+        {
+            using (CustomReports_ProjectManagement form = new CustomReports_ProjectManagement())
+                Assert.NotNull(form.Icon);
+        }
+
+        [Fact]
         public void AddressCloneCopiesTheFields()
         {
             Address address = new Address { UPRN = "100001", DistrictName = "North", SurveyDate = new DateTime(2010, 5, 1) };

@@ -13255,6 +13255,12 @@ INSERT INTO [dbo].[ED_ImprovementMeasures] ([RecNumber],[RecType],[RecTitle],[Re
 (N'44',N'V',N'Wind turbine',N'Fit a small wind turbine to make electricity.',N'Wind turbine',N'Wind turbine',N'Fit a small wind turbine to make electricity.',N'Wind turbine',N'Wind turbine',N'Fit a small wind turbine to make electricity.',N'Wind turbine')
 GO
 
+-- ED_DatabaseVersion / Product_DatabaseVersion: the revision of the ED_ and Product_ rows this script holds (the RdSAP 2009 screens show it in their titles)
+INSERT INTO [dbo].[ED_DatabaseVersion] ([EDVersion],[EDDate]) VALUES (N'1','2026-12-14')
+GO
+INSERT INTO [dbo].[Product_DatabaseVersion] ([ProductDatabaseVersion],[ProductDatabaseDate]) VALUES (N'1','2026-12-14')
+GO
+
 -- Product_FuelPrices: SAP 2009 Table 12 fuel codes, CO2 emission factors (kg/kWh), unit prices (p/kWh) and standing charges (GBP)
 INSERT INTO [dbo].[Product_FuelPrices] ([FuelType],[FuelCode],[CO2Emissions],[UnitPrice],[AdditionalPrice]) VALUES
 (N'Gas',1,0.198,3.1,106),

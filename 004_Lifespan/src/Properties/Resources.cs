@@ -25,8 +25,8 @@ namespace Lifespan.Properties
             }
         }
 
-        /// <summary>A form's own image by its resource name (a designer's resources.GetObject).</summary>
-        internal static object GetObject(string name) { return Blank(name); }
+        /// <summary>A form's own image by its resource name (a designer's resources.GetObject); a form's icon is the blank icon.</summary>
+        internal static object GetObject(string name) { return name.EndsWith(".Icon") ? (object)LifespanHousing : Blank(name); }
 
         internal static Icon LifespanHousing
         {
