@@ -732,6 +732,9 @@ namespace Lifespan
 			mLogs.WriteToLog("Close button clicked.  Form closing.");
 			// The form is hidden, not closed, so the instance and its field values remain.
 			this.Hide();
+			// Mono ends ShowDialog on a dialog result, not on Hide; the form stays hidden either way.
+			if (this.Modal)
+				this.DialogResult = DialogResult.Cancel;
 		}
 
 		private void DwellingType1_SelectedIndexChanged(object sender, System.EventArgs e)

@@ -23,6 +23,38 @@ namespace Lifespan
 
         private void FormRdSAPBrowser_Load(object sender, EventArgs e)
         {
+            // Mono's WebBrowser has no engine here: it shows nothing and raises nothing, so the
+            // session's document is shown as the service returns it.
+            if (Type.GetType("Mono.Runtime") != null)
+            {
+                TextBox page = new TextBox();
+                page.Multiline = true;
+                page.ReadOnly = true;
+                page.WordWrap = false;
+                page.ScrollBars = ScrollBars.Both;
+                page.Dock = DockStyle.Fill;
+                try
+                {
+                    using (System.Net.WebClient client = new System.Net.WebClient())
+                        page.Text = client.DownloadString(url);
+                }
+                catch (System.Net.WebException ex)
+                {
+                    page.Text = ex.Message;
+                }
+                Label title = new Label();
+                title.Dock = DockStyle.Top;
+                title.Text = url + "  (close this window when you have finished editing)";
+                Button close = new Button();
+                close.Text = "Close";
+                close.Dock = DockStyle.Bottom;
+                close.DialogResult = DialogResult.Cancel;
+                this.CancelButton = close;
+                this.Controls.Add(page);
+                this.Controls.Add(title);
+                this.Controls.Add(close);
+                return;
+            }
             try
             {
                 browser = new WebBrowser();
