@@ -21,6 +21,8 @@ Partial Public Class RdSAP2009Calculations
         IM.PropertyCode = RE_Normal.PropertyCode
         For Each strLetter As String In "ABCDEFGHIJKLMNOPQRSTUV".Select(Function(c) CStr(c))
             SetMeasure(IM, strLetter, "Status", "NA")
+            ' A measure starts not cancelled; the edit form shows this text beside each measure.
+            SetMeasure(IM, strLetter, "Cancelled", "")
         Next
         If Not CalculateRDSAP2009(RE_Base, Energy_Normal, Calc_Normal, intCalculationType, fShowErrorMessage) Then
             fCalculateImprovements = False

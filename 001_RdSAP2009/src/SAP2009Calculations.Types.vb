@@ -466,7 +466,7 @@ Partial Public Class SAP2009Calculations
         Public TBvalue8 As Double
         Public TBvalue9 As Double
         Public TERRating As Double
-        Public TMPKnown As Boolean
+        Public TMPKnown As String      ' the TMP source: SAP_TMP (Table 1e) or a known value
         Public TMPValue As Double
         Public ThermalStoreCPSUairingCupboard As String
         Public ThermalStoreType As String

@@ -194,7 +194,7 @@ Partial Public Class SAP2009Calculations
             For m = 0 To 11 : .aField41(m) = aDays(m) : .aField96(m) = aTExt(m) : Next
         End With
         ' Every other monthly array of the worksheet starts as twelve zero months.
-        Dim objBoxed As Object = objCalc
+        Dim objBoxed As ValueType = objCalc   ' not Object: Visual Basic copies a boxed structure passed as Object
         For Each objField As Reflection.FieldInfo In GetType(a).GetFields()
             If objField.FieldType.IsArray AndAlso objField.FieldType.GetArrayRank() = 1 AndAlso objField.GetValue(objBoxed) Is Nothing Then
                 objField.SetValue(objBoxed, Array.CreateInstance(objField.FieldType.GetElementType(), 12))
@@ -205,15 +205,19 @@ Partial Public Class SAP2009Calculations
         '--- 1. Dimensions: floors are the InternalFloor envelopes (area, storey height).
         Dim dblTFA As Double = 0, dblVolume As Double = 0, intStoreys As Integer = 0
         Dim objEnv As SAP2009Data_Envelopes
+        ' The worksheet's floor table (1a-3n): one row per floor with its area, height and volume.
+        Dim lstNames As New List(Of String), lstAreas As New List(Of Double), lstHeights As New List(Of Double), lstVolumes As New List(Of Double)
         If objData.Envelopes IsNot Nothing Then
             For Each objEnv In objData.Envelopes
                 If objEnv.EnvelopeTypeCode = sapEnvelopeType.sapEnvelopeType_InternalFloor And objEnv.Area > 0 Then
                     dblTFA += objEnv.Area
                     dblVolume += objEnv.Area * objEnv.Height
                     intStoreys += 1
+                    lstNames.Add(If(objEnv.Name, "")) : lstAreas.Add(objEnv.Area) : lstHeights.Add(objEnv.Height) : lstVolumes.Add(objEnv.Area * objEnv.Height)
                 End If
             Next
         End If
+        objCalc.aFieldFloorName = lstNames.ToArray() : objCalc.aField1 = lstAreas.ToArray() : objCalc.aField2 = lstHeights.ToArray() : objCalc.aField3 = lstVolumes.ToArray()
         If dblTFA <= 0 Or dblVolume <= 0 Then
             ErrorMessage = "The dwelling has no floor area or volume."
             If fShowErrorMessage Then InfoMessage(ErrorMessage)
@@ -348,7 +352,7 @@ Partial Public Class SAP2009Calculations
             Next
         End With
         Dim dbl33 As Double = dblDoorsAU + dblWindowsAU + dblRoofWindowsAU + dblFloorAU + dblWallsAU + dblRoofAU + dblPartyAU
-        Dim dblTMP As Double = If(objData.TMPKnown And objData.TMPValue > 0, objData.TMPValue, 250)
+        Dim dblTMP As Double = If(objData.TMPKnown <> SAP_TMP And objData.TMPValue > 0, objData.TMPValue, 250)
         Dim dblY As Double = If(objData.TBknown And objData.TBYValue > 0, objData.TBYValue, 0.15)
         Dim dbl36 As Double = dblY * dblExposedArea
         With objCalc

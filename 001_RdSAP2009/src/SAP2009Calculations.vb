@@ -187,10 +187,10 @@ Partial Public Class SAP2009Calculations
         Return vbNullString
     End Function
 
-    ''' <summary>Name of a code in a SAP_ table (SAP_Orientation: Code, Name).</summary>
+    ''' <summary>Name of a code in a SAP_ table (SAP_Orientation: Code, EnglishText).</summary>
     Public Function GetNameFrom_SAPTable(ByVal strTable As String, ByVal lngCode As Long) As String
         Dim objValue As Object = Nothing
-        If sqlFindField("SAP_" & strTable, "Name", objValue, "Code = " & CStr(lngCode)) Then Return NullToZLS(objValue)
+        If sqlFindField("SAP_" & strTable, "EnglishText", objValue, "Code = " & CStr(lngCode)) Then Return NullToZLS(objValue)
         Return vbNullString
     End Function
 

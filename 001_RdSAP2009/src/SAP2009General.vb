@@ -369,7 +369,8 @@ Public Class SAP2009General
 	
 	Public Function GetApplicationPath() As String
 		' This is the process working directory, which can differ from the executable's folder.
-		Return Environment.CurrentDirectory
+		' Callers append folder names straight to it, so it ends with a separator.
+		Return Environment.CurrentDirectory.TrimEnd(IO.Path.DirectorySeparatorChar) & IO.Path.DirectorySeparatorChar
 	End Function
 	
 	Public Sub CreateFolder(ByVal strPathName As String)

@@ -75,6 +75,11 @@ Public Class RdSAP2009DatabaseTests
             Assert.True(calc.RDCalculateImprovementMeasures(re, c, reI, feI, cI, im, eu, SAP2009Calculations.sapCalculationType.sapCalculationType_SAP, False), calc.ErrorMessage)
             Assert.Equal(re.SAPrating, im.Current_SAPrating)
             Assert.True(im.Potential_SAPrating > im.Current_SAPrating)
+            ' What the edit form and the worksheet report read: each measure's cancelled text, the
+            ' floor table and every monthly row of the worksheet.
+            Assert.Equal("", im.A_Cancelled)
+            Assert.Equal(If(fGasSemi, 2, 1), c.aFieldFloorName.Length)
+            Assert.Equal(12, c.aPrimaryCircuitLossFactor.Length)
             ratings.Add(im)
         Next
         Assert.InRange(ratings(0).Current_SAPrating, 39, 68)
