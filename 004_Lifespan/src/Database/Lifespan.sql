@@ -2830,6 +2830,29 @@ CREATE TABLE [dbo].[991 RdSAP2009-Product_Manufacturer1] (
 GO
 
 CREATE TABLE [dbo].[ALTAZO_IndicativeCosts] (
+  [DateUpdated] datetime NULL,
+  [A_IndicativeCost] float NULL,
+  [B_IndicativeCost] float NULL,
+  [C_IndicativeCost] float NULL,
+  [D_IndicativeCost] float NULL,
+  [E_IndicativeCost] float NULL,
+  [F_IndicativeCost] float NULL,
+  [G_IndicativeCost] float NULL,
+  [H_IndicativeCost] float NULL,
+  [I_IndicativeCost] float NULL,
+  [J_IndicativeCost] float NULL,
+  [K_IndicativeCost] float NULL,
+  [L_IndicativeCost] float NULL,
+  [M_IndicativeCost] float NULL,
+  [N_IndicativeCost] float NULL,
+  [O_IndicativeCost] float NULL,
+  [P_IndicativeCost] float NULL,
+  [Q_IndicativeCost] float NULL,
+  [R_IndicativeCost] float NULL,
+  [S_IndicativeCost] float NULL,
+  [T_IndicativeCost] float NULL,
+  [U_IndicativeCost] float NULL,
+  [V_IndicativeCost] float NULL,
   [A_UOM] nvarchar(255) NULL,
   [B_UOM] nvarchar(255) NULL,
   [C_UOM] nvarchar(255) NULL,
@@ -14100,6 +14123,10 @@ INSERT INTO [dbo].[Product_Postcodes] ([Postcode],[Country],[Region],[RegionCode
 (N'WV',N'England and Wales',N'Midlands (England)',6),
 (N'YO',N'England and Wales',N'East Pennines (England)',8),
 (N'ZE',N'Scotland',N'Shetland Islands (Scotland)',21)
+GO
+
+-- ALTAZO_IndicativeCosts: the one row of portfolio indicative costs the ALTAZO costs form reads and updates
+INSERT INTO [dbo].[ALTAZO_IndicativeCosts] ([DateUpdated],[A_IndicativeCost],[B_IndicativeCost],[C_IndicativeCost],[D_IndicativeCost],[E_IndicativeCost],[F_IndicativeCost],[G_IndicativeCost],[H_IndicativeCost],[I_IndicativeCost],[J_IndicativeCost],[K_IndicativeCost],[L_IndicativeCost],[M_IndicativeCost],[N_IndicativeCost],[O_IndicativeCost],[P_IndicativeCost],[Q_IndicativeCost],[R_IndicativeCost],[S_IndicativeCost],[T_IndicativeCost],[U_IndicativeCost],[V_IndicativeCost]) VALUES (NULL,0,0,0,0,0,0,0,0,0,0,0,0,0,0,0,0,0,0,0,0,0,0)
 GO
 
 -- Product_FuelPrices: SAP 2009 Table 12 fuel codes, CO2 emission factors (kg/kWh), unit prices (p/kWh) and standing charges (GBP)
