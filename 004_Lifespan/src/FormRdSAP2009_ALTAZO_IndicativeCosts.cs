@@ -335,7 +335,7 @@ namespace Lifespan
 		/// the invariant culture, so the literal always uses "." as the decimal separator. Example:
 		/// under a comma-decimal culture, "1234,5" becomes "1234.5". NumberStyles.Float does not
 		/// allow thousands separators or currency signs, so "1,234", "£500" or an empty box give
-		/// the unquoted word NULL, which stores SQL NULL.
+		/// 0, as the table starts, since FormRdSAP2009_ALTAZO reads each cost back as a number.
 		/// </summary>
 		private string SqlNumber(string strValue)
 		{
@@ -344,7 +344,7 @@ namespace Lifespan
 			{
 				return dValue.ToString(CultureInfo.InvariantCulture);
 			}
-			return "NULL";
+			return "0";
 		}
 
 		/// <summary>
