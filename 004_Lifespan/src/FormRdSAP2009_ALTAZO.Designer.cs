@@ -617,8 +617,12 @@ namespace Lifespan
 			FlowLayoutPanel flpTotals = new FlowLayoutPanel();
 			flpTotals.Dock = DockStyle.Bottom;
 			flpTotals.AutoSize = true;
+			Label lblTotalCount = new Label(); lblTotalCount.Text = "Dwellings:"; lblTotalCount.AutoSize = true;
+			flpTotals.Controls.Add(lblTotalCount);
 			this.TotalCount.AutoSize = true;
 			flpTotals.Controls.Add(this.TotalCount);
+			Label lblErrorCount = new Label(); lblErrorCount.Text = "Errors:"; lblErrorCount.AutoSize = true;
+			flpTotals.Controls.Add(lblErrorCount);
 			this.ErrorCount.AutoSize = true;
 			flpTotals.Controls.Add(this.ErrorCount);
 			this.lblCurrentValues.AutoSize = true;
@@ -756,7 +760,7 @@ namespace Lifespan
 			this.Controls.Add(this.tlpFooter);
 			this.Controls.Add(flpSelect);
 			this.Controls.Add(this.tlpHeader);
-			this.ClientSize = new System.Drawing.Size(1100, 760);
+			this.ClientSize = new System.Drawing.Size(1260, 760);
 			this.HelpButton = true;
 			this.Name = "FormRdSAP2009_ALTAZO";
 			this.Text = "Carbon in Homes Analysis";

@@ -1,4 +1,5 @@
 using System;
+using System.Linq;
 using Lifespan;
 using Lifespan.Transfer_Objects;
 using Xunit;
@@ -21,6 +22,31 @@ namespace LifespanTests
             // The designer brackets each chart with ISupportInitialize.BeginInit/EndInit and sets the icon.
             using (FormRdSAP2009_ALTAZO_Charts form = new FormRdSAP2009_ALTAZO_Charts())
                 Assert.NotNull(form.Icon);
+        }
+
+        [Fact]
+        public void CarbonInHomesListsHoldTheValuesTheFormComparesWith()
+        {
+            using (FormRdSAP2009_ALTAZO form = new FormRdSAP2009_ALTAZO())
+            {
+                System.Windows.Forms.ComboBox type = (System.Windows.Forms.ComboBox)form.Controls.Find("AssessmentType", true)[0];
+                System.Windows.Forms.ComboBox subset = (System.Windows.Forms.ComboBox)form.Controls.Find("SubsetType", true)[0];
+                Assert.Contains("Actual Assessment", type.Items.Cast<string>());
+                Assert.Contains("Potential Assessment", type.Items.Cast<string>());
+                Assert.Contains("All Properties", subset.Items.Cast<string>());
+                Assert.Contains("District Name", subset.Items.Cast<string>());
+            }
+        }
+
+        [Fact]
+        public void BlankIndicativeCostIsSavedAsTheNumberThePortfolioFormReads()
+        {
+            using (FormRdSAP2009_ALTAZO_IndicativeCosts form = new FormRdSAP2009_ALTAZO_IndicativeCosts())
+            {
+                System.Reflection.MethodInfo sqlNumber = typeof(FormRdSAP2009_ALTAZO_IndicativeCosts).GetMethod("SqlNumber", System.Reflection.BindingFlags.NonPublic | System.Reflection.BindingFlags.Instance);
+                Assert.Equal("0", sqlNumber.Invoke(form, new object[] { "" }));
+                Assert.Equal("250", sqlNumber.Invoke(form, new object[] { "250" }));
+            }
         }
 
         [Fact]
