@@ -50,6 +50,19 @@ namespace LifespanTests
         }
 
         [Fact]
+        public void RdSAP2005BatchApplyShowsEachFieldOnItsModesPageAndSaveOutsideThePages()
+        {
+            using (FormRdSAP2005_BatchApply form = new FormRdSAP2005_BatchApply())
+            {
+                Func<string, System.Windows.Forms.Control> field = name => (System.Windows.Forms.Control)typeof(FormRdSAP2005_BatchApply).GetField(name, System.Reflection.BindingFlags.NonPublic | System.Reflection.BindingFlags.Instance).GetValue(form);
+                System.Windows.Forms.Control wall = field("WallConstructionMain");
+                Assert.Equal("Walls", wall.Parent.Parent.Text);
+                Assert.Contains("Cavity", ((System.Windows.Forms.ComboBox)wall).Items.Cast<string>());
+                Assert.IsNotType<System.Windows.Forms.TabPage>(field("Save").Parent.Parent);
+            }
+        }
+
+        [Fact]
         public void ProjectManagementPackageWindowBuildsWithoutItsIconFile()
         {
             using (CustomReports_ProjectManagement form = new CustomReports_ProjectManagement())
