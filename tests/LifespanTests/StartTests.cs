@@ -56,7 +56,7 @@ namespace LifespanTests
             {
                 Func<string, System.Windows.Forms.Control> field = name => (System.Windows.Forms.Control)typeof(FormRdSAP2005_BatchApply).GetField(name, System.Reflection.BindingFlags.NonPublic | System.Reflection.BindingFlags.Instance).GetValue(form);
                 System.Windows.Forms.Control wall = field("WallConstructionMain");
-                Assert.Equal("Walls", wall.Parent.Parent.Text);
+                Assert.Equal("Walls", wall.Parent.Parent.Parent.Text);
                 Assert.Contains("Cavity", ((System.Windows.Forms.ComboBox)wall).Items.Cast<string>());
                 Assert.IsNotType<System.Windows.Forms.TabPage>(field("Save").Parent.Parent);
             }
