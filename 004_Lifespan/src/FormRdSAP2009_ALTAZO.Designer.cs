@@ -761,6 +761,7 @@ namespace Lifespan
 			this.Controls.Add(flpSelect);
 			this.Controls.Add(this.tlpHeader);
 			this.ClientSize = new System.Drawing.Size(1260, 760);
+			this.StartPosition = FormStartPosition.CenterScreen;
 			this.HelpButton = true;
 			this.Name = "FormRdSAP2009_ALTAZO";
 			this.Text = "Carbon in Homes Analysis";
