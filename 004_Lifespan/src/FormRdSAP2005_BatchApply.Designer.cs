@@ -10,6 +10,27 @@ namespace Lifespan
         private System.Windows.Forms.FlowLayoutPanel flowTabPageWaterHeating;
         private System.Windows.Forms.FlowLayoutPanel flowTabPageWindows;
 
+        /// <summary>Adds each field to the page, a field that follows a text under a label of that text (kept together when the page wraps).</summary>
+        private void AddLabelled(System.Windows.Forms.FlowLayoutPanel flow, params object[] items)
+        {
+            System.Windows.Forms.FlowLayoutPanel pair = null;
+            foreach (object o in items)
+            {
+                if (o is System.Windows.Forms.ComboBox) ((System.Windows.Forms.ComboBox)o).Width = 240;
+                if (o is string)
+                {
+                    pair = new System.Windows.Forms.FlowLayoutPanel { FlowDirection = System.Windows.Forms.FlowDirection.TopDown, WrapContents = false, AutoSize = true };
+                    pair.Controls.Add(new System.Windows.Forms.Label { Text = (string)o, AutoSize = true });
+                    flow.Controls.Add(pair);
+                }
+                else
+                {
+                    (pair ?? flow).Controls.Add((System.Windows.Forms.Control)o);
+                    pair = null;
+                }
+            }
+        }
+
         /// <summary>
         /// Creates the controls the code uses: tab pages each hold a flow of their fields (a field
         /// goes to the page whose name it contains, else the first), labels sit before their field,
@@ -185,133 +206,40 @@ namespace Lifespan
             this.flowTabPageWindows.AutoScroll = true;
             this.tabPageWindows.Text = "Windows";
             this.tabPageWindows.Controls.Add(this.flowTabPageWindows);
-            this.flowTabPageRoof.Controls.Add(this.ApplyRoofToExtension);
-            this.flowTabPageWalls.Controls.Add(this.ApplyWallsToExtension);
-            this.flowTabPageCommunityHeating.Controls.Add(this.BoilerDatabasePanel);
-            this.flowTabPageCommunityHeating.Controls.Add(this.BoilerEfficiency);
-            this.flowTabPageCommunityHeating.Controls.Add(this.BoilerListPanel);
-            this.flowTabPageCommunityHeating.Controls.Add(this.BoilerManufacturer);
-            this.flowTabPageCommunityHeating.Controls.Add(this.BoilerModel);
-            this.flowTabPageCommunityHeating.Controls.Add(this.BoilerSelect);
-            this.flowTabPageCommunityHeating.Controls.Add(this.BoilerVersion);
-            this.flowTabPageCommunityHeating.Controls.Add(this.CHPElectricalEfficiency);
-            this.flowTabPageCommunityHeating.Controls.Add(this.CHPFraction);
-            this.flowTabPageCommunityHeating.Controls.Add(this.CHPHeatEfficiency);
-            this.flowTabPageCommunityHeating.Controls.Add(this.CHPfuel);
-            this.flowTabPageCommunityHeating.Controls.Add(this.Cancel);
-            this.flowTabPageCommunityHeating.Controls.Add(this.CylinderInsulationThickness);
-            this.flowTabPageCommunityHeating.Controls.Add(this.CylinderInsulationType);
-            this.flowTabPageCommunityHeating.Controls.Add(this.CylinderSize);
-            this.flowTabPageCommunityHeating.Controls.Add(this.CylinderStatPresent);
-            this.flowTabPageCommunityHeating.Controls.Add(this.DoubleGlazingInstalledMain);
-            this.flowTabPageCommunityHeating.Controls.Add(this.DoubleGlazingMultipleMain);
-            this.flowTabPageCommunityHeating.Controls.Add(this.DoubleGlazingPercentageMain);
-            this.flowTabPageCommunityHeating.Controls.Add(this.DoubleGlazingPercentageMain100);
-            this.flowTabPageCommunityHeating.Controls.Add(this.DoubleGlazingTypeMain);
-            this.flowTabPageCommunityHeating.Controls.Add(this.FanAssistedPresent);
-            this.flowTabPageCommunityHeating.Controls.Add(this.FlueType);
-            this.flowTabPageCommunityHeating.Controls.Add(this.FuelCodeSecondary);
-            this.flowTabPageCommunityHeating.Controls.Add(this.FuelCodeWater);
-            this.flowTabPageCommunityHeating.Controls.Add(this.HeatingCodeSecondary);
-            this.flowTabPageCommunityHeating.Controls.Add(this.HeatingCodeWater);
-            this.flowTabPageMainHeating.Controls.Add(this.MainHeatingPanel);
-            this.flowTabPageCommunityHeating.Controls.Add(this.MainsDistributionType);
-            this.flowTabPageCommunityHeating.Controls.Add(this.MainsGasAvailable);
-            this.flowTabPageCommunityHeating.Controls.Add(this.MeterType);
-            this.flowTabPageCommunityHeating.Controls.Add(this.NoOfOpenChimneys);
-            this.flowTabPageCommunityHeating.Controls.Add(this.PrimaryHeatingControlType);
-            this.flowTabPageCommunityHeating.Controls.Add(this.PrimaryHeatingEmitterType);
-            this.flowTabPageCommunityHeating.Controls.Add(this.PrimaryHeatingType1);
-            this.flowTabPageCommunityHeating.Controls.Add(this.PrimaryHeatingType2RDSAP);
-            this.flowTabPageCommunityHeating.Controls.Add(this.PrimaryHeatingType3);
-            this.flowTabPageCommunityHeating.Controls.Add(this.PrimaryHeatingType4);
-            this.flowTabPageRoof.Controls.Add(this.RoofAccessMain);
-            this.flowTabPageRoof.Controls.Add(this.RoofConstructionMain);
-            this.flowTabPageRoof.Controls.Add(this.RoofInsulationEvidenceMain);
-            this.flowTabPageRoof.Controls.Add(this.RoofInsulationExtraMain);
-            this.flowTabPageRoof.Controls.Add(this.RoofInsulationThicknessMain);
-            this.flowTabPageRoof.Controls.Add(this.RoofInsulationTypeMain);
-            this.flowTabPageRoof.Controls.Add(this.RoofPanel);
-            this.flowTabPageCommunityHeating.Controls.Add(this.Save);
-            this.flowTabPageSecondaryHeating.Controls.Add(this.SecondaryHeatingType1);
-            this.flowTabPageSecondaryHeating.Controls.Add(this.SecondaryHeatingType2);
-            this.flowTabPageCommunityHeating.Controls.Add(this.SolarHeatingPresent);
-            this.flowTabPageCommunityHeating.Controls.Add(this.WallConstructionMain);
-            this.flowTabPageCommunityHeating.Controls.Add(this.WallInsulationEvidenceMain);
-            this.flowTabPageCommunityHeating.Controls.Add(this.WallInsulationMain);
-            this.flowTabPageWaterHeating.Controls.Add(this.WaterHeatingFuel);
-            this.flowTabPageWaterHeating.Controls.Add(this.WaterHeatingType);
-            this.flowTabPageWaterHeating.Controls.Add(this.WaterHeatingTypeRDSAP);
-            this.flowTabPageCommunityHeating.Controls.Add(this.WindowAreaMain);
-            this.flowTabPageCommunityHeating.Controls.Add(this.tableLayoutPanel13);
-            this.flowTabPageCommunityHeating.Controls.Add(this.tableLayoutPanel14);
-            this.flowTabPageCommunityHeating.Controls.Add(this.tableLayoutPanel15);
-            this.flowTabPageCommunityHeating.Controls.Add(this.tableLayoutPanel16);
-            this.flowTabPageCommunityHeating.Controls.Add(this.tableLayoutPanel22);
-            this.flowTabPageCommunityHeating.Controls.Add(this.tableLayoutPanel23);
-            this.flowTabPageCommunityHeating.Controls.Add(this.tableLayoutPanel24);
-            this.flowTabPageCommunityHeating.Controls.Add(this.tableLayoutPanel3);
-            this.flowTabPageCommunityHeating.Controls.Add(this.tableLayoutPanel7);
-            this.flowTabPageCommunityHeating.Controls.Add(this.tableLayoutPanel8);
-            this.flowTabPageCommunityHeating.Controls.Add(this.BoilerDatabaseTitle);
-            this.flowTabPageCommunityHeating.Controls.Add(this.BoilerManufacturerTitle);
-            this.flowTabPageCommunityHeating.Controls.Add(this.BoilerModelTitle);
-            this.flowTabPageCommunityHeating.Controls.Add(this.BoilerTypeTitle);
-            this.flowTabPageCommunityHeating.Controls.Add(this.BoilerVersionTitle);
-            this.flowTabPageCommunityHeating.Controls.Add(this.Label11);
-            this.flowTabPageCommunityHeating.Controls.Add(this.Label132);
-            this.flowTabPageCommunityHeating.Controls.Add(this.Label136);
-            this.flowTabPageCommunityHeating.Controls.Add(this.Label137);
-            this.flowTabPageCommunityHeating.Controls.Add(this.Label138);
-            this.flowTabPageCommunityHeating.Controls.Add(this.Label145);
-            this.flowTabPageCommunityHeating.Controls.Add(this.Label147);
-            this.flowTabPageCommunityHeating.Controls.Add(this.Label148);
-            this.flowTabPageCommunityHeating.Controls.Add(this.Label149);
-            this.flowTabPageCommunityHeating.Controls.Add(this.Label150);
-            this.flowTabPageCommunityHeating.Controls.Add(this.Label151);
-            this.flowTabPageCommunityHeating.Controls.Add(this.Label152);
-            this.flowTabPageCommunityHeating.Controls.Add(this.Label153);
-            this.flowTabPageCommunityHeating.Controls.Add(this.Label154);
-            this.flowTabPageCommunityHeating.Controls.Add(this.Label155);
-            this.flowTabPageCommunityHeating.Controls.Add(this.Label156);
-            this.flowTabPageCommunityHeating.Controls.Add(this.Label157);
-            this.flowTabPageCommunityHeating.Controls.Add(this.Label158);
-            this.flowTabPageCommunityHeating.Controls.Add(this.Label159);
-            this.flowTabPageCommunityHeating.Controls.Add(this.Label160);
-            this.flowTabPageCommunityHeating.Controls.Add(this.Label161);
-            this.flowTabPageCommunityHeating.Controls.Add(this.Label162);
-            this.flowTabPageCommunityHeating.Controls.Add(this.Label163);
-            this.flowTabPageCommunityHeating.Controls.Add(this.Label181);
-            this.flowTabPageCommunityHeating.Controls.Add(this.Label182);
-            this.flowTabPageCommunityHeating.Controls.Add(this.Label183);
-            this.flowTabPageCommunityHeating.Controls.Add(this.Label184);
-            this.flowTabPageCommunityHeating.Controls.Add(this.Label185);
-            this.flowTabPageCommunityHeating.Controls.Add(this.Label186);
-            this.flowTabPageCommunityHeating.Controls.Add(this.Label187);
-            this.flowTabPageCommunityHeating.Controls.Add(this.Label2);
-            this.flowTabPageCommunityHeating.Controls.Add(this.Label24);
-            this.flowTabPageCommunityHeating.Controls.Add(this.Label25);
-            this.flowTabPageCommunityHeating.Controls.Add(this.Label35);
-            this.flowTabPageCommunityHeating.Controls.Add(this.Label36);
-            this.flowTabPageCommunityHeating.Controls.Add(this.Label37);
-            this.flowTabPageCommunityHeating.Controls.Add(this.Label38);
-            this.flowTabPageCommunityHeating.Controls.Add(this.Label45);
-            this.flowTabPageCommunityHeating.Controls.Add(this.Label46);
-            this.flowTabPageCommunityHeating.Controls.Add(this.Label47);
-            this.flowTabPageCommunityHeating.Controls.Add(this.Label48);
-            this.flowTabPageCommunityHeating.Controls.Add(this.Label5);
-            this.flowTabPageCommunityHeating.Controls.Add(this.Label55);
-            this.flowTabPageCommunityHeating.Controls.Add(this.Label60);
-            this.flowTabPageCommunityHeating.Controls.Add(this.Label65);
-            this.flowTabPageCommunityHeating.Controls.Add(this.Title10);
-            this.flowTabPageCommunityHeating.Controls.Add(this.Title11);
-            this.flowTabPageCommunityHeating.Controls.Add(this.Title12);
-            this.flowTabPageCommunityHeating.Controls.Add(this.Title13);
-            this.flowTabPageCommunityHeating.Controls.Add(this.Title3);
-            this.flowTabPageCommunityHeating.Controls.Add(this.Title6);
+            // Each page shows the fields of its apply mode, each under its label (the numbered
+            // labels and titles of the declarations are left unplaced)
+            this.flowTabPageWindows.FlowDirection = System.Windows.Forms.FlowDirection.TopDown;
+            AddLabelled(this.flowTabPageWindows, "Window area", this.WindowAreaMain, "Glazed (%)", this.DoubleGlazingPercentageMain, this.DoubleGlazingPercentageMain100, this.DoubleGlazingMultipleMain, "Glazing type", this.DoubleGlazingTypeMain, "Glazing installed", this.DoubleGlazingInstalledMain);
+            this.flowTabPageWalls.FlowDirection = System.Windows.Forms.FlowDirection.TopDown;
+            AddLabelled(this.flowTabPageWalls, "Wall construction", this.WallConstructionMain, "Wall insulation", this.WallInsulationMain, "Wall insulation evidence", this.WallInsulationEvidenceMain, this.ApplyWallsToExtension);
+            this.flowTabPageRoof.FlowDirection = System.Windows.Forms.FlowDirection.TopDown;
+            AddLabelled(this.flowTabPageRoof, "Roof construction", this.RoofConstructionMain, this.RoofAccessMain, "Roof insulation type", this.RoofInsulationTypeMain, "Roof insulation thickness", this.RoofInsulationThicknessMain, this.RoofInsulationExtraMain, "Roof insulation evidence", this.RoofInsulationEvidenceMain, this.ApplyRoofToExtension);
+            this.flowTabPageMainHeating.FlowDirection = System.Windows.Forms.FlowDirection.TopDown;
+            AddLabelled(this.flowTabPageMainHeating, "Main heating type", this.PrimaryHeatingType1, "Fuel", this.PrimaryHeatingType2RDSAP, "Boiler source", this.BoilerSelect, "Boiler manufacturer", this.BoilerManufacturer, "Boiler model", this.BoilerModel, "Boiler version", this.BoilerVersion, "Efficiency (%)", this.BoilerEfficiency, "Heating system", this.PrimaryHeatingType3, "Heating system detail", this.PrimaryHeatingType4, "Heating controls", this.PrimaryHeatingControlType, "Flue type", this.FlueType, this.FanAssistedPresent, "Heat emitter", this.PrimaryHeatingEmitterType, "Open chimneys", this.NoOfOpenChimneys, "Electricity meter", this.MeterType, this.MainsGasAvailable);
+            this.flowTabPageCommunityHeating.FlowDirection = System.Windows.Forms.FlowDirection.TopDown;
+            AddLabelled(this.flowTabPageCommunityHeating, "CHP fuel", this.CHPfuel, "CHP heat fraction", this.CHPFraction, "CHP electrical efficiency (%)", this.CHPElectricalEfficiency, "CHP heat efficiency (%)", this.CHPHeatEfficiency, "Distribution", this.MainsDistributionType);
+            this.flowTabPageSecondaryHeating.FlowDirection = System.Windows.Forms.FlowDirection.TopDown;
+            AddLabelled(this.flowTabPageSecondaryHeating, "Secondary heating type", this.SecondaryHeatingType1, "Secondary heating system", this.SecondaryHeatingType2, "Secondary heating code", this.HeatingCodeSecondary, "Secondary fuel code", this.FuelCodeSecondary);
+            this.flowTabPageWaterHeating.FlowDirection = System.Windows.Forms.FlowDirection.TopDown;
+            AddLabelled(this.flowTabPageWaterHeating, "Water heating", this.WaterHeatingTypeRDSAP, "Water heating type", this.WaterHeatingType, "Water heating fuel", this.WaterHeatingFuel, "Cylinder size", this.CylinderSize, "Cylinder insulation", this.CylinderInsulationType, "Cylinder insulation thickness", this.CylinderInsulationThickness, this.CylinderStatPresent, this.SolarHeatingPresent, "Water heating code", this.HeatingCodeWater, "Water fuel code", this.FuelCodeWater);
+            // The lists the code compares with and no code fills
+            this.WindowAreaMain.Items.AddRange(new object[] { "Typical", "Much Less than Typical", "Much Greater than Typical" });
+            this.DoubleGlazingPercentageMain.Items.AddRange(new object[] { "0", "10", "20", "30", "40", "50", "60", "70", "80", "90", "100" });
+            this.WallConstructionMain.Items.AddRange(new object[] { "Stone (Granite or Whin)", "Stone (Sandstone)", "Solid Brick", "Cavity", "Timber Frame", "System Build" });
+            this.WallInsulationEvidenceMain.Items.AddRange(new object[] { "Observed", "Documentary" });
+            this.RoofConstructionMain.Items.AddRange(new object[] { "Pitched (Slates or Tiles)", "Pitched (Thatched)", "Flat", "Another Dwelling Above" });
+            this.PrimaryHeatingType1.Items.AddRange(new object[] { "Local boiler/heat source", "Community scheme - boilers", "Community scheme - heat pump", "Community scheme - CHP", "Community scheme - waste heat", "Community scheme - geothermal", "None" });
+            this.NoOfOpenChimneys.Items.AddRange(new object[] { "0", "1", "2", "3", "4", "5" });
+            System.Windows.Forms.FlowLayoutPanel flpButtons = new System.Windows.Forms.FlowLayoutPanel();
+            flpButtons.Dock = System.Windows.Forms.DockStyle.Bottom;
+            flpButtons.AutoSize = true;
+            flpButtons.FlowDirection = System.Windows.Forms.FlowDirection.RightToLeft;
+            flpButtons.Controls.Add(this.Cancel);
+            flpButtons.Controls.Add(this.Save);
             this.InputTabControl.Dock = System.Windows.Forms.DockStyle.Fill;
             this.InputTabControl.TabPages.AddRange(new System.Windows.Forms.TabPage[] { this.tabPageCommunityHeating, this.tabPageMainHeating, this.tabPageRoof, this.tabPageSecondaryHeating, this.tabPageWalls, this.tabPageWaterHeating, this.tabPageWindows });
             this.Controls.Add(this.InputTabControl);
+            this.Controls.Add(flpButtons);
             this.ApplyRoofToExtension.AutoSize = true;
             this.ApplyRoofToExtension.Text = "Apply Roof To Extension";
             this.ApplyWallsToExtension.AutoSize = true;
@@ -323,9 +251,9 @@ namespace Lifespan
             this.CylinderStatPresent.AutoSize = true;
             this.CylinderStatPresent.Text = "Cylinder Stat Present";
             this.DoubleGlazingMultipleMain.AutoSize = true;
-            this.DoubleGlazingMultipleMain.Text = "Double Glazing Multiple Main";
+            this.DoubleGlazingMultipleMain.Text = "Multiple glazing types";
             this.DoubleGlazingPercentageMain100.AutoSize = true;
-            this.DoubleGlazingPercentageMain100.Text = "Double Glazing Percentage Main100";
+            this.DoubleGlazingPercentageMain100.Text = "100%";
             this.FanAssistedPresent.AutoSize = true;
             this.FanAssistedPresent.Text = "Fan Assisted Present";
             this.MainHeatingPanel.AutoSize = true;
@@ -484,6 +412,8 @@ namespace Lifespan
             this.MeterType.SelectedIndexChanged += this.MeterType_SelectedIndexChanged;
             this.Save.Click += this.Save_Click;
             this.Cancel.Click += this.Cancel_Click;
+            this.Load += this.FormRdSAP2005_BatchApply_Load;
+            this.Shown += this.FormRdSAP2005_BatchApply_Shown;
             this.Name = "FormRdSAP2005_BatchApply";
             this.ClientSize = new System.Drawing.Size(900, 640);
             this.Text = "Rd SAP 2005 Batch Apply";
