@@ -484,6 +484,10 @@ namespace Lifespan
             this.MeterType.SelectedIndexChanged += this.MeterType_SelectedIndexChanged;
             this.Save.Click += this.Save_Click;
             this.Cancel.Click += this.Cancel_Click;
+            this.Load += this.FormRdSAP2005_BatchApply_Load;
+            this.Shown += this.FormRdSAP2005_BatchApply_Shown;
+            this.HelpRequested += this.FormRdSAP2005_BatchApply_HelpRequested;
+            this.HelpButtonClicked += this.FormRdSAP2005_BatchApply_HelpButtonClicked;
             this.Name = "FormRdSAP2005_BatchApply";
             this.ClientSize = new System.Drawing.Size(900, 640);
             this.Text = "Rd SAP 2005 Batch Apply";

@@ -6,7 +6,7 @@ namespace Lifespan.Core
 {
     /// <summary>
     /// A plain text log in the "Logs" folder beside the program: one file per name, each line
-    /// stamped with the time. Lines are written straight through, so nothing is lost on a crash.
+    /// stamped with the time. Each line is appended and the file closed again, so nothing is lost on a crash.
     /// </summary>
     public class LogFile : IDisposable
     {
@@ -20,13 +20,12 @@ namespace Lifespan.Core
             string folder = Path.Combine(Application.StartupPath, "Logs");
             Directory.CreateDirectory(folder);
             FilePath = Path.Combine(folder, logName + ".log");
-            writer = new StreamWriter(FilePath, true);
-            writer.AutoFlush = true;
         }
 
         private void Write(string text)
         {
-            if (writer != null) writer.WriteLine(String.Format("{0:yyyy-MM-dd HH:mm:ss}  {1}", DateTime.Now, text));
+            // Opened for each line, so two logs of the same name (one form calling another) can both write.
+            File.AppendAllText(FilePath, String.Format("{0:yyyy-MM-dd HH:mm:ss}  {1}", DateTime.Now, text) + Environment.NewLine);
         }
 
         public void WriteToLog(string message) { Write(message); }

@@ -14461,6 +14461,11 @@ GO
 INSERT INTO [dbo].[Product_DatabaseVersion] ([ProductDatabaseVersion],[ProductDatabaseDate]) VALUES (N'1','2026-12-14')
 GO
 
+-- 983 RdSAP2005-SAP - Boiler Database Information: the revision of the 983 RdSAP2005 heating rows this script holds ("1" marks a
+-- blank boiler database; the Boiler Efficiency rows ship empty, so boilers are chosen from the SAP tables of this script)
+INSERT INTO [dbo].[983 RdSAP2005-SAP - Boiler Database Information] ([BoilerDatabaseVersion],[BoilerDatabaseDate]) VALUES (N'2','2026-12-14')
+GO
+
 -- Product_Postcodes: postcode areas with their country (England and Wales / Scotland / Northern Ireland, as the RdSAP 2009 form's
 -- region lists name them) and climate region (codes and names of the 983 Mean External Temperature rows); the form looks up
 -- the outward code and then its area. Entered by area from the published region map as recalled.
