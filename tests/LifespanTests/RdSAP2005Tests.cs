@@ -6,6 +6,19 @@ namespace LifespanTests
     public class RdSAP2005Tests
     {
         [Fact]
+        public void TwoLogsOfOneNameCanBothWrite()
+        {
+            // Saving a survey opens the web service log while the edit form's own copy of it is open.
+            using (var first = new Lifespan.Core.LogFile("SAP2005WSTest"))
+            using (var second = new Lifespan.Core.LogFile("SAP2005WSTest"))
+            {
+                first.WriteToLog("one");
+                second.WriteToLog("two");
+                Assert.Contains("two", System.IO.File.ReadAllText(second.FilePath));
+            }
+        }
+
+        [Fact]
         public void HeatingRulesComeFromTheRdSAP983LibraryAndIgnoreCase()
         {
             Assert.True(SAP2005.IsCommunity("community scheme - CHP"));
