@@ -223,10 +223,10 @@ namespace Lifespan
             this.flowTabPageWaterHeating.FlowDirection = System.Windows.Forms.FlowDirection.TopDown;
             AddLabelled(this.flowTabPageWaterHeating, "Water heating", this.WaterHeatingTypeRDSAP, "Water heating type", this.WaterHeatingType, "Water heating fuel", this.WaterHeatingFuel, "Cylinder size", this.CylinderSize, "Cylinder insulation", this.CylinderInsulationType, "Cylinder insulation thickness", this.CylinderInsulationThickness, this.CylinderStatPresent, this.SolarHeatingPresent, "Water heating code", this.HeatingCodeWater, "Water fuel code", this.FuelCodeWater);
             // The lists the code compares with and no code fills
-            this.WindowAreaMain.Items.AddRange(new object[] { "Typical", "Much Less than Typical", "Much Greater than Typical" });
+            this.WindowAreaMain.Items.AddRange(new object[] { "Much Less than Typical", "Less than Typical", "Typical", "Greater than Typical", "Much Greater than Typical" });
             this.DoubleGlazingPercentageMain.Items.AddRange(new object[] { "0", "10", "20", "30", "40", "50", "60", "70", "80", "90", "100" });
             this.WallConstructionMain.Items.AddRange(new object[] { "Stone (Granite or Whin)", "Stone (Sandstone)", "Solid Brick", "Cavity", "Timber Frame", "System Build" });
-            this.WallInsulationEvidenceMain.Items.AddRange(new object[] { "Observed", "Documentary" });
+            this.WallInsulationEvidenceMain.Items.AddRange(new object[] { "Not Applicable", "Observed", "Documentary" });
             this.RoofConstructionMain.Items.AddRange(new object[] { "Pitched (Slates or Tiles)", "Pitched (Thatched)", "Flat", "Another Dwelling Above" });
             this.PrimaryHeatingType1.Items.AddRange(new object[] { "Local boiler/heat source", "Community scheme - boilers", "Community scheme - heat pump", "Community scheme - CHP", "Community scheme - waste heat", "Community scheme - geothermal", "None" });
             this.NoOfOpenChimneys.Items.AddRange(new object[] { "0", "1", "2", "3", "4", "5" });
