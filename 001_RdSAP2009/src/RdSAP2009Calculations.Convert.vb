@@ -35,7 +35,7 @@ Partial Public Class RdSAP2009Calculations
 
     Private Function RdParts(ByVal r As RdSAP2009Data) As RdPart()
         Dim p(2) As RdPart
-        p(0).Name = "Main Property" : p(0).AgeBand = r.AgeBandMain
+        p(0).Name = "Main Property" : p(0).AgeBand = Left(r.AgeBandMain, 1)
         p(0).WallConstruction = r.WallConstructionMain : p(0).WallInsulation = r.WallInsulationMain
         p(0).RoofConstruction = r.RoofConstructionMain : p(0).RoofInsulationType = r.RoofInsulationTypeMain : p(0).RoofInsulationThickness = r.RoofInsulationThicknessMain
         p(0).RoofExtraInsulation = r.RoofInsulationExtraMain : p(0).RoofRoomsType = r.RoomsInRoofInsulationTypeMain : p(0).RoofRoomsThickness = r.RoomsInRoofInsulationThicknessMain
@@ -43,7 +43,7 @@ Partial Public Class RdSAP2009Calculations
         p(0).Areas = {r.BasementFloorArea, r.GroundFloorArea, r.FirstFloorArea, r.SecondFloorArea, r.ThirdFloorArea, r.FourthFloorArea, r.FifthFloorArea, r.SixthFloorArea, r.SeventhFloorArea}
         p(0).Heights = {r.BasementFloorHeight, r.GroundFloorHeight, r.FirstFloorHeight, r.SecondFloorHeight, r.ThirdFloorHeight, r.FourthFloorHeight, r.FifthFloorHeight, r.SixthFloorHeight, r.SeventhFloorHeight}
         p(0).Perimeters = {r.BasementFloorPerimeter, r.GroundFloorPerimeter, r.FirstFloorPerimeter, r.SecondFloorPerimeter, r.ThirdFloorPerimeter, r.FourthFloorPerimeter, r.FifthFloorPerimeter, r.SixthFloorPerimeter, r.SeventhFloorPerimeter}
-        p(1).Name = "Extension 1" : p(1).AgeBand = r.AgeBandExtension
+        p(1).Name = "Extension 1" : p(1).AgeBand = Left(r.AgeBandExtension, 1)
         p(1).WallConstruction = r.WallConstructionExtension : p(1).WallInsulation = r.WallInsulationExtension
         p(1).RoofConstruction = r.RoofConstructionExtension : p(1).RoofInsulationType = r.RoofInsulationTypeExtension : p(1).RoofInsulationThickness = r.RoofInsulationThicknessExtension
         p(1).RoofExtraInsulation = r.RoofInsulationExtraExtension : p(1).RoofRoomsType = r.RoomsInRoofInsulationTypeExtension : p(1).RoofRoomsThickness = r.RoomsInRoofInsulationThicknessExtension
@@ -51,7 +51,7 @@ Partial Public Class RdSAP2009Calculations
         p(1).Areas = {0, r.GroundFloorAreaExtension, r.FirstFloorAreaExtension, r.SecondFloorAreaExtension, r.ThirdFloorAreaExtension, r.FourthFloorAreaExtension, r.FifthFloorAreaExtension, r.SixthFloorAreaExtension, r.SeventhFloorAreaExtension}
         p(1).Heights = {0, r.GroundFloorHeightExtension, r.FirstFloorHeightExtension, r.SecondFloorHeightExtension, r.ThirdFloorHeightExtension, r.FourthFloorHeightExtension, r.FifthFloorHeightExtension, r.SixthFloorHeightExtension, r.SeventhFloorHeightExtension}
         p(1).Perimeters = {0, r.GroundFloorPerimeterExtension, r.FirstFloorPerimeterExtension, r.SecondFloorPerimeterExtension, r.ThirdFloorPerimeterExtension, r.FourthFloorPerimeterExtension, r.FifthFloorPerimeterExtension, r.SixthFloorPerimeterExtension, r.SeventhFloorPerimeterExtension}
-        p(2).Name = "Extension 2" : p(2).AgeBand = r.AgeBandExtension2
+        p(2).Name = "Extension 2" : p(2).AgeBand = Left(r.AgeBandExtension2, 1)
         p(2).WallConstruction = r.WallConstructionExtension2 : p(2).WallInsulation = r.WallInsulationExtension2
         p(2).RoofConstruction = r.RoofConstructionExtension2 : p(2).RoofInsulationType = r.RoofInsulationTypeExtension2 : p(2).RoofInsulationThickness = r.RoofInsulationThicknessExtension2
         p(2).RoofExtraInsulation = r.RoofInsulationExtraExtension2 : p(2).RoofRoomsType = r.RoomsInRoofInsulationTypeExtension2 : p(2).RoofRoomsThickness = r.RoomsInRoofInsulationThicknessExtension2
@@ -211,7 +211,7 @@ Partial Public Class RdSAP2009Calculations
                 End Select
             Next
         Else
-            Dim dblWindowArea As Double = RDCalculateWindowArea(r.DwellingType1, r.AgeBandMain, dblTFA)
+            Dim dblWindowArea As Double = RDCalculateWindowArea(r.DwellingType1, Left(r.AgeBandMain, 1), dblTFA)
             If r.WindowAreaMain = "More than Typical" Then dblWindowArea *= 1.25
             If r.WindowAreaMain = "Less than Typical" Then dblWindowArea *= 0.75
             Dim dblArea1 As Double = dblWindowArea * r.DoubleGlazingPercentageMain / 100
@@ -331,7 +331,7 @@ Partial Public Class RdSAP2009Calculations
         objData.HotWaterInsulationThickness = r.CylinderInsulationThickness
         objData.CylinderStatPresent = r.CylinderStatPresent
         objData.SolarHeatingPresent = r.SolarHeatingPresent
-        objData.PipeInsulationPresent = Contains("HIJKL", r.AgeBandMain)
+        objData.PipeInsulationPresent = Contains("HIJKL", Left(r.AgeBandMain, 1))
 
         '--- Photovoltaics: 0.12 kWp per m² of the stated share of the roof area
         If r.PVPresent Then

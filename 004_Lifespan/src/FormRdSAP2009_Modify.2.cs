@@ -940,6 +940,7 @@ namespace Lifespan
 				// property row was found.
 				RegionTextBox.Text = strAttribute1;
 				Region2.Text = strAttribute2;
+				Region_Changed();
 				DwellingType1.Text = System.String.Empty;
 				SAP2005General.ClearList(ref DwellingType2);
 				SAP2005General.ClearList(ref DwellingType3);

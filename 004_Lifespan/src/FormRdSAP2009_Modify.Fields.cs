@@ -64,10 +64,12 @@ namespace Lifespan
 			bool fKnown = PVPresent.Checked && PVKnown.Checked;
 			bool fPercentage = PVPresent.Checked && !PVKnown.Checked;
 			lblPVPower.Enabled = fKnown; PVPower.Enabled = fKnown;
+			if (!fKnown) PVPower.Text = "0";
 			lblPVAngle.Enabled = fKnown; PVAngle.Enabled = fKnown;
 			lblPVOrientation.Enabled = fKnown; PVOrientation.Enabled = fKnown;
 			lblPVShading.Enabled = fKnown; PVShading.Enabled = fKnown;
 			lblPVPercentage.Enabled = fPercentage; PVPercentage.Enabled = fPercentage; PVPercentage100.Enabled = fPercentage;
+			if (!fPercentage) PVPercentage.Text = "0";
 		}
 
 		/// <summary>

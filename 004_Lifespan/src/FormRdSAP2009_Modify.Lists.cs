@@ -12,6 +12,7 @@ namespace Lifespan
 		private static readonly string[] aFloorType = { "Ground Floor", "Above Partially Heated Space", "Above Unheated Space", "Fully Exposed", "Another Dwelling Below", "Same Dwelling Below" };
 		private static readonly string[] aRoofConstruction = { "Pitched (Slates or Tiles)", "Pitched (Thatched)", "Flat", "Another Dwelling Above", "Same Dwelling Above" };
 		private static readonly string[] aRoofThickness = { "None", "12mm", "25mm", "50mm", "75mm", "100mm", "150mm", "200mm", "250mm", "300mm", "Unknown" };
+		private static readonly string[] aHeatingSource = { "None", "Individual heating system", "Community scheme - boilers", "Community scheme - CHP", "Community scheme - heat pump", "Community scheme - waste heat", "Community scheme - geothermal" };
 		private static readonly string[] aLocation = { "Main Property", "Extension (1)", "Extension (2)", "Extension (3)", "Extension (4)" };
 
 		/// <summary>Fills the fixed lists and joins each building part's lists to the field they depend on.</summary>
@@ -22,7 +23,6 @@ namespace Lifespan
 			SAP2005General.FillListPA(ref DwellingType1, "House", "Bungalow", "Flat", "Maisonette");
 			SAP2005General.FillListPA(ref NoOfStoreys, "1", "2", "3", "4", "5", "6", "7", "8");
 			SAP2005General.FillListPA(ref WallConstructionMain, aWallConstruction);
-			SAP2005General.FillListPA2(ref WallConstructionAlt, aWallConstruction);
 			SAP2005General.FillListPA2(ref WallLocationAlt, aLocation);
 			SAP2005General.FillListPA(ref GroundFloorType, aFloorType);
 			SAP2005General.FillListPA2(ref FirstFloorType, aFloorType);
@@ -33,11 +33,11 @@ namespace Lifespan
 			for (int i = 0; i <= 20; i++) aLevels[i] = i.ToString();
 			SAP2005General.FillListPA(ref BlockNoOfStoreys, aLevels);
 			SAP2005General.FillListPA(ref BlockFloorLevel, aLevels);
+			SAP2005General.FillListPA(ref PrimaryHeatingType1, aHeatingSource);
+			SAP2005General.FillListPA(ref PrimaryHeatingType1_2, aHeatingSource);
 			SAP2005General.FillListPA(ref SecondaryHeatingType1, "None", "Gas", "LPG", "Oil", "Electricity", "Wood logs");
 			SAP2005General.FillListPA(ref SecondaryHeatingType2, "Portable electric htrs", "Panel, conv or radiant emitters");
-			SAP2005General.FillListPA(ref CylinderSize, "No Access", "None", "Normal (90-130 litres)", "Medium (131-170 litres)", "Large (Greater than 170 litres)");
-			SAP2005General.FillListPA(ref CylinderInsulationType, "No Access", "None", "Foam", "Jacket");
-			SAP2005General.FillListPA(ref CylinderInsulationThickness, "12mm", "25mm", "38mm", "50mm", "80mm", "120mm", "160mm");
+			SAP2005General.FillListPA(ref WaterHeatingFuel, "Gas", "LPG", "Oil", "Electricity", "House coal", "Wood logs");
 			SAP2005General.FillListPA(ref ConservatoryType, "No Conservatory", "Separated, Fixed Heaters", "Not Separated");
 			SAP2005General.FillListPA(ref ConservatoryHeight, "0.5 storey", "1 storey", "1.5 storey", "2 storey", "2.5 storey", "3 storey", "3.5 storey", "4 storey");
 			SAP2005General.FillListPA(ref PVAngle, "Horizontal", "30 degrees", "45 degrees", "60 degrees", "Vertical");
@@ -45,11 +45,30 @@ namespace Lifespan
 			SAP2005General.FillListPA(ref PVShading, "Heavy", "Significant", "Modest", "None or very little");
 
 			JoinPart(WallConstructionMain, GroundFloorType, RoofConstructionMain, AgeBandRoof, WallInsulationMain, WallInsulationEvidenceMain, GroundFloorConstruction, GroundFloorInsulation, GroundFloorInsulationEvidence, RoofInsulationTypeMain, RoofInsulationThicknessMain, RoofInsulationEvidenceMain, RoomsInRoofInsulationTypeMain, RoomsInRoofInsulationThicknessMain, RoomsInRoofWallInsulationThicknessMain, RoomsInRoofInsulationEvidenceMain);
+			// The alternative wall applies only where it is located (not "Not Applicable").
+			WallLocationAlt.TextChanged += delegate { Refill(WallConstructionAlt, WallLocationAlt.Text != "" && WallLocationAlt.Text != SAP2005General.NotApplicable, aWallConstruction); };
 			WallConstructionAlt.TextChanged += delegate { FillWallInsulation(WallConstructionAlt, WallInsulationAlt, WallInsulationEvidenceAlt); };
 			JoinPart(WallConstructionExtension, GroundFloorTypeExtension, RoofConstructionExtension, AgeBandRoofExtension, WallInsulationExtension, WallInsulationEvidenceExtension, GroundFloorConstructionExtension, GroundFloorInsulationExtension, GroundFloorInsulationEvidenceExtension, RoofInsulationTypeExtension, RoofInsulationThicknessExtension, RoofInsulationEvidenceExtension, RoomsInRoofInsulationTypeExtension, RoomsInRoofInsulationThicknessExtension, RoomsInRoofWallInsulationThicknessExtension, RoomsInRoofInsulationEvidenceExtension);
 			JoinPart(WallConstructionExtension2, GroundFloorTypeExtension2, RoofConstructionExtension2, AgeBandRoofExtension2, WallInsulationExtension2, WallInsulationEvidenceExtension2, GroundFloorConstructionExtension2, GroundFloorInsulationExtension2, GroundFloorInsulationEvidenceExtension2, RoofInsulationTypeExtension2, RoofInsulationThicknessExtension2, RoofInsulationEvidenceExtension2, RoomsInRoofInsulationTypeExtension2, RoomsInRoofInsulationThicknessExtension2, RoomsInRoofWallInsulationThicknessExtension2, RoomsInRoofInsulationEvidenceExtension2);
 			JoinPart(WallConstructionExtension3, GroundFloorTypeExtension3, RoofConstructionExtension3, AgeBandRoofExtension3, WallInsulationExtension3, WallInsulationEvidenceExtension3, GroundFloorConstructionExtension3, GroundFloorInsulationExtension3, GroundFloorInsulationEvidenceExtension3, RoofInsulationTypeExtension3, RoofInsulationThicknessExtension3, RoofInsulationEvidenceExtension3, RoomsInRoofInsulationTypeExtension3, RoomsInRoofInsulationThicknessExtension3, RoomsInRoofWallInsulationThicknessExtension3, RoomsInRoofInsulationEvidenceExtension3);
 			JoinPart(WallConstructionExtension4, GroundFloorTypeExtension4, RoofConstructionExtension4, AgeBandRoofExtension4, WallInsulationExtension4, WallInsulationEvidenceExtension4, GroundFloorConstructionExtension4, GroundFloorInsulationExtension4, GroundFloorInsulationEvidenceExtension4, RoofInsulationTypeExtension4, RoofInsulationThicknessExtension4, RoofInsulationEvidenceExtension4, RoomsInRoofInsulationTypeExtension4, RoomsInRoofInsulationThicknessExtension4, RoomsInRoofWallInsulationThicknessExtension4, RoomsInRoofInsulationEvidenceExtension4);
+
+			// The hot water cylinder is described for every water heating type ("None" where there is none).
+			WaterHeatingType.TextChanged += delegate
+			{
+				Refill(CylinderSize, true, "No Access", "None", "Normal (90-130 litres)", "Medium (131-170 litres)", "Large (Greater than 170 litres)");
+				Refill(CylinderInsulationType, true, "No Access", "None", "Foam", "Jacket");
+				Refill(CylinderInsulationThickness, true, "12mm", "25mm", "38mm", "50mm", "80mm", "120mm", "160mm");
+			};
+
+			// A conservatory that is not separated is measured; otherwise its area and perimeter are 0.
+			ConservatoryType.TextChanged += delegate
+			{
+				bool fMeasured = ConservatoryType.Text == "Not Separated";
+				if (!fMeasured) { ConservatoryArea.Text = "0"; ConservatoryPerimeter.Text = "0"; }
+				SAP2005General.EnableTB(ref ConservatoryArea, fMeasured, ref lblConservatoryArea);
+				SAP2005General.EnableTB(ref ConservatoryPerimeter, fMeasured, ref lblConservatoryPerimeter);
+			};
 
 			// An extension's age band opens or closes its other fields (AgeBand_Changed).
 			AgeBandExtension.TextChanged += delegate { AgeBand_Changed(AgeBandExtension, ref lblNoOfStoreysExtension, ref NoOfStoreysExtension, ref lblWallConstructionExtension, ref WallConstructionExtension, ref lblGroundFloorTypeExtension, ref GroundFloorTypeExtension, ref lblRoofConstructionExtension, ref RoofConstructionExtension, ref lblAgeBandRoofExtension, ref AgeBandRoofExtension, ref lblRoofFloorAreaExtension, ref RoofFloorAreaExtension); };
