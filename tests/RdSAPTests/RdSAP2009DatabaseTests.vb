@@ -59,6 +59,20 @@ Public Class RdSAP2009DatabaseTests
         Return r
     End Function
 
+    ' The edit form stores the age band as its list text ("C] 1930-1949"); it rates as band C.
+    <Fact>
+    Public Sub AgeBandListTextRatesAsItsLetter()
+        Dim calc As New RdSAP2009Calculations
+        Dim rLetter = Dwelling(True), rText = Dwelling(True)
+        rText.AgeBandMain = "C] 1930-1949"
+        Dim fe As SAP2009Calculations.SAP2009Data = Nothing, c1 As SAP2009Calculations.a = Nothing, c2 As SAP2009Calculations.a = Nothing
+        calc.CalculateRDSAP2009_Initialise2()
+        Assert.True(calc.CalculateRDSAP2009(rLetter, fe, c1, SAP2009Calculations.sapCalculationType.sapCalculationType_SAP, False), calc.ErrorMessage)
+        calc.CalculateRDSAP2009_Initialise2()
+        Assert.True(calc.CalculateRDSAP2009(rText, fe, c2, SAP2009Calculations.sapCalculationType.sapCalculationType_SAP, False), calc.ErrorMessage)
+        Assert.Equal(rLetter.SAPrating, rText.SAPrating)
+    End Sub
+
     ' Each dwelling is rated with the prices, boiler flags and wall tables of the shipped database,
     ' and its improvement measures follow its own walls and heating.
     <Fact>
