@@ -77,6 +77,28 @@ namespace LifespanTests
         }
     }
 
+    public class RdSAP2009ModifyTests
+    {
+        [Fact]
+        public void SecondMainHeatingSetToNoneKeepsTheFirstSystemsFlue()
+        {
+            // Loading a survey sets the second system to None after the first system's values.
+            using (var form = new FormRdSAP2009_Modify())
+            {
+                // As LoadData does before it reads the survey.
+                var flags = System.Reflection.BindingFlags.NonPublic | System.Reflection.BindingFlags.Instance;
+                var sap = (RdSAP2009.RdSAP2009Calculations)typeof(FormRdSAP2009_Modify).GetField("objSAP", flags).GetValue(form);
+                typeof(FormRdSAP2009_Modify).GetField("objHeatingValues", flags).SetValue(form, sap.InitHeatingValues(2));
+                typeof(FormRdSAP2009_Modify).GetField("objHeatingControls", flags).SetValue(form, sap.InitHeatingControls());
+                SAP2005General.FillListPA(ref form.FlueType, "Open", "Room Sealed");
+                form.FlueType.Text = "Room Sealed";
+                form.PrimaryHeatingType1_2.Text = "None";
+                Assert.Equal("Room Sealed", form.FlueType.Text);
+                Assert.Equal(SAP2005General.NotApplicable, form.FlueType_2.Text);
+            }
+        }
+    }
+
     public class RdSAP2005DatabaseTests : IClassFixture<ShippedDatabase>
     {
         readonly ShippedDatabase database;
