@@ -10,27 +10,6 @@ namespace Lifespan
         private System.Windows.Forms.FlowLayoutPanel flowTabPageWaterHeating;
         private System.Windows.Forms.FlowLayoutPanel flowTabPageWindows;
 
-        /// <summary>Adds each field to the page, a field that follows a text under a label of that text (kept together when the page wraps).</summary>
-        private void AddLabelled(System.Windows.Forms.FlowLayoutPanel flow, params object[] items)
-        {
-            System.Windows.Forms.FlowLayoutPanel pair = null;
-            foreach (object o in items)
-            {
-                if (o is System.Windows.Forms.ComboBox) ((System.Windows.Forms.ComboBox)o).Width = 240;
-                if (o is string)
-                {
-                    pair = new System.Windows.Forms.FlowLayoutPanel { FlowDirection = System.Windows.Forms.FlowDirection.TopDown, WrapContents = false, AutoSize = true };
-                    pair.Controls.Add(new System.Windows.Forms.Label { Text = (string)o, AutoSize = true });
-                    flow.Controls.Add(pair);
-                }
-                else
-                {
-                    (pair ?? flow).Controls.Add((System.Windows.Forms.Control)o);
-                    pair = null;
-                }
-            }
-        }
-
         /// <summary>
         /// Creates the controls the code uses: tab pages each hold a flow of their fields (a field
         /// goes to the page whose name it contains, else the first), labels sit before their field,
@@ -209,19 +188,19 @@ namespace Lifespan
             // Each page shows the fields of its apply mode, each under its label (the numbered
             // labels and titles of the declarations are left unplaced)
             this.flowTabPageWindows.FlowDirection = System.Windows.Forms.FlowDirection.TopDown;
-            AddLabelled(this.flowTabPageWindows, "Window area", this.WindowAreaMain, "Glazed (%)", this.DoubleGlazingPercentageMain, this.DoubleGlazingPercentageMain100, this.DoubleGlazingMultipleMain, "Glazing type", this.DoubleGlazingTypeMain, "Glazing installed", this.DoubleGlazingInstalledMain);
+            LabelledLayout.Add(this.flowTabPageWindows, "Window area", this.WindowAreaMain, "Glazed (%)", this.DoubleGlazingPercentageMain, this.DoubleGlazingPercentageMain100, this.DoubleGlazingMultipleMain, "Glazing type", this.DoubleGlazingTypeMain, "Glazing installed", this.DoubleGlazingInstalledMain);
             this.flowTabPageWalls.FlowDirection = System.Windows.Forms.FlowDirection.TopDown;
-            AddLabelled(this.flowTabPageWalls, "Wall construction", this.WallConstructionMain, "Wall insulation", this.WallInsulationMain, "Wall insulation evidence", this.WallInsulationEvidenceMain, this.ApplyWallsToExtension);
+            LabelledLayout.Add(this.flowTabPageWalls, "Wall construction", this.WallConstructionMain, "Wall insulation", this.WallInsulationMain, "Wall insulation evidence", this.WallInsulationEvidenceMain, this.ApplyWallsToExtension);
             this.flowTabPageRoof.FlowDirection = System.Windows.Forms.FlowDirection.TopDown;
-            AddLabelled(this.flowTabPageRoof, "Roof construction", this.RoofConstructionMain, this.RoofAccessMain, "Roof insulation type", this.RoofInsulationTypeMain, "Roof insulation thickness", this.RoofInsulationThicknessMain, this.RoofInsulationExtraMain, "Roof insulation evidence", this.RoofInsulationEvidenceMain, this.ApplyRoofToExtension);
+            LabelledLayout.Add(this.flowTabPageRoof, "Roof construction", this.RoofConstructionMain, this.RoofAccessMain, "Roof insulation type", this.RoofInsulationTypeMain, "Roof insulation thickness", this.RoofInsulationThicknessMain, this.RoofInsulationExtraMain, "Roof insulation evidence", this.RoofInsulationEvidenceMain, this.ApplyRoofToExtension);
             this.flowTabPageMainHeating.FlowDirection = System.Windows.Forms.FlowDirection.TopDown;
-            AddLabelled(this.flowTabPageMainHeating, "Main heating type", this.PrimaryHeatingType1, "Fuel", this.PrimaryHeatingType2RDSAP, "Boiler source", this.BoilerSelect, "Boiler manufacturer", this.BoilerManufacturer, "Boiler model", this.BoilerModel, "Boiler version", this.BoilerVersion, "Efficiency (%)", this.BoilerEfficiency, "Heating system", this.PrimaryHeatingType3, "Heating system detail", this.PrimaryHeatingType4, "Heating controls", this.PrimaryHeatingControlType, "Flue type", this.FlueType, this.FanAssistedPresent, "Heat emitter", this.PrimaryHeatingEmitterType, "Open chimneys", this.NoOfOpenChimneys, "Electricity meter", this.MeterType, this.MainsGasAvailable);
+            LabelledLayout.Add(this.flowTabPageMainHeating, "Main heating type", this.PrimaryHeatingType1, "Fuel", this.PrimaryHeatingType2RDSAP, "Boiler source", this.BoilerSelect, "Boiler manufacturer", this.BoilerManufacturer, "Boiler model", this.BoilerModel, "Boiler version", this.BoilerVersion, "Efficiency (%)", this.BoilerEfficiency, "Heating system", this.PrimaryHeatingType3, "Heating system detail", this.PrimaryHeatingType4, "Heating controls", this.PrimaryHeatingControlType, "Flue type", this.FlueType, this.FanAssistedPresent, "Heat emitter", this.PrimaryHeatingEmitterType, "Open chimneys", this.NoOfOpenChimneys, "Electricity meter", this.MeterType, this.MainsGasAvailable);
             this.flowTabPageCommunityHeating.FlowDirection = System.Windows.Forms.FlowDirection.TopDown;
-            AddLabelled(this.flowTabPageCommunityHeating, "CHP fuel", this.CHPfuel, "CHP heat fraction", this.CHPFraction, "CHP electrical efficiency (%)", this.CHPElectricalEfficiency, "CHP heat efficiency (%)", this.CHPHeatEfficiency, "Distribution", this.MainsDistributionType);
+            LabelledLayout.Add(this.flowTabPageCommunityHeating, "CHP fuel", this.CHPfuel, "CHP heat fraction", this.CHPFraction, "CHP electrical efficiency (%)", this.CHPElectricalEfficiency, "CHP heat efficiency (%)", this.CHPHeatEfficiency, "Distribution", this.MainsDistributionType);
             this.flowTabPageSecondaryHeating.FlowDirection = System.Windows.Forms.FlowDirection.TopDown;
-            AddLabelled(this.flowTabPageSecondaryHeating, "Secondary heating type", this.SecondaryHeatingType1, "Secondary heating system", this.SecondaryHeatingType2, "Secondary heating code", this.HeatingCodeSecondary, "Secondary fuel code", this.FuelCodeSecondary);
+            LabelledLayout.Add(this.flowTabPageSecondaryHeating, "Secondary heating type", this.SecondaryHeatingType1, "Secondary heating system", this.SecondaryHeatingType2, "Secondary heating code", this.HeatingCodeSecondary, "Secondary fuel code", this.FuelCodeSecondary);
             this.flowTabPageWaterHeating.FlowDirection = System.Windows.Forms.FlowDirection.TopDown;
-            AddLabelled(this.flowTabPageWaterHeating, "Water heating", this.WaterHeatingTypeRDSAP, "Water heating type", this.WaterHeatingType, "Water heating fuel", this.WaterHeatingFuel, "Cylinder size", this.CylinderSize, "Cylinder insulation", this.CylinderInsulationType, "Cylinder insulation thickness", this.CylinderInsulationThickness, this.CylinderStatPresent, this.SolarHeatingPresent, "Water heating code", this.HeatingCodeWater, "Water fuel code", this.FuelCodeWater);
+            LabelledLayout.Add(this.flowTabPageWaterHeating, "Water heating", this.WaterHeatingTypeRDSAP, "Water heating type", this.WaterHeatingType, "Water heating fuel", this.WaterHeatingFuel, "Cylinder size", this.CylinderSize, "Cylinder insulation", this.CylinderInsulationType, "Cylinder insulation thickness", this.CylinderInsulationThickness, this.CylinderStatPresent, this.SolarHeatingPresent, "Water heating code", this.HeatingCodeWater, "Water fuel code", this.FuelCodeWater);
             // The lists the code compares with and no code fills
             this.WindowAreaMain.Items.AddRange(new object[] { "Much Less than Typical", "Less than Typical", "Typical", "Greater than Typical", "Much Greater than Typical" });
             this.DoubleGlazingPercentageMain.Items.AddRange(new object[] { "0", "10", "20", "30", "40", "50", "60", "70", "80", "90", "100" });
