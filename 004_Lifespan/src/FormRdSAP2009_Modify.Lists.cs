@@ -45,8 +45,13 @@ namespace Lifespan
 			SAP2005General.FillListPA(ref PVShading, "Heavy", "Significant", "Modest", "None or very little");
 
 			JoinPart(WallConstructionMain, GroundFloorType, RoofConstructionMain, AgeBandRoof, WallInsulationMain, WallInsulationEvidenceMain, GroundFloorConstruction, GroundFloorInsulation, GroundFloorInsulationEvidence, RoofInsulationTypeMain, RoofInsulationThicknessMain, RoofInsulationEvidenceMain, RoomsInRoofInsulationTypeMain, RoomsInRoofInsulationThicknessMain, RoomsInRoofWallInsulationThicknessMain, RoomsInRoofInsulationEvidenceMain);
-			// The alternative wall applies only where it is located (not "Not Applicable").
-			WallLocationAlt.TextChanged += delegate { Refill(WallConstructionAlt, WallLocationAlt.Text != "" && WallLocationAlt.Text != SAP2005General.NotApplicable, aWallConstruction); };
+			// The alternative wall applies only where it is located (not "Not Applicable"); otherwise its area is 0.
+			WallLocationAlt.TextChanged += delegate
+			{
+				bool fAlt = WallLocationAlt.Text != "" && WallLocationAlt.Text != SAP2005General.NotApplicable;
+				Refill(WallConstructionAlt, fAlt, aWallConstruction);
+				if (!fAlt) WallAreaAlt.Text = "0";
+			};
 			WallConstructionAlt.TextChanged += delegate { FillWallInsulation(WallConstructionAlt, WallInsulationAlt, WallInsulationEvidenceAlt); };
 			JoinPart(WallConstructionExtension, GroundFloorTypeExtension, RoofConstructionExtension, AgeBandRoofExtension, WallInsulationExtension, WallInsulationEvidenceExtension, GroundFloorConstructionExtension, GroundFloorInsulationExtension, GroundFloorInsulationEvidenceExtension, RoofInsulationTypeExtension, RoofInsulationThicknessExtension, RoofInsulationEvidenceExtension, RoomsInRoofInsulationTypeExtension, RoomsInRoofInsulationThicknessExtension, RoomsInRoofWallInsulationThicknessExtension, RoomsInRoofInsulationEvidenceExtension);
 			JoinPart(WallConstructionExtension2, GroundFloorTypeExtension2, RoofConstructionExtension2, AgeBandRoofExtension2, WallInsulationExtension2, WallInsulationEvidenceExtension2, GroundFloorConstructionExtension2, GroundFloorInsulationExtension2, GroundFloorInsulationEvidenceExtension2, RoofInsulationTypeExtension2, RoofInsulationThicknessExtension2, RoofInsulationEvidenceExtension2, RoomsInRoofInsulationTypeExtension2, RoomsInRoofInsulationThicknessExtension2, RoomsInRoofWallInsulationThicknessExtension2, RoomsInRoofInsulationEvidenceExtension2);
