@@ -42,7 +42,7 @@ namespace Lifespan.arcHouseInterface
                 Log.WriteLogFileHeader();
                 Log.WriteSeparatorToLog();
                 string file = Path.Combine(
-                    SystemSettings.ArchouseMaintenanceImportFolder, "properties.csv");
+                    SystemSettings.ArchousePropertyImportFolder, "properties.csv");
 
                 Log.WriteToLog("Property Import File location: " + file);
                 Log.WriteSeparatorToLog();
