@@ -1,5 +1,6 @@
 // Stand-in for Aspose.Words (paid, not served): only the members Lifespan calls. A Document is a
-// real .docx package held in memory and edited through DocumentFormat.OpenXml; it saves as .docx
+// real .docx package held in memory and edited through DocumentFormat.OpenXml, known by its content
+// whatever the file is named (the Home Finder template is named .doc); it saves as .docx
 // (also for SaveFormat.Doc), plain text, HTML, RTF, or a text-only PDF through PdfSharpCore.
 using System;
 using System.Collections.Generic;
