@@ -206,14 +206,66 @@ Partial Public Class SAP2009Calculations
         ErrorMessage = ""
     End Sub
 
+    ''' <summary>Address of the product database of the Lifespan SAP Web Site; the program sets it from its settings.</summary>
+    Public Shared ProductDatabaseAddress As String = "http://localhost:8096/ProductDatabase"
+
     ''' <summary>
-    ''' Records the database version now in use (Product_DatabaseVersion) so later reports quote it.
-    ''' The product tables themselves are loaded by the program's database upgrade step.
+    ''' Downloads the product database from the Lifespan SAP Web Site, replaces the rows of each
+    ''' Product_ table it holds and records its version (Product_DatabaseVersion) so later reports
+    ''' quote it. The file has "Version" and "Date" lines, then per table a [table] line, a line of
+    ''' column names and one line per row, tab-separated; an empty value is NULL.
     ''' </summary>
     Public Sub UpdateProductTables()
-        strProductDatabaseVersion = GetCurrentProductDatabaseVersion()
+        Dim strData As String
+        Using client As New Net.WebClient
+            client.Encoding = Text.Encoding.UTF8
+            strData = client.DownloadString(ProductDatabaseAddress)
+        End Using
+        Dim strVersion As String = Nothing
+        Dim dtDate As Date = Today
+        Dim strTable As String = Nothing
+        Dim aColumns As String() = Nothing
+        Using c As New SqlClient.SqlConnection(sqlGetConnectionString())
+            c.Open()
+            Dim t As SqlClient.SqlTransaction = c.BeginTransaction()
+            For Each strLine As String In strData.Replace(vbCr, "").Split(CChar(vbLf))
+                If strLine.StartsWith("#") Then Continue For
+                If strLine.StartsWith("[") Then
+                    strTable = strLine.Trim("["c, "]"c)
+                    aColumns = Nothing
+                    If strTable.Contains("Product_") Then Call New SqlClient.SqlCommand("DELETE FROM [" & strTable & "]", c, t).ExecuteNonQuery()
+                ElseIf strLine = "" Then
+                    strTable = Nothing
+                ElseIf strTable Is Nothing Then
+                    Dim aPair As String() = strLine.Split(CChar(vbTab))
+                    If aPair(0) = "Version" Then strVersion = aPair(1)
+                    If aPair(0) = "Date" Then dtDate = Date.ParseExact(aPair(1), "yyyy-MM-dd", Globalization.CultureInfo.InvariantCulture)
+                ElseIf Not strTable.Contains("Product_") Then
+                    Continue For
+                ElseIf aColumns Is Nothing Then
+                    aColumns = strLine.Split(CChar(vbTab))
+                Else
+                    Dim aValues As String() = strLine.Split(CChar(vbTab))
+                    Dim cmd As New SqlClient.SqlCommand("", c, t)
+                    Dim lNames As New List(Of String), lValues As New List(Of String)
+                    For i As Integer = 0 To Math.Min(aColumns.Length, aValues.Length) - 1
+                        lNames.Add("[" & aColumns(i) & "]")
+                        lValues.Add("@p" & i)
+                        cmd.Parameters.AddWithValue("@p" & i, If(aValues(i) = "", CObj(DBNull.Value), aValues(i)))
+                    Next
+                    cmd.CommandText = "INSERT INTO [" & strTable & "] (" & String.Join(", ", lNames) & ") VALUES (" & String.Join(", ", lValues) & ")"
+                    cmd.ExecuteNonQuery()
+                End If
+            Next
+            If strVersion Is Nothing Then Throw New IO.InvalidDataException("The Lifespan SAP Web Site sent no product database.")
+            Call New SqlClient.SqlCommand("DELETE FROM [Product_DatabaseVersion]", c, t).ExecuteNonQuery()
+            Dim cmdVersion As New SqlClient.SqlCommand("INSERT INTO [Product_DatabaseVersion] ([ProductDatabaseVersion], [ProductDatabaseDate]) VALUES (@version, @date)", c, t)
+            cmdVersion.Parameters.AddWithValue("@version", strVersion)
+            cmdVersion.Parameters.AddWithValue("@date", dtDate)
+            cmdVersion.ExecuteNonQuery()
+            t.Commit()
+        End Using
     End Sub
-    Private strProductDatabaseVersion As String
 #End Region
 
 #Region " Flags "

@@ -226,7 +226,7 @@ namespace Lifespan
                     // certificates not yet downloaded.
                     if (!File.Exists(temp))
                     {
-                        FileList.AppendDownload("http://www.reports.example/members/RetrieveReport.aspx?rrn=" + ConvertAdapter.ToString(loTable.Rows[rows]["RRN"]), temp, null);
+                        FileList.AppendDownload(Lifespan.Properties.Settings.Default.Lifespan_LodgedReports_Service + "RetrieveReport.aspx?rrn=" + ConvertAdapter.ToString(loTable.Rows[rows]["RRN"]), temp, null);
                     }
                 }
             }
@@ -275,6 +275,7 @@ namespace Lifespan
             Cursor.Current = Cursors.WaitCursor;
 
             SAP2009Calculations loSAPCalc = new SAP2009Calculations();
+            SAP2009Calculations.ProductDatabaseAddress = Lifespan.Properties.Settings.Default.Lifespan_SAPWebSite_ProductDatabase;
             loSAPCalc.UpdateProductTables();
 
             Cursor.Current = Cursors.Default;
@@ -293,6 +294,7 @@ namespace Lifespan
             // toolStripRdSAP2009_991_Click later checks for rows, while the handler above fills
             // the tables behind the plain RdSAP2009 module.
             RdSAP2009.SAP2009Calculations loSAPCalc = new RdSAP2009.SAP2009Calculations();
+            RdSAP2009.SAP2009Calculations.ProductDatabaseAddress = Lifespan.Properties.Settings.Default.Lifespan_SAPWebSite_ProductDatabase;
             loSAPCalc.UpdateProductTables();
 
             Cursor.Current = Cursors.Default;

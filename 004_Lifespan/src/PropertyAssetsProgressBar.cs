@@ -1,5 +1,6 @@
 using System;
 using System.Drawing;
+using System.Threading;
 using System.Windows.Forms;
 
 namespace Lifespan
@@ -7,9 +8,11 @@ namespace Lifespan
     /// <summary>
     /// Progress window for long jobs that run on a worker thread. The worker reports through
     /// ResetProgress, UpdateProgress / UpdateProgressBar, and ends it with Cancelled, which closes
-    /// the window; every call may come from another thread.
+    /// the window; every call may come from another thread. With an operation other than
+    /// ProgressBarOnly the window runs that job itself (PropertyAssetsProgressBar.Jobs.cs) on its
+    /// own worker thread once shown.
     /// </summary>
-    public class PropertyAssetsProgressBar : Form
+    public partial class PropertyAssetsProgressBar : Form
     {
         public enum OperationType
         {
@@ -63,13 +66,12 @@ namespace Lifespan
         protected override void OnShown(EventArgs e)
         {
             base.OnShown(e);
-            // Only the plain progress window has its work in this build; the other jobs have no
-            // code behind them, so the window says so and closes without doing anything.
             if (operation != OperationType.ProgressBarOnly)
             {
-                MessageBox.Show(this, "The job \"" + operation + "\" is not available in this version.", "Not available", MessageBoxButtons.OK, MessageBoxIcon.Information);
-                DialogResult = DialogResult.Cancel;
-                Close();
+                Thread worker = new Thread(RunOperationThread);
+                worker.Name = operation.ToString();
+                worker.IsBackground = true;
+                worker.Start();
             }
         }
 

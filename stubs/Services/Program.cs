@@ -2,7 +2,9 @@
 // lookup, the Lifesurvey file transfer service, error reporting, and the RdSAP 2005 and RdSAP 2009
 // transfer services. One HTTP listener on loopback serves them all, one path each:
 //   /GovernmentUPRNLookup  /LifesurveyTransferService  /ErrorReporting  /RdSAP2005  /RdSAP2009
-// and GET /Reports/<file> for the certificates RdSAP2005_Improvement_EPCReport makes.
+// and GET /Reports/<file> for the certificates RdSAP2005_Improvement_EPCReport makes; it also stands
+// in for the Lifespan SAP web site's product database (GET /ProductDatabase, ProductDatabase.cs) and
+// for the register of lodged certificates (GET .../RetrieveReport.aspx?rrn=, LodgedReports.cs).
 // Usage: mono LifespanServices.exe PORT DATAFOLDER "SQL SERVER CONNECTION STRING"
 using System;
 using System.Collections.Generic;
@@ -34,6 +36,8 @@ namespace LifespanServices
                 ["/RdSAP2009"] = new SoapService("http://energyservice.example/PPC/WebService/TransferData_Energy", new RdSAP2009(Path.Combine(data, "RdSAP2009"))),
             };
             string reports = Path.Combine(data, "RdSAP2005", "Reports");
+            var productDatabase = new ProductDatabase(Path.Combine(data, "ProductDatabase"));
+            var lodgedReports = new LodgedReports(connectionString);
 
             var listener = new HttpListener();
             listener.Prefixes.Add("http://localhost:" + port + "/");
@@ -43,11 +47,11 @@ namespace LifespanServices
             while (true)
             {
                 HttpListenerContext context = listener.GetContext();
-                ThreadPool.QueueUserWorkItem(_ => Handle(context, services, reports));
+                ThreadPool.QueueUserWorkItem(_ => Handle(context, services, reports, productDatabase, lodgedReports));
             }
         }
 
-        static void Handle(HttpListenerContext context, Dictionary<string, SoapService> services, string reports)
+        static void Handle(HttpListenerContext context, Dictionary<string, SoapService> services, string reports, ProductDatabase productDatabase, LodgedReports lodgedReports)
         {
             HttpListenerResponse response = context.Response;
             try
@@ -64,6 +68,14 @@ namespace LifespanServices
                     response.ContentType = "application/pdf";
                     response.ContentLength64 = file.Length;
                     response.OutputStream.Write(file, 0, file.Length);
+                }
+                else if (context.Request.HttpMethod == "GET" && path.Equals("/ProductDatabase", StringComparison.OrdinalIgnoreCase))
+                {
+                    productDatabase.Handle(response);
+                }
+                else if (context.Request.HttpMethod == "GET" && path.EndsWith("/RetrieveReport.aspx", StringComparison.OrdinalIgnoreCase))
+                {
+                    lodgedReports.Handle(context);
                 }
                 else
                 {

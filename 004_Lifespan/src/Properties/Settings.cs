@@ -30,6 +30,20 @@ namespace Lifespan.Properties
         }
 
         [ApplicationScopedSetting]
+        [DefaultSettingValue("http://localhost:8096/ProductDatabase")]
+        public string Lifespan_SAPWebSite_ProductDatabase
+        {
+            get { return (string)this["Lifespan_SAPWebSite_ProductDatabase"]; }
+        }
+
+        [ApplicationScopedSetting]
+        [DefaultSettingValue("http://localhost:8096/members/")]
+        public string Lifespan_LodgedReports_Service
+        {
+            get { return (string)this["Lifespan_LodgedReports_Service"]; }
+        }
+
+        [ApplicationScopedSetting]
         [DefaultSettingValue("http://localhost:8095/Support")]
         public string SupportUrl
         {
