@@ -213,7 +213,7 @@ Partial Public Class SAP2009Calculations
     ''' Downloads the product database from the Lifespan SAP Web Site, replaces the rows of each
     ''' Product_ table it holds and records its version (Product_DatabaseVersion) so later reports
     ''' quote it. The file has "Version" and "Date" lines, then per table a [table] line, a line of
-    ''' column names and one line per row, tab-separated; an empty value is NULL.
+    ''' column names and one line per row, tab-separated.
     ''' </summary>
     Public Sub UpdateProductTables()
         Dim strData As String
@@ -251,7 +251,7 @@ Partial Public Class SAP2009Calculations
                     For i As Integer = 0 To Math.Min(aColumns.Length, aValues.Length) - 1
                         lNames.Add("[" & aColumns(i) & "]")
                         lValues.Add("@p" & i)
-                        cmd.Parameters.AddWithValue("@p" & i, If(aValues(i) = "", CObj(DBNull.Value), aValues(i)))
+                        cmd.Parameters.AddWithValue("@p" & i, aValues(i))
                     Next
                     cmd.CommandText = "INSERT INTO [" & strTable & "] (" & String.Join(", ", lNames) & ") VALUES (" & String.Join(", ", lValues) & ")"
                     cmd.ExecuteNonQuery()

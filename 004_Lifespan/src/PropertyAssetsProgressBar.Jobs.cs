@@ -224,7 +224,7 @@ namespace Lifespan
             return "The boiler database has been updated to revision " + version + " (" + date.ToShortDateString() + "): " + rows.Count + " boilers.";
         }
 
-        /// <summary>One row of the product database: the table, then its column names, then the values (an empty value is NULL).</summary>
+        /// <summary>One row of the product database: the table, then its column names, then the values.</summary>
         private static void InsertRow(SQLServer server, string[] header, string[] values)
         {
             List<string> names = new List<string>();
@@ -232,7 +232,7 @@ namespace Lifespan
             for (int i = 1; i < header.Length && i - 1 < values.Length; i++)
             {
                 names.Add("[" + header[i].Replace("]", "]]") + "]");
-                parameters.Add(new SqlParameter("@p" + (i - 1), values[i - 1] == "" ? (object)DBNull.Value : values[i - 1]));
+                parameters.Add(new SqlParameter("@p" + (i - 1), values[i - 1]));
             }
             List<string> placeholders = parameters.ConvertAll(p => p.ParameterName);
             server.Execute("insert into [" + header[0] + "] (" + string.Join(", ", names) + ") values (" + string.Join(", ", placeholders) + ")", parameters.ToArray());

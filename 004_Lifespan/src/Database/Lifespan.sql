@@ -6899,7 +6899,21 @@ CREATE TABLE [dbo].[Product_MH_GasOil] (
   [StoreType] nvarchar(255) NULL,
   [StoreVolume] float NULL,
   [TestCorrectionForLPG] nvarchar(255) NULL,
-  [TestGasForLPG] nvarchar(255) NULL
+  [TestGasForLPG] nvarchar(255) NULL,
+  [StoreHeatLoss] float NULL,
+  [SeparateDHWTests] nvarchar(255) NULL,
+  [FuelEnergyHW_Test1] float NULL,
+  [FuelEnergyHW_Test2] float NULL,
+  [ElectricalEnergyHW_Test1] float NULL,
+  [ElectricalEnergyHW_Test2] float NULL,
+  [RejectedEnergyHW_Test1] float NULL,
+  [RejectedEnergyHW_Test2] float NULL,
+  [StorageLossFactor_F1] float NULL,
+  [StorageLossFactor_F2] float NULL,
+  [StorageLossFactor_F3] float NULL,
+  [KeepHotFacility] nvarchar(255) NULL,
+  [KeepHotTimer] nvarchar(255) NULL,
+  [KeepHotElectric] float NULL
 )
 GO
 
