@@ -34,10 +34,16 @@ Public Class RdSAP2009ProductTablesTests
         Dim outputs As New SAP2009Outputs
         outputs.Save(strFile, SAP2009Outputs.sapOutputType.sapOutputType_BoilerDetails, objProject, objData)
 
-        Assert.Equal("3", calc.GetCurrentProductDatabaseVersion())
-        Assert.Equal("01/12/2026", calc.GetCurrentProductDatabaseDate())
-        Assert.True(calc.sqlHasRecords("Product_MH_GasOil", "BoilerCode = 9001 AND Brand = 'Northfield'"))
-        Assert.True(calc.sqlHasRecords("991 RdSAP2009-Product_Manufacturer1", "ManufacturerCode = 101"))
+        Dim strVersion As String = calc.GetCurrentProductDatabaseVersion(), strDate As String = calc.GetCurrentProductDatabaseDate()
+        Dim fBoiler As Boolean = calc.sqlHasRecords("Product_MH_GasOil", "BoilerCode = 9001 AND Brand = 'Northfield'")
+        Dim fManufacturer991 As Boolean = calc.sqlHasRecords("991 RdSAP2009-Product_Manufacturer1", "ManufacturerCode = 101")
+        ' 001's shared connection is closed before this database goes, so the next tests open their own.
+        SAP2009sqlInterface.sqlCloseConnection()
+
+        Assert.Equal("3", strVersion)
+        Assert.Equal("01/12/2026", strDate)
+        Assert.True(fBoiler)
+        Assert.True(fManufacturer991)
         Assert.True(New IO.FileInfo(strFile).Length > 1000)
     End Sub
 End Class
