@@ -22,6 +22,13 @@ mono stubs/RdSAPDataTransfer/bin/Debug/net48/RdSAPDataTransferService.exe "${RDS
 pids="$pids $!"
 csharp -e "var k = Microsoft.Win32.Registry.CurrentUser.CreateSubKey(@\"Software\AldaVia\"); k.SetValue(\"SQLServer\", \"127.0.0.1,$sqlport\"); k.SetValue(\"SQLDatabase\", \"Lifespan\"); k.Close();"
 # The program writes dates through the culture's ToString for SQL style 103 (dd/mm/yyyy): a British culture.
+# Mono's keyboard code needs the C library to have that locale too: where the machine lacks it, it is
+# made from Debian's locale sources (package locales) in the data folder.
+if ! locale -a 2>/dev/null | grep -qix 'en_GB.utf-\?8'; then
+    [ -d /usr/share/i18n/locales ] || [ "$(id -u)" != 0 ] || { apt-get update -qq && DEBIAN_FRONTEND=noninteractive apt-get install -y -qq locales >/dev/null; }
+    [ -d "$data/locale/en_GB.UTF-8" ] || localedef -i en_GB -f UTF-8 "$data/locale/en_GB.UTF-8" || exit 1
+    export LOCPATH="$data/locale"
+fi
 export LANG=en_GB.UTF-8
 exe=004_Lifespan/src/bin/Debug/net48/Lifespan.exe
 if [ -n "$DISPLAY" ]; then mono "$exe" "$@"; else xvfb-run -a -s "-screen 0 1280x1024x24" mono "$exe" "$@"; fi

@@ -4,7 +4,8 @@
  * The handheld is a folder given by the setting LIFESPAN_DEVICE_FOLDER (environment variable):
  * a device path such as \My Documents\Lifesurvey\surveys.sdf is that folder's
  * My Documents/Lifesurvey/surveys.sdf. With the setting unset, or naming no folder, no device is
- * connected and CeRapiInitEx fails. Free memory and store space are the folder's free disk space.
+ * connected and CeRapiInitEx fails. Connecting gives the folder the folders a handheld starts with
+ * (My Documents, Program Files, Temp, Windows). Free memory and store space are the folder's free disk space.
  * Built by ActiveSync.targets into the output as librapi.so; Lifespan's .config maps the calls here.
  */
 #include <stdio.h>
@@ -67,7 +68,14 @@ static int free_bytes(void)
 
 int CeRapiInitEx(RAPIINIT *init)
 {
+    static const char *const folders[] = { "My Documents", "Program Files", "Temp", "Windows" };
+    char path[4096];
+    size_t i;
     if (device_root() == NULL) return -1;
+    for (i = 0; i < sizeof folders / sizeof *folders; i++) {
+        snprintf(path, sizeof path, "%s/%s", device_root(), folders[i]);
+        mkdir(path, 0777);
+    }
     init->heRapiInit = 1;
     init->hrRapiInit = 0;
     return 0;
