@@ -26,7 +26,7 @@ csharp -e "var k = Microsoft.Win32.Registry.CurrentUser.CreateSubKey(@\"Software
 # made from Debian's locale sources (package locales) in the data folder.
 if ! locale -a 2>/dev/null | grep -qix 'en_GB.utf-\?8'; then
     [ -d /usr/share/i18n/locales ] || [ "$(id -u)" != 0 ] || { apt-get update -qq && DEBIAN_FRONTEND=noninteractive apt-get install -y -qq locales >/dev/null; }
-    [ -d "$data/locale/en_GB.UTF-8" ] || localedef -i en_GB -f UTF-8 "$data/locale/en_GB.UTF-8" || exit 1
+    [ -d "$data/locale/en_GB.UTF-8" ] || { mkdir -p "$data/locale" && localedef -i en_GB -f UTF-8 "$data/locale/en_GB.UTF-8"; } || exit 1
     export LOCPATH="$data/locale"
 fi
 export LANG=en_GB.UTF-8
