@@ -18,7 +18,8 @@ DISPLAY= mono stubs/Services/bin/Debug/net48/LifespanServices.exe "$svcport" "$d
 pids="$pids $!"
 mono stubs/ProjectManagementService/bin/Debug/net48/ProjectManagementService.exe "${PMPORT:-8093}" "$data/projectmanagement" > "$data/projectmanagement.log" 2>&1 &
 pids="$pids $!"
-mono stubs/RdSAPDataTransfer/bin/Debug/net48/RdSAPDataTransferService.exe "${RDSAPPORT:-8094}" "$data/rdsapdatatransfer" > "$data/rdsapdatatransfer.log" 2>&1 &
+mono stubs/RdSAPDataTransfer/bin/Debug/net48/RdSAPDataTransferService.exe "${RDSAPPORT:-8094}" "$data/rdsapdatatransfer" \
+    "Server=127.0.0.1,$sqlport;Database=lsLifespan;User ID=lifespan;Password=x" > "$data/rdsapdatatransfer.log" 2>&1 &
 pids="$pids $!"
 csharp -e "var k = Microsoft.Win32.Registry.CurrentUser.CreateSubKey(@\"Software\AldaVia\"); k.SetValue(\"SQLServer\", \"127.0.0.1,$sqlport\"); k.SetValue(\"SQLDatabase\", \"Lifespan\"); k.Close();"
 # The program writes dates through the culture's ToString for SQL style 103 (dd/mm/yyyy): a British culture.

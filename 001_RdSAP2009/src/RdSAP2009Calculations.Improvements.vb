@@ -194,6 +194,17 @@ Partial Public Class RdSAP2009Calculations
         IM.Potential_CO2emissionsKG = Energy_Enhanced.CO2Emissions * 1000
         IM.Enhanced_PrimaryEnergy = Energy_Enhanced.PrimaryEnergy
         IM.Enhanced_CO2emissionsKG = Energy_Enhanced.CO2Emissions * 1000
+        ' The CiHA sums take each measure's step from the measure before it in letter order, so a
+        ' measure not kept leaves the dwelling as the one before it (the current figures before A).
+        Dim strPrevious As String = "Current"
+        For Each strLetter As String In "ABCDEFGHIJKLMNOPQRSTUV".Select(Function(c) CStr(c))
+            If CStr(GetType(SAP2009Improvements).GetField(strLetter & "_Status").GetValue(IM)) <> s_R Then
+                For Each strName As String In {"SAPvalue", "SAPrating", "SAPband", "EIvalue", "EIrating", "EIband", "CO2emissions", "CO2emissionsKG", "PrimaryEnergy", "EnergyCost"}
+                    SetMeasure(IM, strLetter, strName, GetType(SAP2009Improvements).GetField(strPrevious & "_" & strName).GetValue(IM))
+                Next
+            End If
+            strPrevious = strLetter
+        Next
         fCalculateImprovements = False
         Return fOK
     End Function

@@ -160,6 +160,9 @@ Partial Public Class SAP2009Outputs
             IM.E_EIchange = RoundUp(Energy_Enhanced.EIValue - Energy_Type1_Before.EIValue, 2)
             IM.E_PrimaryEnergy = Energy_Enhanced.PrimaryEnergy
             IM.E_CO2emissionsKG = Energy_Enhanced.CO2Emissions * 1000
+            IM.E_CO2emissions = Energy_Enhanced.CO2Emissions
+            IM.E_CO2reduction = Energy_Type1_Before.CO2Emissions - Energy_Enhanced.CO2Emissions
+            IM.E_EnergyCost = Energy_Enhanced.EnergyCost
 
             ' Record the energy efficiency results and CO2 emissions of the measures.
 
@@ -375,6 +378,9 @@ Partial Public Class SAP2009Outputs
             IM.N_EIchange = RoundUp(Energy_Enhanced.EIValue - Energy_Type1_Before.EIValue, 2)
             IM.N_PrimaryEnergy = Energy_Enhanced.PrimaryEnergy
             IM.N_CO2emissionsKG = Energy_Enhanced.CO2Emissions * 1000
+            IM.N_CO2emissions = Energy_Enhanced.CO2Emissions
+            IM.N_CO2reduction = Energy_Type1_Before.CO2Emissions - Energy_Enhanced.CO2Emissions
+            IM.N_EnergyCost = Energy_Enhanced.EnergyCost
 
             ' Record the energy efficiency results and CO2 emissions of the measures.
 
@@ -464,6 +470,9 @@ Partial Public Class SAP2009Outputs
             IM.U_EIchange = RoundUp(Energy_Enhanced.EIValue - Energy_Type1_Before.EIValue, 2)
             IM.U_PrimaryEnergy = Energy_Enhanced.PrimaryEnergy
             IM.U_CO2emissionsKG = Energy_Enhanced.CO2Emissions * 1000
+            IM.U_CO2emissions = Energy_Enhanced.CO2Emissions
+            IM.U_CO2reduction = Energy_Type1_Before.CO2Emissions - Energy_Enhanced.CO2Emissions
+            IM.U_EnergyCost = Energy_Enhanced.EnergyCost
 
             ' Record the energy efficiency results and CO2 emissions of the measures.
 
@@ -551,6 +560,9 @@ Partial Public Class SAP2009Outputs
             IM.V_EIchange = RoundUp(Energy_Enhanced.EIValue - Energy_Type1_Before.EIValue, 2)
             IM.V_PrimaryEnergy = Energy_Enhanced.PrimaryEnergy
             IM.V_CO2emissionsKG = Energy_Enhanced.CO2Emissions * 1000
+            IM.V_CO2emissions = Energy_Enhanced.CO2Emissions
+            IM.V_CO2reduction = Energy_Type1_Before.CO2Emissions - Energy_Enhanced.CO2Emissions
+            IM.V_EnergyCost = Energy_Enhanced.EnergyCost
 
             ' Record the energy efficiency results and CO2 emissions of the measures.
 

@@ -27,7 +27,7 @@ namespace Lifespan
             string rdVariant = "991";
 
             AddressDao address = new AddressDao();
-            address.GetUprn(intPropertyCode);
+            string uprn = address.GetUprn(intPropertyCode);
             Core.HttpWrapper edit = new Core.HttpWrapper();
             edit.UseNamespaces = false;
             edit.logfile = Log;
@@ -55,7 +55,7 @@ namespace Lifespan
             // The settings value is joined straight to "Session", so it must end with a path
             // separator. The GET carries the property code and mode; the PUT below goes to
             // Session/991/{session id}.
-            Core.HttpWrapperResponse sessionResponse = edit.Send(sessionRequest, string.Format("{0}Session/{1}?UPRN={2}&PropertyCode={3}&Mode={4}", Lifespan.Properties.Settings.Default.Lifespan_RdSAPDataTransfer_Service, rdVariant, "UPRN", intPropertyCode, mode));
+            Core.HttpWrapperResponse sessionResponse = edit.Send(sessionRequest, string.Format("{0}Session/{1}?UPRN={2}&PropertyCode={3}&Mode={4}", Lifespan.Properties.Settings.Default.Lifespan_RdSAPDataTransfer_Service, rdVariant, uprn, intPropertyCode, mode));
             Log.WriteToLog("http send request finish...");
 
             if (sessionResponse.StatusCode == System.Net.HttpStatusCode.OK)

@@ -6,7 +6,9 @@
 // GET {base}/Session/{variant}?UPRN=&PropertyCode=&Mode=  -> <Session><SessionID>guid</SessionID>...</Session>
 // PUT {base}/Session/{variant}/{id}                      -> stores the body (well-formed XML) for a known session
 // GET {base}/Session/{variant}/{id}                      -> the session's stored data as XML (what the editor shows)
-// Usage: RdSAPDataTransferService PORT DATAFOLDER
+// With the program's database (CONNECTIONSTRING), a PUT also rates and saves the session's survey
+// (Rating.cs) and the session keeps the outcome as {id}.rating.xml.
+// Usage: RdSAPDataTransferService PORT DATAFOLDER [CONNECTIONSTRING]
 using System;
 using System.IO;
 using System.Net;
@@ -36,7 +38,7 @@ namespace RdSAPDataTransferService
                 HttpListenerContext context = listener.GetContext();
                 try
                 {
-                    Handle(context, data);
+                    Handle(context, data, args.Length > 2 ? args[2] : null);
                 }
                 catch (Exception ex)
                 {
@@ -45,7 +47,7 @@ namespace RdSAPDataTransferService
             }
         }
 
-        public static void Handle(HttpListenerContext context, string data)
+        public static void Handle(HttpListenerContext context, string data, string connectionString)
         {
             HttpListenerRequest request = context.Request;
             string[] segments = request.Url.AbsolutePath.Trim('/').Split('/');
@@ -85,6 +87,11 @@ namespace RdSAPDataTransferService
                 using (StreamReader reader = new StreamReader(request.InputStream, request.ContentEncoding ?? Encoding.UTF8))
                     body = XDocument.Parse(reader.ReadToEnd());
                 body.Save(dataFile);
+                if (connectionString != null)
+                {
+                    XElement session = XDocument.Load(Path.Combine(data, guid + ".session.xml")).Root;
+                    Rating.RateAndSave(body, session, connectionString).Save(Path.Combine(data, guid + ".rating.xml"));
+                }
                 Reply(context, 200, string.Empty);
             }
             else if (request.HttpMethod == "GET")
@@ -92,6 +99,8 @@ namespace RdSAPDataTransferService
                 XElement session = XDocument.Load(Path.Combine(data, guid + ".session.xml")).Root;
                 if (File.Exists(dataFile))
                     session.Add(XDocument.Load(dataFile).Root);
+                if (File.Exists(Path.Combine(data, guid + ".rating.xml")))
+                    session.Add(XDocument.Load(Path.Combine(data, guid + ".rating.xml")).Root);
                 Reply(context, 200, session.ToString());
             }
             else
