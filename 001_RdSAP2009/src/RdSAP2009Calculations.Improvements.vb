@@ -194,6 +194,8 @@ Partial Public Class RdSAP2009Calculations
         IM.Potential_CO2emissionsKG = Energy_Enhanced.CO2Emissions * 1000
         IM.Enhanced_PrimaryEnergy = Energy_Enhanced.PrimaryEnergy
         IM.Enhanced_CO2emissionsKG = Energy_Enhanced.CO2Emissions * 1000
+        IM.Enhanced_CO2emissions = Energy_Enhanced.CO2Emissions
+        IM.Enhanced_EnergyCost = Energy_Enhanced.EnergyCost
         ' The CiHA sums take each measure's step from the measure before it in letter order, so a
         ' measure not kept leaves the dwelling as the one before it (the current figures before A).
         Dim strPrevious As String = "Current"
