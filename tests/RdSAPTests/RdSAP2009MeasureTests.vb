@@ -1,0 +1,49 @@
+Public Class RdSAP2009MeasureTests
+    Implements IClassFixture(Of ShippedDatabase)
+
+    Public Sub New(db As ShippedDatabase)
+    End Sub
+
+    ' The CiHA sums take each measure's step from the measure before it: a pre-1919 stone house with
+    ' an old floor-standing gas boiler gets some measures and not others, and each measure not kept
+    ' shows the figures the dwelling has after the measure before it, while E's figures are its own.
+    <Fact>
+    Public Sub MeasureNotKeptCarriesTheFiguresBeforeIt()
+        Dim r As New RdSAP2009Data
+        r.Region = "England and Wales" : r.WindowAreaMain = "Typical" : r.DoubleGlazingPercentageMain = 0
+        r.DwellingType1 = "House" : r.DwellingType2 = "End-Terrace" : r.AgeBandMain = "A" : r.WallConstructionMain = "Stone"
+        r.RoofConstructionMain = "Pitched (Slates or Tiles)" : r.RoofInsulationTypeMain = "Between Joists" : r.RoofInsulationThicknessMain = "25mm"
+        r.GroundFloorInsulation = "As Built" : r.WallInsulationMain = "As Built" : r.GroundFloorConstruction = "Suspended Timber"
+        r.GroundFloorArea = 42 : r.FirstFloorArea = 42 : r.GroundFloorPerimeter = 27 : r.FirstFloorPerimeter = 27 : r.GroundFloorHeight = 2.6 : r.FirstFloorHeight = 2.5
+        r.NoOfRooms = 5 : r.NoOfStoreys = 2 : r.MainsGasAvailable = True : r.MeterType = "Single"
+        r.PrimaryHeatingType1 = "Individual heating system" : r.BoilerSelect = BOILER_SOURCE_LIST : r.PrimaryHeatingType2 = "Gas"
+        r.PrimaryHeatingType3 = "Gas boilers pre 1998" : r.PrimaryHeatingType4 = "Floor mounted, pre 1979" : r.HeatingCodePrimary = 108 : r.PrimaryHeatingGroup = 1
+        r.PrimaryHeatingControlType = "Programmer, no room thermostat"
+        r.WaterHeatingType = "From main heating system" : r.WaterHeatingFuel = "Gas" : r.CylinderSize = "Normal (90-130 litres)"
+        r.CylinderInsulationType = "Jacket" : r.CylinderInsulationThickness = "25mm"
+        Dim calc As New RdSAP2009Calculations, reI As RdSAP2009Data = Nothing
+        Dim fe As SAP2009Calculations.SAP2009Data = Nothing, feI As SAP2009Calculations.SAP2009Data = Nothing
+        Dim c As SAP2009Calculations.a = Nothing, cI As SAP2009Calculations.a = Nothing
+        Dim im As New SAP2009Calculations.SAP2009Improvements, eu As New SAP2009Calculations.SAP2009EnergyUse
+        calc.CalculateRDSAP2009_Initialise2()
+        Assert.True(calc.CalculateRDSAP2009(r, fe, c, SAP2009Calculations.sapCalculationType.sapCalculationType_SAP, False), calc.ErrorMessage)
+        Assert.True(calc.RDCalculateImprovementMeasures(r, c, reI, feI, cI, im, eu, SAP2009Calculations.sapCalculationType.sapCalculationType_SAP, False), calc.ErrorMessage)
+
+        Dim f = Function(strLetter As String, strName As String) CDbl(GetType(SAP2009Calculations.SAP2009Improvements).GetField(strLetter & "_" & strName).GetValue(im))
+        Assert.Equal(SAP2009Calculations.s_R, im.A_Status)
+        Assert.Equal(SAP2009Calculations.s_NA, im.B_Status)
+        Assert.Equal(SAP2009Calculations.s_R, im.E_Status)
+        Assert.Equal(im.E_CO2emissionsKG / 1000, im.E_CO2emissions, 6)
+        Assert.True(im.E_EnergyCost > 0 And im.E_CO2reduction > 0)
+        Dim strPrevious As String = "Current"
+        For Each strLetter As String In "ABCDEFGHIJKLMNOPQRSTUV".Select(Function(x) CStr(x))
+            If im.GetType().GetField(strLetter & "_Status").GetValue(im).ToString() <> SAP2009Calculations.s_R Then
+                For Each strName As String In {"SAPvalue", "EIvalue", "CO2emissions", "EnergyCost", "PrimaryEnergy"}
+                    Assert.Equal(f(strPrevious, strName), f(strLetter, strName))
+                Next
+            End If
+            strPrevious = strLetter
+        Next
+    End Sub
+
+End Class
