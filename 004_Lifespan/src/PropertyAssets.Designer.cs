@@ -677,6 +677,8 @@ namespace Lifespan
             this.SubsetList.Dock = System.Windows.Forms.DockStyle.Fill;
             this.SubsetList.Name = "SubsetList";
             this.PropertyFilterDescription.ContextMenuStrip = this.contextFilterCriteria;
+            // Mono's text boxes keep their own edit menu ahead of a ContextMenuStrip; clearing it lets the filter menu show.
+            this.PropertyFilterDescription.ContextMenu = null;
             this.PropertyFilterDescription.Dock = System.Windows.Forms.DockStyle.Fill;
             this.PropertyFilterDescription.Multiline = true;
             this.PropertyFilterDescription.Name = "PropertyFilterDescription";
@@ -783,13 +785,17 @@ namespace Lifespan
             this.labelProgress.AutoSize = true;
             this.labelProgress.Location = new System.Drawing.Point(30, 9);
             this.labelProgress.Text = "Calculating summary...";
-            this.SummaryPanel.AutoSize = true;
             this.SummaryPanel.ColumnCount = 2;
             this.SummaryPanel.ColumnStyles.Add(new System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Percent, 50F));
             this.SummaryPanel.ColumnStyles.Add(new System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Percent, 50F));
-            this.SummaryPanel.Dock = System.Windows.Forms.DockStyle.Top;
+            // Not docked, so the panel's scroll bar and wheel move it; it takes the panel's width.
+            this.SummaryPanel.Location = new System.Drawing.Point(0, 0);
+            this.SummaryPanel.Size = new System.Drawing.Size(480, 420);
+            this.panelStatsWindow.Resize += (sender, e) => this.SummaryPanel.Width = this.panelStatsWindow.ClientSize.Width - System.Windows.Forms.SystemInformation.VerticalScrollBarWidth;
             this.SummaryPanel.Name = "SummaryPanel";
             this.SummaryPanel.RowCount = 3;
+            for (int row = 0; row < 3; row++)
+                this.SummaryPanel.RowStyles.Add(new System.Windows.Forms.RowStyle(System.Windows.Forms.SizeType.Absolute, 140F));
             this.SummaryPanel.Controls.Add(this.groupBox1, 0, 0);
             this.SummaryPanel.Controls.Add(this.groupBox2, 1, 0);
             this.SummaryPanel.Controls.Add(this.groupBox5, 0, 1);
@@ -1013,13 +1019,11 @@ namespace Lifespan
         {
             group.Text = caption;
             group.Dock = DockStyle.Fill;
-            group.AutoSize = true;
             group.Controls.Add(table);
             table.ColumnCount = 2;
             table.ColumnStyles.Add(new ColumnStyle(SizeType.Percent, 55F));
             table.ColumnStyles.Add(new ColumnStyle(SizeType.Percent, 45F));
             table.Dock = DockStyle.Fill;
-            table.AutoSize = true;
             table.RowCount = labels.Length;
             for (int i = 0; i < labels.Length; i++)
                 table.RowStyles.Add(new RowStyle(SizeType.Absolute, 26F));
