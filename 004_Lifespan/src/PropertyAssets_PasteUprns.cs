@@ -23,6 +23,7 @@ namespace Lifespan
             Text = "Paste UPRNs";
             uprns = new TextBox();
             uprns.Multiline = true;
+            uprns.AcceptsReturn = true;
             uprns.ScrollBars = ScrollBars.Vertical;
             uprns.Height = 240;
             AddField("UPRNs:", uprns);
