@@ -405,7 +405,20 @@ namespace Lifespan
                     PropertyFilter.CustomFilters.Add(new ConventionalFilter(DataDictionary.And, vpa, vpa.GetFieldItem("Postcode"), DataDictionary.EqualTo, new FieldValue(SubsetList.Text, SubsetList.Text)));
                     break;
             }
+            if (SubsetType.SelectedIndex == 5 || SubsetType.SelectedIndex == 6)
+                RecordSubsetSearch(SubsetList.Text);
             LoadPropertyAddressList();
+        }
+
+        /// <summary>
+        /// Keeps a reference or address search of the subset box in [SEARCH LIST] for this user, once, with the time
+        /// it was last made, so the box (and the smart and filter searches) offer it again, newest first.
+        /// </summary>
+        private void RecordSubsetSearch(string text)
+        {
+            server.Execute("DELETE FROM [SEARCH LIST] WHERE ProcName = 'PROPERTY DETAILS - SUBSET' AND UserName = @UserName AND SearchString = @SearchString; " +
+                "INSERT INTO [SEARCH LIST] (ProcName, SearchString, [Time], UserName) VALUES ('PROPERTY DETAILS - SUBSET', @SearchString, GETDATE(), @UserName)",
+                new System.Data.SqlClient.SqlParameter("@UserName", SystemSettings.SQLUsername), new System.Data.SqlClient.SqlParameter("@SearchString", text));
         }
 
         private void SubsetList_KeyUp(object sender, KeyEventArgs e)
@@ -433,6 +446,8 @@ namespace Lifespan
                             PropertyFilter.CustomFilters.Add(new ConventionalFilter(vpa, "[Surveys - Properties].[Postcode] like '" + SqlHelpers.SafeSqlLikeClauseLiteral(SubsetList.Text) + "%'", SubsetType.Text + "='" + SubsetList.Text + "'"));
                             break;
                     }
+                    if (SubsetType.SelectedIndex != 9)
+                        RecordSubsetSearch(SubsetList.Text);
                     LoadPropertyAddressList();
                 }
             }
