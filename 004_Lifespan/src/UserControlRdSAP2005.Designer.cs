@@ -978,24 +978,24 @@ namespace Lifespan
             this.toolStripMenuItemEditSAP2005ImprovementMeasures = new System.Windows.Forms.ToolStripMenuItem();
             this.viewLastLodgedEPCToolStripMenuItem = new System.Windows.Forms.ToolStripMenuItem();
             this.visitIxbevexcomToolStripMenuItem = new System.Windows.Forms.ToolStripMenuItem();
-            this.AddressMatchingToolStripMenuItem.Text = "Address Matching Tool Strip Menu Item";
+            this.AddressMatchingToolStripMenuItem.Text = "Address Matching";
             this.ToolStripMenuItemCopy.Text = "Copy";
             this.ToolStripMenuItemDelete.Text = "Delete";
-            this.ToolStripMenuItemEPCReport.Text = "EPCReport";
+            this.ToolStripMenuItemEPCReport.Text = "EPC Report";
             this.ToolStripMenuItemEdit.Text = "Edit";
             this.ToolStripMenuItemFilterBySelection.Text = "Filter By Selection";
             this.ToolStripMenuItemNew.Text = "New";
-            this.calculateOutstandingsurveysToolStripMenuItem.Text = "calculate Outstandingsurveys Tool Strip Menu Item";
-            this.copyToolStripMenuItem.Text = "copy Tool Strip Menu Item";
-            this.helpToolStripMenuItem.Text = "help Tool Strip Menu Item";
-            this.manuallyAssignRRNToolStripMenuItem.Text = "manually Assign RRNTool Strip Menu Item";
-            this.postAssessmentToCompanyAccountToolStripMenuItem.Text = "post Assessment To Company Account Tool Strip Menu Item";
-            this.rdSAP2005AssessmentToolStripMenuItem.Text = "rd SAP2005Assessment Tool Strip Menu Item";
-            this.rdSAPConversionToolStripMenuItem.Text = "rd SAPConversion Tool Strip Menu Item";
-            this.synchroniseToolStripMenuItem.Text = "synchronise Tool Strip Menu Item";
-            this.toolStripMenuItemEditSAP2005ImprovementMeasures.Text = "Edit SAP2005Improvement Measures";
-            this.viewLastLodgedEPCToolStripMenuItem.Text = "view Last Lodged EPCTool Strip Menu Item";
-            this.visitIxbevexcomToolStripMenuItem.Text = "visit Ixbevexcom Tool Strip Menu Item";
+            this.calculateOutstandingsurveysToolStripMenuItem.Text = "Calculate Outstanding Surveys";
+            this.copyToolStripMenuItem.Text = "Copy RdSAP 2005 Data to Other Properties";
+            this.helpToolStripMenuItem.Text = "Help";
+            this.manuallyAssignRRNToolStripMenuItem.Text = "Manually Assign RRN";
+            this.postAssessmentToCompanyAccountToolStripMenuItem.Text = "Post Assessment to Company Account";
+            this.rdSAP2005AssessmentToolStripMenuItem.Text = "RdSAP 2005 Assessment";
+            this.rdSAPConversionToolStripMenuItem.Text = "RdSAP Conversion";
+            this.synchroniseToolStripMenuItem.Text = "Synchronise";
+            this.toolStripMenuItemEditSAP2005ImprovementMeasures.Text = "Edit SAP 2005 Improvement Measures";
+            this.viewLastLodgedEPCToolStripMenuItem.Text = "View Last Lodged EPC";
+            this.visitIxbevexcomToolStripMenuItem.Text = "Visit the Lodgement Website";
             // Batch apply: one item per group of fields FormRdSAP2005_BatchApply can apply (the modes its Shown and Save_Click handle).
             this.batchApplyToolStripMenuItem = new System.Windows.Forms.ToolStripMenuItem("Batch Apply");
             foreach (Lifespan.Business_Objects.RdSAP2005BusObj.BatchApplyMode mode in new[] { Lifespan.Business_Objects.RdSAP2005BusObj.BatchApplyMode.Walls, Lifespan.Business_Objects.RdSAP2005BusObj.BatchApplyMode.Roof, Lifespan.Business_Objects.RdSAP2005BusObj.BatchApplyMode.Windows, Lifespan.Business_Objects.RdSAP2005BusObj.BatchApplyMode.MainHeating })
