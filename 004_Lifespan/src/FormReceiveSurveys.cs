@@ -13,6 +13,7 @@ namespace Lifespan
             checkSecond.Text = "Copy the databases from the mobile device";
             checkThird.Text = "Import all surveys, not only the updated ones";
             checkThird.Checked = false;
+            labelMode.Visible = comboMode.Visible = false;
         }
 
         protected override void Run()

@@ -18,6 +18,7 @@ namespace Lifespan
             checkThird.Text = "Import all surveys, not only the updated ones";
             checkThird.Checked = false;
             labelDevice.Visible = textDevice.Visible = false;
+            labelMode.Visible = comboMode.Visible = false;
             provider.StartOnCompletionEvent -= Upload;
         }
 

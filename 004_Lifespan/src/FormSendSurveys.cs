@@ -1,6 +1,9 @@
 using System;
+using System.Data;
+using System.Data.SqlClient;
 using System.Threading;
 using System.Windows.Forms;
+using Lifespan.Common;
 using Lifespan.Core;
 using Lifespan.Data_Access_Objects;
 
@@ -14,6 +17,10 @@ namespace Lifespan
     {
         protected LifesurveyDataProvider provider = new LifesurveyDataProvider();
         protected CheckBox checkFirst, checkSecond, checkThird;
+        // What the ticked properties go out as: the user's address list, resurvey or survey template list, or the lists as they stand.
+        protected ComboBox comboMode;
+        protected Label labelMode;
+        private static readonly CheckMode[] modes = { CheckMode.AddressList, CheckMode.Resurvey, CheckMode.TemplateSurvey, CheckMode.None };
         protected TextBox textLocal, textDevice;
         protected ProgressBar progressOverall, progress;
         protected Label labelOverall, labelProgress;
@@ -34,6 +41,8 @@ namespace Lifespan
             checkFirst = new CheckBox();
             checkSecond = new CheckBox();
             checkThird = new CheckBox();
+            comboMode = new ComboBox();
+            labelMode = new Label { Text = "Send the ticked properties as:", AutoSize = true };
             textLocal = new TextBox();
             textDevice = new TextBox();
             labelOverall = new Label();
@@ -56,21 +65,27 @@ namespace Lifespan
             table.SetColumnSpan(checkSecond, 2);
             table.Controls.Add(checkThird, 0, 2);
             table.SetColumnSpan(checkThird, 2);
-            table.Controls.Add(new Label { Text = "Local folder:", AutoSize = true }, 0, 3);
+            comboMode.DropDownStyle = ComboBoxStyle.DropDownList;
+            comboMode.Items.AddRange(new object[] { "Address list (new surveys)", "Resurvey", "Survey template", "The lists as they stand" });
+            comboMode.SelectedIndex = 1;
+            comboMode.Dock = DockStyle.Fill;
+            table.Controls.Add(labelMode, 0, 3);
+            table.Controls.Add(comboMode, 1, 3);
+            table.Controls.Add(new Label { Text = "Local folder:", AutoSize = true }, 0, 4);
             textLocal.Dock = DockStyle.Fill;
-            table.Controls.Add(textLocal, 1, 3);
-            table.Controls.Add(new Label { Text = "Device folder:", AutoSize = true }, 0, 4);
+            table.Controls.Add(textLocal, 1, 4);
+            table.Controls.Add(new Label { Text = "Device folder:", AutoSize = true }, 0, 5);
             textDevice.Dock = DockStyle.Fill;
-            table.Controls.Add(textDevice, 1, 4);
+            table.Controls.Add(textDevice, 1, 5);
             labelOverall.AutoSize = labelProgress.AutoSize = true;
             progressOverall.Dock = progress.Dock = DockStyle.Fill;
-            table.Controls.Add(labelOverall, 0, 5);
+            table.Controls.Add(labelOverall, 0, 6);
             table.SetColumnSpan(labelOverall, 2);
-            table.Controls.Add(progressOverall, 0, 6);
+            table.Controls.Add(progressOverall, 0, 7);
             table.SetColumnSpan(progressOverall, 2);
-            table.Controls.Add(labelProgress, 0, 7);
+            table.Controls.Add(labelProgress, 0, 8);
             table.SetColumnSpan(labelProgress, 2);
-            table.Controls.Add(progress, 0, 8);
+            table.Controls.Add(progress, 0, 9);
             table.SetColumnSpan(progress, 2);
             buttonStart.Text = "&Start";
             buttonStart.Click += buttonStart_Click;
@@ -82,7 +97,7 @@ namespace Lifespan
             buttons.Controls.AddRange(new Control[] { buttonClose, buttonStart });
             Controls.Add(table);
             Controls.Add(buttons);
-            ClientSize = new System.Drawing.Size(480, 300);
+            ClientSize = new System.Drawing.Size(480, 330);
             MaximizeBox = false;
             MinimizeBox = false;
             ShowInTaskbar = false;
@@ -117,13 +132,43 @@ namespace Lifespan
                 MessageBox.Show("The transfer has finished.", Text, MessageBoxButtons.OK, MessageBoxIcon.Information);
         }
 
+        /// <summary>
+        /// Puts the user's ticked properties on the list the export reads for the chosen mode (AddressDao's flags), in
+        /// place of what the user's three lists held, so they go out as address list, resurvey or template.
+        /// </summary>
+        public static void FlagTickedProperties(CheckMode mode, SQLServer server)
+        {
+            if (mode == CheckMode.None)
+                return;
+            AddressDao dao = new AddressDao();
+            dao.ClearAddressListFlag(server);
+            dao.ClearResurveyListFlag(server);
+            dao.ClearSurveyTemplateListFlag(server);
+            DataTable ticked = server.GetDataTable("select [PropertyCode] from [Property Details - Selected Properties - List] where [UserName] = @user",
+                new SqlParameter("@user", SystemSettings.SQLUsername));
+            foreach (DataRow row in ticked.Rows)
+            {
+                int code = ConvertAdapter.ToInt32(row[0]);
+                if (mode == CheckMode.AddressList) dao.UpdateAddressListFlag(true, code, server);
+                else if (mode == CheckMode.Resurvey) dao.UpdateResurveyListFlag(true, code, server);
+                else dao.UpdateSurveyTemplateListFlag(true, code, server);
+            }
+        }
+
         /// <summary>Copies the options into the provider and runs the transfer.</summary>
         protected virtual void Run()
         {
+            if (checkFirst.Checked)
+                FlagTickedProperties(SelectedMode, Utilities.CreateSqlServer());
             provider.ExportOutOfLifespan = checkFirst.Checked;
             provider.CopyToDevice = checkSecond.Checked;
             provider.PreserveSurveysUpdatedOnExport = checkThird.Checked;
             provider.ExportSQLToSDF();
+        }
+
+        protected CheckMode SelectedMode
+        {
+            get { return modes[comboMode.SelectedIndex]; }
         }
 
         private void buttonStart_Click(object sender, EventArgs e)

@@ -1,6 +1,7 @@
 using System;
 using System.IO;
 using System.Windows.Forms;
+using Lifespan.Core;
 using Lifespan.LifesurveyTransferService;
 
 namespace Lifespan
@@ -50,6 +51,8 @@ namespace Lifespan
         {
             if (checkSecond.Checked && textDevice.Text.Trim().Length == 0)
                 throw new ArgumentException("Enter the surveyor to send the surveys to.");
+            if (checkFirst.Checked)
+                FlagTickedProperties(SelectedMode, Utilities.CreateSqlServer());
             provider.ExportOutOfLifespan = checkFirst.Checked;
             provider.CopyToDevice = false;
             provider.PreserveSurveysUpdatedOnExport = checkThird.Checked;
