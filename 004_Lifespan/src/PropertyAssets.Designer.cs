@@ -1023,7 +1023,8 @@ namespace Lifespan
             table.ColumnCount = 2;
             table.ColumnStyles.Add(new ColumnStyle(SizeType.Percent, 55F));
             table.ColumnStyles.Add(new ColumnStyle(SizeType.Percent, 45F));
-            table.Dock = DockStyle.Fill;
+            table.Dock = DockStyle.Top;
+            table.Height = labels.Length * 26;
             table.RowCount = labels.Length;
             for (int i = 0; i < labels.Length; i++)
                 table.RowStyles.Add(new RowStyle(SizeType.Absolute, 26F));
