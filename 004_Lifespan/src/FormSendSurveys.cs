@@ -130,6 +130,9 @@ namespace Lifespan
             buttonStart.Enabled = buttonClose.Enabled = true;
             if (!silent)
                 MessageBox.Show("The transfer has finished.", Text, MessageBoxButtons.OK, MessageBoxIcon.Information);
+            if (provider.AddressesNotImported.Length > 0)
+                MessageBox.Show("These properties lack a district, estate, block, archetype or division, so their addresses were not imported. Give each its locations in the Address panel and send it again:" +
+                    Environment.NewLine + Environment.NewLine + provider.AddressesNotImported, Text, MessageBoxButtons.OK, MessageBoxIcon.Warning);
         }
 
         /// <summary>

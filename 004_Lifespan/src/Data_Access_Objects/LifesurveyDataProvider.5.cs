@@ -410,15 +410,13 @@ and [IsLocked] = 1
                 AddressesTable = surveysCEserver.GetDataTable(
                     "select *, [lsSurveysDistricts].[DistrictName], [lsSurveysEstates].[EstateName], [lsSurveysBlocks].[BlockName], [lsSurveysArchetypes].[ArchetypeName], [lsSurveysAnalysisA].[AnalysisName] as [Analysis1Name], [lsSurveysAnalysisB].[AnalysisName] as [Analysis2Name], [lsSurveysAnalysisC].[AnalysisName] as [Analysis3Name], [lsSurveysAnalysisD].[AnalysisName] as [Analysis4Name] from [lsSurveysAddresses] inner join [lsSurveysDistricts] on [lsSurveysAddresses].[DistrictCode] = [lsSurveysDistricts].[DistrictCode] inner join [lsSurveysEstates] on [lsSurveysAddresses].[EstateCode] = [lsSurveysEstates].[EstateCode] inner join [lsSurveysBlocks] on [lsSurveysAddresses].[BlockCode] = [lsSurveysBlocks].[BlockCode] inner join [lsSurveysArchetypes] on [lsSurveysAddresses].[ArchetypeCode] = [lsSurveysArchetypes].[ArchetypeCode] inner join [lsSurveysAnalysisA] on [lsSurveysAddresses].[Analysis1Code] = [lsSurveysAnalysisA].[AnalysisCode] inner join [lsSurveysAnalysisB] on [lsSurveysAddresses].[Analysis2Code] = [lsSurveysAnalysisB].[AnalysisCode] inner join [lsSurveysAnalysisC] on [lsSurveysAddresses].[Analysis3Code] = [lsSurveysAnalysisC].[AnalysisCode] inner join [lsSurveysAnalysisD] on [lsSurveysAddresses].[Analysis4Code] = [lsSurveysAnalysisD].[AnalysisCode] where SurveyTemplate is null or [lsSurveysAddresses].[SurveyTemplate] <> 1"
                 );
-                // Name the addresses the joins leave out (a location code of 0 has no lookup row), as the import's
-                // other checks tell the user what they stop on.
+                // The UPRNs of the addresses the joins leave out (a location code of 0 has no lookup row), for the
+                // receive window to name when the import finishes.
                 StringBuilder notImported = new StringBuilder();
                 foreach (DataRow address in surveysCEserver.GetDataTable("select [PropertyCode], [UPRN] from [lsSurveysAddresses] where SurveyTemplate is null or [SurveyTemplate] <> 1").Rows)
                     if (AddressesTable.Select("PropertyCode = " + ConvertAdapter.ToInt32(address["PropertyCode"])).Length == 0)
                         notImported.AppendLine(ConvertAdapter.ToString(address["UPRN"]));
-                if (notImported.Length > 0)
-                    MessageBox.Show("These properties lack a district, estate, block, archetype or division, so their addresses are not imported. Give each its locations in the Address panel and send it again:" +
-                        Environment.NewLine + Environment.NewLine + notImported, "Import", MessageBoxButtons.OK, MessageBoxIcon.Warning);
+                AddressesNotImported = notImported.ToString();
 
                 if (CopyPropertyAttributes)
                 {

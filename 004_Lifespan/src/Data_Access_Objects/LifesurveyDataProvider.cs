@@ -44,6 +44,8 @@ namespace Lifespan.Data_Access_Objects
         public bool ImportAllSurveys;
         public bool PreserveSurveysUpdatedOnExport;
         public bool FinishSilently;
+        // UPRNs, one a line, of the received addresses the last import left out for want of their locations.
+        public string AddressesNotImported = string.Empty;
 
         // SQL SELECT Statement for Checking that the survey is in the list of selected properties;
         private string SelectionCriteria
