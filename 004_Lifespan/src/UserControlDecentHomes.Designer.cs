@@ -288,7 +288,8 @@ namespace Lifespan
                 if (control is TextBox) ((TextBox)control).ReadOnly = true;
                 if (control is CheckBox) { ((CheckBox)control).AutoCheck = false; control.Text = string.Empty; }
                 control.DoubleClick += new EventHandler(this.Component_DoubleClick);
-                this.tableLayoutPanelDecentHomes.Controls.Add(new Label { AutoSize = true, Text = control.Name });
+                // Each field under its column label; the HHSRS flag has none there.
+                this.tableLayoutPanelDecentHomes.Controls.Add(new Label { AutoSize = true, Text = control == this.HHSRSCompliant ? "HHSRS Compliant" : new Lifespan.Business_Objects.DataDictionary().GetHumanDescription(Lifespan.Business_Objects.DataDictionary.LifespanDataSets.DecentHomes, control.Name) });
                 this.tableLayoutPanelDecentHomes.Controls.Add(control);
             }
             this.Controls.Add(this.tableLayoutPanelDecentHomes);
