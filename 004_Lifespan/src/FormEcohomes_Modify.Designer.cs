@@ -2171,6 +2171,17 @@ namespace Lifespan
             this.flowLayoutPanelLayout.AutoSize = true;
             this.flowLayoutPanelLayout.Dock = System.Windows.Forms.DockStyle.Bottom;
             this.tableLayoutPanel3.Size = new System.Drawing.Size(880, 160);
+            // The assessment's own fields first, each after its caption (the names the validation gives them).
+            System.Windows.Forms.Control[] header = { this.label1, this.SiteReference, this.label2, this.HouseType, this.label3, this.AgeBand, this.label17, this.AssessmentDate,
+                this.label27, this.Total, this.label18, this.Comments };
+            string[] headerCaptions = { "Site Reference:", "House Type:", "Age Band:", "Assessment Date:", "Total:", "Comments:" };
+            for (int i = 0; i < header.Length; i++)
+            {
+                if (i % 2 == 0) header[i].Text = headerCaptions[i / 2];
+                this.tableLayoutPanel3.Controls.SetChildIndex(header[i], i);
+            }
+            this.radioButtonUrban.Text = "Urban";
+            this.radioButtonRural.Text = "Rural";
             this.flowLayoutPanelLayout.Controls.Add(this.tableLayoutPanel3);
             this.flowLayoutPanelLayout.Controls.Add(this.Save);
             this.flowLayoutPanelLayout.Controls.Add(this.Cancel);
