@@ -625,6 +625,9 @@ order by
                 default:
                     break;
             }
+            // The module bar lays its buttons out again, as one is shown and one hidden.
+            toolStripButtonWHQS.Owner.PerformLayout();
+            toolStripButtonWHQS.Owner.Invalidate();
 
             // Per the note on this line, sending Alt moves focus off the combo box so that
             // scrolling the mouse wheel does not switch tabs.
