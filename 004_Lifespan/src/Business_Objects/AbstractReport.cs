@@ -69,6 +69,27 @@ namespace Lifespan.Business_Objects
                 + " where " + FilterClause() + Exclusions.BuildDatabaseQuery() + " group by [Surveys - Properties].[PropertyCode]";
         }
 
+        /// <summary>
+        /// UPRNs of the properties that pass the filters and exclusions but that the groupings' inner joins leave out, as a
+        /// location code they group by (district, estate, block, archetype or division) has no row; the report window names them.
+        /// </summary>
+        public List<string> PropertiesLeftOutByGroupings(SQLServer server)
+        {
+            List<string> conditions = new List<string>();
+            foreach (CustomGrouping grouping in ReportGroupings)
+                if (grouping.GroupingField.IsForeignKey && grouping.GroupingDataset.DatabaseTableName == "Surveys - Properties")
+                {
+                    string table = grouping.GroupingField.ForeignRelationship.PrimaryTableName, field = grouping.GroupingField.DatabaseFieldName;
+                    conditions.Add("not exists (select * from [" + table + "] where [" + table + "].[" + field + "] = [Surveys - Properties].[" + field + "])");
+                }
+            List<string> uprns = new List<string>();
+            if (conditions.Count > 0)
+                foreach (DataRow row in server.GetDataTable("select [UPRN] from [Surveys - Properties] where [PropertyCode] in (" + BuildPropertyCountQuery() + ") and (" +
+                    string.Join(" or ", conditions) + ") order by [UPRN]").Rows)
+                    uprns.Add(ConvertAdapter.ToString(row[0]));
+            return uprns;
+        }
+
         /// <summary>The filters in brackets followed by "and", or nothing when there are none.</summary>
         protected string FilterClause()
         {
