@@ -511,6 +511,18 @@ where " + FilterAssetTypes.BuildDatabaseQuery());
 
                 }
 
+                // Assessed dwellings the district and estate joins leave out (no such location) are named, not dropped without a word.
+                DataTable leftOut = SQLServer.GetDataTable("select [Surveys - Properties].[UPRN] from [Surveys - Properties] inner join [Surveys - Decent Homes 2] on [Surveys - Decent Homes 2].[PropertyCode] = [Surveys - Properties].[PropertyCode] " +
+                    "where (not exists (select * from [Surveys - Districts] where [Surveys - Districts].[DistrictCode] = [Surveys - Properties].[DistrictCode]) " +
+                    "or not exists (select * from [Surveys - Estates] where [Surveys - Estates].[EstateCode] = [Surveys - Properties].[EstateCode])) and " + FilterAssetTypes.BuildDatabaseQuery());
+                if (leftOut.Rows.Count > 0)
+                {
+                    System.Text.StringBuilder uprns = new System.Text.StringBuilder();
+                    foreach (DataRow row in leftOut.Rows) uprns.AppendLine(ConvertAdapter.ToString(row[0]));
+                    MessageBox.Show("These dwellings are left out of the breakdown: it lists each under its district and estate, which they lack. Give each its locations in the Address panel:" +
+                        Environment.NewLine + Environment.NewLine + uprns, "Compliance Breakdown", MessageBoxButtons.OK, MessageBoxIcon.Warning);
+                }
+
                 // The export runs only after every row has been built. An exception on any single
                 // property means nothing is exported at all.
                 ExportTabularReport(dtReport);                
