@@ -522,7 +522,7 @@ namespace Lifespan
             this.tabControl1.Name = "tabControl1";
             this.tabControl1.Dock = System.Windows.Forms.DockStyle.Fill;
             this.tabPage1.Name = "tabPage1";
-            this.tabPage1.Text = "1";
+            this.tabPage1.Text = "Corporate Management";
             this.tabControl1.Controls.Add(this.tabPage1);
             this.tableLayoutPanelTab1.Name = "tableLayoutPanelTab1";
             this.tableLayoutPanelTab1.AutoScroll = true;
@@ -724,7 +724,7 @@ namespace Lifespan
             this.Man4aAv.Name = "Man4aAv";
             this.tableLayoutPanelTab1.Controls.Add(this.Man4aAv);
             this.tabPage2.Name = "tabPage2";
-            this.tabPage2.Text = "2";
+            this.tabPage2.Text = "Energy (Ene1-Ene2)";
             this.tabControl1.Controls.Add(this.tabPage2);
             this.tableLayoutPanelTab2.Name = "tableLayoutPanelTab2";
             this.tableLayoutPanelTab2.AutoScroll = true;
@@ -947,7 +947,7 @@ namespace Lifespan
             this.Ene1fAv.Name = "Ene1fAv";
             this.tableLayoutPanelTab2.Controls.Add(this.Ene1fAv);
             this.tabPage3.Name = "tabPage3";
-            this.tabPage3.Text = "3";
+            this.tabPage3.Text = "Energy (Ene3-Ene6)";
             this.tabControl1.Controls.Add(this.tabPage3);
             this.tableLayoutPanelTab3.Name = "tableLayoutPanelTab3";
             this.tableLayoutPanelTab3.AutoScroll = true;
@@ -1113,7 +1113,7 @@ namespace Lifespan
             this.Ene4TypicalSapRating.Name = "Ene4TypicalSapRating";
             this.tableLayoutPanelTab3.Controls.Add(this.Ene4TypicalSapRating);
             this.tabPage4.Name = "tabPage4";
-            this.tabPage4.Text = "4";
+            this.tabPage4.Text = "Transport";
             this.tabControl1.Controls.Add(this.tabPage4);
             this.tableLayoutPanelTab4.Name = "tableLayoutPanelTab4";
             this.tableLayoutPanelTab4.AutoScroll = true;
@@ -1235,7 +1235,7 @@ namespace Lifespan
             this.Tra1RuralOption4Av.Name = "Tra1RuralOption4Av";
             this.tableLayoutPanelTab4.Controls.Add(this.Tra1RuralOption4Av);
             this.tabPage5.Name = "tabPage5";
-            this.tabPage5.Text = "5";
+            this.tabPage5.Text = "Pollution";
             this.tabControl1.Controls.Add(this.tabPage5);
             this.tableLayoutPanelTab5.Name = "tableLayoutPanelTab5";
             this.tableLayoutPanelTab5.AutoScroll = true;
@@ -1317,7 +1317,7 @@ namespace Lifespan
             this.label228.Text = "228";
             this.tableLayoutPanelTab5.Controls.Add(this.label228);
             this.tabPage6.Name = "tabPage6";
-            this.tabPage6.Text = "6";
+            this.tabPage6.Text = "Water";
             this.tabControl1.Controls.Add(this.tabPage6);
             this.tableLayoutPanelTab6.Name = "tableLayoutPanelTab6";
             this.tableLayoutPanelTab6.AutoScroll = true;
@@ -1491,7 +1491,7 @@ namespace Lifespan
             this.Wat2a.Name = "Wat2a";
             this.tableLayoutPanelTab6.Controls.Add(this.Wat2a);
             this.tabPage7.Name = "tabPage7";
-            this.tabPage7.Text = "7";
+            this.tabPage7.Text = "Health and Wellbeing";
             this.tabControl1.Controls.Add(this.tabPage7);
             this.tableLayoutPanelTab7.Name = "tableLayoutPanelTab7";
             this.tableLayoutPanelTab7.AutoScroll = true;
@@ -1629,7 +1629,7 @@ namespace Lifespan
             this.label152.Text = "152";
             this.tableLayoutPanelTab7.Controls.Add(this.label152);
             this.tabPage8.Name = "tabPage8";
-            this.tabPage8.Text = "8";
+            this.tabPage8.Text = "Waste";
             this.tabControl1.Controls.Add(this.tabPage8);
             this.tableLayoutPanelTab8.Name = "tableLayoutPanelTab8";
             this.tableLayoutPanelTab8.AutoScroll = true;
