@@ -1,4 +1,7 @@
 using System;
+using System.Collections.Generic;
+using System.Linq;
+using System.Windows.Forms;
 using System.Data.SqlClient;
 using Lifespan;
 using Lifespan.Business_Objects;
@@ -40,6 +43,54 @@ namespace LifespanTests
                 Assert.Equal(2, report.ReportTable.Rows.Count);
                 Assert.Equal(1.0, ConvertAdapter.ToDouble(report.ReportTable.Rows[0]["Properties"]));
                 Assert.Equal(new[] { "CR-2" }, report.PropertiesLeftOutByGroupings(server));
+            }
+        }
+    }
+
+    /// <summary>The Decent Homes compliance breakdown on its own copy of the shipped database.</summary>
+    public class DecentHomesBreakdownJobTests : IClassFixture<ShippedDatabase>
+    {
+        readonly ShippedDatabase database;
+        public DecentHomesBreakdownJobTests(ShippedDatabase database) { this.database = database; }
+
+        [Fact]
+        public void ComplianceBreakdownNamesTheAssessedDwellingWithoutLocations()
+        {
+            var builder = new SqlConnectionStringBuilder(database.ConnectionString);
+            SystemSettings.SQLServer = builder.DataSource;
+            SystemSettings.SQLDatabase = builder.InitialCatalog;
+            SystemSettings.OrganisationSettings = new SystemOrganisationSettings();
+            using (var server = new SQLServer(database.ConnectionString))
+            using (var panel = new UserControlDecentHomes())
+            {
+                var addresses = new AddressDao();
+                addresses.CreateLocationCategory(Utilities.LocationDescription.District, new LocationCategory { Name = "North" }, server);
+                addresses.CreateLocationCategory(Utilities.LocationDescription.Estate, new LocationCategory { Name = "Hill Estate" }, server);
+                addresses.CreateAddress(new Address { UPRN = "DH-1", Address1 = "1 Mill Lane", DistrictCode = 1, EstateCode = 1 }, server);
+                addresses.CreateAddress(new Address { UPRN = "DH-2", Address1 = "2 Mill Lane" }, server);
+                foreach (string uprn in new[] { "DH-1", "DH-2" })
+                    new DecentHomesDao().CreateDecentHomes(new DecentHomes { PropertyCode = addresses.GetPropertyCode(uprn, server), DwellingType = "House or Bungalow" }, server);
+
+                // The breakdown's dialogs (its warning, then the file dialog of the export) are read and closed as they open.
+                var shown = new List<string>();
+                var closer = new Timer { Interval = 200 };
+                closer.Tick += (sender, e) =>
+                {
+                    foreach (Form dialog in Application.OpenForms.Cast<Form>().Where(f => f.Modal).ToArray())
+                    {
+                        var text = dialog.GetType().GetField("msgbox_text", System.Reflection.BindingFlags.NonPublic | System.Reflection.BindingFlags.Instance);
+                        shown.Add(text == null ? dialog.Text : (string)text.GetValue(dialog));
+                        dialog.Close();
+                    }
+                };
+                closer.Start();
+                typeof(UserControlDecentHomes).GetMethod("complianceBreakdownToolStripMenuItem_Click", System.Reflection.BindingFlags.NonPublic | System.Reflection.BindingFlags.Instance)
+                    .Invoke(panel, new object[] { null, EventArgs.Empty });
+                closer.Stop();
+
+                string warning = shown.Single(text => text.Contains("left out"));
+                Assert.Contains("DH-2", warning);
+                Assert.DoesNotContain("DH-1", warning);
             }
         }
     }
