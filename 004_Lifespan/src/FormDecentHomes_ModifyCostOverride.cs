@@ -529,7 +529,7 @@ namespace Lifespan
 							var history = new History {Action = "Update", ProcedureName = "Property Assets\nEdit Decent Homes", TableName = "Surveys - Decent Homes 2"};
 							// dhcurrent must still hold the stored values, because history is the
 							// difference between the clone and it.
-							history.GetChangesDecentHomes(dhnew, dhcurrent); // Generates all the Changes               
+							history.GetChangesDecentHomes(dhcurrent, dhnew); // Generates all the Changes               
 							var historyDao = new HistoryDao();
 							// The returned object replaces history, so keep the reassignment.
 							history = historyDao.HistoryFindAddress(history, Convert.ToInt32(item.Tag), SQLServer);

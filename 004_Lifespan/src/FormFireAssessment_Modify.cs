@@ -1233,7 +1233,6 @@ namespace Lifespan
                     foreach (Transfer_Objects.FireProtector riskProtector in activeAssessment.Protectors)
                     {
                         riskProtector.FireAssessmentCode = activeAssessment.FireAssessmentCode;
-                        // On update, protector rows also carry the property code.
                         riskProtector.PropertyCode = activeAssessment.PropertyCode;
 
                         if (fireDAO.SelectFireProtector(riskProtector.FireAssessmentCode, riskProtector.FireDescriptionCode, sqlServer) == null)
@@ -1281,6 +1280,7 @@ namespace Lifespan
                     foreach (Transfer_Objects.FireProtector riskProtector in activeAssessment.Protectors)
                     {
                         riskProtector.FireAssessmentCode = fireDAO.assessmentCode;
+                        riskProtector.PropertyCode = activeAssessment.PropertyCode;
                         fireDAO.CreateFireProtector(riskProtector, sqlServer);
                     }
 

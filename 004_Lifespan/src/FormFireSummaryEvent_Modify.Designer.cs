@@ -373,9 +373,9 @@ namespace Lifespan
                         daoFEvent.UpdateFireSummaryEvent(CurrentFireSummaryEvent, server);
                     }
 
+                    ForceClosing = true;
                     DialogResult = DialogResult.OK;
                     UpdateParentControl();
-                    ForceClosing = true;
                     Close();
                 }
                 catch (Exception ex)
@@ -387,8 +387,8 @@ namespace Lifespan
 
         private void Cancel_Click(object sender, EventArgs e)
         {
-            DialogResult = DialogResult.Cancel;
             ForceClosing = true;
+            DialogResult = DialogResult.Cancel;
             Close();
         }
 

@@ -831,6 +831,14 @@ namespace Lifespan
         {
             PropertyCode = propertycodeIn;
             editmode = Utilities.EditMode.Create;
+            // A new entry needs its component, and Ok_Click reads the new material and the year of replacement first.
+            validator.Add(Type, Validator.InputType.FreeText, "Type");
+            validator.Add(Group, Validator.InputType.FreeText, "Location");
+            validator.Add(Item, Validator.InputType.FreeText, "Component");
+            validator.Add(MaterialList, Validator.InputType.FreeText, "Material");
+            validator.Add(ActionType, Validator.InputType.FreeText, "Action");
+            validator.Add(NewMaterialList, Validator.InputType.FreeText, "New Material");
+            validator.Add(ReplaceYear, Validator.InputType.PositiveInteger, "Year of Replacement");
         }
 
         /// <summary>

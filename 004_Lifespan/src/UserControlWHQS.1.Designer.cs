@@ -751,7 +751,7 @@ namespace Lifespan
             this.contextMenuStripWHQS.Items.Add(this.helpToolStripMenuItem);
             this.helpToolStripMenuItem.Text = "help";
             this.contextMenuStripWHQS.Items.Add(this.toolStripMenuItemReport);
-            this.toolStripMenuItemReport.Text = "toolStripMenuItemReport";
+            this.toolStripMenuItemReport.Text = "Reports";
             this.tableLayoutPanelLocation.Controls.Add(this.R1_1Class);
             this.tableLayoutPanelLocation.Controls.Add(this.R1_2Class);
             this.tableLayoutPanelLocation.Controls.Add(this.R1_3Class);
@@ -804,12 +804,12 @@ namespace Lifespan
             this.labelSuitabilityTitle.Text = "SuitabilityTitle";
             this.labelSuitabilityTitle.AutoSize = true;
             this.tableLayoutPanelLocation.Controls.Add(this.labelSuitabilityTitle);
-            this.contextMenuStripWHQS.Items.Add(this.formattedAssessmentOldCompliantFieldsToolStripMenuItem);
-            this.formattedAssessmentOldCompliantFieldsToolStripMenuItem.Text = "formattedAssessmentOldCompliantFields";
-            this.contextMenuStripWHQS.Items.Add(this.summaryCompliantClassificationToolStripMenuItem);
-            this.summaryCompliantClassificationToolStripMenuItem.Text = "summaryCompliantClassification";
-            this.contextMenuStripWHQS.Items.Add(this.toolStripMenuItem2);
-            this.toolStripMenuItem2.Text = "toolStripMenuItem2";
+            this.toolStripMenuItemReport.DropDownItems.Add(this.formattedAssessmentOldCompliantFieldsToolStripMenuItem);
+            this.formattedAssessmentOldCompliantFieldsToolStripMenuItem.Text = "Formatted Assessment (old compliant fields)";
+            this.toolStripMenuItemReport.DropDownItems.Add(this.summaryCompliantClassificationToolStripMenuItem);
+            this.summaryCompliantClassificationToolStripMenuItem.Text = "Summary Compliant Classification";
+            this.toolStripMenuItemReport.DropDownItems.Add(this.toolStripMenuItem2);
+            this.toolStripMenuItem2.Text = "Formatted Assessment Classification";
             this.tableLayoutPanelLocation.Controls.Add(this.label23);
             this.tableLayoutPanelLocation.Controls.Add(this.RdSAP2005Rating);
             this.label3.Text = "3";
@@ -842,7 +842,7 @@ namespace Lifespan
             this.tableLayoutPanelHtg_Fuel_Ins.AutoScroll = true;
             this.contextMenuStripWHQS.Opening += this.contextMenuStripWHQS_Opening;
             this.helpToolStripMenuItem.Click += this.helpToolStripMenuItem_Click;
-            this.toolStripMenuItemReport.Click += this.toolStripMenuItemReport_Click;
+            this.formattedAssessmentOldCompliantFieldsToolStripMenuItem.Click += this.toolStripMenuItemReport_Click;
             this.toolStripMenuItem2.Click += this.toolStripMenuItem2_Click;
             this.summaryCompliantClassificationToolStripMenuItem.Click += this.summaryCompliantClassificationToolStripMenuItem_Click;
             this.wGReturnStockComplianceToolStripMenuItem.Click += this.wGReturnStockComplianceToolStripMenuItem_Click;

@@ -260,7 +260,7 @@ namespace dotnetCHARTING.WinForms
         /// <summary>Saves the image as PNG to TempDirectory\FileName.png and returns that path.</summary>
         public string SaveImage(Image image)
         {
-            string dir = Owner.TempDirectory ?? Path.GetTempPath();
+            string dir = Owner.TempDirectory;
             Directory.CreateDirectory(dir);
             string path = Path.Combine(dir, (FileName ?? DateTime.Now.Ticks.ToString()) + ".png");
             image.Save(path, System.Drawing.Imaging.ImageFormat.Png);

@@ -209,10 +209,9 @@ namespace Lifespan.Core
                     serializer.Serialize(writer, obj);
                     writer.Flush();
                     writer.Close();
-                    // GetBuffer returns the whole internal buffer, which can be longer than the
-                    // written length. The unused tail decodes as '\0' characters at the end of the
-                    // string.
-                    str = UTF8Encoding.UTF8.GetString(ms.GetBuffer());
+                    // ToArray returns the written bytes only (it still works once the writer has
+                    // closed the stream).
+                    str = UTF8Encoding.UTF8.GetString(ms.ToArray());
                 }
                 return str;
             }

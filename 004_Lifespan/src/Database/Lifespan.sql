@@ -13364,6 +13364,13 @@ INSERT INTO [dbo].[Lookup - Asbestos - Element] ([Description],[Order]) VALUES
 (N'Cupboard Lining',11)
 GO
 
+-- Condition 'X': future work (the later cycles of a replacement take the default condition, past the plan the long-life
+-- one), which the cost model, the exports and the reports pick out by its Condition 'X'; last in the menu, as the first
+-- condition is the one a surveyed replacement takes
+INSERT INTO [dbo].[Lookup - Condition Codes] ([Condition],[ShortDescription],[Default],[LongLife],[AllowPriorityCode],[MenuOrder]) VALUES
+(N'X',N'Future replacement',1,1,0,99)
+GO
+
 -- Archetypes: the eight dwelling types of the English House Condition Survey
 INSERT INTO [dbo].[Lookup - DETR Archetypes] ([ArchetypeName],[Order],[Default]) VALUES
 (N'Small terraced house',1,0),

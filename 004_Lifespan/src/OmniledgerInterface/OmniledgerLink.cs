@@ -156,12 +156,13 @@ ORDER BY
 
                     string thisUPRN = dr["UPRN"].ToString();
 
-                    // This block writes the UpdateProp element for the UPRN whose Update rows came
-                    // before it. It runs when the UPRN changes and again on the final row. Because
-                    // rows are ordered by UPRN, each UPRN's Update rows are contiguous.
-                    if (currUPRN != thisUPRN || rateRow == data.Rows.Count - 1)
+                    // This block writes the UpdateProp element for the UPRN whose Update rows
+                    // follow it. It runs when the UPRN changes, so once per UPRN, the last one
+                    // included. Because rows are ordered by UPRN, each UPRN's Update rows are contiguous.
+                    if (currUPRN != thisUPRN)
                     {
-                        //variable is empty on the first UPRN - don't want this adding in
+                        currUPRN = thisUPRN;
+                        //an empty UPRN gets no UpdateProp
                         if (!string.IsNullOrEmpty(currUPRN))
                         {
                             // Include SAP, decent homes and asbestos data
@@ -191,8 +192,6 @@ ORDER BY
 
                             }
                         }
-
-                        currUPRN = thisUPRN;
                     }
 
                     sw.WriteLine("<Update>");
