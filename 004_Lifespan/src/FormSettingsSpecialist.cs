@@ -4,29 +4,47 @@ using Lifespan.Transfer_Objects;
 
 namespace Lifespan
 {
-    /// <summary>The specialist survey types (SpecialistSurveyDao).</summary>
+    /// <summary>The specialist survey types and the problems a specialist survey records (SpecialistSurveyDao).</summary>
     public class FormSettingsSpecialist : FormLookupList
     {
+        private const string Specialists = "Specialists";
+        private const string Problems = "Problems";
         private SpecialistSurveyDao dao = new SpecialistSurveyDao();
 
         public FormSettingsSpecialist()
         {
-            Text = "Specialist Survey Types";
+            Text = "Specialist Survey Types / Problems";
+        }
+
+        protected override IList GetGroups()
+        {
+            return new string[] { Specialists, Problems };
         }
 
         protected override IList GetItems(object group)
         {
+            if ((string)group == Problems)
+                return dao.SelectMultipleLookupProblem();
             return dao.SelectMultipleLookupSpecialist();
         }
 
         protected override string GetText(object item)
         {
-            return ((LookupSpecialist)item).Specialist;
+            return item is LookupProblem ? ((LookupProblem)item).Problem : ((LookupSpecialist)item).Specialist;
         }
 
         protected override void SaveItem(object group, object item, string text)
         {
-            if (item == null)
+            if ((string)group == Problems)
+            {
+                LookupProblem problem = item == null ? new LookupProblem() : (LookupProblem)item;
+                problem.Problem = text;
+                if (item == null)
+                    dao.CreateLookupProblem(problem);
+                else
+                    dao.UpdateLookupProblem(problem);
+            }
+            else if (item == null)
             {
                 LookupSpecialist row = new LookupSpecialist();
                 row.Specialist = text;
@@ -43,7 +61,10 @@ namespace Lifespan
 
         protected override void DeleteItem(object group, object item)
         {
-            dao.DeleteLookupSpecialist(((LookupSpecialist)item).SpecialistCode);
+            if (item is LookupProblem)
+                dao.DeleteLookupProblem(((LookupProblem)item).ProblemCode);
+            else
+                dao.DeleteLookupSpecialist(((LookupSpecialist)item).SpecialistCode);
         }
     }
 }
