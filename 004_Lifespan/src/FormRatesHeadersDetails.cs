@@ -184,6 +184,16 @@ namespace Lifespan
                 return true;
             }
 
+            /// <summary>
+            /// The figure the box shows: Mono's NumericUpDown leaves an entry of one key (a cyclical
+            /// frequency of 1) out of Value, which keeps the figure it had.
+            /// </summary>
+            private static decimal Shown(NumericUpDown box)
+            {
+                decimal shown;
+                return decimal.TryParse(box.Text, out shown) ? Math.Max(box.Minimum, Math.Min(box.Maximum, shown)) : box.Value;
+            }
+
             private void SaveRate(RatesDao dao, SQLServer server, RateBoxes boxes, string action)
             {
                 RatesData data = boxes.Data ?? new RatesData();
@@ -191,11 +201,11 @@ namespace Lifespan
                 data.ActionType = action;
                 data.Description = boxes.Description.Text;
                 data.UOM = boxes.Uom.Text;
-                data.Cost = (double)boxes.Cost.Value;
-                data.Life = (short)boxes.Life.Value;
+                data.Cost = (double)Shown(boxes.Cost);
+                data.Life = (short)Shown(boxes.Life);
                 data.RequiresCyclicalMaintenance = boxes.Cyclical.Checked;
-                data.CyclicalCost = (double)boxes.CyclicalCost.Value;
-                data.CyclicalFrequency = (int)boxes.CyclicalFrequency.Value;
+                data.CyclicalCost = (double)Shown(boxes.CyclicalCost);
+                data.CyclicalFrequency = (int)Shown(boxes.CyclicalFrequency);
                 for (int i = 0; i < boxes.DecentHomes.Items.Count; i++)
                     typeof(RatesData).GetField((string)((ListItem)boxes.DecentHomes.Items[i]).Value).SetValue(data, boxes.DecentHomes.GetItemChecked(i));
                 if (boxes.Data == null)

@@ -1,0 +1,229 @@
+using System;
+using System.Collections.Generic;
+using System.Data.SqlClient;
+using System.Linq;
+using System.Reflection;
+using System.Windows.Forms;
+using Lifespan;
+using Lifespan.Common;
+using Lifespan.Core;
+using Lifespan.Data_Access_Objects;
+using Lifespan.Transfer_Objects;
+using Xunit;
+
+namespace LifespanTests
+{
+    /// <summary>The survey modules' jobs, run through their forms against the shipped database.</summary>
+    public class ModuleJobTests : IClassFixture<ShippedDatabase>
+    {
+        readonly ShippedDatabase database;
+
+        public ModuleJobTests(ShippedDatabase database)
+        {
+            this.database = database;
+            var builder = new SqlConnectionStringBuilder(database.ConnectionString);
+            Lifespan.SystemSettings.SQLServer = builder.DataSource;
+            Lifespan.SystemSettings.SQLDatabase = builder.InitialCatalog;
+            Lifespan.SystemSettings.OrganisationSettings = new SystemOrganisationSettings();
+        }
+
+        static int NewProperty(SQLServer server, string uprn)
+        {
+            new AddressDao().CreateAddress(new Address { UPRN = uprn, Address1 = uprn + " Mill Lane", Town = "York", SurveyorName = "S" }, server);
+            return new AddressDao().SelectAddress(uprn, server).PropertyCode;
+        }
+
+        static IEnumerable<Control> All(Control parent)
+        {
+            foreach (Control child in parent.Controls)
+            {
+                yield return child;
+                foreach (Control inner in All(child)) yield return inner;
+            }
+        }
+
+        static void Run(object form, string handler)
+        {
+            Type type = form.GetType();
+            while (type.GetMethod(handler, BindingFlags.NonPublic | BindingFlags.Instance) == null) type = type.BaseType;
+            type.GetMethod(handler, BindingFlags.NonPublic | BindingFlags.Instance).Invoke(form, new object[] { null, EventArgs.Empty });
+        }
+
+        /// <summary>Runs the job, closing every dialog it opens (other than keep) and giving their types and texts.</summary>
+        static List<string> Dialogs(Action job, Form keep = null)
+        {
+            var seen = new List<string>();
+            var timer = new Timer { Interval = 300 };
+            timer.Tick += (s, e) =>
+            {
+                foreach (Form dialog in Application.OpenForms.Cast<Form>().Where(f => f.Modal && f.Visible && f != keep).ToList())
+                {
+                    seen.Add(dialog.GetType().Name + ": " + dialog.Text);
+                    dialog.Close();
+                }
+            };
+            timer.Start();
+            try { job(); }
+            finally { timer.Stop(); }
+            return seen;
+        }
+
+        [Fact]
+        public void EcohomesComplianceTickGivesTheCreditItsAvailableFigure()
+        {
+            using (var server = new SQLServer(database.ConnectionString))
+            using (var form = new FormEcohomes_Modify())
+            {
+                form.LoadFormData(NewProperty(server, "E-1"), Utilities.EditMode.Create);
+                form.Show();
+                ((CheckBox)form.Controls.Find("Man3aCompliant", true)[0]).Checked = true;
+                Assert.Equal(new Lifespan.Business_Objects.EcohomesBusObj().GetAvailableCredits("Man3a").ToString(), form.Controls.Find("Man3a", true)[0].Text);
+                Assert.NotEqual("0", form.Controls.Find("Man3a", true)[0].Text);
+            }
+        }
+
+        [Fact]
+        public void PlannedMaintenanceOkOnAnEmptyNewFormAsksForTheComponentAndSavesNothing()
+        {
+            using (var server = new SQLServer(database.ConnectionString))
+            using (var form = new FormPlannedMaintenance_Modify())
+            {
+                int code = NewProperty(server, "PM-1");
+                form.LoadFormData(code);
+                form.Show();
+                List<string> dialogs = Dialogs(() => Run(form, "Ok_Click"));
+                Assert.Single(dialogs);
+                Assert.Equal(0, ConvertAdapter.ToInt32(server.ExecuteScalar("select count(*) from [Surveys - Maintenance - Header] where PropertyCode = " + code)));
+            }
+        }
+
+        [Fact]
+        public void ScheduleOfRatesKeepsACyclicalFrequencyOfOne()
+        {
+            using (var server = new SQLServer(database.ConnectionString))
+            {
+                server.Execute("insert into [Lookup - Rates Items] ([Item]) values ('Boiler')");
+                var header = new RatesHeader { RatesItemCode = ConvertAdapter.ToInt32(server.ExecuteScalar("select max(RatesItemCode) from [Lookup - Rates Items]")), ActionType = "Replace Only" };
+                Type details = typeof(FormRatesHeadersDetails).GetNestedType("Details", BindingFlags.NonPublic);
+                using (var form = (Form)Activator.CreateInstance(details, header))
+                {
+                    All(form).OfType<TextBox>().First().Text = "Combi";
+                    form.Show();
+                    // The frequency is the replace rate's fourth figure (cost, life, cyclical cost, frequency), typed as one key.
+                    All(form).OfType<NumericUpDown>().ElementAt(7).Text = "1";
+                    Assert.True((bool)details.GetMethod("SaveFields", BindingFlags.NonPublic | BindingFlags.Instance).Invoke(form, null));
+                }
+                Assert.Equal(1.0, server.ExecuteScalar("select d.CyclicalFrequency from [Lookup - Rates Data] d inner join [Lookup - Rates Header] h on h.RatesHeaderCode = d.RatesHeaderCode where h.Material = 'Combi'"));
+            }
+        }
+
+        [Fact]
+        public void FireSummaryEventSavedClosesWithoutTheUnsavedChangesPrompt()
+        {
+            using (var server = new SQLServer(database.ConnectionString))
+            using (var form = new FormFireSummaryEvent_Modify())
+            {
+                int code = NewProperty(server, "F-1");
+                form.LoadFormData(code, 0, 0, EditMode.Create);
+                form.UpdateParentControl += () => { };
+                form.Shown += (s, e) =>
+                {
+                    form.Controls.Find("Comments", true)[0].Text = "Extinguishers serviced";
+                    form.Controls.Find("ConsultantName", true)[0].Text = "C";
+                    Run(form, "Save_Click");
+                };
+                List<string> dialogs = Dialogs(() => form.ShowDialog(), form);
+                Assert.Empty(dialogs);
+                Assert.Equal(DialogResult.OK, form.DialogResult);
+                Assert.Equal(1, ConvertAdapter.ToInt32(server.ExecuteScalar("select count(*) from [Surveys - Fire - Summary Events] where PropertyCode = " + code)));
+            }
+        }
+
+        [Fact]
+        public void WhqsFormattedAssessmentMenuOpensTheWordReportOptions()
+        {
+            using (var whqs = new UserControlWHQS())
+            {
+                var item = (ToolStripMenuItem)typeof(UserControlWHQS).GetField("formattedAssessmentOldCompliantFieldsToolStripMenuItem", BindingFlags.NonPublic | BindingFlags.Instance).GetValue(whqs);
+                List<string> dialogs = Dialogs(() => item.PerformClick());
+                Assert.Equal("FormReport_Words", dialogs.Single().Split(':')[0]);
+            }
+        }
+
+        [Fact]
+        public void NewFireAssessmentSavesItsRiskProtectorsWithThePropertyCode()
+        {
+            using (var server = new SQLServer(database.ConnectionString))
+            {
+                int code = NewProperty(server, "F-2");
+                int type = ConvertAdapter.ToInt32(server.ExecuteScalar("insert into [Lookup - Fire - Types] ([MenuOrder],[Type]) values (1, 'Flats'); select @@IDENTITY"));
+                foreach (string group in new[] { "Source of Ignition", "Source of Fuel", "Source of Oxygen" })
+                    server.Execute("insert into [Lookup - Fire Descriptions] ([AssessmentTypeCode],[Description],[DescriptionGroup],[OrderAppearsOnForm],[Type]) values (" + type + ", 'Hazard of " + group + "', '" + group + "', 1, 'Hazard')");
+                server.Execute("insert into [Lookup - Fire Descriptions] ([AssessmentTypeCode],[Description],[DescriptionGroup],[OrderAppearsOnForm],[Type]) values (" + type + ", 'Fire doors', 'Doors', 1, 'Risk Protection')");
+                using (var form = new FormFireAssessment_Modify(type, code))
+                {
+                    form.LoadFormData();
+                    form.UpdateParentControl += () => { };
+                    form.Show();
+                    foreach (ComboBox compliant in All(form).OfType<ComboBox>().Where(c => c.Items.Contains("N\\A")))
+                        compliant.SelectedItem = "No";
+                    foreach (ComboBox priority in All(form).OfType<ComboBox>().Where(c => c.Items.Contains("A") && c.Items.Contains("C")))
+                        priority.SelectedItem = "A";
+                    List<string> dialogs = Dialogs(() => Run(form, "btnSaveFireAssesment_Click"), form);
+                    Assert.Empty(dialogs);
+                }
+                Assert.Equal(code, server.ExecuteScalar("select p.PropertyCode from [Surveys - Fire - Risk Protectors] p inner join [Surveys - Fire - Assessments] a on a.FireAssessmentCode = p.FireAssessmentCode where a.PropertyCode = " + code));
+            }
+        }
+
+        [Fact]
+        public void DecentHomesCostOverrideWritesTheOldCostBeforeTheNew()
+        {
+            using (var server = new SQLServer(database.ConnectionString))
+            {
+                int code = NewProperty(server, "DH-1");
+                new DecentHomesDao().CreateDecentHomes(new DecentHomes { PropertyCode = code, DwellingType = "House or Bungalow", DH2Key6Cost = 1000 }, server);
+                ListViewItem[] list = null;
+                Utilities.PropertyFilter = new PropertyListFilter(server, ref list);
+                Utilities.PropertyFilter.GetProperties();
+                using (var form = new FormDecentHomes_ModifyCostOverride())
+                {
+                    form.LoadFormData(code, "Kitchen", "DH2Key6Cost", FormDecentHomes_ModifyCostOverride.FormType.Edit_DH2, false, false, true, 1000);
+                    form.Show();
+                    form.Controls.Find("Cost", true)[0].Text = "2500";
+                    Run(form, "buttonOk_Click");
+                }
+                var row = server.GetDataRow("select top 1 [OldData], [NewData] from [History Data] where [TableName] = 'Surveys - Decent Homes 2' order by [HistoryCode] desc");
+                Assert.Contains("DH2Key6Cost: 1000", row["OldData"].ToString());
+                Assert.Contains("DH2Key6Cost: 2500", row["NewData"].ToString());
+            }
+        }
+
+        [Fact]
+        public void SpecialistProblemsAreKeptBesideTheSpecialistsAndOfferedToTheSurvey()
+        {
+            using (var form = new FormSettingsSpecialist())
+            {
+                form.Show();
+                var groups = (ComboBox)All(form).OfType<ComboBox>().Single();
+                groups.SelectedItem = "Problems";
+                All(form).OfType<TextBox>().Single().Text = "Rising damp";
+                Run(form, "buttonSave_Click");
+            }
+            Assert.Contains("Rising damp", new SpecialistSurveyDao().SelectMultipleLookupProblem().Cast<LookupProblem>().Select(p => p.Problem));
+        }
+
+        [Fact]
+        public void EcohomesAnalysisShowsNoNumbersOrControlNamesAsTexts()
+        {
+            using (var form = new FormEcohomes_Analysis())
+            {
+                List<Control> controls = All(form).ToList();
+                var menus = controls.OfType<MenuStrip>().SelectMany(m => m.Items.Cast<ToolStripItem>());
+                Assert.Empty(controls.Where(c => (c is Label || c is ButtonBase || c is TabPage) && c.Text.Length > 0 && (c.Text.All(char.IsDigit) || c.Name.EndsWith(c.Text))).Select(c => c.Name + "=" + c.Text));
+                Assert.Empty(menus.Where(m => m.Name.StartsWith(m.Text)).Select(m => m.Name + "=" + m.Text));
+                Assert.Equal("Corporate Management", controls.OfType<TabPage>().Single(t => t.Name == "tabPage1").Text);
+            }
+        }
+    }
+}
