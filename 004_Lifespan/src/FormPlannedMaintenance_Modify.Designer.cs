@@ -156,8 +156,9 @@ namespace Lifespan
             // The scaffold code starts at "0.00.0" (no scaffold), whose figures are zero.
             foreach (TextBox box in new TextBox[] { RepairScaffoldQuantity, RepairScaffoldCost, ReplaceScaffoldUnitCost, ReplaceScaffoldQuantity, ReplaceScaffoldCost })
                 box.Text = "0";
-            Select(RepairCondition, 1, new RatesDao().GetDefaultConditionCode(server));
-            Select(ReplaceCondition, 1, new RatesDao().GetDefaultConditionCode(server));
+            // A surveyed entry takes the first condition: the default one marks the later cycles (future work, 'X').
+            Select(RepairCondition, 1, new RatesDao().GetFirstConditionCode(server));
+            Select(ReplaceCondition, 1, new RatesDao().GetFirstConditionCode(server));
             Select(RepairPriority, 1, new RatesDao().GetFirstPriorityCode(server));
             Select(ReplacePriority, 1, new RatesDao().GetFirstPriorityCode(server));
             radioSelectedOnly.Checked = true;

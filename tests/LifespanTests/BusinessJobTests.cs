@@ -122,7 +122,7 @@ namespace LifespanTests
         public void CostModelDesignXmlEndsAtItsClosingTag()
         {
             string design = new CostModel { ModelName = "Roofs" }.DesignXml;
-            Assert.EndsWith("</CostModel>", design);
+            Assert.EndsWith("</CostModel>", design, StringComparison.Ordinal);
             Assert.Equal("Roofs", (string)XDocument.Parse(design.TrimStart('\uFEFF')).Root.Element("ModelName"));
         }
     }

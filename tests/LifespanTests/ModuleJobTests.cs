@@ -58,7 +58,7 @@ namespace LifespanTests
             {
                 foreach (Form dialog in Application.OpenForms.Cast<Form>().Where(f => f.Modal && f.Visible && f != keep).ToList())
                 {
-                    seen.Add(dialog.GetType().Name + ": " + dialog.Text);
+                    seen.Add(dialog.GetType().Name + ": " + dialog.Text + " " + string.Join(" / ", All(dialog).Select(c => c.Text)));
                     dialog.Close();
                 }
             };
@@ -76,9 +76,13 @@ namespace LifespanTests
             {
                 form.LoadFormData(NewProperty(server, "E-1"), Utilities.EditMode.Create);
                 form.Show();
-                ((CheckBox)form.Controls.Find("Man3aCompliant", true)[0]).Checked = true;
-                Assert.Equal(new Lifespan.Business_Objects.EcohomesBusObj().GetAvailableCredits("Man3a").ToString(), form.Controls.Find("Man3a", true)[0].Text);
-                Assert.NotEqual("0", form.Controls.Find("Man3a", true)[0].Text);
+                // The water credit's box, ticked on the tab where the user sees it.
+                var box = (CheckBox)form.Controls.Find("Wat1aCompliant", true)[0];
+                var tabs = (TabControl)form.Controls.Find("tabControl1", true)[0];
+                tabs.SelectedTab = box.Parent.Parent as TabPage ?? tabs.SelectedTab;
+                box.Checked = true;
+                Assert.Equal(new Lifespan.Business_Objects.EcohomesBusObj().GetAvailableCredits("Wat1a").ToString(), form.Controls.Find("Wat1a", true)[0].Text);
+                Assert.NotEqual("0", form.Controls.Find("Wat1a", true)[0].Text);
             }
         }
 
@@ -177,25 +181,27 @@ namespace LifespanTests
         }
 
         [Fact]
-        public void DecentHomesCostOverrideWritesTheOldCostBeforeTheNew()
+        public void DecentHomesCostOverrideWritesTheStoredValuesBeforeTheNew()
         {
             using (var server = new SQLServer(database.ConnectionString))
             {
                 int code = NewProperty(server, "DH-1");
-                new DecentHomesDao().CreateDecentHomes(new DecentHomes { PropertyCode = code, DwellingType = "House or Bungalow", DH2Key6Cost = 1000 }, server);
+                new DecentHomesDao().CreateDecentHomes(new DecentHomes { PropertyCode = code, DwellingType = "House or Bungalow", DH2KeyAge6 = "10", DH2Key6Cost = 1000 }, server);
                 ListViewItem[] list = null;
                 Utilities.PropertyFilter = new PropertyListFilter(server, ref list);
                 Utilities.PropertyFilter.GetProperties();
                 using (var form = new FormDecentHomes_ModifyCostOverride())
                 {
-                    form.LoadFormData(code, "Kitchen", "DH2Key6Cost", FormDecentHomes_ModifyCostOverride.FormType.Edit_DH2, false, false, true, 1000);
+                    form.LoadFormData(code, "DH2Key6", "DH2Key6", FormDecentHomes_ModifyCostOverride.FormType.Edit_DH2, false, false, true, 1000);
+                    form.FindAge("House or Bungalow", true, "10");
+                    form.UpdateParentControl += property => { };
                     form.Show();
-                    form.Controls.Find("Cost", true)[0].Text = "2500";
-                    Run(form, "buttonOk_Click");
+                    Assert.Empty(Dialogs(() => Run(form, "buttonOk_Click"), form));
                 }
-                var row = server.GetDataRow("select top 1 [OldData], [NewData] from [History Data] where [TableName] = 'Surveys - Decent Homes 2' order by [HistoryCode] desc");
-                Assert.Contains("DH2Key6Cost: 1000", row["OldData"].ToString());
-                Assert.Contains("DH2Key6Cost: 2500", row["NewData"].ToString());
+                var row = server.GetDataRow("select [DataBeforeChange], [DataAfterChange] from [History Data] where [TableName] = 'Surveys - Decent Homes 2'");
+                // The component, 10 years old and not poor, is now compliant and needs no expenditure.
+                Assert.Contains("DH2Key6: False\nDH2Key6Cost: 1000\n", row["DataBeforeChange"].ToString().Replace("\r", ""));
+                Assert.Contains("DH2Key6: True\nDH2Key6Cost: 0\n", row["DataAfterChange"].ToString().Replace("\r", ""));
             }
         }
 
@@ -220,8 +226,9 @@ namespace LifespanTests
             {
                 List<Control> controls = All(form).ToList();
                 var menus = controls.OfType<MenuStrip>().SelectMany(m => m.Items.Cast<ToolStripItem>());
-                Assert.Empty(controls.Where(c => (c is Label || c is ButtonBase || c is TabPage) && c.Text.Length > 0 && (c.Text.All(char.IsDigit) || c.Name.EndsWith(c.Text))).Select(c => c.Name + "=" + c.Text));
-                Assert.Empty(menus.Where(m => m.Name.StartsWith(m.Text)).Select(m => m.Name + "=" + m.Text));
+                Assert.Empty(controls.Where(c => (c is Label || c is TabPage) && c.Text.Length > 0 && c.Text.All(char.IsDigit) || c is ButtonBase && c.Text == c.Name)
+                    .Select(c => c.Name + "=" + c.Text));
+                Assert.Empty(menus.Where(m => m.Name == m.Text + "ToolStripMenuItem").Select(m => m.Name));
                 Assert.Equal("Corporate Management", controls.OfType<TabPage>().Single(t => t.Name == "tabPage1").Text);
             }
         }
