@@ -121,7 +121,8 @@ namespace LifespanTests
         [Fact]
         public void CostModelDesignXmlEndsAtItsClosingTag()
         {
-            string design = new CostModel { ModelName = "Roofs" }.DesignXml;
+            // A purpose long enough that the design is written in several pieces.
+            string design = new CostModel { ModelName = "Roofs", Purpose = string.Concat(Enumerable.Repeat("Renew the roofs of the pre-1919 terraces. ", 150)) }.DesignXml;
             Assert.EndsWith("</CostModel>", design, StringComparison.Ordinal);
             Assert.Equal("Roofs", (string)XDocument.Parse(design.TrimStart('\uFEFF')).Root.Element("ModelName"));
         }
