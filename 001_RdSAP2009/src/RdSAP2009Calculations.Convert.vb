@@ -142,12 +142,13 @@ Partial Public Class RdSAP2009Calculations
             Dim intWall As Integer = intIndex
             ' The banding finds each wall and ground floor through its envelope index.
             Select Case part.Name
-                Case "Main Property" : intWall1Index = intWall
-                Case "Extension 1" : intWall1ExtensionIndex = intWall
-                Case "Extension 2" : intWall1Extension2Index = intWall
+                Case "Main Property" : intWall1Index = intWall : objRdData._WallUValueMain = objData.Envelopes(intWall).UValue
+                Case "Extension 1" : intWall1ExtensionIndex = intWall : objRdData._WallUValueExtension = objData.Envelopes(intWall).UValue
+                Case "Extension 2" : intWall1Extension2Index = intWall : objRdData._WallUValueExtension2 = objData.Envelopes(intWall).UValue
             End Select
             If part.Name = "Main Property" And r.WallAreaAlt > 0 Then
                 RDAddExternalWall(objData, intWall1AltIndex, "Alternative Wall", r.Region, part.AgeBand, r.WallConstructionAlt, r.WallInsulationAlt)
+                objRdData._WallUValueAlt = objData.Envelopes(intWall1AltIndex).UValue
                 intIndex = intWall1AltIndex
                 objData.Envelopes(intIndex).Area = Math.Min(r.WallAreaAlt, dblWallArea)
                 dblWallArea -= objData.Envelopes(intIndex).Area
@@ -341,6 +342,9 @@ Partial Public Class RdSAP2009Calculations
             objData.PVAngle = "30 degrees"
             objData.PVShading = "None or very little"
         End If
+
+        ' Slot 0 is never filled (RDAddEnvelope); the banding reads each part's index one down (RDAdjustIndexes).
+        objData.Envelopes = System.Linq.Enumerable.ToArray(System.Linq.Enumerable.Skip(objData.Envelopes, 1))
 
         '--- Rate, and copy the results to the reduced data
         Dim fOK As Boolean = CalculateSAP2009(objData, objCalc, intCalculationType, fShowErrorMessage)
