@@ -1,0 +1,150 @@
+using System;
+using System.Collections.Generic;
+using System.Data.SqlClient;
+using System.Linq;
+using System.Reflection;
+using System.Windows.Forms;
+using Lifespan;
+using Lifespan.Common;
+using Lifespan.Core;
+using Lifespan.Data_Access_Objects;
+using Lifespan.Transfer_Objects;
+using Xunit;
+
+namespace LifespanTests
+{
+    /// <summary>The module screens' jobs, each run through its handler on the shipped database as
+    /// the main window runs it, the dialog it opens answered as a user would.</summary>
+    public class ModuleScreenTests : IClassFixture<ShippedDatabase>
+    {
+        readonly ShippedDatabase database;
+
+        public ModuleScreenTests(ShippedDatabase database)
+        {
+            this.database = database;
+            var builder = new SqlConnectionStringBuilder(database.ConnectionString);
+            SystemSettings.SQLServer = builder.DataSource;
+            SystemSettings.SQLDatabase = builder.InitialCatalog;
+            SystemSettings.OrganisationSettings = new SystemOrganisationSettings();
+            using (var server = new SQLServer(database.ConnectionString))
+                SystemSettings.CurrentUser = new UserAccountDao().SelectUserAccount("admin", server);
+        }
+
+        /// <summary>Enters a property; returns its code.</summary>
+        int Property(string uprn, SQLServer server)
+        {
+            new AddressDao().CreateAddress(new Address { UPRN = uprn, Address1 = "1 Mill Lane", Town = "York", Postcode = "YO1 1AA" }, server);
+            return new AddressDao().SelectAddress(uprn, server).PropertyCode;
+        }
+
+        /// <summary>Calls a handler or step of a screen by its name.</summary>
+        static object Call(object screen, string name, params object[] args)
+        {
+            return screen.GetType().GetMethod(name, BindingFlags.NonPublic | BindingFlags.Instance | BindingFlags.Public).Invoke(screen, args);
+        }
+
+        static void Click(object screen, string handler) { Call(screen, handler, null, EventArgs.Empty); }
+
+        static IEnumerable<Control> FindAll(Control parent)
+        {
+            return parent.Controls.Cast<Control>().SelectMany(c => new[] { c }.Concat(FindAll(c)));
+        }
+
+        /// <summary>Runs a handler that opens a dialog: the dialog's named boxes take the values given and its OK is pressed.</summary>
+        static void Answering(Action handler, params string[] namesAndValues)
+        {
+            string missing = null;
+            using (var timer = new Timer { Interval = 50 })
+            {
+                timer.Tick += (s, e) =>
+                {
+                    Form dialog = Application.OpenForms.Cast<Form>().LastOrDefault(f => f.Modal && f.Visible);
+                    if (dialog == null) return;
+                    timer.Stop();
+                    for (int i = 0; i < namesAndValues.Length; i += 2)
+                    {
+                        Control box = dialog.Controls.Find(namesAndValues[i], true).FirstOrDefault();
+                        if (box == null) { missing = dialog.Text + " has no " + namesAndValues[i]; dialog.Close(); return; }
+                        if (box is CheckBox) ((CheckBox)box).Checked = bool.Parse(namesAndValues[i + 1]);
+                        else box.Text = namesAndValues[i + 1];
+                    }
+                    FindAll(dialog).OfType<Button>().First(b => b.Text == "OK").PerformClick();
+                };
+                timer.Start();
+                handler();
+            }
+            Assert.Null(missing);
+        }
+
+        // Job 11: a new HHSRS survey is scored from the risk bands and saved with its compliance and cost.
+        [Fact]
+        public void NewHhsrsSurveyIsScoredAndSaved()
+        {
+            using (var server = new SQLServer(database.ConnectionString))
+            using (var screen = new UserControlHHSRS())
+            {
+                int code = Property("M-11", server);
+                Call(screen, "LoadFormData", code);
+                Answering(() => Click(screen, "toolStripMenuItemNew_Click"), "SurveyorName", "A Surveyor", "R1_1Risk", "5 - Severe", "R1_1Cost", "750");
+                Hhsrs saved = new HhsrsDao().SelectHhsrs(code, server);
+                Assert.Equal(new object[] { "A Surveyor", 1000, false, false, 750.0 }, new object[] { saved.SurveyorName, saved.R1_1Score, saved.R1_1Compliant, saved.Compliant, saved.Cost });
+            }
+        }
+
+        // Job 32: a water risk assessment and a sample taken under it are saved and listed.
+        [Fact]
+        public void WaterAssessmentAndItsSampleAreSavedAndListed()
+        {
+            using (var server = new SQLServer(database.ConnectionString))
+            using (var screen = new UserControlWaterRisk())
+            {
+                int code = Property("M-32", server);
+                Call(screen, "LoadFormData", code);
+                Answering(() => Click(screen, "toolStripMenuItemEditAssessment_Click"), "SurveyorName", "W Tester", "SummaryOfResults", "Tank clean");
+                ((TabControl)screen.GetType().GetField("tabControlWater", BindingFlags.NonPublic | BindingFlags.Instance).GetValue(screen)).SelectedIndex = 2;
+                Answering(() => Click(screen, "toolStripMenuItemNew_Click"), "Source", "Cold tank", "isLegionellaDetected", "True");
+                ListView samples = (ListView)screen.GetType().GetField("listViewSamples", BindingFlags.NonPublic | BindingFlags.Instance).GetValue(screen);
+                WaterSample sample = (WaterSample)samples.Items[0].Tag;
+                Assert.Equal(new object[] { 1, "Cold tank", true }, new object[] { samples.Items.Count, sample.Source, sample.isLegionellaDetected });
+                Assert.Equal("Tank clean", ConvertAdapter.ToString(server.ExecuteScalar("select [SummaryOfResults] from [Surveys - Water - Assessments] where [PropertyCode] = " + code)));
+            }
+        }
+
+        // Job 30: a visit entered under a cyclical component is saved with its cost.
+        [Fact]
+        public void CyclicalVisitIsSavedUnderItsComponent()
+        {
+            using (var server = new SQLServer(database.ConnectionString))
+            using (var screen = new UserControlCyclicalMaintenance())
+            {
+                int code = Property("M-30", server);
+                server.Execute("insert into [Surveys - Maintenance - Header] ([PropertyCode],[AssetID],[Description1]) values (" + code + ", 'GAS-1', 'Gas boiler service')");
+                Call(screen, "LoadFormData", code);
+                ListView components = (ListView)screen.GetType().GetField("listViewComponents", BindingFlags.NonPublic | BindingFlags.Instance).GetValue(screen);
+                IntPtr handle = components.Handle;
+                components.Items[0].Selected = true;
+                Answering(() => Click(screen, "toolStripMenuItemNewVisit_Click"), "Cost", "85.5", "IsCompleted", "True");
+                System.Data.DataRow visit = server.GetDataTable("select [Cost], [IsCompleted] from [Surveys - Maintenance - Cyclical Data] where [PropertyCode] = " + code).Rows[0];
+                Assert.Equal(new object[] { 85.5, true }, new object[] { ConvertAdapter.ToDouble(visit["Cost"]), ConvertAdapter.ToBoolean(visit["IsCompleted"]) });
+            }
+        }
+
+        // Job 43: Copy a Property writes the property under the new UPRN with its surveys.
+        [Fact]
+        public void CopyAPropertyTakesItsAddressAndSurveys()
+        {
+            using (var server = new SQLServer(database.ConnectionString))
+            using (var form = new FormCopyProperty())
+            {
+                int code = Property("M-43", server);
+                new NotesDao().UpdateNotes(code, "Key with neighbour", "", server);
+                new HhsrsDao().CreateHhsrs(new Hhsrs { PropertyCode = code, SurveyorName = "H", DwellingType = "", Occupancy = "", Comments = "", CompliantOverrideReason = "", R1_1Risk = "2 - Low", Cost = 120 }, server);
+                form.LoadFormData(code);
+                FindAll(form).OfType<TextBox>().First().Text = "M-43-COPY";
+                Assert.True((bool)Call(form, "SaveFields"));
+                Address copy = new AddressDao().SelectAddress("M-43-COPY", server);
+                Assert.Equal(new object[] { "1 Mill Lane", "2 - Low", 120.0 }, new object[] { copy.Address1, new HhsrsDao().SelectHhsrs(copy.PropertyCode, server).R1_1Risk, new HhsrsDao().SelectHhsrs(copy.PropertyCode, server).Cost });
+            }
+        }
+    }
+}
