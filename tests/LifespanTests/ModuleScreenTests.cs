@@ -76,6 +76,43 @@ namespace LifespanTests
             Assert.Null(missing);
         }
 
+        static T Field<T>(object screen, string name)
+        {
+            return (T)screen.GetType().GetField(name, BindingFlags.NonPublic | BindingFlags.Instance).GetValue(screen);
+        }
+
+        // Job 31: a new appliance is numbered, saved and listed by type.
+        [Fact]
+        public void NewApplianceIsNumberedSavedAndListed()
+        {
+            using (var server = new SQLServer(database.ConnectionString))
+            using (var screen = new UserControlAppliances())
+            {
+                int code = Property("M-31", server);
+                Call(screen, "LoadFormData", code);
+                Answering(() => Click(screen, "ToolStripMenuItemNew_Click"), "ApplianceType", "Gas boiler", "BrandName", "Acme", "ServiceCost", "65");
+                ListViewItem row = Field<ListView>(screen, "listViewAppliances").Items[0];
+                Assert.Equal(new object[] { "Gas boiler", "Acme", 65.0, "All|Gas boiler" }, new object[] { row.SubItems[1].Text, row.SubItems[5].Text, ((Appliance)row.Tag).ServiceCost,
+                    string.Join("|", Field<ComboBox>(screen, "SubsetType").Items.Cast<string>()) });
+                Assert.False(string.IsNullOrEmpty(row.Text));
+            }
+        }
+
+        // Job 34: a new specialist survey is saved with its specialist and cost and listed.
+        [Fact]
+        public void NewSpecialistSurveyIsSavedAndListed()
+        {
+            using (var server = new SQLServer(database.ConnectionString))
+            using (var screen = new UserControlSpecialistSurveys())
+            {
+                int code = Property("M-34", server);
+                Call(screen, "LoadFormData", code);
+                Answering(() => Click(screen, "toolStripMenuItemNew_Click"), "Specialist", "(Undefined)", "Description", "Rising damp in hall", "Cost", "1200");
+                SpecialistSurvey saved = (SpecialistSurvey)Field<ListView>(screen, "listViewSurveys").Items[0].Tag;
+                Assert.Equal(new object[] { code, "(Undefined)", "Rising damp in hall", 1200.0 }, new object[] { saved.PropertyCode, saved.Specialist, saved.Description, saved.Cost });
+            }
+        }
+
         // Job 11: a new HHSRS survey is scored from the risk bands and saved with its compliance and cost.
         [Fact]
         public void NewHhsrsSurveyIsScoredAndSaved()
