@@ -38,20 +38,22 @@ namespace LifespanTests
         }
 
         /// <summary>Calls a handler or step of a screen by its name.</summary>
-        static object Call(object screen, string name, params object[] args)
+        internal static object Call(object screen, string name, params object[] args)
         {
             return screen.GetType().GetMethod(name, BindingFlags.NonPublic | BindingFlags.Instance | BindingFlags.Public).Invoke(screen, args);
         }
 
-        static void Click(object screen, string handler) { Call(screen, handler, null, EventArgs.Empty); }
+        internal static void Click(object screen, string handler) { Call(screen, handler, null, EventArgs.Empty); }
 
-        static IEnumerable<Control> FindAll(Control parent)
+        internal static IEnumerable<Control> FindAll(Control parent)
         {
             return parent.Controls.Cast<Control>().SelectMany(c => new[] { c }.Concat(FindAll(c)));
         }
 
         /// <summary>Runs a handler that opens a dialog: the dialog's named boxes take the values given and its OK is pressed.</summary>
-        static void Answering(Action handler, params string[] namesAndValues)
+        internal static void Answering(Action handler, params string[] namesAndValues) { Pressing("OK", handler, namesAndValues); }
+
+        internal static void Pressing(string button, Action handler, params string[] namesAndValues)
         {
             string missing = null;
             using (var timer = new Timer { Interval = 50 })
@@ -68,7 +70,7 @@ namespace LifespanTests
                         if (box is CheckBox) ((CheckBox)box).Checked = bool.Parse(namesAndValues[i + 1]);
                         else box.Text = namesAndValues[i + 1];
                     }
-                    FindAll(dialog).OfType<Button>().First(b => b.Text == "OK").PerformClick();
+                    FindAll(dialog).OfType<Button>().First(b => b.Text.Replace("&", "") == button).PerformClick();
                 };
                 timer.Start();
                 handler();
@@ -76,7 +78,7 @@ namespace LifespanTests
             Assert.Null(missing);
         }
 
-        static T Field<T>(object screen, string name)
+        internal static T Field<T>(object screen, string name)
         {
             return (T)screen.GetType().GetField(name, BindingFlags.NonPublic | BindingFlags.Instance).GetValue(screen);
         }

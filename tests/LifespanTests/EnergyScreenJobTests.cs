@@ -1,0 +1,92 @@
+using System.Data.SqlClient;
+using System.Linq;
+using Lifespan;
+using Lifespan.Common;
+using Lifespan.Core;
+using Lifespan.Data_Access_Objects;
+using Lifespan.Transfer_Objects;
+using Xunit;
+
+namespace LifespanTests
+{
+    /// <summary>The energy screens' jobs, each run through its handler on the shipped database
+    /// (helpers of ModuleScreenTests).</summary>
+    public class EnergyScreenJobTests : IClassFixture<ShippedDatabase>
+    {
+        readonly ShippedDatabase database;
+
+        public EnergyScreenJobTests(ShippedDatabase database)
+        {
+            this.database = database;
+            var builder = new SqlConnectionStringBuilder(database.ConnectionString);
+            SystemSettings.SQLServer = builder.DataSource;
+            SystemSettings.SQLDatabase = builder.InitialCatalog;
+            SystemSettings.OrganisationSettings = new SystemOrganisationSettings();
+            using (var server = new SQLServer(database.ConnectionString))
+                SystemSettings.CurrentUser = new UserAccountDao().SelectUserAccount("admin", server);
+        }
+
+        /// <summary>Enters a property with a row in each of the tables; returns its code.</summary>
+        int PropertyWithRows(string uprn, SQLServer server, params string[] tables)
+        {
+            new AddressDao().CreateAddress(new Address { UPRN = uprn, Address1 = "2 Castle Street", Town = "Cardiff", Postcode = "CF1 2BB" }, server);
+            int code = new AddressDao().SelectAddress(uprn, server).PropertyCode;
+            foreach (string table in tables)
+                server.Execute("insert into [" + table + "] ([PropertyCode]) values (" + code + ")");
+            return code;
+        }
+
+        int Rows(SQLServer server, int code, params string[] tables)
+        {
+            return tables.Sum(t => ConvertAdapter.ToInt32(server.ExecuteScalar("select count(*) from [" + t + "] where [PropertyCode] = " + code)));
+        }
+
+        // 1a: Delete removes the RdSAP 2005 survey, its measures and its lodgement.
+        [Fact]
+        public void RdSAP2005DeleteRemovesTheSurveyItsMeasuresAndLodgement()
+        {
+            string[] tables = { "983 RdSAP2005-Surveys - Energy Survey - Data Reduced", "983 RdSAP2005-Surveys - Energy Survey - Improvement Measures", "Sap - Lodged" };
+            using (var server = new SQLServer(database.ConnectionString))
+            using (var screen = new UserControlRdSAP2005())
+            {
+                int code = PropertyWithRows("E-05", server, tables);
+                int other = PropertyWithRows("E-05B", server, tables);
+                screen.LoadFormData(code);
+                ModuleScreenTests.Pressing("Yes", () => ModuleScreenTests.Click(screen, "ToolStripMenuItemDelete_Click"));
+                Assert.Equal(new[] { 0, 3 }, new[] { Rows(server, code, tables), Rows(server, other, tables) });
+            }
+        }
+
+        // 1d: Delete removes the RdSAP 2009 assessment from its five tables.
+        [Fact]
+        public void RdSAP2009DeleteRemovesTheAssessmentFromItsTables()
+        {
+            string[] tables = { "P_Data_RdSAP", "P_Data_RdSAP_Reference", "P_Data_RdSAP_Actual", "P_Improvements_RdSAP", "Sap - Lodged" };
+            using (var server = new SQLServer(database.ConnectionString))
+            using (var screen = new UserControlRdSAP2009())
+            {
+                int code = PropertyWithRows("E-09", server, tables);
+                int other = PropertyWithRows("E-09B", server, tables);
+                screen.LoadFormData(code);
+                ModuleScreenTests.Pressing("Yes", () => ModuleScreenTests.Click(screen, "ToolStripMenuItemDelete_Click"));
+                Assert.Equal(new[] { 0, 5 }, new[] { Rows(server, code, tables), Rows(server, other, tables) });
+            }
+        }
+
+        // 1g: Delete removes the RdSAP 9.91 assessment from its five tables.
+        [Fact]
+        public void RdSAP991DeleteRemovesTheAssessmentFromItsTables()
+        {
+            string[] tables = { "991 RdSAP2009-P_Data_RdSAP_991_1", "991 RdSAP2009-P_Data_RdSAP_991_2", "991 RdSAP2009-P_Data_RdSAP_991_3", "991 RdSAP2009-P_Improvements_RdSAP", "Sap - Lodged" };
+            using (var server = new SQLServer(database.ConnectionString))
+            using (var screen = new UserControlRdSAP2009_991())
+            {
+                int code = PropertyWithRows("E-991", server, tables);
+                int other = PropertyWithRows("E-991B", server, tables);
+                screen.LoadFormData(code);
+                ModuleScreenTests.Pressing("Yes", () => ModuleScreenTests.Click(screen, "ToolStripMenuItemDelete_Click"));
+                Assert.Equal(new[] { 0, 5 }, new[] { Rows(server, code, tables), Rows(server, other, tables) });
+            }
+        }
+    }
+}
