@@ -57,6 +57,22 @@ namespace LifespanTests
             }
         }
 
+        // 1a: the RdSAP 2005 panel shows the selected property's saved survey and ratings.
+        [Fact]
+        public void RdSAP2005PanelShowsTheSavedSurveyAndRatings()
+        {
+            using (var server = new SQLServer(database.ConnectionString))
+            using (var screen = new UserControlRdSAP2005())
+            {
+                int code = PropertyWithRows("E-05S", server);
+                server.Execute(new SAP2005().CreateSAP2005DataReduced_SQL(new SAP2005.SAP2005DataReduced { PropertyCode = code, DwellingType1 = "House", DwellingType2 = "Semi-detached", NoOfRooms = 5, AgeBandMain = "C", WallConstructionMain = "Cavity" }));
+                server.Execute("insert into [983 RdSAP2005-Surveys - Energy Survey - Improvement Measures] ([PropertyCode],[Current_SAPvalue],[Current_SAPrating],[Potential_SAPvalue],[Potential_SAPrating]) values (" + code + ", 57.254, 57, 70.5, 71)");
+                screen.LoadFormData(code);
+                Assert.Equal(new[] { "2 Castle Street", "House", "5", "Cavity", "57.25", "70.5" }, new[] { "Address1", "DwellingType1", "NoOfRooms", "WallConstructionMain", "RdSAP2005_SAPCurrent", "RdSAP2005_SAPPotential" }
+                    .Select(name => ModuleScreenTests.Field<System.Windows.Forms.Control>(screen, name).Text));
+            }
+        }
+
         // 1d: Delete removes the RdSAP 2009 assessment from its five tables.
         [Fact]
         public void RdSAP2009DeleteRemovesTheAssessmentFromItsTables()
