@@ -89,6 +89,27 @@ namespace LifespanTests
             }
         }
 
+        // 1d: the RdSAP 2009 panel shows the selected property's saved assessment and ratings.
+        [Fact]
+        public void RdSAP2009PanelShowsTheSavedAssessmentAndRatings()
+        {
+            RdSAP2009.SAP2009sqlInterface.sqlSetConnectionString(database.ConnectionString);
+            using (var server = new SQLServer(database.ConnectionString))
+            using (var screen = new UserControlRdSAP2009())
+            {
+                int code = PropertyWithRows("E-09S", server);
+                var sap = new RdSAP2009.RdSAP2009Calculations();
+                var re = new RdSAP2009.SAP2009.RdSAP2009Data { PropertyCode = code, DwellingType1 = "House", NoOfRooms = 6, AgeBandMain = "D" };
+                var im = new RdSAP2009.SAP2009Calculations.SAP2009Improvements { PropertyCode = code, Current_SAPrating = 63, Current_SAPband = "D", Current_SAPvalue = 63.2, Potential_SAPrating = 75, Potential_SAPband = "C", Potential_SAPvalue = 75.1 };
+                server.Execute("insert into [P_Data_RdSAP] (" + sap.FormatReducedEnergyFieldNames() + ") values (" + sap.FormatReducedEnergyFieldValues(re) + ")");
+                server.Execute("insert into [P_Improvements_RdSAP] (" + sap.FormatReducedImprovementFieldNames() + ") values (" + sap.FormatReducedImprovementFieldValues(im) + ")");
+                screen.LoadFormData(code);
+                RdSAP2009.SAP2009sqlInterface.sqlSetConnectionString(null);
+                Assert.Equal(new[] { "House", "6", "D63", "C75" }, new[] { "DwellingType1", "NoOfRooms", "SAPRatingCurrent", "SAPRatingPotential" }
+                    .Select(name => ModuleScreenTests.Field<System.Windows.Forms.Control>(screen, name).Text));
+            }
+        }
+
         // 1g: Delete removes the RdSAP 9.91 assessment from its five tables.
         [Fact]
         public void RdSAP991DeleteRemovesTheAssessmentFromItsTables()
