@@ -40,7 +40,13 @@ namespace LifespanTests
         /// <summary>Calls a handler or step of a screen by its name.</summary>
         internal static object Call(object screen, string name, params object[] args)
         {
-            return screen.GetType().GetMethod(name, BindingFlags.NonPublic | BindingFlags.Instance | BindingFlags.Public).Invoke(screen, args);
+            return Member(screen.GetType(), t => t.GetMethod(name, BindingFlags.NonPublic | BindingFlags.Instance | BindingFlags.Public | BindingFlags.DeclaredOnly)).Invoke(screen, args);
+        }
+
+        /// <summary>A member of the screen's class or of the class it is built on.</summary>
+        static T Member<T>(Type type, Func<Type, T> find) where T : class
+        {
+            return find(type) ?? Member(type.BaseType, find);
         }
 
         internal static void Click(object screen, string handler) { Call(screen, handler, null, EventArgs.Empty); }
@@ -80,7 +86,7 @@ namespace LifespanTests
 
         internal static T Field<T>(object screen, string name)
         {
-            return (T)screen.GetType().GetField(name, BindingFlags.NonPublic | BindingFlags.Instance).GetValue(screen);
+            return (T)Member(screen.GetType(), t => t.GetField(name, BindingFlags.NonPublic | BindingFlags.Instance | BindingFlags.DeclaredOnly)).GetValue(screen);
         }
 
         // Job 31: a new appliance is numbered, saved and listed by type.
@@ -112,6 +118,72 @@ namespace LifespanTests
                 Answering(() => Click(screen, "toolStripMenuItemNew_Click"), "Specialist", "(Undefined)", "Description", "Rising damp in hall", "Cost", "1200");
                 SpecialistSurvey saved = (SpecialistSurvey)Field<ListView>(screen, "listViewSurveys").Items[0].Tag;
                 Assert.Equal(new object[] { code, "(Undefined)", "Rising damp in hall", 1200.0 }, new object[] { saved.PropertyCode, saved.Specialist, saved.Description, saved.Cost });
+            }
+        }
+
+        // Job 1: the Decent Homes panel shows the property's saved assessment.
+        [Fact]
+        public void DecentHomesPanelShowsTheSavedAssessment()
+        {
+            using (var server = new SQLServer(database.ConnectionString))
+            using (var screen = new UserControlDecentHomes())
+            {
+                int code = Property("M-1", server);
+                var dh = new DecentHomes { PropertyCode = code, DwellingType = "House or Bungalow", DH2KeyAge6 = "Old", DH2KeyPoor6 = true, DH4_1 = "No Efficient Heating" };
+                new Lifespan.Business_Objects.DecentHomesBusObj().CalculateDecentHomes(dh, server, false);
+                new DecentHomesDao().CreateDecentHomes(dh, server);
+                Call(screen, "LoadFormData", code);
+                Assert.Equal(new object[] { "House or Bungalow", dh.TotalCost.ToString("0.00"), false }, new object[] { Field<Control>(screen, "DwellingType").Text, Field<Control>(screen, "TotalCost").Text, Field<CheckBox>(screen, "Compliant").Checked });
+                Assert.True(dh.TotalCost > 0);
+            }
+        }
+
+        // Job 6: a new WHQS assessment (the dialog the WHQS screen's New opens) is calculated, saved and shown.
+        [Fact]
+        public void NewWhqsAssessmentIsCalculatedAndSaved()
+        {
+            using (var server = new SQLServer(database.ConnectionString))
+            using (var form = new FormWHQS_Modify())
+            {
+                int code = Property("M-6", server), shown = 0;
+                form.UpdateParentControl += property => shown = property;
+                form.LoadFormData(code, Lifespan.Core.Utilities.EditMode.Create);
+                Answering(() => form.ShowDialog(), "SurveyorName", "W Surveyor", "Comments", "First visit");
+                Whqs saved = new WHQSDao().SelectWhqs(code, server);
+                Assert.Equal(new object[] { code, "W Surveyor", "First visit", true }, new object[] { shown, saved.SurveyorName, saved.Comments, saved.Compliant });
+            }
+        }
+
+        /// <summary>Adds a description to the first group of a settings list as a user does (New, type, Save); returns the list's lines.</summary>
+        static string[] AddToLookupList(FormLookupList form, string text)
+        {
+            form.Show();
+            Click(form, "buttonNew_Click");
+            Field<TextBox>(form, "textName").Text = text;
+            Click(form, "buttonSave_Click");
+            return Field<ListBox>(form, "listItems").Items.Cast<string>().ToArray();
+        }
+
+        // Job 33: a water measure description is added to its group.
+        [Fact]
+        public void WaterDescriptionIsAddedToItsGroup()
+        {
+            using (var server = new SQLServer(database.ConnectionString))
+            using (var form = new FormSettingsWaterDescription())
+            {
+                Assert.Contains("Flush little-used outlets weekly", AddToLookupList(form, "Flush little-used outlets weekly"));
+                Assert.Equal(Field<ComboBox>(form, "comboGroup").Text, ConvertAdapter.ToString(server.ExecuteScalar("select [GroupDescription] from [Lookup - Water Measures] where [Description] = 'Flush little-used outlets weekly'")));
+            }
+        }
+
+        // Job 45: a condition is added to the lookup the modules choose from.
+        [Fact]
+        public void ConditionIsAddedToTheLookup()
+        {
+            using (var form = new FormSettingsConditions())
+            {
+                Assert.Contains("Fair - monitor", AddToLookupList(form, "Fair - monitor"));
+                Assert.Contains(new LookupConditionDao().SelectMultipleLookupCondition().Cast<LookupCondition>(), c => c.Condition == "Fair - monitor");
             }
         }
 
