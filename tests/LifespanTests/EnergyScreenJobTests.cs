@@ -110,6 +110,53 @@ namespace LifespanTests
             }
         }
 
+        // 1f: Calculate (batch) rates each chosen property's saved survey, saves its ratings and
+        // measures and writes its input data report. The two dwellings of RdSAP2009DatabaseTests.
+        [Fact]
+        public void RdSAP2009BatchCalculationRatesEachChosenProperty()
+        {
+            RdSAP2009.SAP2009sqlInterface.sqlSetConnectionString(database.ConnectionString);
+            SystemSettings.TempPath = System.IO.Path.Combine(System.IO.Path.GetTempPath(), "batch-" + System.Guid.NewGuid().ToString("N"));
+            using (var server = new SQLServer(database.ConnectionString))
+            using (var form = new FormRdSAP2009Calculate())
+            {
+                var sap = new RdSAP2009.RdSAP2009Calculations();
+                int[] codes = { PropertyWithRows("E-09C1", server), PropertyWithRows("E-09C2", server) };
+                for (int i = 0; i < 2; i++)
+                {
+                    var r = new RdSAP2009.SAP2009.RdSAP2009Data { PropertyCode = codes[i], Competency = "Qualified DEA", SurveyDate = System.DateTime.Today, Region = "England and Wales", WindowAreaMain = "Typical", DoubleGlazingPercentageMain = 100,
+                        RoofConstructionMain = "Pitched (Slates or Tiles)", RoofInsulationTypeMain = "Between Joists", GroundFloorInsulation = "As Built", WallInsulationMain = "As Built",
+                        CylinderSize = "Normal (90-130 litres)", PrimaryHeatingType1 = "Individual heating system", BoilerSelect = RdSAP2009.SAP2009.BOILER_SOURCE_LIST,
+                        DwellingType1 = "House", DwellingType2 = "Semi-Detached", AgeBandMain = "C", WallConstructionMain = "Cavity", GroundFloorArea = 40, FirstFloorArea = 40,
+                        GroundFloorPerimeter = 26, FirstFloorPerimeter = 26, GroundFloorHeight = 2.4, FirstFloorHeight = 2.4, RoofInsulationThicknessMain = "100mm",
+                        GroundFloorConstruction = "Suspended Timber", NoOfRooms = 5, NoOfStoreys = 2, PrimaryHeatingType2 = "Gas", PrimaryHeatingType3 = "Gas boilers post 1998",
+                        PrimaryHeatingType4 = "Condensing, auto ignition", HeatingCodePrimary = 102, PrimaryHeatingGroup = 1, PrimaryHeatingControlType = "Programmer, room thermostat and TRVs",
+                        MeterType = "Single", WaterHeatingType = "From main heating system", WaterHeatingFuel = "Gas", CylinderStatPresent = true, CylinderInsulationType = "Foam", CylinderInsulationThickness = "25mm" };
+                    // The second one older, solid-walled and with little loft insulation.
+                    if (i == 1) { r.AgeBandMain = "A"; r.WallConstructionMain = "Solid Brick"; r.RoofInsulationThicknessMain = "25mm"; }
+                    server.Execute("insert into [P_Data_RdSAP] (" + sap.FormatReducedEnergyFieldNames() + ") values (" + sap.FormatReducedEnergyFieldValues(r) + ")");
+                }
+                ModuleScreenTests.Field<System.Collections.ArrayList>(form, "aPropertyCodes").AddRange(codes);
+                form.ResetProgressEvent += (count, step) => { };
+                form.UpdateProgressEvent += (text, step) => { };
+                form.OperationComplete += () => { };
+                // An error is shown in a dialog, as the form's worker thread shows it; each is noted and closed.
+                var seen = new System.Collections.Generic.List<string>();
+                using (var timer = new System.Windows.Forms.Timer { Interval = 200 })
+                {
+                    timer.Tick += (s2, e2) => { foreach (var f in System.Windows.Forms.Application.OpenForms.Cast<System.Windows.Forms.Form>().Where(f => f.Modal).ToList()) { seen.Add(f.Text + ":" + string.Join("|", ModuleScreenTests.FindAll(f).Select(c => c.Text))); f.Close(); } };
+                    timer.Start();
+                    ModuleScreenTests.Call(form, "BatchCalculateRdSAP");
+                }
+                Assert.True(seen.Count == 0, string.Join("\n", seen));
+                RdSAP2009.SAP2009sqlInterface.sqlSetConnectionString(null);
+                int[] ratings = codes.Select(c => ConvertAdapter.ToInt32(server.ExecuteScalar("select [Current_SAPrating] from [P_Improvements_RdSAP] where [PropertyCode] = " + c))).ToArray();
+                Assert.True(ratings[0] > ratings[1] && ratings[1] > 0, string.Join(",", ratings));
+                Assert.All(codes, c => Assert.True(System.IO.File.Exists(System.IO.Path.Combine(SystemSettings.TempPath, "RdSAP2009Outputs", "pID_" + c, "RdInputData.pdf"))));
+                System.IO.Directory.Delete(SystemSettings.TempPath, true);
+            }
+        }
+
         // 1g: Delete removes the RdSAP 9.91 assessment from its five tables.
         [Fact]
         public void RdSAP991DeleteRemovesTheAssessmentFromItsTables()
