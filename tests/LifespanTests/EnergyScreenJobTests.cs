@@ -73,6 +73,21 @@ namespace LifespanTests
             }
         }
 
+        // 1a: Manually Assign RRN records the lodgement and the panel shows it.
+        [Fact]
+        public void RdSAP2005ManualRrnIsRecordedAndShown()
+        {
+            using (var server = new SQLServer(database.ConnectionString))
+            using (var screen = new UserControlRdSAP2005())
+            {
+                int code = PropertyWithRows("E-05R", server);
+                screen.LoadFormData(code);
+                ModuleScreenTests.Answering(() => ModuleScreenTests.Click(screen, "manuallyAssignRRNToolStripMenuItem_Click"), "RRN", "1234-5678-9012-3456-7890", "FirstName", "Ann", "LastName", "Assessor");
+                Assert.Equal(new[] { "1234-5678-9012-3456-7890", "Ann Assessor", "1234-5678-9012-3456-7890" }, new[] { ModuleScreenTests.Field<System.Windows.Forms.Control>(screen, "textBoxRRN").Text,
+                    ModuleScreenTests.Field<System.Windows.Forms.Control>(screen, "textBoxName").Text, ConvertAdapter.ToString(server.ExecuteScalar("select [RRN] from [Sap - Lodged] where [PropertyCode] = " + code)) });
+            }
+        }
+
         // 1d: Delete removes the RdSAP 2009 assessment from its five tables.
         [Fact]
         public void RdSAP2009DeleteRemovesTheAssessmentFromItsTables()

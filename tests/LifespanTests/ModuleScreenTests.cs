@@ -46,7 +46,7 @@ namespace LifespanTests
         /// <summary>A member of the screen's class or of the class it is built on.</summary>
         static T Member<T>(Type type, Func<Type, T> find) where T : class
         {
-            return find(type) ?? Member(type.BaseType, find);
+            return type == null ? null : find(type) ?? Member(type.BaseType, find);
         }
 
         internal static void Click(object screen, string handler) { Call(screen, handler, null, EventArgs.Empty); }
@@ -71,7 +71,8 @@ namespace LifespanTests
                     timer.Stop();
                     for (int i = 0; i < namesAndValues.Length; i += 2)
                     {
-                        Control box = dialog.Controls.Find(namesAndValues[i], true).FirstOrDefault();
+                        FieldInfo field = Member(dialog.GetType(), t => t.GetField(namesAndValues[i], BindingFlags.NonPublic | BindingFlags.Instance | BindingFlags.DeclaredOnly));
+                        Control box = dialog.Controls.Find(namesAndValues[i], true).FirstOrDefault() ?? (field == null ? null : field.GetValue(dialog) as Control);
                         if (box == null) { missing = dialog.Text + " has no " + namesAndValues[i]; dialog.Close(); return; }
                         if (box is CheckBox) ((CheckBox)box).Checked = bool.Parse(namesAndValues[i + 1]);
                         else box.Text = namesAndValues[i + 1];
