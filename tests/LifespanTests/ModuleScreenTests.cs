@@ -188,6 +188,17 @@ namespace LifespanTests
             }
         }
 
+        // Job 40: a property attribute is added to those the attributes screen offers.
+        [Fact]
+        public void PropertyAttributeIsAddedToTheLookup()
+        {
+            using (var form = new FormSettingsPropertyAttributes())
+            {
+                Assert.Contains("Tenure", AddToLookupList(form, "Tenure"));
+                Assert.Contains(new LookupPropertyAttributeDao().SelectMultipleLookupPropertyAttribute().Cast<LookupPropertyAttribute>(), a => a.Attribute == "Tenure" && a.MenuOrder > 0);
+            }
+        }
+
         // Job 11: a new HHSRS survey is scored from the risk bands and saved with its compliance and cost.
         [Fact]
         public void NewHhsrsSurveyIsScoredAndSaved()
