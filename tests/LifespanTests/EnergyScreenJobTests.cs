@@ -88,6 +88,22 @@ namespace LifespanTests
             }
         }
 
+        // 1a: the survey's status (clone type) is changed from the panel and shown.
+        [Fact]
+        public void RdSAP2005SurveyStatusIsChangedAndShown()
+        {
+            using (var server = new SQLServer(database.ConnectionString))
+            using (var screen = new UserControlRdSAP2005())
+            {
+                int code = PropertyWithRows("E-05T", server);
+                server.Execute(new SAP2005().CreateSAP2005DataReduced_SQL(new SAP2005.SAP2005DataReduced { PropertyCode = code, DwellingType1 = "House", CloneType = 2 }));
+                screen.LoadFormData(code);
+                ModuleScreenTests.Pressing("Ok", () => ModuleScreenTests.Click(screen, "labelCloneType_Click"), "CloneType", "Cloned");
+                Assert.Equal(new[] { "3", "Current Status: Cloned" }, new[] { ConvertAdapter.ToString(server.ExecuteScalar("select [CloneType] from [983 RdSAP2005-Surveys - Energy Survey - Data Reduced] where [PropertyCode] = " + code)),
+                    ModuleScreenTests.Field<System.Windows.Forms.Control>(screen, "labelCloneType").Text });
+            }
+        }
+
         // 1d: Delete removes the RdSAP 2009 assessment from its five tables.
         [Fact]
         public void RdSAP2009DeleteRemovesTheAssessmentFromItsTables()
