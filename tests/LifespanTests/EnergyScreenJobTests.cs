@@ -188,6 +188,22 @@ namespace LifespanTests
             }
         }
 
+        // 1e: a postcode typed on the RdSAP 2009 form gives the country and region by its area.
+        [Fact]
+        public void RdSAP2009PostcodeGivesCountryAndRegion()
+        {
+            using (var form = new FormRdSAP2009_Modify())
+            {
+                var flags = System.Reflection.BindingFlags.NonPublic | System.Reflection.BindingFlags.Instance;
+                var sap = (RdSAP2009.RdSAP2009Calculations)typeof(FormRdSAP2009_Modify).GetField("objSAP", flags).GetValue(form);
+                typeof(FormRdSAP2009_Modify).GetField("objHeatingValues", flags).SetValue(form, sap.InitHeatingValues(2));
+                typeof(FormRdSAP2009_Modify).GetField("objHeatingControls", flags).SetValue(form, sap.InitHeatingControls());
+                form.Postcode.Text = "cf10 1aa";
+                ModuleScreenTests.Click(form, "Postcode_LostFocus");
+                Assert.Equal(new[] { "CF10 1AA", "England and Wales", "Wales" }, new[] { form.Postcode.Text, form.RegionTextBox.Text, form.Region2.Text });
+            }
+        }
+
         // 1g: Delete removes the RdSAP 9.91 assessment from its five tables.
         [Fact]
         public void RdSAP991DeleteRemovesTheAssessmentFromItsTables()
