@@ -199,6 +199,29 @@ namespace LifespanTests
             }
         }
 
+        // Job 8: WHQS > Copy writes the assessment to the ticked properties only.
+        [Fact]
+        public void WhqsAssessmentIsCopiedToTheTickedProperties()
+        {
+            using (var server = new SQLServer(database.ConnectionString))
+            using (var form = new FormCopyComponents())
+            {
+                // An organisation working to WHQS.
+                SystemSettings.DecentHomesVersion = SystemSettings.ApplicationMode.WHQS;
+                int[] codes = { Property("M-8-1", server), Property("M-8-2", server), Property("M-8-3", server) };
+                new WHQSDao().CreateWhqs(new Whqs { PropertyCode = codes[0], SurveyDate = DateTime.Today, SurveyorName = "W Copy", Comments = "", CompliantOverrideReason = "" }, server);
+                ListViewItem[] list = null;
+                Lifespan.Core.Utilities.PropertyFilter = new PropertyListFilter(server, ref list);
+                Lifespan.Core.Utilities.PropertyFilter.CustomFilters.Add(new Lifespan.Business_Objects.ConventionalFilter(new Lifespan.Business_Objects.DataDictionary.SurveyModuleItem(
+                    Lifespan.Business_Objects.DataDictionary.LifespanDataSets.PropertyAddress), "[Surveys - Properties].[UPRN] like 'M-8-%'", "M-8-"));
+                Lifespan.Core.Utilities.PropertyFilter.GetProperties();
+                Lifespan.Core.Utilities.PropertyFilter.AddressItemArray.First(item => item.Text == "M-8-2").Checked = true;
+                form.LoadFormData(codes[0], new FormCopyComponents.CopyOptions(false) { CopyWHQS = true });
+                Pressing("Yes", () => Assert.True((bool)Call(form, "SaveFields")));
+                Assert.Equal(new[] { "W Copy", null }, codes.Skip(1).Select(code => { Whqs w = new WHQSDao().SelectWhqs(code, server); return w == null ? null : w.SurveyorName; }));
+            }
+        }
+
         // Job 11: a new HHSRS survey is scored from the risk bands and saved with its compliance and cost.
         [Fact]
         public void NewHhsrsSurveyIsScoredAndSaved()
