@@ -199,6 +199,22 @@ namespace LifespanTests
             }
         }
 
+        // Job 7: an item failed in the WHQS item editor, its cost entered over the lookup's, fails the assessment.
+        [Fact]
+        public void WhqsItemFailedWithItsCostFailsTheAssessment()
+        {
+            using (var server = new SQLServer(database.ConnectionString))
+            using (var form = new FormWHQS_Edit())
+            {
+                int code = Property("M-7", server);
+                new WHQSDao().CreateWhqs(new Whqs { PropertyCode = code, SurveyDate = DateTime.Today, SurveyorName = "W", Comments = "", CompliantOverrideReason = "" }, server);
+                form.LoadFormData(new WHQSDao().SelectWhqs(code, server), "R1_2");
+                Answering(() => form.ShowDialog(), "R1_2Class", "Fail", "R1_2Override", "True", "R1_2Cost", "1500");
+                Whqs saved = new WHQSDao().SelectWhqs(code, server);
+                Assert.Equal(new object[] { "Fail", "1500", false, 1500.0 }, new object[] { saved.R1_2Class, saved.R1_2Cost, saved.Compliant, saved.R1Cost });
+            }
+        }
+
         // Job 8: WHQS > Copy writes the assessment to the ticked properties only.
         [Fact]
         public void WhqsAssessmentIsCopiedToTheTickedProperties()
