@@ -272,6 +272,23 @@ namespace LifespanTests
             }
         }
 
+        // Job 21: a hazard description is added to the chosen assessment type and group.
+        [Fact]
+        public void FireHazardDescriptionIsAddedToItsTypeAndGroup()
+        {
+            using (var server = new SQLServer(database.ConnectionString))
+            using (var form = new FormFire_Hazards())
+            {
+                server.Execute("insert into [Lookup - Fire - Types] ([MenuOrder],[Type]) values (1, 'Block of flats')");
+                form.Show();
+                Field<ComboBox>(form, "cboGroups").SelectedIndex = 1;
+                Pressing("Ok", () => Click(form, "btnNew_Click"), "txtHazard", "Stored rubbish");
+                System.Data.DataRow row = server.GetDataTable("select [DescriptionGroup], [Type], [OrderAppearsOnForm] from [Lookup - Fire Descriptions] where [Description] = 'Stored rubbish'").Rows[0];
+                Assert.Equal(new object[] { "Source of Fuel", "Hazard", 1, "Stored rubbish" }, new object[] { ConvertAdapter.ToString(row[0]), ConvertAdapter.ToString(row[1]), ConvertAdapter.ToInt32(row[2]),
+                    string.Join("|", Field<ListBox>(form, "lstHazards").Items.Cast<string>()) });
+            }
+        }
+
         // Job 30: a visit entered under a cyclical component is saved with its cost.
         [Fact]
         public void CyclicalVisitIsSavedUnderItsComponent()
