@@ -1,0 +1,387 @@
+using System;
+using System.Collections.Generic;
+using System.Data.SqlClient;
+using System.Linq;
+using System.Reflection;
+using System.Windows.Forms;
+using Lifespan;
+using Lifespan.Common;
+using Lifespan.Core;
+using Lifespan.Data_Access_Objects;
+using Lifespan.Transfer_Objects;
+using Xunit;
+
+namespace LifespanTests
+{
+    /// <summary>
+    /// The main menu's and the property list's jobs, each run as its handler runs it: the form built,
+    /// its save steps against the stand-in with the shipped schema, the rows it writes read back.
+    /// </summary>
+    public class ShellJobTests : IClassFixture<ShippedDatabase>
+    {
+        readonly SQLServer server;
+
+        public ShellJobTests(ShippedDatabase database)
+        {
+            var builder = new SqlConnectionStringBuilder(database.ConnectionString);
+            SystemSettings.SQLServer = builder.DataSource;
+            SystemSettings.SQLDatabase = builder.InitialCatalog;
+            SystemSettings.SQLUsername = "admin";
+            server = new SQLServer(database.ConnectionString);
+            SystemSettings.CurrentUser = new UserAccountDao().SelectUserAccount("admin", server);
+            SystemSettings.OrganisationSettings = new SystemOrganisationSettings();
+            SystemSettings.UserSettings = new SystemUserSettings();
+        }
+
+        /// <summary>A property entered through AddressDao, as the Address panel saves it; returns its code.</summary>
+        internal static int Property(SQLServer server, string uprn)
+        {
+            new AddressDao().CreateAddress(new Address { UPRN = uprn, Address1 = uprn + " Mill Lane", Town = "York", Postcode = "YO1 1AA" }, server);
+            return new AddressDao().SelectAddress(uprn, server).PropertyCode;
+        }
+
+        /// <summary>The main window's property list: each code an item, the ticked ones checked.</summary>
+        internal static void PropertyList(SQLServer server, int[] codes, params int[] ticked)
+        {
+            ListViewItem[] list = null;
+            Utilities.PropertyFilter = new PropertyListFilter(server, ref list);
+            Utilities.PropertyFilter.AddressItemArray = codes.Select(c => new ListViewItem(c.ToString()) { Tag = c, Checked = ticked.Contains(c) }).ToArray();
+        }
+
+        /// <summary>Runs a job, pressing the given button on each message box it shows; returns their texts.</summary>
+        internal static List<string> Answering(string button, Action job)
+        {
+            var shown = new List<string>();
+            using (var timer = new Timer { Interval = 50 })
+            {
+                timer.Tick += (s, e) =>
+                {
+                    foreach (Form dialog in Application.OpenForms.Cast<Form>().Where(f => f.Modal).ToList())
+                    {
+                        shown.Add(string.Join(" ", dialog.Controls.Cast<Control>().Select(c => c.Text)));
+                        Button press = dialog.Controls.OfType<Button>().FirstOrDefault(b => b.Text.Replace("&", "") == button);
+                        if (press != null) press.PerformClick(); else dialog.Close();
+                    }
+                };
+                timer.Start();
+                job();
+            }
+            return shown;
+        }
+
+        /// <summary>The OK button's steps of a FormSettingsFields dialog.</summary>
+        internal static bool Save(FormSettingsFields form)
+        {
+            return (bool)typeof(FormSettingsFields).GetMethod("SaveFields", BindingFlags.NonPublic | BindingFlags.Instance).Invoke(form, null);
+        }
+
+        internal static T Field<T>(object form, string name)
+        {
+            for (Type type = form.GetType(); type != null; type = type.BaseType)
+            {
+                FieldInfo field = type.GetField(name, BindingFlags.NonPublic | BindingFlags.Instance | BindingFlags.DeclaredOnly);
+                if (field != null) return (T)field.GetValue(form);
+            }
+            throw new MissingFieldException(form.GetType().Name, name);
+        }
+
+
+        /// <summary>A lookup settings list: picks the group, types a new description and presses Save; returns the list as read back.</summary>
+        internal static string[] ListAdd(FormLookupList form, int group, string text)
+        {
+            Answering("OK", () =>
+            {
+                form.Show();
+                if (group >= 0) Field<ComboBox>(form, "comboGroup").SelectedIndex = group;
+                Field<TextBox>(form, "textName").Text = text;
+                Field<Button>(form, "buttonSave").PerformClick();
+            });
+            return Field<ListBox>(form, "listItems").Items.Cast<string>().ToArray();
+        }
+
+        /// <summary>The organisation settings as the next log on reads them from [System Settings].</summary>
+        static SystemOrganisationSettings Saved()
+        {
+            return new SystemOrganisationSettings();
+        }
+
+        T Set<T>(string name, object value, T form) where T : FormSettingsFields
+        {
+            Control box = Field<Control>(form, name);
+            if (box is NumericUpDown) ((NumericUpDown)box).Value = Convert.ToDecimal(value); else box.Text = (string)value;
+            return form;
+        }
+
+        [Fact]
+        public void DeletePropertiesRemovesTheHighlightedPropertyAndRecordsItsHistory()
+        {
+            int keep = Property(server, "D-1"), gone = Property(server, "D-2");
+            PropertyList(server, new[] { keep, gone });
+            using (var form = new FormAddress_Delete())
+            {
+                form.LoadFormData(gone);
+                form.UpdateAddressList += () => { };
+                form.Show();
+                Answering("Yes", () => Field<Button>(form, "buttonSave").PerformClick());
+            }
+            Assert.Equal(new[] { "D-1" }, server.GetDataTable("select UPRN from [Surveys - Properties] where UPRN like 'D-%'").Rows.Cast<System.Data.DataRow>().Select(r => r[0].ToString()));
+            Assert.Equal("Delete", server.ExecuteScalar("select [Action] from [History Data] where UPRN = 'D-2'"));
+        }
+
+        [Fact]
+        public void CopyAPropertyMakesANewUprnWithTheAddressAndTheSurveys()
+        {
+            int source = Property(server, "C-1");
+            new DecentHomesDao().CreateDecentHomes(new DecentHomes { PropertyCode = source, DwellingType = "Flat", TotalCost = 1234 }, server);
+            using (var form = new FormCopyProperty())
+            {
+                form.LoadFormData(source);
+                Field<TextBox>(form, "uprn").Text = "C-2";
+                Assert.True(Save(form));
+            }
+            Address copy = new AddressDao().SelectAddress("C-2", server);
+            Assert.Equal("C-1 Mill Lane", copy.Address1);
+            Assert.Equal(1234.0, new DecentHomesDao().SelectDecentHomes(copy.PropertyCode, server).TotalCost);
+        }
+
+        [Fact]
+        public void CopyComponentsCopiesTheChosenSurveysToTheTickedProperties()
+        {
+            int source = Property(server, "K-1"), ticked = Property(server, "K-2"), other = Property(server, "K-3");
+            new DecentHomesDao().CreateDecentHomes(new DecentHomes { PropertyCode = source, DwellingType = "Flat", TotalCost = 4321 }, server);
+            PropertyList(server, new[] { source, ticked, other }, ticked);
+            using (var form = new FormCopyComponents())
+            {
+                form.LoadFormData(source, new FormCopyComponents.CopyOptions(true));
+                Answering("Yes", () => Assert.True(Save(form)));
+            }
+            Assert.Equal(4321.0, new DecentHomesDao().SelectDecentHomes(ticked, server).TotalCost);
+            Assert.Null(new DecentHomesDao().SelectDecentHomes(other, server));
+        }
+
+        [Fact]
+        public void SelectAllTicksEveryListedPropertyAndUnselectAllUnticksThem()
+        {
+            int one = Property(server, "A-1"), two = Property(server, "A-2");
+            PropertyList(server, new[] { one, two });
+            Func<object> count = () => server.ExecuteScalar("select count(*) from [Property Details - Selected Properties - List] where [UserName] = 'admin' and [PropertyCode] in (" + one + "," + two + ")");
+            using (var form = new FormAddress_Selection()) { form.LoadFormData(true); Save(form); }
+            Assert.Equal(2, ConvertAdapter.ToInt32(count()));
+            using (var form = new FormAddress_Selection()) { form.LoadFormData(false); Save(form); }
+            Assert.Equal(0, ConvertAdapter.ToInt32(count()));
+        }
+
+        [Fact]
+        public void ShowPropertiesContainingTicksThePropertiesWhoseListTextHoldsIt()
+        {
+            int damp = Property(server, "P-1"), dry = Property(server, "P-2");
+            PropertyList(server, new[] { damp, dry });
+            Utilities.PropertyFilter.AddressItemArray[0].SubItems.Add("Flat 1, Damp Court");
+            Utilities.PropertyFilter.AddressItemArray[1].SubItems.Add("2 Dry Street");
+            using (var form = new FormPropertiesContaining())
+            {
+                Field<TextBox>(form, "text").Text = "damp";
+                Answering("OK", () => Save(form));
+            }
+            Assert.Equal(new[] { damp.ToString() }, server.GetDataTable("select [PropertyCode] from [Property Details - Selected Properties - List] where [UserName] = 'admin' and [PropertyCode] in (" + damp + "," + dry + ")").Rows.Cast<System.Data.DataRow>().Select(r => r[0].ToString()));
+        }
+
+        [Fact]
+        public void CloningCopiesTheSourceUprnsSurveysToTheTickedProperties()
+        {
+            int source = Property(server, "L-1"), ticked = Property(server, "L-2");
+            new DecentHomesDao().CreateDecentHomes(new DecentHomes { PropertyCode = source, DwellingType = "Flat", TotalCost = 987 }, server);
+            PropertyList(server, new[] { source, ticked }, ticked);
+            using (var form = new FormCloneProperties())
+            {
+                Field<TextBox>(form, "uprn").Text = "L-1";
+                Answering("Yes", () => Assert.True(Save(form)));
+            }
+            Assert.Equal(987.0, new DecentHomesDao().SelectDecentHomes(ticked, server).TotalCost);
+        }
+
+        [Fact]
+        public void LogOnWithTheFirstAccountSetsTheCurrentUser()
+        {
+            using (var login = new Login())
+            {
+                login.Show();
+                Field<TextBox>(login, "textUserName").Text = "admin";
+                Field<TextBox>(login, "textPassword").Text = "admin";
+                Answering("OK", () => Field<Button>(login, "buttonOK").PerformClick());
+                Assert.Equal(DialogResult.OK, login.DialogResult);
+            }
+            Assert.Equal("admin", SystemSettings.CurrentUser.UserName);
+        }
+
+        [Fact]
+        public void ChangePasswordStoresTheNewPasswordOfTheLoggedOnUser()
+        {
+            var dao = new UserAccountDao();
+            new UserAccountDao().InsertUserAccount(new UserAccount { UserName = "pw", Password = new Lifespan.Business_Objects.UserAccountBusObj().encode("old"), Active = true }, server);
+            SystemSettings.CurrentUser = dao.SelectUserAccount("pw", server);
+            using (var form = new FormSettingsChangePassword())
+            {
+                Set("textCurrent", "old", form); Set("textNew", "new", form); Set("textConfirm", "new", form);
+                Answering("OK", () => Assert.True(Save(form)));
+            }
+            Assert.True(new Lifespan.Business_Objects.UserAccountBusObj().DoesPasswordMatch(dao.SelectUserAccount("pw", server).Password, "new"));
+        }
+
+        [Fact]
+        public void ManageUsersAddsAnAccountWithItsPasswordAndPermissions()
+        {
+            using (var form = new FormSettingsUserAccounts())
+            {
+                form.Show();
+                Field<Button>(form, "buttonAdd").PerformClick();
+                Field<TextBox>(form, "textUserName").Text = "surveyor";
+                Field<TextBox>(form, "textPassword").Text = "s3cret";
+                Answering("OK", () => Field<Button>(form, "buttonSave").PerformClick());
+            }
+            UserAccount saved = new UserAccountDao().SelectUserAccount("surveyor", server);
+            Assert.True(new Lifespan.Business_Objects.UserAccountBusObj().DoesPasswordMatch(saved.Password, "s3cret"));
+            Assert.True(saved.Active);
+        }
+
+        [Fact]
+        public void PropertyAssetsSettingsAddsADistrict()
+        {
+            using (var form = new FormSettingsPropertyAssets())
+            {
+                form.LoadFormData(Utilities.LocationDescription.District);
+                Assert.Contains("North Ward", ListAdd(form, -1, "North Ward"));
+            }
+            Assert.Equal(1, ConvertAdapter.ToInt32(server.ExecuteScalar("select count(*) from [Surveys - Districts] where [DistrictName] = 'North Ward'")));
+        }
+
+        [Fact]
+        public void FinancialYearIsKeptForTheOrganisation()
+        {
+            using (var form = new FormSettingsFinancialYear()) Save(Set("month", 4, Set("day", 6, form)));
+            Assert.Equal(new[] { 6, 4 }, new[] { Saved().FinancialDay, Saved().FinancialMonth });
+        }
+
+        [Fact]
+        public void TimeFrameIsKeptForTheOrganisation()
+        {
+            using (var form = new FormSettingsDataAnalysis())
+            {
+                form.LoadFormData(FormSettingsDataAnalysis.EditMode.TimeFrame);
+                Save(Set("value", 12, form));
+            }
+            Assert.Equal(12, Saved().Lifespan);
+        }
+
+        [Fact]
+        public void CustomisedPromptsAreKeptForTheOrganisation()
+        {
+            using (var form = new FormSettingsCustomize()) Save(Set("district", "Ward", form));
+            Assert.Equal("Ward", Saved().DistrictPrompt);
+        }
+
+        [Fact]
+        public void ApplicationFoldersAreKeptForTheOrganisation()
+        {
+            string folder = System.IO.Path.GetTempPath().TrimEnd('/');
+            using (var form = new FormSettingsApplicationFolder())
+            {
+                foreach (string box in new[] { "photo", "document", "signature", "drawing", "temp" }) Set(box, folder, form);
+                Assert.True(Save(form));
+            }
+            Assert.Equal(folder, Saved().PhotoPath);
+        }
+
+        [Fact]
+        public void OrganisationLogoIsKept()
+        {
+            string logo = System.IO.Path.GetTempFileName();
+            using (var form = new FormSettingsOrganisationLogo()) Assert.True(Save(Set("textLogo", logo, form)));
+            Assert.Equal(logo, Saved().LogoName);
+        }
+
+        [Fact]
+        public void RdSAPAccountIsKeptForTheOrganisation()
+        {
+            using (var form = new FormSettingsRdSAP2005Login()) Assert.True(Save(Set("password", "pw", Set("username", "assessor", form))));
+            Assert.Equal(new[] { "assessor", "pw" }, new[] { Saved().RdSap2005Username, Saved().RdSap2005Password });
+        }
+
+        [Fact]
+        public void ConditionCodesSettingsAddsAPriorityCode()
+        {
+            using (var form = new FormSettingsConditions())
+                Assert.Contains("P9", ListAdd(form, 1, "P9"));
+            Assert.Equal(1, ConvertAdapter.ToInt32(server.ExecuteScalar("select count(*) from [Lookup - Priority Codes] where [Priority] = 'P9'")));
+        }
+
+        [Fact]
+        public void ElementDescriptionsAddsASubElementUnderItsElement()
+        {
+            server.Execute("insert into [Lookup - Elements] ([ElementName], [MenuOrder]) values ('Roof', 1)");
+            using (var form = new FormSettingsElements())
+                Assert.Equal(new[] { "Slates" }, ListAdd(form, 1, "Slates"));
+        }
+
+        [Fact]
+        public void PropertyAttributesAddsAValueUnderItsAttribute()
+        {
+            server.Execute("insert into [Lookup - Property - Attributes] ([Attribute], [MenuOrder]) values ('Tenure', 1)");
+            using (var form = new FormSettingsPropertyAttributes())
+                Assert.Equal(new[] { "Leasehold" }, ListAdd(form, 1, "Leasehold"));
+        }
+
+        [Fact]
+        public void MaintenanceCategoriesAddsACategory()
+        {
+            using (var form = new FormSettingsMaintenanceCategories())
+            {
+                form.LoadFormData(Utilities.MaintenanceCategoryDescription.Category2);
+                Assert.Contains("Responsive", ListAdd(form, -1, "Responsive"));
+            }
+            Assert.Equal(1, ConvertAdapter.ToInt32(server.ExecuteScalar("select count(*) from [Lookup - Category 2] where [Category2Name] = 'Responsive'")));
+        }
+
+        [Fact]
+        public void WaterDescriptionsAddsAMeasureToTheChosenGroup()
+        {
+            using (var form = new FormSettingsWaterDescription())
+                Assert.Contains("Flush dead legs", ListAdd(form, 0, "Flush dead legs"));
+            Assert.Equal(9, ConvertAdapter.ToInt32(server.ExecuteScalar("select count(*) from [Lookup - Water Measures]")));
+        }
+
+        [Fact]
+        public void ContractorsAddsAContractor()
+        {
+            using (var form = new FormContractor())
+                Assert.Contains("Acme Roofing", ListAdd(form, -1, "Acme Roofing"));
+            Assert.Equal(1, ConvertAdapter.ToInt32(server.ExecuteScalar("select count(*) from [Lookup - Contractors] where [ContractorName] = 'Acme Roofing'")));
+        }
+
+        [Fact]
+        public void CollectionsAddsAComponentUnderItsCollection()
+        {
+            int type = ConvertAdapter.ToInt32(server.ExecuteScalar("insert into [Lookup - Rates Types] ([Type]) values ('Stock'); select @@IDENTITY"));
+            server.Execute("insert into [Lookup - Rates Groups] ([Group], [RatesTypeCode]) values ('Roofs', " + type + ")");
+            using (var form = new FormRatesCollectionsComponents())
+            {
+                int group = Enumerable.Range(0, 100).First(i => { form.Show(); return Field<ComboBox>(form, "comboGroup").Items[i].ToString().Trim() == "Roofs (components)"; });
+                Assert.Equal(new[] { "Slate roof" }, ListAdd(form, group, "Slate roof"));
+            }
+        }
+
+        [Fact]
+        public void LocationDescriptionsAddsALocationToTheCollection()
+        {
+            int type = ConvertAdapter.ToInt32(server.ExecuteScalar("insert into [Lookup - Rates Types] ([Type]) values ('Locations'); select @@IDENTITY"));
+            int group = ConvertAdapter.ToInt32(server.ExecuteScalar("insert into [Lookup - Rates Groups] ([Group], [RatesTypeCode]) values ('Kitchens', " + type + "); select @@IDENTITY"));
+            using (var form = new FormRatesLocations())
+            {
+                form.Show();
+                int index = Field<ComboBox>(form, "comboGroup").Items.IndexOf("Locations - Kitchens");
+                Assert.Equal(new[] { "Ground floor" }, ListAdd(form, index, "Ground floor"));
+            }
+            Assert.Equal(group, ConvertAdapter.ToInt32(server.ExecuteScalar("select [RatesGroupCode] from [Lookup - Maintenance Groups] where [MaintenanceGroup] = 'Ground floor'")));
+        }
+    }
+}
