@@ -154,12 +154,12 @@ namespace Lifespan
                 // either throws, the catch block rolls both back.
                 sqlServer.BeginTransaction();
 
-                //delete Attribute
-                dao.DeleteRatesType(attribute.RatesTypeCode, sqlServer);
-
                 //delete linked maintenances
                 sql = "DELETE FROM [Surveys - Maintenance - Data] WHERE [MaintenanceHeaderCode] IN (select [Surveys - Maintenance - Header].MaintenanceHeaderCode from [Lookup - Rates Types] INNER JOIN [Lookup - Rates Groups] ON [Lookup - Rates Types].RatesTypeCode = [Lookup - Rates Groups].RatesTypeCode INNER JOIN [Lookup - Rates Items] ON [Lookup - Rates Groups].RatesGroupCode = [Lookup - Rates Items].RatesGroupCode INNER JOIN [Surveys - Maintenance - Header] ON [Lookup - Rates Items].RatesItemCode = [Surveys - Maintenance - Header].RatesItemCode where [Lookup - Rates Types].Type = '"+SqlHelpers.SafeSqlLiteral(attribute.Type)+"')";
                 sqlServer.Execute(sql);
+
+                //delete Attribute
+                dao.DeleteRatesType(attribute.RatesTypeCode, sqlServer);
 
                 // Commit only after both deletes have succeeded.
                 sqlServer.CommitTransaction();

@@ -21,16 +21,20 @@ namespace LifespanTests
     {
         readonly SQLServer server;
 
-        public ShellJobTests(ShippedDatabase database)
+        public ShellJobTests(ShippedDatabase database) { server = LogOn(database); }
+
+        /// <summary>The program's settings pointed at the stand-in and admin logged on, as the log-on window leaves them.</summary>
+        internal static SQLServer LogOn(ShippedDatabase database)
         {
             var builder = new SqlConnectionStringBuilder(database.ConnectionString);
             SystemSettings.SQLServer = builder.DataSource;
             SystemSettings.SQLDatabase = builder.InitialCatalog;
             SystemSettings.SQLUsername = "admin";
-            server = new SQLServer(database.ConnectionString);
+            var server = new SQLServer(database.ConnectionString);
             SystemSettings.CurrentUser = new UserAccountDao().SelectUserAccount("admin", server);
             SystemSettings.OrganisationSettings = new SystemOrganisationSettings();
             SystemSettings.UserSettings = new SystemUserSettings();
+            return server;
         }
 
         /// <summary>A property entered through AddressDao, as the Address panel saves it; returns its code.</summary>
@@ -48,19 +52,24 @@ namespace LifespanTests
             Utilities.PropertyFilter.AddressItemArray = codes.Select(c => new ListViewItem(c.ToString()) { Tag = c, Checked = ticked.Contains(c) }).ToArray();
         }
 
-        /// <summary>Runs a job, pressing the given button on each message box it shows; returns their texts.</summary>
-        internal static List<string> Answering(string button, Action job)
+        /// <summary>
+        /// Runs a job, pressing the given button on each message box it shows (their texts are returned);
+        /// the job's own dialogs go to fill, which fills them in and presses their OK.
+        /// </summary>
+        internal static List<string> Answering(string button, Action job, Action<Form> fill = null)
         {
             var shown = new List<string>();
+            var handled = new HashSet<Form>();
             using (var timer = new Timer { Interval = 50 })
             {
                 timer.Tick += (s, e) =>
                 {
-                    foreach (Form dialog in Application.OpenForms.Cast<Form>().Where(f => f.Modal).ToList())
+                    foreach (Form dialog in Application.OpenForms.Cast<Form>().Where(f => f.Modal && f.Visible && handled.Add(f)).ToList())
                     {
+                        if (fill != null && dialog.GetType().Assembly != typeof(Form).Assembly) { dialog.BeginInvoke(fill, dialog); continue; }
                         shown.Add(string.Join(" ", dialog.Controls.Cast<Control>().Select(c => c.Text)));
                         Button press = dialog.Controls.OfType<Button>().FirstOrDefault(b => b.Text.Replace("&", "") == button);
-                        if (press != null) press.PerformClick(); else dialog.Close();
+                        dialog.BeginInvoke((Action)(() => { if (press != null) press.PerformClick(); else dialog.Close(); }));
                     }
                 };
                 timer.Start();
