@@ -1,4 +1,5 @@
 using System;
+using System.Collections.Generic;
 using System.Data;
 using System.Linq;
 using System.Windows.Forms;
@@ -31,6 +32,67 @@ namespace LifespanTests
             int header = ConvertAdapter.ToInt32(server.ExecuteScalar("insert into [Surveys - Maintenance - Header] ([PropertyCode], [RatesItemCode]) values (" + property + ", " + item + "); select @@IDENTITY"));
             server.Execute("insert into [Surveys - Maintenance - Data] ([MaintenanceHeaderCode], [PropertyCode], [RatesItemCode]) values (" + header + ", " + property + ", " + item + ")");
             return code;
+        }
+
+
+        /// <summary>Tools > Generic Interface: the file type, direction and file chosen, Run pressed, every message answered OK.</summary>
+        static List<string> RunInterface(int fileType, bool import, string path)
+        {
+            using (var form = new Lifespan.Generic_Interface.FormInterface())
+            {
+                form.Show();
+                Field<ComboBox>(form, "comboFileType").SelectedIndex = fileType;
+                Field<RadioButton>(form, import ? "radioImport" : "radioExport").Checked = true;
+                Field<TextBox>(form, "textFilePath").Text = path;
+                Field<TextBox>(form, "textSeparator").Text = ",";
+                Field<CheckBox>(form, "checkHeaders").Checked = false;
+                return Answering("OK", () => Field<Button>(form, "buttonRun").PerformClick(), dialog => dialog.DialogResult = DialogResult.OK);
+            }
+        }
+
+        static string File(params string[] lines)
+        {
+            string path = System.IO.Path.GetTempFileName();
+            System.IO.File.WriteAllLines(path, lines);
+            return path;
+        }
+
+        [Fact]
+        public void AddressImportAddsThePropertyAndItsNewDistrict()
+        {
+            RunInterface(0, true, File("Riverside,Quay,Block A,Terrace,A1,A2,A3,A4,GI-1,1 Quay Street,,Bristol,,BS1 1AA,,,,,,,,,,,,,,Append"));
+            Address added = new AddressDao().SelectAddress("GI-1", server);
+            Assert.Equal(new[] { "1 Quay Street", "Bristol", "Riverside" }, new[] { added.Address1, added.Town, added.DistrictName });
+        }
+
+        [Fact]
+        public void AddressExportWritesTheTickedProperties()
+        {
+            int ticked = Property(server, "GX-1"), other = Property(server, "GX-2");
+            PropertyList(server, new[] { ticked, other }, ticked);
+            new SelectedPropertiesDao().UpdateSelected(true, ticked, server);
+            string path = System.IO.Path.GetTempFileName();
+            RunInterface(0, false, path);
+            string[] lines = System.IO.File.ReadAllLines(path);
+            Assert.Single(lines.Where(l => l.Contains("GX-")));
+            Assert.Contains("GX-1,GX-1 Mill Lane", lines.Single(l => l.Contains("GX-")));
+        }
+
+        [Fact]
+        public void PropertyAttributeImportStoresTheValueOfTheProperty()
+        {
+            int property = Property(server, "GA-1");
+            server.Execute("insert into [Lookup - Property - Attributes] ([Attribute], [MenuOrder]) values ('Heating', 1)");
+            RunInterface(5, true, File("GA-1,Heating,Gas combi"));
+            Assert.Equal("Gas combi", server.ExecuteScalar("select [Value] from [Surveys - Property Attributes] where [PropertyCode] = " + property));
+        }
+
+        [Fact]
+        public void ScheduleOfRatesImportBuildsTypeCollectionComponentAndRate()
+        {
+            RunInterface(6, true, File("Imported,Roofs,Pitched roof,Slate,Replace,False,Replace,,45.5,m2,60,,,,"));
+            var rate = server.GetDataRow("select d.[Cost], d.[Life] from [Lookup - Rates Data] d inner join [Lookup - Rates Header] h on h.[RatesHeaderCode] = d.[RatesHeaderCode] inner join [Lookup - Rates Items] i on i.[RatesItemCode] = h.[RatesItemCode] inner join [Lookup - Rates Groups] g on g.[RatesGroupCode] = i.[RatesGroupCode] inner join [Lookup - Rates Types] t on t.[RatesTypeCode] = g.[RatesTypeCode] where t.[Type] = 'Imported' and g.[Group] = 'Roofs' and i.[Item] = 'Pitched roof'");
+            Assert.Equal(new[] { 45.5, 60 }, new[] { ConvertAdapter.ToDouble(rate["Cost"]), ConvertAdapter.ToDouble(rate["Life"]) });
         }
 
         [Fact]

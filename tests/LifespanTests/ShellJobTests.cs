@@ -67,7 +67,7 @@ namespace LifespanTests
                     foreach (Form dialog in Application.OpenForms.Cast<Form>().Where(f => f.Modal && f.Visible && handled.Add(f)).ToList())
                     {
                         if (fill != null && dialog.GetType().Assembly != typeof(Form).Assembly) { dialog.BeginInvoke(fill, dialog); continue; }
-                        shown.Add(string.Join(" ", dialog.Controls.Cast<Control>().Select(c => c.Text)));
+                        shown.Add(dialog.GetType().GetField("msgbox_text", BindingFlags.NonPublic | BindingFlags.Instance)?.GetValue(dialog) as string ?? dialog.Text);
                         Button press = dialog.Controls.OfType<Button>().FirstOrDefault(b => b.Text.Replace("&", "") == button);
                         dialog.BeginInvoke((Action)(() => { if (press != null) press.PerformClick(); else dialog.Close(); }));
                     }
