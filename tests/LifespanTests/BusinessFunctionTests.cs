@@ -95,6 +95,58 @@ namespace LifespanTests
             Assert.Equal(new[] { 45.5, 60 }, new[] { ConvertAdapter.ToDouble(rate["Cost"]), ConvertAdapter.ToDouble(rate["Life"]) });
         }
 
+
+        /// <summary>A file line of count fields: the given leading ones, the rest empty.</summary>
+        static string Line(int count, params string[] leading)
+        {
+            return string.Join(",", leading.Concat(Enumerable.Repeat("", count - leading.Length)));
+        }
+
+        [Fact]
+        public void DecentHomesImportStoresTheAssessmentOfTheProperty()
+        {
+            int property = Property(server, "GD-1");
+            string ages = string.Join(",", Enumerable.Repeat("Not Applicable", 14));
+            RunInterface(3, true, File("GD-1,Flat,,Imported" + new string(',', 12) + ages + new string(',', 21) + "Gas or Oil Central Heating,Solid Wall,50mm or More" + new string(',', 64)));
+            Assert.Equal("Imported", new DecentHomesDao().SelectDecentHomes(property, server).Comments);
+        }
+
+        [Fact]
+        public void ApplianceImportAddsTheApplianceToTheProperty()
+        {
+            int property = Property(server, "GP-1");
+            RunInterface(1, true, File(Line(59, "GP-1", "B-7", "Gas", "Boiler")));
+            Assert.Equal("Boiler", server.ExecuteScalar("select [Appliance] from [Surveys - Appliances] where [PropertyCode] = " + property));
+        }
+
+        [Fact]
+        public void AsbestosImportAddsTheSampleToTheProperty()
+        {
+            int property = Property(server, "GS-1");
+            RunInterface(2, true, File(Line(34, "GS-1", "Management", "No Suspect Material", "GS-1-S-1", "Negative", "Internal", "Kitchen", "Wall")));
+            Assert.Equal("GS-1-S-1", server.ExecuteScalar("select [SampleID] from [Surveys - Asbestos - Header] where [PropertyCode] = " + property));
+        }
+
+        [Fact]
+        public void WhqsImportStoresTheAssessmentOfTheProperty()
+        {
+            int property = Property(server, "GW-1");
+            RunInterface(7, true, File(Line(141, "GW-1", "", "Imported")));
+            Assert.Equal("Imported", server.ExecuteScalar("select [Comments] from [Surveys - WHQS] where [PropertyCode] = " + property));
+        }
+
+        [Fact]
+        public void PlannedMaintenanceImportAddsTheWorksAtTheRatesCost()
+        {
+            int property = Property(server, "GM-1");
+            server.Execute("insert into [Lookup - Condition Codes] ([Condition]) values ('C1')");
+            server.Execute("insert into [Lookup - Priority Codes] ([Priority]) values ('P1')");
+            RunInterface(6, true, File("Planned,Roofs,Pitched roof,Slate,Replace,False,Replace,,40,m2,60,,,,"));
+            RunInterface(4, true, File(Line(21, "GM-1", "Planned", "Roofs", "Pitched roof", "Slate", "Slate", "Replace", "C1", "P1", "2030", "10", "Quantity multiplied by Unit Cost")));
+            var works = server.GetDataRow("select [ActionYear], [Cost] from [Surveys - Maintenance - Data] where [PropertyCode] = " + property + " order by [ActionYear]");
+            Assert.Equal(new[] { 2030.0, 400.0 }, new[] { ConvertAdapter.ToDouble(works["ActionYear"]), ConvertAdapter.ToDouble(works["Cost"]) });
+        }
+
         [Fact]
         public void DeletingASurveyTypeDeletesItsMaintenanceRecords()
         {

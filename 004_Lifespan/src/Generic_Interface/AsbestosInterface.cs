@@ -151,7 +151,7 @@ namespace Lifespan.Generic_Interface
 							// this row exists unless the sample type skipped the material checks.
 							asbestos.UOM = ConvertAdapter.ToString(dbConnection.GetDataRow(
 								"SELECT UOM FROM [Lookup - Asbestos - Material] WHERE (NameOrder = 1) and ShortDescription = '" +
-								SqlHelpers.SafeSqlLiteral(asbestos.MADescription1) + "'")["UOM"]);
+								SqlHelpers.SafeSqlLiteral(asbestos.MADescription1) + "'")?["UOM"]);
 						}
 
 						// Runs after every field is filled, so the state rules see the final
