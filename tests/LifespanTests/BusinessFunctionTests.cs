@@ -147,6 +147,39 @@ namespace LifespanTests
             Assert.Equal(new[] { 2030.0, 400.0 }, new[] { ConvertAdapter.ToDouble(works["ActionYear"]), ConvertAdapter.ToDouble(works["Cost"]) });
         }
 
+
+        [Fact]
+        public void OmniledgerSettingsKeepTheFolders()
+        {
+            using (var form = new Lifespan.OmniledgerInterface.Configuration())
+            {
+                form.Show();
+                Field<TextBox>(form, "OmniledgerImportFolder").Text = "/tmp/omni-in";
+                Field<TextBox>(form, "OmniledgerExportFolder").Text = "/tmp/omni-out";
+                Field<Button>(form, "Save").PerformClick();
+            }
+            Assert.Equal(new[] { "/tmp/omni-in", "/tmp/omni-out" }, new[] { new SystemOrganisationSettings().OmniledgerImportFolder, new SystemOrganisationSettings().OmniledgerExportFolder });
+        }
+
+        [Fact]
+        public void OmniledgerImportAddsThePropertiesOfTheNewestFile()
+        {
+            foreach (Utilities.LocationDescription level in Enum.GetValues(typeof(Utilities.LocationDescription)).Cast<Utilities.LocationDescription>().Take(8))
+                new AddressDao().CreateLocationCategory(level, new LocationCategory { Name = "Undefined" }, server);
+            string folder = System.IO.Path.Combine(System.IO.Path.GetTempPath(), "omni-" + Guid.NewGuid().ToString("N"));
+            System.IO.Directory.CreateDirectory(folder);
+            System.IO.File.WriteAllText(System.IO.Path.Combine(folder, "200101prop.xml"), "<Props><Prop><UPRN>OM-1</UPRN><Addr1>Old</Addr1></Prop></Props>");
+            System.IO.File.WriteAllText(System.IO.Path.Combine(folder, "260101prop.xml"), "<Props><Prop><UPRN>OM-1</UPRN><Addr1>1 Ledger Row</Addr1><Addr2/><Addr3>Leeds</Addr3><Addr4/><PCode>LS1 1AA</PCode><LastSurvDate/></Prop></Props>");
+            using (var form = new Lifespan.OmniledgerInterface.Configuration())
+            {
+                form.Show();
+                Field<TextBox>(form, "OmniledgerImportFolder").Text = folder;
+                Answering("Yes", () => Field<Button>(form, "RunImport").PerformClick());
+            }
+            Address imported = new AddressDao().SelectAddress("OM-1", server);
+            Assert.Equal(new[] { "1 Ledger Row", "Leeds", "LS1 1AA", "Undefined" }, new[] { imported.Address1, imported.Town, imported.Postcode, imported.DistrictName });
+        }
+
         [Fact]
         public void DeletingASurveyTypeDeletesItsMaintenanceRecords()
         {
