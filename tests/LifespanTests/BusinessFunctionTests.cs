@@ -4,6 +4,7 @@ using System.Data;
 using System.Linq;
 using System.Windows.Forms;
 using Lifespan;
+using Lifespan.Business_Objects;
 using Lifespan.Common;
 using Lifespan.Core;
 using Lifespan.Data_Access_Objects;
@@ -178,6 +179,66 @@ namespace LifespanTests
             }
             Address imported = new AddressDao().SelectAddress("OM-1", server);
             Assert.Equal(new[] { "1 Ledger Row", "Leeds", "LS1 1AA", "Undefined" }, new[] { imported.Address1, imported.Town, imported.Postcode, imported.DistrictName });
+        }
+
+
+        static void Click(object form, string handler)
+        {
+            form.GetType().GetMethod(handler, System.Reflection.BindingFlags.NonPublic | System.Reflection.BindingFlags.Instance).Invoke(form, new object[] { form, EventArgs.Empty });
+        }
+
+        [Fact]
+        public void SavedCostModelComesBackWithItsDesign()
+        {
+            using (var form = new CostModelling())
+            {
+                form.Show();
+                var model = Field<CostModel>(form, "CurrentModel");
+                model.ModelName = "Roofs to 2040";
+                model.StartYear = 2031;
+                model.EndYear = 2040;
+                model.AnnualBudget = 250000;
+                Answering("OK", () => Click(form, "MenuItemSave_Click"));
+            }
+            int code = ConvertAdapter.ToInt32(server.ExecuteScalar("select [ModelCode] from [Cost Models] where [ModelName] = 'Roofs to 2040'"));
+            CostModel saved = new CostModelDao().SelectCostModel(code, server);
+            Assert.Equal(new[] { 2031, 2040, 250000 }, new[] { saved.StartYear, saved.EndYear, saved.AnnualBudget });
+        }
+
+        [Fact]
+        public void ModelManagerDeletesTheChosenModel()
+        {
+            int code = new CostModelDao().CreateCostModel(new CostModel { ModelName = "Old model" }, server);
+            using (var form = new CostModelling_Manage())
+            {
+                form.LoadFormData(0);
+                form.Show();
+                ListView list = Field<ListView>(form, "ListViewModels");
+                list.Items.Cast<ListViewItem>().Single(i => (int)i.Tag == code).Selected = true;
+                Answering("Yes", () => Field<Button>(form, "DeleteModel").PerformClick());
+            }
+            Assert.Equal(0, ConvertAdapter.ToInt32(server.ExecuteScalar("select count(*) from [Cost Models] where [ModelCode] = " + code)));
+        }
+
+
+        [Fact]
+        public void StandardModelTotalsTheReplacementsOfEachYear()
+        {
+            int property = Property(server, "CM-1");
+            int header = ConvertAdapter.ToInt32(server.ExecuteScalar("insert into [Surveys - Maintenance - Header] ([PropertyCode]) values (" + property + "); select @@IDENTITY"));
+            int condition = ConvertAdapter.ToInt32(server.ExecuteScalar("insert into [Lookup - Condition Codes] ([Condition]) values ('CM'); select @@IDENTITY"));
+            int rate = ConvertAdapter.ToInt32(server.ExecuteScalar("insert into [Lookup - Rates Data] ([Cost]) values (10); select @@IDENTITY"));
+            foreach (string works in new[] { "'Replace', 2030, 400", "'Replace', 2030, 100", "'Repair', 2030, 50", "'Replace', 2031, 70" })
+                server.Execute("insert into [Surveys - Maintenance - Data] ([MaintenanceHeaderCode], [PropertyCode], [ConditionCode], [RatesDataCode], [Completed], [ActionType], [ActionYear], [Cost]) values (" +
+                    header + ", " + property + ", " + condition + ", " + rate + ", 0, " + works + ")");
+            PropertyList(server, new[] { property });
+            var model = new CostModel { StartYear = 2030, EndYear = 2031 };
+            bool done = false;
+            model.StandardModelCompleteEvent += () => done = true;
+            model.RunStandardCostModel();
+            for (int wait = 0; !done && wait < 400; wait++) { Application.DoEvents(); System.Threading.Thread.Sleep(50); }
+            DataRow totals = model.StandardTable.Rows[model.StandardTable.Rows.Count - 1];
+            Assert.Equal(new[] { 500.0, 70.0 }, new[] { ConvertAdapter.ToDouble(totals["2030:Total"]), ConvertAdapter.ToDouble(totals["2031:Total"]) });
         }
 
         [Fact]
