@@ -221,24 +221,53 @@ namespace LifespanTests
         }
 
 
+
+        /// <summary>A property with open works of one rate (10 a unit, quantity 20), each "'ActionType', year, cost"; returns its code.</summary>
+        int Works(string uprn, params string[] works)
+        {
+            int property = Property(server, uprn);
+            int header = ConvertAdapter.ToInt32(server.ExecuteScalar("insert into [Surveys - Maintenance - Header] ([PropertyCode]) values (" + property + "); select @@IDENTITY"));
+            int condition = ConvertAdapter.ToInt32(server.ExecuteScalar("insert into [Lookup - Condition Codes] ([Condition]) values ('CM'); select @@IDENTITY"));
+            rate = ConvertAdapter.ToInt32(server.ExecuteScalar("insert into [Lookup - Rates Data] ([Cost], [Life], [ActionType]) values (10, 25, 'Replace'); select @@IDENTITY"));
+            foreach (string item in works)
+                server.Execute("insert into [Surveys - Maintenance - Data] ([MaintenanceHeaderCode], [PropertyCode], [ConditionCode], [RatesDataCode], [Completed], [Quantity], [ActionType], [ActionYear], [Cost]) values (" +
+                    header + ", " + property + ", " + condition + ", " + rate + ", 0, 20, " + item + ")");
+            return property;
+        }
+
+        int rate;
+
+        static void Wait(Func<bool> done)
+        {
+            for (int wait = 0; !done() && wait < 400; wait++) { Application.DoEvents(); System.Threading.Thread.Sleep(50); }
+        }
+
+        [Fact]
+        public void ApplyingARateChangeRecostsTheRealWorksAndTheRate()
+        {
+            int property = Works("AP-1", "'Replace', 2041, 200");
+            var model = new CostModel { StartYear = 2041, EndYear = 2042 };
+            model.ModellingCommands.Add(new ModellingCommandContainer { CommandType = ModellingCommandContainer.CommandTypes.RateChange, RateCommand = new ChangeRateCommand(rate, 10, 15, 25, 25) });
+            bool done = false;
+            model.ApplyModelCompleteEvent += () => done = true;
+            model.RunApplyEnhancedModel();
+            Wait(() => done);
+            Assert.Equal(new[] { 300.0, 15.0 }, new[] { ConvertAdapter.ToDouble(server.ExecuteScalar("select [Cost] from [Surveys - Maintenance - Data] where [PropertyCode] = " + property)),
+                ConvertAdapter.ToDouble(server.ExecuteScalar("select [Cost] from [Lookup - Rates Data] where [RatesDataCode] = " + rate)) });
+        }
+
         [Fact]
         public void StandardModelTotalsTheReplacementsOfEachYear()
         {
-            int property = Property(server, "CM-1");
-            int header = ConvertAdapter.ToInt32(server.ExecuteScalar("insert into [Surveys - Maintenance - Header] ([PropertyCode]) values (" + property + "); select @@IDENTITY"));
-            int condition = ConvertAdapter.ToInt32(server.ExecuteScalar("insert into [Lookup - Condition Codes] ([Condition]) values ('CM'); select @@IDENTITY"));
-            int rate = ConvertAdapter.ToInt32(server.ExecuteScalar("insert into [Lookup - Rates Data] ([Cost]) values (10); select @@IDENTITY"));
-            foreach (string works in new[] { "'Replace', 2030, 400", "'Replace', 2030, 100", "'Repair', 2030, 50", "'Replace', 2031, 70" })
-                server.Execute("insert into [Surveys - Maintenance - Data] ([MaintenanceHeaderCode], [PropertyCode], [ConditionCode], [RatesDataCode], [Completed], [ActionType], [ActionYear], [Cost]) values (" +
-                    header + ", " + property + ", " + condition + ", " + rate + ", 0, " + works + ")");
+            int property = Works("CM-1", "'Replace', 2036, 400", "'Replace', 2036, 100", "'Repair', 2036, 50", "'Replace', 2037, 70");
             PropertyList(server, new[] { property });
-            var model = new CostModel { StartYear = 2030, EndYear = 2031 };
+            var model = new CostModel { StartYear = 2036, EndYear = 2037 };
             bool done = false;
             model.StandardModelCompleteEvent += () => done = true;
             model.RunStandardCostModel();
-            for (int wait = 0; !done && wait < 400; wait++) { Application.DoEvents(); System.Threading.Thread.Sleep(50); }
+            Wait(() => done);
             DataRow totals = model.StandardTable.Rows[model.StandardTable.Rows.Count - 1];
-            Assert.Equal(new[] { 500.0, 70.0 }, new[] { ConvertAdapter.ToDouble(totals["2030:Total"]), ConvertAdapter.ToDouble(totals["2031:Total"]) });
+            Assert.Equal(new[] { 500.0, 70.0 }, new[] { ConvertAdapter.ToDouble(totals["2036:Total"]), ConvertAdapter.ToDouble(totals["2037:Total"]) });
         }
 
         [Fact]
