@@ -97,12 +97,14 @@ namespace LifespanTests
 
 
         /// <summary>A lookup settings list: picks the group, types a new description and presses Save; returns the list as read back.</summary>
-        internal static string[] ListAdd(FormLookupList form, int group, string text)
+        internal static string[] ListAdd(FormLookupList form, object group, string text)
         {
             Answering("OK", () =>
             {
                 form.Show();
-                if (group >= 0) Field<ComboBox>(form, "comboGroup").SelectedIndex = group;
+                ComboBox groups = Field<ComboBox>(form, "comboGroup");
+                if (group is string) groups.SelectedIndex = groups.Items.IndexOf(group);
+                else if ((int)group >= 0) groups.SelectedIndex = (int)group;
                 Field<TextBox>(form, "textName").Text = text;
                 Field<Button>(form, "buttonSave").PerformClick();
             });
@@ -120,6 +122,76 @@ namespace LifespanTests
             Control box = Field<Control>(form, name);
             if (box is NumericUpDown) ((NumericUpDown)box).Value = Convert.ToDecimal(value); else box.Text = (string)value;
             return form;
+        }
+
+
+        [Fact]
+        public void DataTrackerFindsTodaysChangesOfAProperty()
+        {
+            var history = new History { Action = "Update", ProcedureName = "Test", TableName = "Surveys - Properties", UPRN = "DT-1", Address = "1 Track Lane" };
+            new HistoryDao().CreateHistory(history, server);
+            using (var form = new FormToolsDataTracking())
+            {
+                form.Show();
+                Field<TextBox>(form, "textSearch").Text = "DT-1";
+                Answering("OK", () => Field<Button>(form, "buttonSearch").PerformClick());
+                var found = (System.Data.DataTable)Field<DataGridView>(form, "gridHistory").DataSource;
+                Assert.Equal(new[] { "DT-1", "1 Track Lane", "Update" }, new[] { found.Rows[0]["UPRN"], found.Rows[0]["Address"], found.Rows[0]["Action"] });
+            }
+        }
+
+        [Fact]
+        public void RatesUpliftRaisesTheCostsOfTheChosenSurveyType()
+        {
+            int type = ConvertAdapter.ToInt32(server.ExecuteScalar("insert into [Lookup - Rates Types] ([Type], [MenuOrder]) values ('Uplifted', 9); select @@IDENTITY"));
+            int group = ConvertAdapter.ToInt32(server.ExecuteScalar("insert into [Lookup - Rates Groups] ([Group], [RatesTypeCode]) values ('Roofs', " + type + "); select @@IDENTITY"));
+            int item = ConvertAdapter.ToInt32(server.ExecuteScalar("insert into [Lookup - Rates Items] ([Item], [RatesGroupCode]) values ('Tiles', " + group + "); select @@IDENTITY"));
+            int header = ConvertAdapter.ToInt32(server.ExecuteScalar("insert into [Lookup - Rates Header] ([RatesItemCode]) values (" + item + "); select @@IDENTITY"));
+            int other = ConvertAdapter.ToInt32(server.ExecuteScalar("insert into [Lookup - Rates Data] ([RatesHeaderCode], [Cost]) values (0, 100); select @@IDENTITY"));
+            int raised = ConvertAdapter.ToInt32(server.ExecuteScalar("insert into [Lookup - Rates Data] ([RatesHeaderCode], [Cost]) values (" + header + ", 100); select @@IDENTITY"));
+            using (var form = new FormRatesUplift())
+            {
+                ComboBox types = Field<ComboBox>(form, "ratesType");
+                types.SelectedIndex = types.Items.IndexOf("Uplifted");
+                Field<NumericUpDown>(form, "percentage").Value = 10;
+                Answering("Yes", () => Assert.True(Save(form)));
+            }
+            Assert.Equal(new[] { 110.0, 100.0 }, new[] { raised, other }.Select(c => Math.Round(ConvertAdapter.ToDouble(server.ExecuteScalar("select [Cost] from [Lookup - Rates Data] where [RatesDataCode] = " + c)), 6)));
+        }
+
+        [Fact]
+        public void ProjectManagementSettingsAreKept()
+        {
+            using (var form = new FormSettingsProjectManagement())
+            {
+                form.Show();
+                Field<TextBox>(form, "textUserName").Text = "pm-user";
+                Field<CheckBox>(form, "checkStartupImport").Checked = true;
+                Field<Button>(form, "buttonOK").PerformClick();
+            }
+            Assert.Equal("pm-user", SystemSettings.ProjectManagementUserName);
+            Assert.True(SystemSettings.ProjectManagementStartupImportCheck);
+        }
+
+        [Fact]
+        public void ShowReviewNotificationOnLogInIsKeptForTheUser()
+        {
+            SystemSettings.ShowReviewNotificationsOnStartup = false;
+            Assert.False(new SystemUserSettings().ShowReviewNotificationsOnStartup);
+        }
+
+        [Fact]
+        public void PropertySurveyFormListsTheCodesAndAttributeValues()
+        {
+            server.Execute("insert into [Lookup - Condition Codes] ([Condition], [ShortDescription]) values ('SF', 'Survey form condition')");
+            int attribute = ConvertAdapter.ToInt32(server.ExecuteScalar("insert into [Lookup - Property - Attributes] ([Attribute], [MenuOrder]) values ('Survey form attribute', 1); select @@IDENTITY"));
+            server.Execute("insert into [Lookup - Property - Values] ([AttributeCode], [Value], [MenuOrder]) values (" + attribute + ", 'Yes', 1)");
+            using (var form = new FormSettingsPrintSurveyForm())
+            {
+                var lines = (List<string>)typeof(FormSettingsPrintSurveyForm).GetMethod("BuildLines", BindingFlags.NonPublic | BindingFlags.Instance).Invoke(form, null);
+                Assert.Contains("SF   Survey form condition", lines);
+                Assert.Contains("Survey form attribute:  [ ] Yes", lines);
+            }
         }
 
         [Fact]
@@ -330,7 +402,7 @@ namespace LifespanTests
         {
             server.Execute("insert into [Lookup - Elements] ([ElementName], [MenuOrder]) values ('Roof', 1)");
             using (var form = new FormSettingsElements())
-                Assert.Equal(new[] { "Slates" }, ListAdd(form, 1, "Slates"));
+                Assert.Equal(new[] { "Slates" }, ListAdd(form, "Roof", "Slates"));
         }
 
         [Fact]
@@ -338,7 +410,7 @@ namespace LifespanTests
         {
             server.Execute("insert into [Lookup - Property - Attributes] ([Attribute], [MenuOrder]) values ('Tenure', 1)");
             using (var form = new FormSettingsPropertyAttributes())
-                Assert.Equal(new[] { "Leasehold" }, ListAdd(form, 1, "Leasehold"));
+                Assert.Equal(new[] { "Leasehold" }, ListAdd(form, "Tenure", "Leasehold"));
         }
 
         [Fact]
@@ -372,11 +444,10 @@ namespace LifespanTests
         public void CollectionsAddsAComponentUnderItsCollection()
         {
             int type = ConvertAdapter.ToInt32(server.ExecuteScalar("insert into [Lookup - Rates Types] ([Type]) values ('Stock'); select @@IDENTITY"));
-            server.Execute("insert into [Lookup - Rates Groups] ([Group], [RatesTypeCode]) values ('Roofs', " + type + ")");
+            server.Execute("insert into [Lookup - Rates Groups] ([Group], [RatesTypeCode]) values ('Gutters', " + type + ")");
             using (var form = new FormRatesCollectionsComponents())
             {
-                int group = Enumerable.Range(0, 100).First(i => { form.Show(); return Field<ComboBox>(form, "comboGroup").Items[i].ToString().Trim() == "Roofs (components)"; });
-                Assert.Equal(new[] { "Slate roof" }, ListAdd(form, group, "Slate roof"));
+                Assert.Equal(new[] { "Cast iron gutter" }, ListAdd(form, "    Gutters (components)", "Cast iron gutter"));
             }
         }
 
@@ -387,9 +458,7 @@ namespace LifespanTests
             int group = ConvertAdapter.ToInt32(server.ExecuteScalar("insert into [Lookup - Rates Groups] ([Group], [RatesTypeCode]) values ('Kitchens', " + type + "); select @@IDENTITY"));
             using (var form = new FormRatesLocations())
             {
-                form.Show();
-                int index = Field<ComboBox>(form, "comboGroup").Items.IndexOf("Locations - Kitchens");
-                Assert.Equal(new[] { "Ground floor" }, ListAdd(form, index, "Ground floor"));
+                Assert.Equal(new[] { "Ground floor" }, ListAdd(form, "Locations - Kitchens", "Ground floor"));
             }
             Assert.Equal(group, ConvertAdapter.ToInt32(server.ExecuteScalar("select [RatesGroupCode] from [Lookup - Maintenance Groups] where [MaintenanceGroup] = 'Ground floor'")));
         }
