@@ -194,6 +194,40 @@ namespace LifespanTests
             }
         }
 
+
+        [Fact]
+        public void FireHazardsAddsAHazardToTheTypeAndGroup()
+        {
+            int type = ConvertAdapter.ToInt32(server.ExecuteScalar("insert into [Lookup - Fire - Types] ([MenuOrder], [Type]) values (1, 'Flats'); select @@IDENTITY"));
+            using (var form = new FormFire_Hazards())
+            {
+                form.Show();
+                string group = Field<ComboBox>(form, "cboGroups").Text;
+                Answering("OK", () => Field<Button>(form, "btnNew").PerformClick(), dialog =>
+                {
+                    Field<TextBox>(dialog, "txtHazard").Text = "Smoking in the stairwell";
+                    Field<Button>(dialog, "Ok").PerformClick();
+                });
+                Assert.Equal(new[] { "Smoking in the stairwell" }, Field<ListBox>(form, "lstHazards").Items.Cast<string>());
+                Assert.Equal(group, server.ExecuteScalar("select [DescriptionGroup] from [Lookup - Fire Descriptions] where [Type] = 'Hazard' and [AssessmentTypeCode] = " + type));
+            }
+        }
+
+        [Fact]
+        public void FireTrainingAddsATrainingDescription()
+        {
+            using (var form = new FormFire_TrainingDescriptions(0))
+            {
+                form.Show();
+                Answering("OK", () => Field<Button>(form, "btnNew").PerformClick(), dialog =>
+                {
+                    Field<TextBox>(dialog, "txtDescription").Text = "Fire marshal course";
+                    Field<Button>(dialog, "Ok").PerformClick();
+                });
+            }
+            Assert.Equal(1, ConvertAdapter.ToInt32(server.ExecuteScalar("select count(*) from [Lookup - Fire Descriptions] where [Type] = 'Training' and [Description] = 'Fire marshal course'")));
+        }
+
         [Fact]
         public void DeletePropertiesRemovesTheHighlightedPropertyAndRecordsItsHistory()
         {
