@@ -228,6 +228,41 @@ namespace LifespanTests
             Assert.Equal(1, ConvertAdapter.ToInt32(server.ExecuteScalar("select count(*) from [Lookup - Fire Descriptions] where [Type] = 'Training' and [Description] = 'Fire marshal course'")));
         }
 
+
+        [Fact]
+        public void FireAssessmentTypesAddsAType()
+        {
+            using (var form = new FormFire_AssessmentTypes())
+            {
+                form.Show();
+                Answering("OK", () => Field<Button>(form, "New").PerformClick(), dialog =>
+                {
+                    Field<TextBox>(dialog, "txtType").Text = "Care homes";
+                    Field<Button>(dialog, "Ok").PerformClick();
+                });
+            }
+            Assert.Equal(1, ConvertAdapter.ToInt32(server.ExecuteScalar("select count(*) from [Lookup - Fire - Types] where [Type] = 'Care homes'")));
+        }
+
+        [Fact]
+        public void FireRiskProtectionsAddsAProtectionInItsGroup()
+        {
+            int type = ConvertAdapter.ToInt32(server.ExecuteScalar("insert into [Lookup - Fire - Types] ([MenuOrder], [Type]) values (2, 'Offices'); select @@IDENTITY"));
+            using (var form = new FormFire_Protectors())
+            {
+                form.Show();
+                ComboBox types = Field<ComboBox>(form, "cboTypes");
+                types.SelectedIndex = types.Items.IndexOf("Offices");
+                Answering("OK", () => Field<Button>(form, "btnNew").PerformClick(), dialog =>
+                {
+                    Field<TextBox>(dialog, "txtProtector").Text = "Fire doors self-closing";
+                    Field<TextBox>(dialog, "txtGroup").Text = "Doors";
+                    Field<Button>(dialog, "Ok").PerformClick();
+                });
+            }
+            Assert.Equal("Doors", server.ExecuteScalar("select [DescriptionGroup] from [Lookup - Fire Descriptions] where [Type] = 'Risk Protection' and [Description] = 'Fire doors self-closing' and [AssessmentTypeCode] = " + type));
+        }
+
         [Fact]
         public void DeletePropertiesRemovesTheHighlightedPropertyAndRecordsItsHistory()
         {
