@@ -270,6 +270,30 @@ namespace LifespanTests
             Assert.Equal(new[] { 500.0, 70.0 }, new[] { ConvertAdapter.ToDouble(totals["2036:Total"]), ConvertAdapter.ToDouble(totals["2037:Total"]) });
         }
 
+
+        [Fact]
+        public void WhqsAssessmentFailsTheCategoryAndPricesTheFailedAttribute()
+        {
+            server.Execute("insert into [WHQS - COSTS] ([AttributeFieldName], [Cost]) values ('R1_2', 1500)");
+            var whqs = new WhqsBusObj().CalculateWhqsAssessment(new Whqs { R1_2Class = "Fail", R2_1Class = "AF - Cost" }, server, false);
+            Assert.Equal(new object[] { false, 1500.0, true, 1 }, new object[] { whqs.R1Compliant, whqs.R1Cost, whqs.R2Compliant, whqs.TotalNonCompliantCategories });
+        }
+
+        [Fact]
+        public void HhsrsScoresComeFromTheShippedRiskBandsAndSevereFails()
+        {
+            var hhsrs = new HhsrsBusObj(new Hhsrs { R1_1Risk = "5 - Severe", R1_2Risk = "3 - Moderate" }).CompleteScoresAndComplianceFromLookup(new HhsrsDao().GetRisksLookupTable(server));
+            Assert.Equal(new object[] { 1000, false, 200, true }, new object[] { hhsrs.R1_1Score, hhsrs.R1_1Compliant, hhsrs.R1_2Score, hhsrs.R1_2Compliant });
+        }
+
+        [Fact]
+        public void AnnualisedCostSpreadsTheWorksOverTheYearsWithoutADiscountRate()
+        {
+            SystemSettings.DiscountRate = 0;
+            var totals = new System.Collections.Hashtable { { (short)2030, 1000.0 }, { (short)2031, 500.0 }, { (short)2040, 999.0 } };
+            Assert.Equal(300.0, new MaintenanceBusObj().AnnualisedCost(totals, 2030, 2034));
+        }
+
         [Fact]
         public void DeletingASurveyTypeDeletesItsMaintenanceRecords()
         {

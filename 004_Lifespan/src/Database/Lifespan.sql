@@ -12798,6 +12798,7 @@ CREATE TABLE [dbo].[WHQS - COSTS] (
   [AttributeFieldName] nvarchar(255) NULL,
   [Cost] float NULL,
   [CostFieldName] nvarchar(255) NULL,
+  [Description] nvarchar(255) NULL,
   [Group] nvarchar(255) NULL,
   [MenuOrder1] int NULL,
   [MenuOrder2] int NULL,
