@@ -256,6 +256,25 @@ namespace LifespanTests
                 ConvertAdapter.ToDouble(server.ExecuteScalar("select [Cost] from [Lookup - Rates Data] where [RatesDataCode] = " + rate)) });
         }
 
+
+        [Fact]
+        public void EnhancedModelShowsTheWorksAtTheChangedRate()
+        {
+            int property = Works("EN-1", "'Replace', 2043, 200");
+            PropertyList(server, new[] { property });
+            var model = new CostModel { StartYear = 2043, EndYear = 2044 };
+            bool standard = false, enhanced = false;
+            model.StandardModelCompleteEvent += () => standard = true;
+            model.EnhancedModelCompleteEvent += () => enhanced = true;
+            model.RunStandardCostModel();
+            Wait(() => standard);
+            model.ModellingCommands.Add(new ModellingCommandContainer { CommandType = ModellingCommandContainer.CommandTypes.RateChange, RateCommand = new ChangeRateCommand(rate, 10, 15, 25, 25) });
+            model.RunEnhancedCostModel();
+            Wait(() => enhanced);
+            Func<DataTable, double> total2043 = table => ConvertAdapter.ToDouble(table.Rows[table.Rows.Count - 1]["2043:Total"]);
+            Assert.Equal(new[] { 200.0, 300.0 }, new[] { total2043(model.StandardTable), total2043(model.EnhancedTable) });
+        }
+
         [Fact]
         public void StandardModelTotalsTheReplacementsOfEachYear()
         {
