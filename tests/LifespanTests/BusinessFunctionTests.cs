@@ -275,6 +275,33 @@ namespace LifespanTests
             Assert.Equal(new[] { 200.0, 300.0 }, new[] { total2043(model.StandardTable), total2043(model.EnhancedTable) });
         }
 
+
+        [Fact]
+        public void CostSmoothingSpreadsTheCostliestGroupsOverTheYears()
+        {
+            var smoothing = new CostSmoothingCommand(2030, 2032);
+            foreach (var cost in new[] { 100.0, 300.0, 200.0 })
+                smoothing.Add(new SmoothingGroup { Works = { new SmoothingWorks(null, (int)cost, cost) { OriginalYear = 2030 } } });
+            Assert.Equal(new[] { "200>2031", "100>2032" }, smoothing.Smooth().Select(m => m.RatesDataCode + ">" + m.NewYear));
+        }
+
+
+        [Fact]
+        public void UndoGoesBackToTheEarlierModelAndRunsIt()
+        {
+            using (var form = new CostModelling())
+            {
+                form.Show();
+                object states = Field<object>(form, "UndoRedo");
+                foreach (var state in new[] { new CostModel { ModelName = "First", StartYear = 2045, EndYear = 2046 }, new CostModel { ModelName = "Second", StartYear = 2047, EndYear = 2048 } })
+                    states.GetType().GetMethod("Add").Invoke(states, new object[] { state });
+                Click(form, "MenuItemUndo_Click");
+                Wait(() => Field<MenuStrip>(form, "menuStrip1").Enabled);
+                Assert.Equal("First", Field<CostModel>(form, "CurrentModel").ModelName);
+                Assert.Contains("2045:Total", Field<DataGridView>(form, "StandardGridView").Columns.Cast<DataGridViewColumn>().Select(c => c.Name));
+            }
+        }
+
         [Fact]
         public void StandardModelTotalsTheReplacementsOfEachYear()
         {
