@@ -5,6 +5,7 @@ using System.Linq;
 using System.Reflection;
 using System.Windows.Forms;
 using Lifespan;
+using Lifespan.Business_Objects;
 using Lifespan.Common;
 using Lifespan.Core;
 using Lifespan.Data_Access_Objects;
@@ -261,6 +262,40 @@ namespace LifespanTests
                 });
             }
             Assert.Equal("Doors", server.ExecuteScalar("select [DescriptionGroup] from [Lookup - Fire Descriptions] where [Type] = 'Risk Protection' and [Description] = 'Fire doors self-closing' and [AssessmentTypeCode] = " + type));
+        }
+
+
+        [Fact]
+        public void PropertyListMenuOffersMyAndSharedSavedFiltersOnly()
+        {
+            var dao = new Lifespan.Data_Access_Objects.CustomFilterDesignDao();
+            dao.CreateCustomFilterDesign(new CustomFilterDesign { Name = "Mine", UserName = "admin", FilterDesignXml = "" }, server);
+            dao.CreateCustomFilterDesign(new CustomFilterDesign { Name = "Shared", UserName = "", FilterDesignXml = "" }, server);
+            dao.CreateCustomFilterDesign(new CustomFilterDesign { Name = "Theirs", UserName = "other", FilterDesignXml = "" }, server);
+            using (var window = (PropertyAssets)Activator.CreateInstance(typeof(PropertyAssets), true))
+            {
+                typeof(PropertyAssets).GetMethod("contextMenuStrip1_Opening", BindingFlags.NonPublic | BindingFlags.Instance).Invoke(window, new object[] { window, new System.ComponentModel.CancelEventArgs() });
+                Assert.Equal(new[] { "Mine", "Shared" }, Field<ToolStripMenuItem>(window, "CustomFiltersMenuItem").DropDownItems.Cast<ToolStripItem>().Select(i => i.Text));
+            }
+        }
+
+
+        [Fact]
+        public void ChoosingASavedFilterListsTheMatchingProperties()
+        {
+            new AddressDao().CreateAddress(new Address { UPRN = "F-1", Address1 = "1 Filter Row", Town = "York" }, server);
+            new AddressDao().CreateAddress(new Address { UPRN = "F-2", Address1 = "2 Filter Row", Town = "Leeds" }, server);
+            var design = new CustomFilterDesign { Name = "Leeds", UserName = "admin" };
+            var container = new CustomFilterContainer();
+            container.CustomFilters.Add(new ConventionalFilter(new DataDictionary.SurveyModuleItem(DataDictionary.LifespanDataSets.PropertyAddress), "[Surveys - Properties].[UPRN] like 'F-%' and [Surveys - Properties].[Town] = 'Leeds'", "Leeds"));
+            design.FilterDesignXml = design.SerialiseCustomFilterContainer(container);
+            PropertyList(server, new int[0]);
+            using (var window = (PropertyAssets)Activator.CreateInstance(typeof(PropertyAssets), true))
+            {
+                typeof(PropertyAssets).GetMethod("CustomFiltersDropDownItem_Click", BindingFlags.NonPublic | BindingFlags.Instance).Invoke(window, new object[] { new ToolStripMenuItem { Tag = design }, EventArgs.Empty });
+                for (int wait = 0; Utilities.PropertyFilter.AddressItemArray.Length == 0 && wait < 200; wait++) { Application.DoEvents(); System.Threading.Thread.Sleep(50); }
+                Assert.Equal(new[] { "F-2" }, Utilities.PropertyFilter.AddressItemArray.Select(i => i.Text));
+            }
         }
 
         [Fact]
