@@ -1,3 +1,4 @@
+extern alias services;
 using System;
 using System.Collections.Generic;
 using System.Data;
@@ -338,6 +339,27 @@ namespace LifespanTests
             SystemSettings.DiscountRate = 0;
             var totals = new System.Collections.Hashtable { { (short)2030, 1000.0 }, { (short)2031, 500.0 }, { (short)2040, 999.0 } };
             Assert.Equal(300.0, new MaintenanceBusObj().AnnualisedCost(totals, 2030, 2034));
+        }
+
+
+        [Fact]
+        public void ErrorReportIsFiledWithTheReportingService()
+        {
+            var free = new System.Net.Sockets.TcpListener(System.Net.IPAddress.Loopback, 0);
+            free.Start();
+            int port = ((System.Net.IPEndPoint)free.LocalEndpoint).Port;
+            free.Stop();
+            string data = System.IO.Path.Combine(System.IO.Path.GetTempPath(), "err-" + Guid.NewGuid().ToString("N"));
+            new System.Threading.Thread(() => services::LifespanServices.Program.Main(new[] { port.ToString(), data, "" })) { IsBackground = true }.Start();
+            Lifespan.Properties.Settings.Default["Lifespan_BrireRelErrorReporting_ErrorReporting"] = "http://localhost:" + port + "/ErrorReporting";
+            Wait(() => { try { new System.Net.Sockets.TcpClient("127.0.0.1", port).Close(); return true; } catch (System.Net.Sockets.SocketException) { return false; } });
+            using (var form = new Lifespan.Forms.FormErrorReporting())
+            {
+                form.LoadFormData(new Exception("Disk full"));
+                form.Show();
+                Answering("OK", () => Field<Button>(form, "buttonSend").PerformClick());
+            }
+            Assert.Contains("Summary: Disk full", System.IO.File.ReadAllText(System.IO.Path.Combine(data, "ErrorReports", "1.txt")));
         }
 
         [Fact]
