@@ -362,6 +362,38 @@ namespace LifespanTests
             Assert.Contains("Summary: Disk full", System.IO.File.ReadAllText(System.IO.Path.Combine(data, "ErrorReports", "1.txt")));
         }
 
+
+        [Fact]
+        public void ProjectManagementWindowListsTheUsersProjects()
+        {
+            var free = new System.Net.Sockets.TcpListener(System.Net.IPAddress.Loopback, 0);
+            free.Start();
+            int port = ((System.Net.IPEndPoint)free.LocalEndpoint).Port;
+            free.Stop();
+            string data = System.IO.Path.Combine(System.IO.Path.GetTempPath(), "pm-" + Guid.NewGuid().ToString("N"));
+            System.IO.Directory.CreateDirectory(data);
+            System.IO.File.WriteAllText(System.IO.Path.Combine(data, "users.xml"), "<Users><User><Name>pm</Name><Password>pw</Password><UserID>7</UserID></User></Users>");
+            System.IO.File.WriteAllText(System.IO.Path.Combine(data, "projects-7.xml"), "<ProjectCollection><Project><ProjectID>3</ProjectID><Name>Roofs 2027</Name></Project></ProjectCollection>");
+            var dir = new System.IO.DirectoryInfo(System.IO.Path.GetDirectoryName(typeof(StandInServer).Assembly.Location));
+            while (!System.IO.Directory.Exists(System.IO.Path.Combine(dir.FullName, "stubs"))) dir = dir.Parent;
+            var stand = System.Diagnostics.Process.Start(new System.Diagnostics.ProcessStartInfo("mono", "\"" + System.IO.Path.Combine(dir.FullName, "stubs/ProjectManagementService/bin/Debug/net48/ProjectManagementService.exe") + "\" " + port + " \"" + data + "\"") { UseShellExecute = false, RedirectStandardOutput = true });
+            try
+            {
+                Wait(() => { try { new System.Net.Sockets.TcpClient("127.0.0.1", port).Close(); return true; } catch (System.Net.Sockets.SocketException) { return false; } });
+                Lifespan.Properties.Settings.Default["Lifespan_ProjectManagement_Service"] = "http://localhost:" + port + "/ProjectManagement";
+                SystemSettings.ProjectManagementUserName = "pm";
+                SystemSettings.ProjectManagementPassword = "pw";
+                using (var form = new CustomReports_ProjectManagement())
+                {
+                    form.Show();
+                    ComboBox projects = Field<ComboBox>(form, "ProjectList");
+                    Wait(() => projects.Items.Count > 0);
+                    Assert.Equal(new[] { "Roofs 2027" }, projects.Items.Cast<object>().Select(projects.GetItemText));
+                }
+            }
+            finally { stand.Kill(); }
+        }
+
         [Fact]
         public void DeletingASurveyTypeDeletesItsMaintenanceRecords()
         {
