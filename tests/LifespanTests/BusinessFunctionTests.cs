@@ -303,6 +303,34 @@ namespace LifespanTests
             }
         }
 
+
+        [Fact]
+        public void EcohomesAssessmentScoresTheManagementCredits()
+        {
+            var eco = new Ecohomes { PropertyCode = Property(server, "EC-1"), Man1a = 1, Man1bOption2 = 1, Man2a = 1, Man4aOption1a = 1, Man4aOption1b = 1 };
+            eco = new EcohomesBusObj().CalculateEcohomesAssessment(eco, server);
+            Assert.Equal(new[] { 2, 1, 2, 5 }, new[] { (int)eco.Man1, (int)eco.Man2, (int)eco.Man4, (int)eco.ManTotal });
+        }
+
+        [Fact]
+        public void CostModelTakesThePropertyListsFilter()
+        {
+            int kept = Works("TF-1", "'Replace', 2049, 60"), other = Works("TF-2", "'Replace', 2049, 900");
+            PropertyList(server, new[] { kept, other });
+            Utilities.PropertyFilter.CustomFilters.Add(new ConventionalFilter(new DataDictionary.SurveyModuleItem(DataDictionary.LifespanDataSets.PropertyAddress), "[Surveys - Properties].[UPRN] = 'TF-1'", "TF-1"));
+            using (var form = new CostModelling())
+            {
+                form.Show();
+                var model = Field<CostModel>(form, "CurrentModel");
+                model.StartYear = 2049;
+                model.EndYear = 2049;
+                Click(form, "MenuItemUsePropertyAssetsFilter_Click");
+                Wait(() => Field<MenuStrip>(form, "menuStrip1").Enabled);
+                DataTable table = Field<CostModel>(form, "CurrentModel").StandardTable;
+                Assert.Equal(60.0, ConvertAdapter.ToDouble(table.Rows[table.Rows.Count - 1]["2049:Total"]));
+            }
+        }
+
         [Fact]
         public void StandardModelTotalsTheReplacementsOfEachYear()
         {
