@@ -331,6 +331,34 @@ namespace LifespanTests
             }
         }
 
+
+        [Fact]
+        public void CostModelRunsOnASavedFilterChosenFromTheFilterManager()
+        {
+            int kept = Works("MF-1", "'Replace', 2050, 70"), other = Works("MF-2", "'Replace', 2050, 800");
+            var design = new CustomFilterDesign { Name = "Only MF-1", UserName = "admin" };
+            var container = new CustomFilterContainer();
+            container.CustomFilters.Add(new ConventionalFilter(new DataDictionary.SurveyModuleItem(DataDictionary.LifespanDataSets.PropertyAddress), "[Surveys - Properties].[UPRN] = 'MF-1'", "MF-1"));
+            design.FilterDesignXml = design.SerialiseCustomFilterContainer(container);
+            new CustomFilterDesignDao().CreateCustomFilterDesign(design, server);
+            PropertyList(server, new[] { kept, other });
+            using (var form = new CostModelling())
+            {
+                form.Show();
+                var model = Field<CostModel>(form, "CurrentModel");
+                model.StartYear = 2050;
+                model.EndYear = 2050;
+                Answering("OK", () => Click(form, "MenuItemManageFilters_Click"), manager =>
+                {
+                    Field<ListView>(manager, "listFilters").Items.Cast<ListViewItem>().Single(i => i.Text == "Only MF-1").Selected = true;
+                    Field<Button>(manager, "buttonLoad").PerformClick();
+                });
+                Wait(() => Field<MenuStrip>(form, "menuStrip1").Enabled);
+                DataTable table = Field<CostModel>(form, "CurrentModel").StandardTable;
+                Assert.Equal(70.0, ConvertAdapter.ToDouble(table.Rows[table.Rows.Count - 1]["2050:Total"]));
+            }
+        }
+
         [Fact]
         public void StandardModelTotalsTheReplacementsOfEachYear()
         {
