@@ -238,6 +238,15 @@ namespace LifespanTests
 
         int rate;
 
+        /// <summary>Runs a job of the cost-modelling window and waits for its standard and then enhanced runs (the enhanced grid gets its columns last).</summary>
+        static void RunModels(CostModelling form, Action job)
+        {
+            bool loaded = false;
+            Field<DataGridView>(form, "EnhancedGridView").ColumnAdded += (s, e) => loaded = true;
+            job();
+            Wait(() => loaded);
+        }
+
         static void Wait(Func<bool> done)
         {
             for (int wait = 0; !done() && wait < 400; wait++) { Application.DoEvents(); System.Threading.Thread.Sleep(50); }
@@ -296,8 +305,7 @@ namespace LifespanTests
                 object states = Field<object>(form, "UndoRedo");
                 foreach (var state in new[] { new CostModel { ModelName = "First", StartYear = 2045, EndYear = 2046 }, new CostModel { ModelName = "Second", StartYear = 2047, EndYear = 2048 } })
                     states.GetType().GetMethod("Add").Invoke(states, new object[] { state });
-                Click(form, "MenuItemUndo_Click");
-                Wait(() => Field<MenuStrip>(form, "menuStrip1").Enabled);
+                RunModels(form, () => Click(form, "MenuItemUndo_Click"));
                 Assert.Equal("First", Field<CostModel>(form, "CurrentModel").ModelName);
                 Assert.Contains("2045:Total", Field<DataGridView>(form, "StandardGridView").Columns.Cast<DataGridViewColumn>().Select(c => c.Name));
             }
@@ -324,8 +332,7 @@ namespace LifespanTests
                 var model = Field<CostModel>(form, "CurrentModel");
                 model.StartYear = 2049;
                 model.EndYear = 2049;
-                Click(form, "MenuItemUsePropertyAssetsFilter_Click");
-                Wait(() => Field<MenuStrip>(form, "menuStrip1").Enabled);
+                RunModels(form, () => Click(form, "MenuItemUsePropertyAssetsFilter_Click"));
                 DataTable table = Field<CostModel>(form, "CurrentModel").StandardTable;
                 Assert.Equal(60.0, ConvertAdapter.ToDouble(table.Rows[table.Rows.Count - 1]["2049:Total"]));
             }
@@ -348,12 +355,11 @@ namespace LifespanTests
                 var model = Field<CostModel>(form, "CurrentModel");
                 model.StartYear = 2050;
                 model.EndYear = 2050;
-                Answering("OK", () => Click(form, "MenuItemManageFilters_Click"), manager =>
+                RunModels(form, () => Answering("OK", () => Click(form, "MenuItemManageFilters_Click"), manager =>
                 {
                     Field<ListView>(manager, "listFilters").Items.Cast<ListViewItem>().Single(i => i.Text == "Only MF-1").Selected = true;
                     Field<Button>(manager, "buttonLoad").PerformClick();
-                });
-                Wait(() => Field<MenuStrip>(form, "menuStrip1").Enabled);
+                }));
                 DataTable table = Field<CostModel>(form, "CurrentModel").StandardTable;
                 Assert.Equal(70.0, ConvertAdapter.ToDouble(table.Rows[table.Rows.Count - 1]["2050:Total"]));
             }
