@@ -365,6 +365,49 @@ namespace LifespanTests
             }
         }
 
+
+        [Fact]
+        public void ModelWizardNamesTheModelAndRunsItOverItsYears()
+        {
+            int property = Works("WZ-1", "'Replace', 2052, 45");
+            PropertyList(server, new[] { property });
+            using (var form = new CostModelling())
+            {
+                form.Show();
+                RunModels(form, () => Answering("OK", () => Click(form, "MenuItemEdit_Click"), wizard =>
+                {
+                    Field<TextBox>(wizard, "textModelName").Text = "Twenty fifties";
+                    Field<NumericUpDown>(wizard, "numericEndYear").Value = 2053;
+                    Field<NumericUpDown>(wizard, "numericStartYear").Value = 2052;
+                    Field<Button>(wizard, "buttonOK").PerformClick();
+                }));
+                var model = Field<CostModel>(form, "CurrentModel");
+                Assert.Equal("Twenty fifties", model.ModelName);
+                Assert.Equal(45.0, ConvertAdapter.ToDouble(model.StandardTable.Rows[model.StandardTable.Rows.Count - 1]["2052:Total"]));
+            }
+        }
+
+        [Fact]
+        public void SwitchingACommandOffRunsTheEnhancedModelWithoutIt()
+        {
+            int property = Works("SW-1", "'Replace', 2054, 200");
+            PropertyList(server, new[] { property });
+            using (var form = new CostModelling())
+            {
+                form.Show();
+                var model = Field<CostModel>(form, "CurrentModel");
+                model.StartYear = 2054;
+                model.EndYear = 2054;
+                var command = new ModellingCommandContainer { CommandType = ModellingCommandContainer.CommandTypes.RateChange, RateCommand = new ChangeRateCommand(rate, 10, 15, 25, 25) };
+                model.ModellingCommands.Add(command);
+                RunModels(form, () => Click(form, "MenuItemRefresh_Click"));
+                double on = ConvertAdapter.ToDouble(model.EnhancedTable.Rows[model.EnhancedTable.Rows.Count - 1]["2054:Total"]);
+                var item = new ToolStripMenuItem { Tag = command, Checked = false };
+                RunModels(form, () => typeof(CostModelling).GetMethod("CommandItem_CheckedChanged", System.Reflection.BindingFlags.NonPublic | System.Reflection.BindingFlags.Instance).Invoke(form, new object[] { item, EventArgs.Empty }));
+                Assert.Equal(new[] { 300.0, 200.0 }, new[] { on, ConvertAdapter.ToDouble(model.EnhancedTable.Rows[model.EnhancedTable.Rows.Count - 1]["2054:Total"]) });
+            }
+        }
+
         [Fact]
         public void StandardModelTotalsTheReplacementsOfEachYear()
         {
