@@ -148,7 +148,8 @@ namespace Lifespan.Generic_Interface
 						{
 							// When the file gives no unit, it is taken from the level-1 material
 							// row that matches MADescription1. Validation has already checked that
-							// this row exists unless the sample type skipped the material checks.
+							// this row exists; a sample type that skipped the material checks has
+							// none, and the unit is left empty here.
 							asbestos.UOM = ConvertAdapter.ToString(dbConnection.GetDataRow(
 								"SELECT UOM FROM [Lookup - Asbestos - Material] WHERE (NameOrder = 1) and ShortDescription = '" +
 								SqlHelpers.SafeSqlLiteral(asbestos.MADescription1) + "'")?["UOM"]);
