@@ -488,7 +488,7 @@ namespace LifespanTests
                 Lifespan.Properties.Settings.Default["Lifespan_ProjectManagement_Service"] = "http://localhost:" + port + "/ProjectManagement";
                 SystemSettings.ProjectManagementUserName = "pm";
                 SystemSettings.ProjectManagementPassword = "pw";
-                using (var form = new CustomReports_ProjectManagement())
+                using (var form = new CustomReports_ProjectManagement { IsEmpty = true })
                 {
                     form.Show();
                     ComboBox projects = Field<ComboBox>(form, "ProjectList");
