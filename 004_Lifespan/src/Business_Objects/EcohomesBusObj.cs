@@ -835,7 +835,7 @@ namespace Lifespan.Business_Objects
 
 			#region Set Ene4
 			// Convert average SAP Rating to Ene4a credits
-			assessment.Ene4a = ConvertSapRatingToCredits(totalSapRating / EcohomesAssessments.Rows.Count);
+			assessment.Ene4a = ConvertSapRatingToCredits(EcohomesAssessments.Rows.Count > 0 ? totalSapRating / EcohomesAssessments.Rows.Count : 0);
 			assessment.Ene4 = assessment.Ene4a;
 			#endregion
 
