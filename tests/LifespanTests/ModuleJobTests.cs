@@ -50,7 +50,7 @@ namespace LifespanTests
         }
 
         /// <summary>Runs the job, closing every dialog it opens (other than keep) and giving their types and texts.</summary>
-        static List<string> Dialogs(Action job, Form keep = null)
+        internal static List<string> Dialogs(Action job, Form keep = null)
         {
             var seen = new List<string>();
             var timer = new Timer { Interval = 300 };
