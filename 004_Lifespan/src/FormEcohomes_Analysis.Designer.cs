@@ -659,7 +659,7 @@ namespace Lifespan
             this.tableLayoutPanelTab1.Controls.Add(this.label24);
             this.labelR1_1.Name = "labelR1_1";
             this.labelR1_1.AutoSize = true;
-            this.labelR1_1.Text = "R1_1";
+            this.labelR1_1.Text = "";
             this.tableLayoutPanelTab1.Controls.Add(this.labelR1_1);
             this.Man1aCompliant.Name = "Man1aCompliant";
             this.Man1aCompliant.Text = "Policy Endorsed by Management";
@@ -704,11 +704,11 @@ namespace Lifespan
             this.tableLayoutPanelTab1.Controls.Add(this.label4);
             this.labelR1_2.Name = "labelR1_2";
             this.labelR1_2.AutoSize = true;
-            this.labelR1_2.Text = "R1_2";
+            this.labelR1_2.Text = "";
             this.tableLayoutPanelTab1.Controls.Add(this.labelR1_2);
             this.labelR1_3.Name = "labelR1_3";
             this.labelR1_3.AutoSize = true;
-            this.labelR1_3.Text = "R1_3";
+            this.labelR1_3.Text = "";
             this.tableLayoutPanelTab1.Controls.Add(this.labelR1_3);
             this.Man1bOption2Compliant.Name = "Man1bOption2Compliant";
             this.Man1bOption2Compliant.Text = "Feasibility Study for CHP Carried Out";
@@ -876,7 +876,7 @@ namespace Lifespan
             this.Man4aOption2Compliant.AutoSize = true;
             this.tableLayoutPanelTab1.Controls.Add(this.Man4aOption2Compliant);
             this.tabPage2.Name = "tabPage2";
-            this.tabPage2.Text = "Energy";
+            this.tabPage2.Text = "Energy (Ene1-Ene2)";
             this.tabControl1.Controls.Add(this.tabPage2);
             this.tableLayoutPanelTab2.Name = "tableLayoutPanelTab2";
             this.tableLayoutPanelTab2.AutoScroll = true;
@@ -1195,7 +1195,7 @@ namespace Lifespan
             this.Ene2dCompliant.AutoSize = true;
             this.tableLayoutPanelTab2.Controls.Add(this.Ene2dCompliant);
             this.tabPage3.Name = "tabPage3";
-            this.tabPage3.Text = "Energy";
+            this.tabPage3.Text = "Energy (Ene3-Ene6)";
             this.tabControl1.Controls.Add(this.tabPage3);
             this.tableLayoutPanelTab3.Name = "tableLayoutPanelTab3";
             this.tableLayoutPanelTab3.AutoScroll = true;
