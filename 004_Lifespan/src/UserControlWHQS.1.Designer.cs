@@ -482,22 +482,25 @@ namespace Lifespan
 
         private void InitializeComponentPart3()
         {
+            // In the order of the pages' TabIndex (the State of Repair and heating pages take the free 2 and 3).
+            this.tabControlWHQS.Controls.Add(this.tabPageSafety_Security);
+            this.tabControlWHQS.Controls.Add(this.tabPageSafety_Security2);
+            this.tabControlWHQS.Controls.Add(this.tabPageStateOfRepair);
             this.tabControlWHQS.Controls.Add(this.tabPageHtg_Fuel_Ins);
             this.tabControlWHQS.Controls.Add(this.tabPageKitchen_Bathroom);
-            this.labelComment.Text = "Comment";
-            this.labelComment.AutoSize = true;
-            this.tableLayoutPanelHeader.Controls.Add(this.labelComment, 0, 1);
-            this.tabControlWHQS.Controls.Add(this.tabPageStateOfRepair);
-            this.tabControlWHQS.Controls.Add(this.tabPageSafety_Security);
-            this.labelSurveyDate.Text = "SurveyDate";
-            this.labelSurveyDate.AutoSize = true;
-            this.tableLayoutPanelHeader.Controls.Add(this.labelSurveyDate, 0, 0);
             this.tabControlWHQS.Controls.Add(this.tabPageMgmt);
             this.tabControlWHQS.Controls.Add(this.tabPageLocation);
             this.tabControlWHQS.Controls.Add(this.tabPageSuitability);
+            this.tabPageStateOfRepair.Text = "State of Repair";
+            this.tabPageHtg_Fuel_Ins.Text = "Htg/Fuel/Ins";
+            this.labelComment.Text = "Comment";
+            this.labelComment.AutoSize = true;
+            this.tableLayoutPanelHeader.Controls.Add(this.labelComment, 0, 1);
+            this.labelSurveyDate.Text = "Survey Date";
+            this.labelSurveyDate.AutoSize = true;
+            this.tableLayoutPanelHeader.Controls.Add(this.labelSurveyDate, 0, 0);
             this.tableLayoutPanelStateOfRepair.Dock = System.Windows.Forms.DockStyle.Fill;
             this.tabPageStateOfRepair.Controls.Add(this.tableLayoutPanelStateOfRepair);
-            this.tabControlWHQS.Controls.Add(this.tabPageSafety_Security2);
             this.contextMenuStripWHQS.Items.Add(this.ToolStripMenuItemNewWHQSAssessment);
             this.ToolStripMenuItemNewWHQSAssessment.Text = "New WHQS Assessment";
             this.contextMenuStripWHQS.Items.Add(this.ToolStripMenuItemEditWHQSAssessment);
@@ -675,8 +678,7 @@ namespace Lifespan
             this.panelWHQS.Controls.Add(this.tabControlWHQS);
             this.panelWHQS.Controls.Add(this.tableLayoutPanelHeader);
             this.panelWHQS.Controls.Add(this.panelWHQSButton);
-            this.panelWHQS.Controls.Add(this.panel1);
-            this.panelWHQS.Controls.Add(this.panel4);
+            // panel1 and panel4 hold only unnamed number labels (label3, label5, label6) and stay off the panel.
             // StateOfRepair: one row per requirement under the column headings, built in row order.
             this.tableLayoutPanelStateOfRepair.ColumnCount = 4;
             this.tableLayoutPanelStateOfRepair.ColumnStyles.Add(new System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Percent, 60F));
