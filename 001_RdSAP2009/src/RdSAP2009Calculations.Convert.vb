@@ -155,11 +155,11 @@ Partial Public Class RdSAP2009Calculations
             objData.Envelopes(intWall).Area = dblWallArea
             dblWallAreaTotal += dblWallArea
 
-            ' Ground floor, unless another dwelling is below.
+            ' Ground floor, unless another dwelling or heated space is below.
             Dim dblGroundArea As Double = If(part.Areas(0) > 0, part.Areas(0), part.Areas(1))
             Dim dblGroundPerimeter As Double = If(part.Areas(0) > 0, part.Perimeters(0), part.Perimeters(1))
             Dim strFloorPosition As String = If(fFlat, r.BlockFloorType, "Ground Floor")
-            If dblGroundArea > 0 And Not Contains(strFloorPosition, "Another Dwelling Below") Then
+            If dblGroundArea > 0 And Not Contains(strFloorPosition, "Another Dwelling Below") And Not Contains(strFloorPosition, "Above Heated Space") Then
                 Dim strThickness As String = Nothing, dblFloorU As Double = 0, strFloorType As String = Nothing
                 RDCalculateGroundFloorValues(r.Region, part.AgeBand, strFloorPosition, part.FloorConstruction, part.FloorInsulation, strThickness, dblGroundArea * dblAratio, dblGroundPerimeter * dblPratio, dblThickness, dblFloorU, strFloorType)
                 Dim objFloor As SAP2009Data_Envelopes

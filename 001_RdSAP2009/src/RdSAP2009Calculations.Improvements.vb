@@ -176,6 +176,7 @@ Partial Public Class RdSAP2009Calculations
                 Case "R" : SetMeasure(IM, strLetter, "Status", s_R)
                 Case "NA" : SetMeasure(IM, strLetter, "Status", s_NA)
                 Case "AI" : SetMeasure(IM, strLetter, "Status", "Already Installed")
+                Case "SITS" : SetMeasure(IM, strLetter, "Status", "SAP Improvement Too Small")
             End Select
         Next
         IM.Current_SAPvalue = Energy_Normal.SAPValue
