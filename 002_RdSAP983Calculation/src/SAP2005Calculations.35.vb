@@ -295,7 +295,7 @@ Partial Public Class SAP2005Calculations
     ''' A ground floor with no U-value is worked out from its perimeter/area ratio and insulation.
     ''' </summary>
     Private Function FloorUValue(ByRef dblUValue As Double, ByVal strInsulationType As String, ByVal strInsulationThickness As String, ByVal dblArea As Double, ByVal dblPerimeter As Double, ByVal fWoodenFloor As Boolean) As Boolean
-        If dblUValue > 0 Or dblArea <= 0 Or dblPerimeter <= 0 Then Return True
+        If dblUValue > 0 Or dblArea <= 0 Or dblPerimeter <= 0 Or strInsulationType = "No heat loss through floor" Then Return True
         Return GetGroundFloorUValue(dblUValue, If(strInsulationType = Nothing Or strInsulationType = "N/A", "None", strInsulationType), strInsulationThickness, dblArea, dblPerimeter, fWoodenFloor)
     End Function
 

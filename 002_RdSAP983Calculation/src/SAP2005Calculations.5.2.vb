@@ -632,7 +632,7 @@ Partial Public Class SAP2005Calculations
     End Function
 
     Public Function CalculateZC(ByRef Energy As SAP2005Data, ByRef Calculations As PhaseOutputs, ByRef CalculationsDER As PhaseOutputs) As Boolean
-        Dim blnOK As Boolean
+        Dim blnOK As Boolean = True
 
         Dim dblFa As Double
         Dim strSQL As String
@@ -734,7 +734,7 @@ Partial Public Class SAP2005Calculations
 
         End If
 
-
+        Return blnOK
     End Function
 
     ''' <summary>
