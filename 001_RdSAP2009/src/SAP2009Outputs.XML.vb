@@ -211,9 +211,7 @@ Partial Public Class SAP2009Outputs
         'Find the RPD text to get the index number.
         strTableName = "ED_RPD"
         strFieldName = "Code"
-        strCriteria = "EnglishText = " & sqlText(objData.RPD)
-        ' The disclosure is matched on its English text, so Welsh text finds no row and the number
-        ' stays 0.
+        strCriteria = "Code = " & objData.RPD
         If sqlFindField(strTableName, strFieldName, objResult, strCriteria, Nothing) Then
             RelatedPartyDisclosureNumber = NullToInt(objResult, 0)
         End If

@@ -3041,7 +3041,8 @@ GO
 CREATE TABLE [dbo].[ED_Addenda] (
   [Circumstance] nvarchar(255) NULL,
   [Code] int NULL,
-  [Text] nvarchar(255) NULL
+  [EnglishText] nvarchar(max) NULL,
+  [WelshText] nvarchar(max) NULL
 )
 GO
 
@@ -8637,6 +8638,8 @@ CREATE TABLE [dbo].[Surveys - Energy Survey - Calculations] (
   [Field60Area] float NULL,
   [Field60Factor] float NULL,
   [Field60Flux] float NULL,
+  [Field60G] float NULL,
+  [Field60FF] float NULL,
   [Field61] float NULL,
   [Field61Area] float NULL,
   [Field61FF] float NULL,
@@ -9272,6 +9275,8 @@ CREATE TABLE [dbo].[Surveys - Energy Survey - Calculations Reduced] (
   [Field60Area] float NULL,
   [Field60Factor] float NULL,
   [Field60Flux] float NULL,
+  [Field60G] float NULL,
+  [Field60FF] float NULL,
   [Field61] float NULL,
   [Field61Area] float NULL,
   [Field61FF] float NULL,
@@ -14617,6 +14622,16 @@ INSERT INTO [dbo].[Product_FuelPrices] ([FuelType],[FuelCode],[CO2Emissions],[Un
 (N'Electricity (10-Hour On-Peak)',34,0.517,12.2,23),
 (N'Electricity (24 Hour Heating Tariff)',35,0.517,6.17,70),
 (N'Electricity (unspecified tariff)',39,0.517,11.46,0)
+GO
+
+-- ED_Addenda: the circumstances the RdSAP 2009 edit form lists (Circumstance) and the addendum text its certificate prints (EnglishText, WelshText); wording of our own
+INSERT INTO [dbo].[ED_Addenda] ([Code],[Circumstance],[EnglishText],[WelshText]) VALUES
+(1,N'Stone walls present, not insulated',N'The dwelling has stone walls. Insulating stone walls needs specialist advice, as the walls must be able to stay dry.',N'Mae gan yr annedd waliau cerrig. Mae angen cyngor arbenigol cyn inswleiddio waliau cerrig, gan fod rhaid i''r waliau allu aros yn sych.'),
+(2,N'System build present',N'The dwelling is of system-built construction. The type of construction should be checked before any wall insulation is fitted.',N'Mae''r annedd wedi''i hadeiladu gyda system adeiladu. Dylid gwirio''r math o adeiladwaith cyn gosod unrhyw inswleiddio waliau.'),
+(3,N'Narrow cavities',N'The cavity walls of the dwelling are narrow. A specialist should confirm that cavity wall insulation can be installed.',N'Mae waliau ceudod yr annedd yn gul. Dylai arbenigwr gadarnhau y gellir gosod inswleiddio waliau ceudod.'),
+(4,N'Access issues',N'Part of the dwelling could not be inspected, so some features have been assumed from its age and type.',N'Nid oedd modd archwilio rhan o''r annedd, felly rhagdybiwyd rhai nodweddion o''i hoed a''i math.'),
+(5,N'High exposure to wind-driven rain',N'The dwelling is highly exposed to wind-driven rain. Cavity wall insulation may not be suitable; a specialist should be consulted.',N'Mae''r annedd yn agored iawn i law a yrrir gan y gwynt. Efallai na fydd inswleiddio waliau ceudod yn addas; dylid ymgynghori ag arbenigwr.'),
+(6,N'Listed building or conservation area',N'The dwelling is a listed building or is in a conservation area. Consent may be needed before the recommended measures are carried out.',N'Mae''r annedd yn adeilad rhestredig neu mewn ardal gadwraeth. Efallai y bydd angen caniatâd cyn cyflawni''r mesurau a argymhellir.')
 GO
 
 -- ED_RPD: related party disclosure choices of the RdSAP 2009 certificate (the edit form lists them and saves their code)
