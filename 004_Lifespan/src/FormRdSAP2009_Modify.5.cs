@@ -90,7 +90,7 @@ namespace Lifespan
                 intAddendaCode = SaveAddenda();
 
                 // General
-                reNormal.SAPversion = SAP2005General.GetSapVersion();
+                reNormal.SAPversion = SAP2009Calculations.SAP_VERSION;
                 reNormal.SAPSystem = SAP2005General.GetSapSystem();
                 // A fixed competency text is written on every normal save, whatever was stored
                 // before.
@@ -653,9 +653,8 @@ namespace Lifespan
                 {
                     reNormal.NoOfLights = Convert.ToInt16(this.NoOfLights.Text);
                     reNormal.NoOfLEL = Convert.ToInt16(this.NoOfLEL.Text);
-                    // The lamp counts and the percentage are all parsed as 16-bit integers. This
-                    // line does not derive the percentage from the two counts.
-                    reNormal.LELPercentage = Convert.ToInt16(this.LELPercentage.Text);
+                    // The lamp counts are parsed as 16-bit integers; the percentage is derived from them.
+                    reNormal.LELPercentage = reNormal.NoOfLights > 0 ? 100 * reNormal.NoOfLEL / reNormal.NoOfLights : 0;
                 }
 
                 if (fModeNormal || intBatchApplyMode == Lifespan.Business_Objects.RdSAP2005BusObj.BatchApplyMode.ImprovementMeasureU)

@@ -628,7 +628,7 @@ namespace Lifespan {
         }
 
 		/// <summary>
-		/// Writes the nine report PDFs into a folder named by the project label under the temp
+		/// Writes the nine report PDFs and the certificate into a folder named by the project label under the temp
 		/// output directory. Each report gets its own output object.
 		/// </summary>
 		private void SaveOutputDocuments() {
@@ -681,11 +681,18 @@ namespace Lifespan {
 			strFileName = strPath + @"\Improvements.pdf";
 			objOutput = new SAP2009Outputs();
 			objOutput.Save(strFileName, SAP2009Outputs.sapOutputType.sapOutputType_ImprovementsRDSAP, Project, feNormal, ref calcNormal, feImproved, im);
+
+			// The certificate, where the Output Documents menu opens it.
+			strFileName = strPath + @"\EPC.pdf";
+			objOutput = new SAP2009Outputs();
+			string strRRN = RdSAP2009EPCHelper.ConstructRRN.Generate(Project.UPRN, Convert.ToDateTime(reNormal.SurveyDate), RdSAP2009EPCHelper.ConstructRRN.ReportTypes.EnergyPerformanceCertificate);
+			using (System.IO.MemoryStream objEPC = objOutput.SaveEPC(HeatDemandRHI, im, EnergyUse, eb, new SAP2009Outputs.SAP2009Recommendations(im, reNormal), Project, new SAP2009General.UserDetails(), new SAP2009General.SchemeDetails(),
+				reNormal, calcNormal, feNormal, RdSAP2009EPCHelper.LoadAddendaItemText(reNormal), strRRN, RdSAP2009EPCHelper.LoadRelatedPartyDisclosure(reNormal)))
+				System.IO.File.WriteAllBytes(strFileName, objEPC.ToArray());
 		}
 
 		/// <summary>
-		/// Removes the same files as SaveOutputDocuments, plus EPC.pdf, and then the project
-		/// folder.
+		/// Removes the same files as SaveOutputDocuments and then the project folder.
 		/// </summary>
 		private void DeleteOutputDocuments() {
 
@@ -722,8 +729,6 @@ namespace Lifespan {
 			strFileName = strPath + @"\Improvements.pdf";
 			objGeneral.DeleteFile(strFileName);
 
-			// EPC.pdf is never written by SaveOutputDocuments, but it is deleted here so the
-			// folder can be emptied.
 			strFileName = strPath + @"\EPC.pdf";
 			objGeneral.DeleteFile(strFileName);
 
