@@ -989,10 +989,10 @@ namespace Lifespan
             this.copyToolStripMenuItem.Text = "copy Tool Strip Menu Item";
             this.helpToolStripMenuItem.Text = "help Tool Strip Menu Item";
             this.manuallyAssignRRNToolStripMenuItem.Text = "manually Assign RRNTool Strip Menu Item";
-            this.postAssessmentToCompanyAccountToolStripMenuItem.Text = "post Assessment To Company Account Tool Strip Menu Item";
+            this.postAssessmentToCompanyAccountToolStripMenuItem.Text = "Post Assessment to Company Account";
             this.rdSAP2005AssessmentToolStripMenuItem.Text = "rd SAP2005Assessment Tool Strip Menu Item";
             this.rdSAPConversionToolStripMenuItem.Text = "rd SAPConversion Tool Strip Menu Item";
-            this.synchroniseToolStripMenuItem.Text = "synchronise Tool Strip Menu Item";
+            this.synchroniseToolStripMenuItem.Text = "Synchronise";
             this.toolStripMenuItemEditSAP2005ImprovementMeasures.Text = "Edit SAP2005Improvement Measures";
             this.viewLastLodgedEPCToolStripMenuItem.Text = "view Last Lodged EPCTool Strip Menu Item";
             this.visitIxbevexcomToolStripMenuItem.Text = "visit Ixbevexcom Tool Strip Menu Item";
@@ -1472,6 +1472,19 @@ namespace Lifespan
             this.copyToolStripMenuItem.Click += this.copyToolStripMenuItem_Click;
             this.rdSAPConversionToolStripMenuItem.Click += this.rdSAPConversionToolStripMenuItem_Click;
             this.manuallyAssignRRNToolStripMenuItem.Click += this.manuallyAssignRRNToolStripMenuItem_Click;
+            this.ToolStripMenuItemCopy.Click += this.copyToolStripMenuItem_Click;
+            this.synchroniseToolStripMenuItem.Click += this.buttonSynchronies_Click;
+            this.postAssessmentToCompanyAccountToolStripMenuItem.Click += this.buttonPostForLodgement_Click;
+            // Each control is named as its field; the fields (boxes named as their columns) get the menu,
+            // so Filter By Selection reads the field it was opened on.
+            foreach (System.Reflection.FieldInfo fi in typeof(UserControlRdSAP2005).GetFields(System.Reflection.BindingFlags.Instance | System.Reflection.BindingFlags.NonPublic))
+            {
+                System.Windows.Forms.Control field = fi.GetValue(this) as System.Windows.Forms.Control;
+                if (field == null) continue;
+                field.Name = fi.Name;
+                if ((field is System.Windows.Forms.TextBox || field is System.Windows.Forms.CheckBox) && char.IsUpper(fi.Name[0]) && System.Array.IndexOf(new[] { "BoilerTypeTitle", "CHPfuel", "PanelAddendum", "RegionComboBox" }, fi.Name) < 0)
+                    field.ContextMenuStrip = this.contextMenuStripRdSAP2005;
+            }
             this.Name = "UserControlRdSAP2005";
             this.Size = new System.Drawing.Size(900, 640);
         }
