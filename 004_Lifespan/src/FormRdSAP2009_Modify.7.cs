@@ -685,8 +685,9 @@ namespace Lifespan {
 			// The certificate, where the Output Documents menu opens it.
 			strFileName = strPath + @"\EPC.pdf";
 			objOutput = new SAP2009Outputs();
+			SAP2009General.UserDetails objUD = objGeneral.GetUserDetails();
 			string strRRN = RdSAP2009EPCHelper.ConstructRRN.Generate(Project.UPRN, Convert.ToDateTime(reNormal.SurveyDate), RdSAP2009EPCHelper.ConstructRRN.ReportTypes.EnergyPerformanceCertificate);
-			using (System.IO.MemoryStream objEPC = objOutput.SaveEPC(HeatDemandRHI, im, EnergyUse, eb, new SAP2009Outputs.SAP2009Recommendations(im, reNormal), Project, new SAP2009General.UserDetails(), new SAP2009General.SchemeDetails(),
+			using (System.IO.MemoryStream objEPC = objOutput.SaveEPC(HeatDemandRHI, im, EnergyUse, eb, new SAP2009Outputs.SAP2009Recommendations(im, reNormal), Project, objUD, objGeneral.GetSchemeDetails(objUD.CertificateNumber),
 				reNormal, calcNormal, feNormal, RdSAP2009EPCHelper.LoadAddendaItemText(reNormal), strRRN, RdSAP2009EPCHelper.LoadRelatedPartyDisclosure(reNormal)))
 				System.IO.File.WriteAllBytes(strFileName, objEPC.ToArray());
 		}

@@ -36,7 +36,7 @@ Public Class RdSAP2009DatabaseTests
     Public Sub New(db As ShippedDatabase)
     End Sub
 
-    Private Shared Function Dwelling(fGasSemi As Boolean) As RdSAP2009Data
+    Friend Shared Function Dwelling(fGasSemi As Boolean) As RdSAP2009Data
         Dim r As New RdSAP2009Data
         r.Region = "England and Wales" : r.WindowAreaMain = "Typical" : r.DoubleGlazingPercentageMain = 100
         r.RoofConstructionMain = "Pitched (Slates or Tiles)" : r.RoofInsulationTypeMain = "Between Joists" : r.GroundFloorInsulation = "As Built" : r.WallInsulationMain = "As Built"

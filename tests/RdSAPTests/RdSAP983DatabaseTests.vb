@@ -51,7 +51,7 @@ Public Class RdSAP983DatabaseTests
     End Sub
 
     ' A semi-detached 1930s cavity-wall house with a regular gas boiler, as the form saves it.
-    Private Shared Function House() As SAP2005Calculations.SAP2005DataReduced
+    Friend Shared Function House() As SAP2005Calculations.SAP2005DataReduced
         Dim re As New SAP2005Calculations.SAP2005DataReduced
         re.Region = "England and Wales" : re.DwellingType1 = "House" : re.DwellingType2 = "Semi-detached"
         re.AgeBandMain = "C" : re.AgeBandRoof = "Not Applicable" : re.AgeBandExtension = "Not Applicable" : re.AgeBandExtension2 = "Not Applicable"

@@ -1,0 +1,92 @@
+' 001's rating, improvement statuses, lodgement XML and certificate texts against the shipped database.
+Public Class RdSAP2009LodgementTests
+    Implements IClassFixture(Of ShippedDatabase)
+
+    Public Sub New(db As ShippedDatabase)
+    End Sub
+
+    ' The gas semi as the edit form saves it: every list it leaves unused reads "Not Applicable".
+    Private Shared Function SavedDwelling() As RdSAP2009Data
+        Dim boxed As ValueType = RdSAP2009DatabaseTests.Dwelling(True)
+        For Each fi In GetType(RdSAP2009Data).GetFields()
+            If fi.FieldType Is GetType(String) AndAlso fi.GetValue(boxed) Is Nothing Then fi.SetValue(boxed, SAP2009Calculations.s_NA)
+        Next
+        Dim r = CType(boxed, RdSAP2009Data)
+        r.PrimaryHeatingType1_2 = "None" : r.GroundFloorType = "Ground Floor" : r.DimensionType = "Internal" : r.VentilationType = "Natural"
+        r.ConservatoryType = "No Conservatory" : r.DoubleGlazingTypeMain = "Double" : r.DoubleGlazingInstalledMain = "B] 2002 or Later"
+        r.TransactionType = "Rental (Social)" : r.SurveyDate = #3/1/2010#
+        Return r
+    End Function
+
+    Private Shared Function Rate(ByRef re As RdSAP2009Data, ByRef fe As SAP2009Calculations.SAP2009Data, ByRef c As SAP2009Calculations.a, ByRef im As SAP2009Calculations.SAP2009Improvements, ByRef eu As SAP2009Calculations.SAP2009EnergyUse) As RdSAP2009Calculations
+        Dim calc As New RdSAP2009Calculations, reI As RdSAP2009Data = Nothing, feI As SAP2009Calculations.SAP2009Data = Nothing, cI As SAP2009Calculations.a = Nothing
+        im = New SAP2009Calculations.SAP2009Improvements : eu = New SAP2009Calculations.SAP2009EnergyUse
+        calc.CalculateRDSAP2009_Initialise2()
+        Assert.True(calc.CalculateRDSAP2009(re, fe, c, SAP2009Calculations.sapCalculationType.sapCalculationType_SAP, False), calc.ErrorMessage)
+        Assert.True(calc.RDCalculateImprovementMeasures(re, c, reI, feI, cI, im, eu, SAP2009Calculations.sapCalculationType.sapCalculationType_SAP, False), calc.ErrorMessage)
+        Return calc
+    End Function
+
+    ' A mid-floor flat over a heated flat loses no heat through its floor (the form offers "Above Heated Space").
+    <Fact>
+    Public Sub FlatAboveHeatedSpaceLosesNoHeatThroughItsFloor()
+        Dim fe As New List(Of SAP2009Calculations.SAP2009Data), sap As New List(Of Integer)
+        For Each strFloor As String In {"Above Heated Space", "Above Unheated Space"}
+            Dim re = RdSAP2009DatabaseTests.Dwelling(True), f As SAP2009Calculations.SAP2009Data = Nothing, c As SAP2009Calculations.a = Nothing
+            re.DwellingType1 = "Flat" : re.DwellingType2 = "Mid-Terrace" : re.DwellingType3 = "Mid-Floor" : re.BlockFloorType = strFloor
+            re.RoofConstructionMain = "Another Dwelling Above" : re.FirstFloorArea = 0 : re.NoOfStoreys = 1
+            Dim calc As New RdSAP2009Calculations
+            calc.CalculateRDSAP2009_Initialise2()
+            Assert.True(calc.CalculateRDSAP2009(re, f, c, SAP2009Calculations.sapCalculationType.sapCalculationType_SAP, False), calc.ErrorMessage)
+            fe.Add(f) : sap.Add(re.SAPrating)
+        Next
+        Dim IsFloor As Predicate(Of SAP2009Calculations.SAP2009Data_Envelopes) = Function(e) e.EnvelopeTypeCode = SAP2009Calculations.sapEnvelopeType.sapEnvelopeType_GroundFloor Or e.EnvelopeTypeCode = SAP2009Calculations.sapEnvelopeType.sapEnvelopeType_ExposedFloor
+        Assert.False(Array.Exists(fe(0).Envelopes, IsFloor))
+        Assert.True(Array.Exists(fe(1).Envelopes, IsFloor))
+        Assert.True(sap(0) > sap(1))
+    End Sub
+
+    ' Loft insulation on the gas semi's 100 mm loft gains less than a SAP point: the status is saved as its text.
+    <Fact>
+    Public Sub MeasureGainingTooLittleIsSavedWithItsStatusText()
+        Dim re = RdSAP2009DatabaseTests.Dwelling(True), fe As SAP2009Calculations.SAP2009Data = Nothing, c As SAP2009Calculations.a = Nothing
+        Dim im As SAP2009Calculations.SAP2009Improvements = Nothing, eu As SAP2009Calculations.SAP2009EnergyUse = Nothing
+        Rate(re, fe, c, im, eu)
+        Assert.Equal("SAP Improvement Too Small", im.A_Status)
+    End Sub
+
+    ' The lodgement XML carries the disclosure code the edit form stores (ED_RPD.Code).
+    <Fact>
+    Public Sub LodgementXmlCarriesTheStoredRelatedPartyCode()
+        Dim re = SavedDwelling(), fe As SAP2009Calculations.SAP2009Data = Nothing, c As SAP2009Calculations.a = Nothing
+        Dim im As SAP2009Calculations.SAP2009Improvements = Nothing, eu As SAP2009Calculations.SAP2009EnergyUse = Nothing
+        Dim calc = Rate(re, fe, c, im, eu)
+        Dim eb As New SAP2009Calculations.SAP2009EnergyBanding
+        calc.RDCalculateEnergyBanding(re, fe, c, eb)
+        re.RPD = 3 : fe.RPD = re.RPD : fe.SurveyDate = "01/03/2010"
+        Dim project As New SAP2009Calculations.SAP2009Project
+        project.UPRN = "1000000001" : project.Address1 = "3 Mill Lane" : project.CertificateDate = #3/2/2010#
+        Dim general As New SAP2009General, ud = general.GetUserDetails()
+        Dim strFile As String = IO.Path.GetTempFileName()
+        Call New SAP2009Outputs().SaveXMLRDSAP(strFile, project, fe, c, eb, eu, im, New SAP2009Calculations.SAP2009HeatDemand, re, New SAP2009Outputs.SAP2009Recommendations(im, re),
+                                               general.GetSchemeDetails(ud.CertificateNumber), ud, RdSAP2009EPCHelper.LoadRelatedPartyDisclosure(re), RdSAP2009EPCHelper.LoadAddendaItemText(re))
+        Dim strXml As String = IO.File.ReadAllText(strFile)
+        IO.File.Delete(strFile)
+        Assert.Equal("3", Text.RegularExpressions.Regex.Match(strXml, "Related-Party-Disclosure-Number>(\d+)<").Groups(1).Value)
+    End Sub
+
+    ' The certificate's addenda come from ED_Addenda in the certificate's language.
+    <Fact>
+    Public Sub AddendaTextsComeInTheCertificatesLanguage()
+        Dim re = RdSAP2009DatabaseTests.Dwelling(True)
+        re.Addenda1 = 5 : re.Addenda2 = 1
+        Dim english = RdSAP2009EPCHelper.LoadAddendaItemText(re)
+        re.WelshEPC = True
+        Dim welsh = RdSAP2009EPCHelper.LoadAddendaItemText(re)
+        Assert.Equal(2, english.Length)
+        Assert.StartsWith("The dwelling has stone walls", english(0))
+        Assert.Contains("wind-driven rain", english(1))
+        Assert.StartsWith("Mae gan yr annedd waliau cerrig", welsh(0))
+    End Sub
+
+End Class
