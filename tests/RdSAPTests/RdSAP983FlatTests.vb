@@ -1,0 +1,67 @@
+Imports RdSAP983Calculation
+
+' 002's flats, batch calculation by property code and zero-carbon test against the shipped database.
+Public Class RdSAP983FlatTests
+    Implements IClassFixture(Of ShippedSAPDatabase)
+
+    Private ReadOnly objDatabase As ShippedSAPDatabase
+
+    Public Sub New(ByVal objDatabase As ShippedSAPDatabase)
+        Me.objDatabase = objDatabase
+    End Sub
+
+    ' A mid-floor flat over another dwelling ("Above Heated Space" on the RdSAP 2005 form) is rated with no floor loss.
+    <Fact>
+    Public Sub FlatAboveAnotherDwellingIsRatedWithoutFloorLoss()
+        Dim calc As New SAP2005Calculations(objDatabase.ConnectionString)
+        Dim floorLoss As New List(Of Double), sap As New List(Of Integer)
+        For Each strFloor As String In {"Above Heated Space", "Above Unheated Space"}
+            Dim re As SAP2005Calculations.SAP2005DataReduced = RdSAP983DatabaseTests.House(), rd As New SAP2005Calculations.SAP2005Data, ri As New SAP2005Calculations.PhaseOutputs
+            re.DwellingType1 = "Flat" : re.DwellingType2 = "Mid-Terrace" : re.BlockFloorType = strFloor
+            re.BlockCorridorType = "No Corridor" : re.BlockFloorLevel = 1 : re.BlockNoOfStoreys = 3
+            re.RoofConstructionMain = "Another Dwelling Above" : re.FirstFloorArea = 0 : re.NoOfStoreys = 1
+            Assert.True(calc.CalculateRDSAP2005(re, rd, ri), calc.ErrorMessage)
+            floorLoss.Add(ri.dblField28) : sap.Add(rd.SAPrating)
+        Next
+        Assert.Equal(0.0, floorLoss(0))
+        Assert.True(floorLoss(1) > 0)
+        Assert.True(sap(0) > sap(1))
+    End Sub
+
+    ' The batch by property code rates the saved survey and writes its calculation rows.
+    <Fact>
+    Public Sub BatchByPropertyCodeSavesTheCalculation()
+        Dim calc As New SAP2005Calculations(objDatabase.ConnectionString)
+        Dim re As SAP2005Calculations.SAP2005DataReduced = RdSAP983DatabaseTests.House()
+        re.PropertyCode = 900101
+        calc.sqlOpenConnection()
+        calc.sqlAppend("Surveys - Energy Survey - Data Reduced", calc.FormatReducedEnergyFieldNames(), calc.FormatReducedEnergyFieldValues(re))
+        calc.sqlCloseConnection()
+        Assert.True(calc.CalculateRDSAP2005_PropertyCode(900101), calc.ErrorMessage)
+        Dim objSAP As Object = Nothing, objReduced As Object = Nothing
+        calc.sqlOpenConnection()
+        calc.sqlFindField("Surveys - Energy Survey - Calculations", "SAPRating", objSAP, "PropertyCode = 900101")
+        calc.sqlFindField("Surveys - Energy Survey - Calculations Reduced", "SAPRating", objReduced, "PropertyCode = 900101")
+        calc.sqlCloseConnection()
+        Assert.InRange(CInt(objSAP), 1, 100)
+        Assert.True(CInt(objReduced) > CInt(objSAP))
+    End Sub
+
+    ' A dwelling that passes the zero-carbon test reaches Code for Sustainable Homes level 6.
+    <Fact>
+    Public Sub ZeroCarbonDwellingReachesLevelSix()
+        Dim calc As New SAP2005Calculations(objDatabase.ConnectionString)
+        Dim energy As New SAP2005Calculations.SAP2005Data, c As New SAP2005Calculations.PhaseOutputs, cDER As New SAP2005Calculations.PhaseOutputs
+        energy.ZCpresent = True : energy.ZCelectricity = 30 : energy.DERValue = -2 : energy.TERValue = 25 : energy.BRegsRegion = "England"
+        energy.PrimaryHeatingType = "Individual heating system"
+        c.dblField5 = 90 : c.dblField38 = 0.7 : c.DERValue = -2 : cDER.DERValue = -2
+        calc.sqlOpenConnection()
+        Dim fOK As Boolean = calc.CalculateZC(energy, c, cDER)
+        calc.sqlCloseConnection()
+        calc.CalculateCSH(energy, c)
+        Assert.True(fOK)
+        Assert.True(energy.ZCpass)
+        Assert.Equal(6, energy.CSH)
+    End Sub
+
+End Class
