@@ -1,0 +1,133 @@
+using System.IO;
+using System.Linq;
+using System.Windows.Forms;
+using Lifespan;
+using Lifespan.Common;
+using Lifespan.Data_Access_Objects;
+using Lifespan.Transfer_Objects;
+using Lifespan.Core;
+using Xunit;
+
+namespace LifespanTests
+{
+    /// <summary>The RdSAP 2005 and 2009 screens against the shipped database.</summary>
+    public class EnergyScreenTests : IClassFixture<ShippedDatabase>
+    {
+        readonly ShippedDatabase database;
+        public EnergyScreenTests(ShippedDatabase database)
+        {
+            this.database = database;
+            var builder = new System.Data.SqlClient.SqlConnectionStringBuilder(database.ConnectionString);
+            SystemSettings.SQLServer = builder.DataSource;
+            SystemSettings.SQLDatabase = builder.InitialCatalog;
+            SystemSettings.OrganisationSettings = new SystemOrganisationSettings();
+            RdSAP2009.SAP2009sqlInterface.sqlSetConnectionString(database.ConnectionString);
+        }
+
+        static int NewProperty(SQLServer server, string uprn)
+        {
+            new AddressDao().CreateAddress(new Address { UPRN = uprn, Address1 = "3 Mill Lane", Town = "York", Postcode = "YO1 1AA" }, server);
+            return new AddressDao().SelectAddress(uprn, server).PropertyCode;
+        }
+
+        // A 1930s gas semi saved as the RdSAP 2009 form saves it.
+        static RdSAP2009.SAP2009.RdSAP2009Data GasSemi(int code)
+        {
+            var r = new RdSAP2009.SAP2009.RdSAP2009Data();
+            foreach (var f in typeof(RdSAP2009.SAP2009.RdSAP2009Data).GetFields().Where(f => f.FieldType == typeof(string)))
+                f.SetValueDirect(__makeref(r), "Not Applicable");
+            r.PropertyCode = code; r.SurveyDate = new System.DateTime(2010, 3, 1); r.TransactionType = "Rental (Social)"; r.RPD = 1;
+            r.Region = "England and Wales"; r.DwellingType1 = "House"; r.DwellingType2 = "Semi-Detached"; r.AgeBandMain = "C] 1930-1949"; r.DimensionType = "Internal";
+            r.NoOfRooms = 5; r.NoOfHeatedRooms = 5; r.NoOfStoreys = 2; r.VentilationType = "Natural"; r.ConservatoryType = "No Conservatory";
+            r.GroundFloorArea = 40; r.FirstFloorArea = 40; r.GroundFloorPerimeter = 26; r.FirstFloorPerimeter = 26; r.GroundFloorHeight = 2.4; r.FirstFloorHeight = 2.4;
+            r.WallConstructionMain = "Cavity"; r.WallInsulationMain = "As Built"; r.RoofConstructionMain = "Pitched (Slates or Tiles)"; r.RoofInsulationTypeMain = "Between Joists";
+            r.RoofInsulationThicknessMain = "100mm"; r.GroundFloorType = "Ground Floor"; r.GroundFloorConstruction = "Suspended Timber"; r.GroundFloorInsulation = "As Built";
+            r.WindowAreaMain = "Typical"; r.DoubleGlazingTypeMain = "Double"; r.DoubleGlazingInstalledMain = "B] 2002 or Later"; r.DoubleGlazingPercentageMain = 100;
+            r.PrimaryHeatingType1 = "Individual heating system"; r.PrimaryHeatingType2 = "Gas"; r.PrimaryHeatingType3 = "Gas boilers post 1998"; r.PrimaryHeatingType4 = "Condensing, auto ignition";
+            r.HeatingCodePrimary = 102; r.PrimaryHeatingGroup = 1; r.BoilerSelect = "SAP 2009 Table 4b"; r.PrimaryHeatingControlType = "Programmer, room thermostat and TRVs";
+            r.PrimaryHeatingEmitterType = "Radiators"; r.PrimaryHeatingType1_2 = "None"; r.SecondaryHeatingType1 = "None"; r.MeterType = "Single"; r.MainsGasAvailable = true;
+            r.WaterHeatingType = "From main heating system"; r.WaterHeatingFuel = "Gas"; r.CylinderSize = "Normal (90-130 litres)"; r.CylinderStatPresent = true;
+            r.CylinderInsulationType = "Foam"; r.CylinderInsulationThickness = "25mm";
+            return r;
+        }
+
+        // Saving an RdSAP 2009 survey with 2 of 10 low-energy outlets stores 20%, 001's version, and the certificate the Output Documents menu opens.
+        [Fact]
+        public void RdSAP2009SaveStoresTheLightingShareAndWritesTheCertificate()
+        {
+            SystemSettings.TempPath = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), "e2-" + System.Guid.NewGuid().ToString("N"))).FullName;
+            using (var server = new SQLServer(database.ConnectionString))
+            {
+                int code = NewProperty(server, "E2-1");
+                var sap = new RdSAP2009.RdSAP2009Calculations();
+                var re = GasSemi(code);
+                server.Execute("insert into [P_Data_RDSAP] (" + sap.FormatReducedEnergyFieldNames() + ") values (" + sap.FormatReducedEnergyFieldValues(re) + ")");
+                using (var form = new FormRdSAP2009_Modify())
+                {
+                    form.SetMode_Normal();
+                    form.LoadData(code, false);
+                    form.Show();
+                    form.NoOfLights.Text = "10";
+                    form.NoOfLEL.Text = "2";
+                    ((CheckBox)form.Controls.Find("SaveReports", true)[0]).Checked = true;
+                    ((Button)form.Controls.Find("btnCalculate", true)[0]).PerformClick();
+                    ((Button)form.Controls.Find("btnSave", true)[0]).PerformClick();
+                }
+                var row = server.GetDataRow("select [LELPercentage], [SAPversion] from [P_Data_RDSAP] where [PropertyCode] = " + code);
+                Assert.Equal(20, ConvertAdapter.ToInt32(row["LELPercentage"]));
+                Assert.Equal(RdSAP2009.SAP2009Calculations.SAP_VERSION, row["SAPversion"]);
+                Assert.True(File.Exists(Path.Combine(SystemSettings.TempPath, "RdSAP2009Outputs", "pID_" + code, "EPC.pdf")));
+            }
+        }
+
+        // RdSAP 2005 > Filter By Selection on a survey's wall construction keeps the properties whose walls match.
+        [Fact]
+        public void RdSAP2005FilterBySelectionKeepsThePropertiesWithTheClickedValue()
+        {
+            using (var server = new SQLServer(database.ConnectionString))
+            {
+                int cavity = NewProperty(server, "E2-5C"), solid = NewProperty(server, "E2-5S");
+                server.Execute("insert into [983 RdSAP2005-Surveys - Energy Survey - Data Reduced] ([PropertyCode], [WallConstructionMain], [NoOfRooms]) values (" + cavity + ", 'Cavity', 5), (" + solid + ", 'Solid Brick', 4)");
+                ListViewItem[] list = null;
+                Utilities.PropertyFilter = new PropertyListFilter(server, ref list);
+                SystemSettings.CurrentUser = new UserAccount { ModulesEnergyEfficiency = 1 };
+                var tab = new UserControlRdSAP2005();
+                tab.LoadFormData(cavity);
+                Control field = tab.Controls.Find("WallConstructionMain", true)[0];
+                // As Mono's right-click on the field does (Control.WmContextMenu).
+                typeof(ContextMenuStrip).GetMethod("SetSourceControl", System.Reflection.BindingFlags.Instance | System.Reflection.BindingFlags.NonPublic).Invoke(field.ContextMenuStrip, new object[] { field });
+                field.ContextMenuStrip.Show(field, System.Drawing.Point.Empty);
+                field.ContextMenuStrip.Items.Cast<ToolStripItem>().First(item => item.Text == "Filter By Selection").PerformClick();
+                Utilities.PropertyFilter.GetProperties();
+                Assert.Equal(new[] { "E2-5C" }, Utilities.PropertyFilter.AddressItemArray.Select(item => item.SubItems[0].Text).Where(uprn => uprn.StartsWith("E2-5")));
+            }
+        }
+
+        // RdSAP 2005 > Copy, Synchronise and Post Assessment to Company Account open the windows of their page buttons and copy handler.
+        [Fact]
+        public void RdSAP2005MenuItemsOpenTheirWindows()
+        {
+            using (var server = new SQLServer(database.ConnectionString))
+            {
+                int code = NewProperty(server, "E2-6");
+                server.Execute("insert into [983 RdSAP2005-Surveys - Energy Survey - Data Reduced] ([PropertyCode], [WallConstructionMain], [NoOfRooms]) values (" + code + ", 'Cavity', 5)");
+                SystemSettings.CurrentUser = new UserAccount { ModulesEnergyEfficiency = 1 };
+                SystemSettings.RdSap2005Username = "assessor";
+                SystemSettings.RdSap2005Password = "x";
+                ListViewItem[] list = null;
+                Utilities.PropertyFilter = new PropertyListFilter(server, ref list);
+                var tab = new UserControlRdSAP2005();
+                tab.LoadFormData(code);
+                tab.CreateControl(); Application.DoEvents();  // as when the page is first shown (its Load reports that this test has no main window)
+                var opened = new System.Collections.Generic.List<string>();
+                var timer = new Timer { Interval = 300 };
+                timer.Tick += (s, e) => { foreach (Form f in Application.OpenForms.Cast<Form>().Where(f => f.Modal).ToList()) { opened.Add(f.GetType().Name); f.Close(); } };
+                timer.Start();
+                foreach (string text in new[] { "Copy", "Synchronise", "Post Assessment to Company Account" })
+                    tab.ContextMenuStrip.Items.Cast<ToolStripItem>().First(item => item.Text == text).PerformClick();
+                timer.Stop();
+                Assert.Equal(new[] { "FormCopyComponents", "FormRdSAP2005Synchronise", "FormGenericPropertySelection" }, opened);
+            }
+        }
+    }
+}
