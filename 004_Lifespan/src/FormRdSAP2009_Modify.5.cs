@@ -700,6 +700,7 @@ namespace Lifespan
                 reNormal.BlockWallLength = Convert.ToDouble(this.BlockWallLength.Text);
                 reNormal.BlockFloorLevel = Convert.ToInt16(this.BlockFloorLevel.Text);
                 reNormal.BlockNoOfStoreys = Convert.ToInt16(this.BlockNoOfStoreys.Text);
+                reNormal.BlockFloorType = this.BlockFloorType.Text;
             }
 
             if (fModeNormal)
