@@ -1483,7 +1483,10 @@ namespace Lifespan
                 if (field == null) continue;
                 field.Name = fi.Name;
                 if ((field is System.Windows.Forms.TextBox || field is System.Windows.Forms.CheckBox) && char.IsUpper(fi.Name[0]) && System.Array.IndexOf(new[] { "BoilerTypeTitle", "CHPfuel", "PanelAddendum", "RegionComboBox" }, fi.Name) < 0)
+                {
+                    field.ContextMenu = null;  // Mono's text boxes carry an edit menu of their own, which would show instead
                     field.ContextMenuStrip = this.contextMenuStripRdSAP2005;
+                }
             }
             this.Name = "UserControlRdSAP2005";
             this.Size = new System.Drawing.Size(900, 640);

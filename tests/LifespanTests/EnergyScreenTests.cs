@@ -94,9 +94,8 @@ namespace LifespanTests
                 var tab = new UserControlRdSAP2005();
                 tab.LoadFormData(cavity);
                 Control field = tab.Controls.Find("WallConstructionMain", true)[0];
-                // As Mono's right-click on the field does (Control.WmContextMenu).
-                typeof(ContextMenuStrip).GetMethod("SetSourceControl", System.Reflection.BindingFlags.Instance | System.Reflection.BindingFlags.NonPublic).Invoke(field.ContextMenuStrip, new object[] { field });
-                field.ContextMenuStrip.Show(field, System.Drawing.Point.Empty);
+                // The right-click's message, as the window system sends it to the field.
+                typeof(Control).GetMethod("WndProc", System.Reflection.BindingFlags.Instance | System.Reflection.BindingFlags.NonPublic).Invoke(field, new object[] { Message.Create(field.Handle, 0x007B, field.Handle, new System.IntPtr(-1)) });
                 field.ContextMenuStrip.Items.Cast<ToolStripItem>().First(item => item.Text == "Filter By Selection").PerformClick();
                 Utilities.PropertyFilter.GetProperties();
                 Assert.Equal(new[] { "E2-5C" }, Utilities.PropertyFilter.AddressItemArray.Select(item => item.SubItems[0].Text).Where(uprn => uprn.StartsWith("E2-5")));
