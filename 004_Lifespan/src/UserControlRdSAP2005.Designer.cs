@@ -1472,6 +1472,22 @@ namespace Lifespan
             this.copyToolStripMenuItem.Click += this.copyToolStripMenuItem_Click;
             this.rdSAPConversionToolStripMenuItem.Click += this.rdSAPConversionToolStripMenuItem_Click;
             this.manuallyAssignRRNToolStripMenuItem.Click += this.manuallyAssignRRNToolStripMenuItem_Click;
+            this.ToolStripMenuItemCopy.Click += this.copyToolStripMenuItem_Click;
+            this.synchroniseToolStripMenuItem.Click += this.buttonSynchronies_Click;
+            this.postAssessmentToCompanyAccountToolStripMenuItem.Click += this.buttonPostForLodgement_Click;
+            // Each control is named as its field; the fields (boxes named as their columns) get the menu,
+            // so Filter By Selection reads the field it was opened on.
+            foreach (System.Reflection.FieldInfo fi in typeof(UserControlRdSAP2005).GetFields(System.Reflection.BindingFlags.Instance | System.Reflection.BindingFlags.NonPublic))
+            {
+                System.Windows.Forms.Control field = fi.GetValue(this) as System.Windows.Forms.Control;
+                if (field == null) continue;
+                field.Name = fi.Name;
+                if ((field is System.Windows.Forms.TextBox || field is System.Windows.Forms.CheckBox) && char.IsUpper(fi.Name[0]) && System.Array.IndexOf(new[] { "BoilerTypeTitle", "CHPfuel", "PanelAddendum", "RegionComboBox" }, fi.Name) < 0)
+                {
+                    field.ContextMenu = null;  // Mono's text boxes carry an edit menu of their own, which would show instead
+                    field.ContextMenuStrip = this.contextMenuStripRdSAP2005;
+                }
+            }
             this.Name = "UserControlRdSAP2005";
             this.Size = new System.Drawing.Size(900, 640);
         }
