@@ -222,7 +222,7 @@ namespace Lifespan {
 				}
 				else {
 					FormFileTransfer.FileTransfer client = new FormFileTransfer.FileTransfer();
-					client.AppendDownload("http://www.sap-lodgement.example/members/RetrieveReport.aspx?rrn=" + textBoxRRN.Text, tempReportName, null);
+					client.AppendDownload(Lifespan.Properties.Settings.Default.Lifespan_LodgedReports_Service + "RetrieveReport.aspx?rrn=" + textBoxRRN.Text, tempReportName, null);
 
 					FormFileTransfer formFileTransfer = new FormFileTransfer();
 					formFileTransfer.LoadFormData("Downloading lodged energy performance certificate for "+Address1.Text+" surveyed on "+SurveyDate.Text, client, true);
