@@ -238,5 +238,83 @@ namespace LifespanTests
                 Assert.Equal(letter.Substring(1) == "1", ConvertAdapter.ToBoolean(server.ExecuteScalar("select [" + letter[0] + "_Selected] from [983 RdSAP2005-Surveys - Energy Survey - Improvement Measures] where [PropertyCode] = " + code)));
             }
         }
+
+        static void SetField(object form, string name, object value)
+        {
+            form.GetType().GetField(name, System.Reflection.BindingFlags.NonPublic | System.Reflection.BindingFlags.Instance).SetValue(form, value);
+        }
+
+        // 1h: New clears the CiHA form for a new assessment and lists the saved ones to choose from.
+        [Fact]
+        public void CiHANewClearsTheFormAndListsTheSavedAssessments()
+        {
+            using (var server = new SQLServer(database.ConnectionString))
+            using (var form = new FormRdSAP2009_ALTAZO())
+            {
+                server.Execute("insert into [P_CarbonInHomes_Def] ([AssessmentName]) values ('Estate N')");
+                form.Show();
+                Field<ComboBox>(form, "AssessmentName").Text = "Half entered";
+                Field<Control>(form, "TotalCount").Text = "12";
+                Click(form, "btnNew_Click");
+                Assert.Equal(new object[] { true, "", "0", false }, new object[] { Field<ComboBox>(form, "AssessmentName").Items.Cast<object>().Select(Convert.ToString).Contains("Estate N"),
+                    Field<ComboBox>(form, "AssessmentName").Text, Field<Control>(form, "TotalCount").Text, Field<Button>(form, "btnDelete").Enabled });
+            }
+        }
+
+        // 1h: Delete removes the named CiHA assessment once confirmed.
+        [Fact]
+        public void CiHADeleteRemovesTheNamedAssessment()
+        {
+            using (var server = new SQLServer(database.ConnectionString))
+            using (var form = new FormRdSAP2009_ALTAZO())
+            {
+                // Saved as the form saves a potential assessment, no measure chosen.
+                string measures = string.Concat("ABCDEFGHIJKLMNOPQRSTUV".Select(m => ", [" + m + "_Selected]"));
+                foreach (string name in new[] { "Estate D", "Estate K" })
+                    server.Execute("insert into [P_CarbonInHomes_Def] ([AssessmentName], [AssessmentDate], [AssessmentType]" + measures + ") values ('" + name + "', @date, 'Potential Assessment'" + string.Concat(Enumerable.Repeat(", 0", 22)) + ")", new SqlParameter("@date", DateTime.Today));
+                form.Show();
+                Field<ComboBox>(form, "AssessmentName").Text = "Estate D";
+                Pressing("Yes", () => Click(form, "btnDelete_Click"));
+                Assert.Equal(new[] { 0, 1 }, new[] { "Estate D", "Estate K" }.Select(name => ConvertAdapter.ToInt32(server.ExecuteScalar("select count(*) from [P_CarbonInHomes_Def] where [AssessmentName] = '" + name + "'"))));
+            }
+        }
+
+        // 1h: Delete Dataset removes the chosen actual dataset of the assessment and lists the others.
+        [Fact]
+        public void CiHADatasetIsDeletedAndTheOthersListed()
+        {
+            using (var server = new SQLServer(database.ConnectionString))
+            using (var form = new FormRdSAP2009_ALTAZO())
+            {
+                foreach (string name in new[] { "Actual Data, May", "Actual Data, June" })
+                    server.Execute("insert into [P_CarbonInHomes_Results] ([ProjectCode],[DatasetType],[DatasetName]) values (9071, 'Actual Data', '" + name + "')");
+                form.Show();
+                SetField(form, "intProjectCode", 9071);
+                Field<ComboBox>(form, "DatasetName").Text = "Actual Data, May";
+                Pressing("Yes", () => Click(form, "btnDeleteDataset_Click"));
+                Assert.Equal(new[] { "Actual Data, June" }, Field<ComboBox>(form, "DatasetName").Items.Cast<object>().Select(Convert.ToString));
+                Assert.Equal(new[] { "Actual Data, June" }, server.GetDataTable("select [DatasetName] from [P_CarbonInHomes_Results] where [ProjectCode] = 9071").Rows.Cast<System.Data.DataRow>().Select(r => (string)r[0]));
+            }
+        }
+
+        // 1h: View XL writes the assessment's summary spreadsheet (CSV) into its project folder.
+        [Fact]
+        public void CiHASummarySpreadsheetIsWritten()
+        {
+            string folder = Directory.CreateDirectory(Path.Combine(data, "app")).FullName, previous = Environment.CurrentDirectory;
+            using (var form = new FormRdSAP2009_ALTAZO())
+            {
+                form.Show();
+                SetField(form, "intProjectCode", 9072);
+                Field<ComboBox>(form, "AssessmentName").Text = "Estate X";
+                Field<ComboBox>(form, "AssessmentType").SelectedItem = "Potential Assessment";
+                Environment.CurrentDirectory = folder;
+                // The program then opens the file with the desktop's program, which Mono refuses (see the README).
+                try { Record.Exception(() => Click(form, "btnViewXL_Click")); }
+                finally { Environment.CurrentDirectory = previous; }
+                string file = Directory.GetFiles(folder, "CiHA_Summary.csv", SearchOption.AllDirectories).Single(), summary = File.ReadAllText(file);
+                Assert.Equal(new object[] { "CiHA_9072", true, true }, new object[] { Path.GetFileName(Path.GetDirectoryName(file)), summary.StartsWith("CARBON IN HOMES ASSESSMENT - SUMMARY"), summary.Contains("Assessment Name : ,Estate X") });
+            }
+        }
     }
 }
