@@ -65,7 +65,7 @@ namespace LifespanTests
                 PrimaryHeatingType1 = "Local boiler/heat source", PrimaryHeatingType2 = "Gas", PrimaryHeatingType3 = "Gas boilers post 1998",
                 PrimaryHeatingType4 = "Regular, auto ignition", PrimaryHeatingGroup = 1, BoilerEfficiency = 73, BoilerSelect = "SAP Table",
                 PrimaryHeatingControlType = "Prog + roomstat + TRVs", PrimaryHeatingEmitterType = "Radiators", SecondaryHeatingType1 = "None",
-                WaterHeatingType = "From main heating system", CylinderSize = "Normal (up to 130 litres)", CylinderInsulationType = "Foam",
+                WaterHeatingType = "From main heating system", WaterHeatingTypeRDSAP = "From main heating system", CylinderSize = "Normal (up to 130 litres)", CylinderInsulationType = "Foam",
                 CylinderInsulationThickness = "25mm", CylinderStatPresent = true,
                 DoubleGlazingInstalledMain = "Post 2002", DoubleGlazingPercentageMain = 100, LELPercentage = 50,
                 MainsGasAvailable = true, VentilationType = "Natural", WindowAreaMain = "Typical", SurveyDate = new DateTime(2009, 1, 1)
