@@ -17,10 +17,7 @@ namespace LifespanTests
         [Fact]
         public void AppliancesCountIntoTheBucketsOfTheirNextServiceDate()
         {
-            var builder = new SqlConnectionStringBuilder(database.ConnectionString);
-            SystemSettings.SQLServer = builder.DataSource;
-            SystemSettings.SQLDatabase = builder.InitialCatalog;
-            SystemSettings.OrganisationSettings = new SystemOrganisationSettings();
+            database.LogOn();
             using (var server = new SQLServer(database.ConnectionString))
             {
                 server.Execute("insert into [Surveys - Properties] ([PropertyCode], [UPRN]) values (700001, 'AR1'), (700002, 'AR2')");

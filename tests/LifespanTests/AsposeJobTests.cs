@@ -30,10 +30,7 @@ namespace LifespanTests
         {
             this.database = database;
             Directory.CreateDirectory(folder);
-            var builder = new SqlConnectionStringBuilder(database.ConnectionString);
-            SystemSettings.SQLServer = builder.DataSource;
-            SystemSettings.SQLDatabase = builder.InitialCatalog;
-            SystemSettings.OrganisationSettings = new SystemOrganisationSettings();
+            database.LogOn();
         }
 
         public void Dispose() { Directory.Delete(folder, true); }

@@ -23,10 +23,7 @@ namespace LifespanTests
         public BusinessJobTests(ShippedDatabase database)
         {
             this.database = database;
-            var builder = new SqlConnectionStringBuilder(database.ConnectionString);
-            Lifespan.SystemSettings.SQLServer = builder.DataSource;
-            Lifespan.SystemSettings.SQLDatabase = builder.InitialCatalog;
-            Lifespan.SystemSettings.OrganisationSettings = new SystemOrganisationSettings();
+            database.LogOn();
         }
 
         static object Field(object owner, string name)

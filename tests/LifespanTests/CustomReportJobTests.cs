@@ -22,10 +22,7 @@ namespace LifespanTests
         [Fact]
         public void GroupedReportCountsThePropertyWithLocationsAndNamesTheOneWithout()
         {
-            var builder = new SqlConnectionStringBuilder(database.ConnectionString);
-            SystemSettings.SQLServer = builder.DataSource;
-            SystemSettings.SQLDatabase = builder.InitialCatalog;
-            SystemSettings.OrganisationSettings = new SystemOrganisationSettings();
+            database.LogOn();
             using (var server = new SQLServer(database.ConnectionString))
             {
                 var addresses = new AddressDao();
@@ -56,10 +53,7 @@ namespace LifespanTests
         [Fact]
         public void ComplianceBreakdownNamesTheAssessedDwellingWithoutLocations()
         {
-            var builder = new SqlConnectionStringBuilder(database.ConnectionString);
-            SystemSettings.SQLServer = builder.DataSource;
-            SystemSettings.SQLDatabase = builder.InitialCatalog;
-            SystemSettings.OrganisationSettings = new SystemOrganisationSettings();
+            database.LogOn();
             using (var server = new SQLServer(database.ConnectionString))
             using (var panel = new UserControlDecentHomes())
             {

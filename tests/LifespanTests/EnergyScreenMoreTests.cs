@@ -28,13 +28,8 @@ namespace LifespanTests
         public EnergyScreenMoreTests(ShippedDatabase database)
         {
             this.database = database;
-            var builder = new SqlConnectionStringBuilder(database.ConnectionString);
-            SystemSettings.SQLServer = builder.DataSource;
-            SystemSettings.SQLDatabase = builder.InitialCatalog;
-            SystemSettings.OrganisationSettings = new SystemOrganisationSettings();
+            database.LogOn();
             SystemSettings.TempPath = Directory.CreateDirectory(Path.Combine(data, "temp")).FullName;
-            using (var server = new SQLServer(database.ConnectionString))
-                SystemSettings.CurrentUser = new UserAccountDao().SelectUserAccount("admin", server);
             var free = new TcpListener(IPAddress.Loopback, 0);
             free.Start();
             int port = ((IPEndPoint)free.LocalEndpoint).Port;

@@ -17,10 +17,7 @@ namespace LifespanTests
         public EnergyScreenTests(ShippedDatabase database)
         {
             this.database = database;
-            var builder = new System.Data.SqlClient.SqlConnectionStringBuilder(database.ConnectionString);
-            SystemSettings.SQLServer = builder.DataSource;
-            SystemSettings.SQLDatabase = builder.InitialCatalog;
-            SystemSettings.OrganisationSettings = new SystemOrganisationSettings();
+            database.LogOn();
             RdSAP2009.SAP2009sqlInterface.sqlSetConnectionString(database.ConnectionString);
         }
 

@@ -20,10 +20,7 @@ namespace LifespanTests
         /// <summary>The program's settings pointed at the stand-in; each location list given one row; two ticked properties in them.</summary>
         SQLServer TwoTickedProperties(string prefix)
         {
-            var builder = new SqlConnectionStringBuilder(database.ConnectionString);
-            SystemSettings.SQLServer = builder.DataSource;
-            SystemSettings.SQLDatabase = builder.InitialCatalog;
-            SystemSettings.OrganisationSettings = new SystemOrganisationSettings();
+            database.LogOn();
             var server = new SQLServer(database.ConnectionString);
             var addresses = new AddressDao();
             foreach (Utilities.LocationDescription location in Enum.GetValues(typeof(Utilities.LocationDescription)).Cast<Utilities.LocationDescription>().Take(8))

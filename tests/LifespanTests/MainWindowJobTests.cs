@@ -28,10 +28,7 @@ namespace LifespanTests
 
         SQLServer PointSettings()
         {
-            var builder = new SqlConnectionStringBuilder(database.ConnectionString);
-            SystemSettings.SQLServer = builder.DataSource;
-            SystemSettings.SQLDatabase = builder.InitialCatalog;
-            SystemSettings.OrganisationSettings = new SystemOrganisationSettings();
+            database.LogOn();
             return new SQLServer(database.ConnectionString);
         }
 

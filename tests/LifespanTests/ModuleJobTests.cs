@@ -21,10 +21,7 @@ namespace LifespanTests
         public ModuleJobTests(ShippedDatabase database)
         {
             this.database = database;
-            var builder = new SqlConnectionStringBuilder(database.ConnectionString);
-            Lifespan.SystemSettings.SQLServer = builder.DataSource;
-            Lifespan.SystemSettings.SQLDatabase = builder.InitialCatalog;
-            Lifespan.SystemSettings.OrganisationSettings = new SystemOrganisationSettings();
+            database.LogOn();
         }
 
         static int NewProperty(SQLServer server, string uprn)

@@ -23,12 +23,7 @@ namespace LifespanTests
         public ModuleScreenJobTests(ShippedDatabase database)
         {
             this.database = database;
-            var builder = new SqlConnectionStringBuilder(database.ConnectionString);
-            SystemSettings.SQLServer = builder.DataSource;
-            SystemSettings.SQLDatabase = builder.InitialCatalog;
-            SystemSettings.OrganisationSettings = new SystemOrganisationSettings();
-            using (var server = new SQLServer(database.ConnectionString))
-                SystemSettings.CurrentUser = new UserAccountDao().SelectUserAccount("admin", server);
+            database.LogOn();
         }
 
         static int Property(string uprn, SQLServer server)

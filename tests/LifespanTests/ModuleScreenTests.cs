@@ -22,12 +22,7 @@ namespace LifespanTests
         public ModuleScreenTests(ShippedDatabase database)
         {
             this.database = database;
-            var builder = new SqlConnectionStringBuilder(database.ConnectionString);
-            SystemSettings.SQLServer = builder.DataSource;
-            SystemSettings.SQLDatabase = builder.InitialCatalog;
-            SystemSettings.OrganisationSettings = new SystemOrganisationSettings();
-            using (var server = new SQLServer(database.ConnectionString))
-                SystemSettings.CurrentUser = new UserAccountDao().SelectUserAccount("admin", server);
+            database.LogOn();
         }
 
         /// <summary>Enters a property; returns its code.</summary>

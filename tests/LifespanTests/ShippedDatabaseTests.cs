@@ -12,6 +12,17 @@ namespace LifespanTests
     public sealed class ShippedDatabase : StandInServer
     {
         public ShippedDatabase() : base("004_Lifespan/src/Database/Lifespan.sql") { }
+
+        /// <summary>Points the program's settings at this catalog as the log-on does, with the admin account as the current user.</summary>
+        public void LogOn()
+        {
+            var builder = new System.Data.SqlClient.SqlConnectionStringBuilder(ConnectionString);
+            Lifespan.SystemSettings.SQLServer = builder.DataSource;
+            Lifespan.SystemSettings.SQLDatabase = builder.InitialCatalog;
+            Lifespan.SystemSettings.OrganisationSettings = new SystemOrganisationSettings();
+            using (var server = new SQLServer(ConnectionString))
+                Lifespan.SystemSettings.CurrentUser = new UserAccountDao().SelectUserAccount("admin", server);
+        }
     }
 
     public class ShippedDatabaseTests : IClassFixture<ShippedDatabase>

@@ -20,10 +20,7 @@ namespace LifespanTests
         public WhqsEcohomesLayoutTests(ShippedDatabase database)
         {
             this.database = database;
-            var builder = new SqlConnectionStringBuilder(database.ConnectionString);
-            SystemSettings.SQLServer = builder.DataSource;
-            SystemSettings.SQLDatabase = builder.InitialCatalog;
-            SystemSettings.OrganisationSettings = new SystemOrganisationSettings();
+            database.LogOn();
         }
 
         static IEnumerable<Control> All(Control parent)
