@@ -10,7 +10,13 @@ namespace Lifespan
 	{
 		private int intPropertyCode;
 		private bool fImprovementsFound;
-		private bool isRdSAP991Present;
+		/// <summary>Whether the property shown has a 9.91 survey: its three data tables hold a row (read when
+		/// the menu opens, so a survey a session saved counts at once). LoadFormData's false is what this reads then too.</summary>
+		private bool isRdSAP991Present
+		{
+			get { return intPropertyCode > 0 && ReadRdData(intPropertyCode) != null; }
+			set { }
+		}
 		private bool isScotland;
 		private SAP2005lodged objRdSAP2009Lodged;
 		private string strOutputPathName;

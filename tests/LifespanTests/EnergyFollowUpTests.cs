@@ -1,0 +1,49 @@
+using System.ComponentModel;
+using System.Data.SqlClient;
+using System.Windows.Forms;
+using Lifespan;
+using Lifespan.Common;
+using Lifespan.Core;
+using Lifespan.Data_Access_Objects;
+using Lifespan.Transfer_Objects;
+using Xunit;
+
+namespace LifespanTests
+{
+    /// <summary>Follow-ups of the energy jobs, run through their handlers on the shipped database
+    /// (helpers of ModuleScreenTests).</summary>
+    public class EnergyFollowUpTests : IClassFixture<ShippedDatabase>
+    {
+        readonly ShippedDatabase database;
+
+        public EnergyFollowUpTests(ShippedDatabase database)
+        {
+            this.database = database;
+            var builder = new SqlConnectionStringBuilder(database.ConnectionString);
+            SystemSettings.SQLServer = builder.DataSource;
+            SystemSettings.SQLDatabase = builder.InitialCatalog;
+            SystemSettings.OrganisationSettings = new SystemOrganisationSettings();
+            using (var server = new SQLServer(database.ConnectionString))
+                SystemSettings.CurrentUser = new UserAccountDao().SelectUserAccount("admin", server);
+        }
+
+        // RdSAP 9.91: once a session has saved the property's survey, the tab's menu offers Edit
+        // (and no longer New).
+        [Fact]
+        public void RdSAP991MenuOffersEditOnceASurveyIsSaved()
+        {
+            using (var server = new SQLServer(database.ConnectionString))
+            using (var tab = new UserControlRdSAP2009_991())
+            {
+                new AddressDao().CreateAddress(new Address { UPRN = "E-991E", Address1 = "4 Quarry Row", Town = "Keswick", Postcode = "CA12 4AB" }, server);
+                int code = new AddressDao().SelectAddress("E-991E", server).PropertyCode;
+                tab.LoadFormData(code);
+                foreach (string table in new[] { "991 RdSAP2009-P_Data_RDSAP_991_1", "991 RdSAP2009-P_Data_RDSAP_991_2", "991 RdSAP2009-P_Data_RDSAP_991_3" })
+                    server.Execute("insert into [" + table + "] ([PropertyCode]) values (" + code + ")");
+                ModuleScreenTests.Call(tab, "menuRdSAP2009_991_Opening", null, new CancelEventArgs());
+                Assert.Equal(new[] { true, false }, new[] { ModuleScreenTests.Field<ToolStripMenuItem>(tab, "ToolStripMenuItemEdit").Enabled,
+                    ModuleScreenTests.Field<ToolStripMenuItem>(tab, "ToolStripMenuItemNew").Enabled });
+            }
+        }
+    }
+}
