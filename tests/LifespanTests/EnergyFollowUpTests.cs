@@ -22,6 +22,7 @@ namespace LifespanTests
             var builder = new SqlConnectionStringBuilder(database.ConnectionString);
             SystemSettings.SQLServer = builder.DataSource;
             SystemSettings.SQLDatabase = builder.InitialCatalog;
+            RdSAP2009.SAP2009sqlInterface.sqlSetConnectionString(database.ConnectionString);
             SystemSettings.OrganisationSettings = new SystemOrganisationSettings();
             using (var server = new SQLServer(database.ConnectionString))
                 SystemSettings.CurrentUser = new UserAccountDao().SelectUserAccount("admin", server);
