@@ -50,7 +50,7 @@ namespace LifespanTests
         }
 
         /// <summary>Enters a property with the semi-detached gas-heated house of RdSAP983DatabaseTests as its RdSAP 2005 survey; returns its code.</summary>
-        static int Surveyed(string uprn, SQLServer server)
+        internal static int Surveyed(string uprn, SQLServer server)
         {
             new AddressDao().CreateAddress(new Address { UPRN = uprn, Address1 = "2 Castle Street", Town = "Cardiff", Postcode = "CF1 2BB" }, server);
             int code = new AddressDao().SelectAddress(uprn, server).PropertyCode;
@@ -62,8 +62,8 @@ namespace LifespanTests
                 NoOfStoreys = 2, NoOfRooms = 5, GroundFloorArea = 40, GroundFloorHeight = 2.5, GroundFloorPerimeter = 26, FirstFloorArea = 40, FirstFloorHeight = 2.4,
                 WallConstructionMain = "Cavity", WallInsulationMain = "As Built",
                 RoofConstructionMain = "Pitched (Slates or Tiles)", RoofInsulationTypeMain = "Between Joists", RoofInsulationThicknessMain = "100mm",
-                PrimaryHeatingType1 = "Local boiler/heat source", PrimaryHeatingType2 = "Gas", PrimaryHeatingType3 = "Gas boilers post 1998",
-                PrimaryHeatingType4 = "Regular, auto ignition", PrimaryHeatingGroup = 1, BoilerEfficiency = 73, BoilerSelect = "SAP Table",
+                PrimaryHeatingType1 = "Local boiler/heat source", PrimaryHeatingType2 = "Gas", PrimaryHeatingType2RDSAP = "Gas", PrimaryHeatingType3 = "Gas boilers post 1998",
+                PrimaryHeatingType4 = "Regular, auto ignition", PrimaryHeatingGroup = 1, BoilerEfficiency = 73, BoilerSelect = "SAP 2005 Table 4b",
                 PrimaryHeatingControlType = "Prog + roomstat + TRVs", PrimaryHeatingEmitterType = "Radiators", SecondaryHeatingType1 = "None",
                 WaterHeatingType = "From main heating system", WaterHeatingTypeRDSAP = "From main heating system", CylinderSize = "Normal (up to 130 litres)", CylinderInsulationType = "Foam",
                 CylinderInsulationThickness = "25mm", CylinderStatPresent = true,
@@ -73,7 +73,7 @@ namespace LifespanTests
             return code;
         }
 
-        static int Rated(SQLServer server, int code)
+        internal static int Rated(SQLServer server, int code)
         {
             return ConvertAdapter.ToInt32(server.ExecuteScalar("select [Current_SAPrating] from [983 RdSAP2005-Surveys - Energy Survey - Improvement Measures] where [PropertyCode] = " + code));
         }
@@ -89,7 +89,7 @@ namespace LifespanTests
         }
 
         /// <summary>Runs a job, pressing the named button of each dialog it opens; other dialogs (but the download window) are closed.</summary>
-        static void Answer(Action job, params string[] buttons)
+        internal static void Answer(Action job, params string[] buttons)
         {
             var pressed = new System.Collections.Generic.HashSet<Form>();
             using (var timer = new System.Windows.Forms.Timer { Interval = 100 })
