@@ -1,0 +1,95 @@
+Imports System.Data.SqlClient
+
+' 001's small helpers as the RdSAP 2009 screens join them (FormRdSAP2009_Modify, UserControlRdSAP2009,
+' the CiHA form and charts), and the saved measures as the edit form and the batch re-read and update
+' them, on the shipped schema (ShippedDatabase).
+Public Class RdSAPUtilityJobTests
+    Implements IClassFixture(Of ShippedDatabase)
+
+    Public Sub New(db As ShippedDatabase)
+    End Sub
+
+    ' Job 11: the property's output folder is made, its report found (the panel's menu) and, on a
+    ' save without reports, the report and the folder removed (DeleteOutputDocuments).
+    <Fact>
+    Public Sub OutputDocumentIsFoundThenRemovedWithItsFolder()
+        Dim general As New SAP2009General
+        general.SetPropertyCode(2009311)
+        Dim strPath As String = IO.Path.Combine(IO.Path.GetTempPath(), "out-" & Guid.NewGuid().ToString("N"))
+        general.CreateFolder(strPath)
+        strPath = IO.Path.Combine(strPath, general.GetProjectLabel())
+        general.CreateFolder(strPath)
+        IO.File.WriteAllText(IO.Path.Combine(strPath, "EPC.pdf"), "%PDF")
+        Dim fFound As Boolean = general.IsFile(IO.Path.Combine(strPath, "EPC.pdf"))
+        general.DeleteFile(IO.Path.Combine(strPath, "EPC.pdf"))
+        general.DeleteFolder(strPath)
+        Assert.Equal({"pID_2009311", "True", "False", "False"}, {IO.Path.GetFileName(strPath), CStr(fFound), CStr(general.IsFile(IO.Path.Combine(strPath, "EPC.pdf"))), CStr(IO.Directory.Exists(strPath))})
+        IO.Directory.Delete(IO.Path.GetDirectoryName(strPath))
+    End Sub
+
+    ' Job 11: the CiHA charts label a saving with its share of the current figure, and colour a
+    ' bar by that share (FormRdSAP2009_ALTAZO_Charts).
+    <Fact>
+    Public Sub ChartLabelsShowTheSavingsShareOfTheCurrentFigure()
+        Dim general As New SAP2009General
+        Assert.Equal({" (25.00%)", " (12.50%)", "3"}, {general.GetCO2Percentage(4, 1), general.GetCostPercentage(800, 100), CStr(general.Percentage(30, 1000))})
+    End Sub
+
+    ' Job 11: the edit form shows a rating as its band and its value rounded to four places,
+    ' halves away from zero (FormRdSAP2009_Modify.3/.6).
+    <Fact>
+    Public Sub RatingTextRoundsHalvesAwayFromZero()
+        Dim im As New SAP2009Calculations.SAP2009Improvements
+        im.Current_SAPband = "D" : im.Current_SAPvalue = 62.03125
+        Assert.Equal("D62.0313", im.Current_SAPband & New SAP2009General().RoundUp(im.Current_SAPvalue, 4).ToString())
+    End Sub
+
+    ' Job 11: a phrase from the comments menu goes in at the caret, two spaces after it
+    ' (FormRdSAP2009_Modify.InsertText).
+    <Fact>
+    Public Sub PhraseIsInsertedAtTheCaret()
+        Dim general As New SAP2009General, strText As String = "Solid walls. Open fire."
+        Dim intCaret As Integer = 13
+        Assert.Equal("Solid walls. No heating.  Open fire.", general.lsLeft(strText, intCaret) & "No heating." & "  " & general.lsRight(strText, strText.Length - intCaret))
+    End Sub
+
+    ' Job 11: the CiHA form saves each measure's tick as 1 or 0 (FormRdSAP2009_ALTAZO.7).
+    <Fact>
+    Public Sub MeasureTicksAreSavedAsOneAndZero()
+        Dim general As New SAP2009General
+        Assert.Equal(", 1, 0", ", " & general.BooleanToInt(True) & ", " & general.BooleanToInt(False))
+    End Sub
+
+    ' Jobs 1 and 6: the saved measures are read back and, once the survey is rated again, updated
+    ' with the SET list (FormRdSAP2009_Modify.7, FormRdSAP2009Calculate).
+    <Fact>
+    Public Sub SavedMeasuresAreReadAndUpdatedWithTheSetList()
+        Dim calc As New RdSAP2009Calculations
+        Dim ims As New List(Of SAP2009Calculations.SAP2009Improvements)
+        For Each fGasSemi As Boolean In {True, False}
+            Dim re = RdSAP2009DatabaseTests.Dwelling(fGasSemi), reI As RdSAP2009Data = Nothing
+            Dim fe As SAP2009Calculations.SAP2009Data = Nothing, feI As SAP2009Calculations.SAP2009Data = Nothing
+            Dim c As SAP2009Calculations.a = Nothing, cI As SAP2009Calculations.a = Nothing
+            Dim im As New SAP2009Calculations.SAP2009Improvements, eu As New SAP2009Calculations.SAP2009EnergyUse
+            calc.CalculateRDSAP2009_Initialise2()
+            Assert.True(calc.CalculateRDSAP2009(re, fe, c, SAP2009Calculations.sapCalculationType.sapCalculationType_SAP, False), calc.ErrorMessage)
+            Assert.True(calc.RDCalculateImprovementMeasures(re, c, reI, feI, cI, im, eu, SAP2009Calculations.sapCalculationType.sapCalculationType_SAP, False), calc.ErrorMessage)
+            im.PropertyCode = 2009312
+            ims.Add(im)
+        Next
+        Dim saved As New SAP2009Calculations.SAP2009Improvements, back As New SAP2009Calculations.SAP2009Improvements
+        Dim dr As SqlDataReader = Nothing
+        calc.sqlOpenConnection()
+        Assert.True(calc.sqlExecuteCommand("insert into [P_Improvements_RDSAP] (" & calc.FormatReducedImprovementFieldNames() & ") values (" & calc.FormatReducedImprovementFieldValues(ims(0)) & ")"))
+        Assert.True(calc.sqlOpenDR(dr, "P_Improvements_RDSAP", Nothing, "PropertyCode = 2009312"))
+        calc.ReadReducedEnergyImprovementMeasures(dr, saved)
+        calc.sqlCloseDR(dr)
+        Assert.True(calc.sqlExecuteCommand("update [P_Improvements_RDSAP] set " & calc.FormatReducedImprovementFields(ims(1)) & " where PropertyCode = 2009312"))
+        Assert.True(calc.sqlOpenDR(dr, "P_Improvements_RDSAP", Nothing, "PropertyCode = 2009312"))
+        calc.ReadReducedEnergyImprovementMeasures(dr, back)
+        calc.sqlCloseDR(dr)
+        calc.sqlCloseConnection()
+        Assert.Equal({CStr(ims(0).Current_SAPrating), ims(0).B_Status, CStr(ims(1).Current_SAPrating), ims(1).B_Status, ims(1).L_Status, CStr(ims(1).Potential_SAPrating)},
+                     {CStr(saved.Current_SAPrating), saved.B_Status, CStr(back.Current_SAPrating), back.B_Status, back.L_Status, CStr(back.Potential_SAPrating)})
+    End Sub
+End Class
