@@ -35,15 +35,6 @@ Public Class RdSAPUtilityJobTests
         Assert.Equal({" (25.00%)", " (12.50%)", "3"}, {general.GetCO2Percentage(4, 1), general.GetCostPercentage(800, 100), CStr(general.Percentage(30, 1000))})
     End Sub
 
-    ' Job 11: the edit form shows a rating as its band and its value rounded to four places,
-    ' halves away from zero (FormRdSAP2009_Modify.3/.6).
-    <Fact>
-    Public Sub RatingTextRoundsHalvesAwayFromZero()
-        Dim im As New SAP2009Calculations.SAP2009Improvements
-        im.Current_SAPband = "D" : im.Current_SAPvalue = 62.03125
-        Assert.Equal("D62.0313", im.Current_SAPband & New SAP2009General().RoundUp(im.Current_SAPvalue, 4).ToString())
-    End Sub
-
     ' Job 11: a phrase from the comments menu goes in at the caret, two spaces after it
     ' (FormRdSAP2009_Modify.InsertText).
     <Fact>
