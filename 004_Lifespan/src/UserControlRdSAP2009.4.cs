@@ -834,7 +834,7 @@ namespace Lifespan
 
             // File download controller and transfer dialog
             FormFileTransfer.FileTransfer objFileTransfer = new FormFileTransfer.FileTransfer();
-            objFileTransfer.AppendDownload("http://www.assessor-portal.example/members/RetrieveReport.aspx?rrn=" + this.RRN.Text, filename, null);
+            objFileTransfer.AppendDownload(Lifespan.Properties.Settings.Default.Lifespan_LodgedReports_Service + "RetrieveReport.aspx?rrn=" + this.RRN.Text, filename, null);
 
             FormFileTransfer frmTransfer = new FormFileTransfer();
             frmTransfer.LoadFormData("Downloading lodged energy performance certificate for " + this.Address1.Text + " surveyed on " + this.SurveyDate.Text, objFileTransfer, true);

@@ -171,5 +171,112 @@ namespace LifespanTests
             }
             Directory.Delete(folder, true);
         }
+        /// <summary>A 1930s gas semi as the RdSAP 2009 form saves it (the dwelling of EnergyScreenJobTests' batch), not yet rated.</summary>
+        static RdSAP2009.SAP2009.RdSAP2009Data GasSemi(int code)
+        {
+            return new RdSAP2009.SAP2009.RdSAP2009Data { PropertyCode = code, Competency = "Qualified DEA", SurveyDate = DateTime.Today, Region = "England and Wales", WindowAreaMain = "Typical", DoubleGlazingPercentageMain = 100,
+                RoofConstructionMain = "Pitched (Slates or Tiles)", RoofInsulationTypeMain = "Between Joists", GroundFloorInsulation = "As Built", WallInsulationMain = "As Built",
+                CylinderSize = "Normal (90-130 litres)", PrimaryHeatingType1 = "Individual heating system", BoilerSelect = RdSAP2009.SAP2009.BOILER_SOURCE_LIST,
+                DwellingType1 = "House", DwellingType2 = "Semi-Detached", AgeBandMain = "C", WallConstructionMain = "Cavity", GroundFloorArea = 40, FirstFloorArea = 40,
+                GroundFloorPerimeter = 26, FirstFloorPerimeter = 26, GroundFloorHeight = 2.4, FirstFloorHeight = 2.4, RoofInsulationThicknessMain = "100mm",
+                GroundFloorConstruction = "Suspended Timber", NoOfRooms = 5, NoOfStoreys = 2, PrimaryHeatingType2 = "Gas", PrimaryHeatingType3 = "Gas boilers post 1998",
+                PrimaryHeatingType4 = "Condensing, auto ignition", HeatingCodePrimary = 102, PrimaryHeatingGroup = 1, PrimaryHeatingControlType = "Programmer, room thermostat and TRVs",
+                MeterType = "Single", WaterHeatingType = "From main heating system", WaterHeatingFuel = "Gas", CylinderStatPresent = true, CylinderInsulationType = "Foam", CylinderInsulationThickness = "25mm" };
+        }
+
+        /// <summary>Saves the survey in the three RdSAP 9.91 data tables, as the editing-session service saves it.</summary>
+        static void Save991(RdSAP2009.SAP2009.RdSAP2009Data survey, SQLServer server)
+        {
+            var calc = new RdSAP2009.RdSAP2009Calculations();
+            for (int segment = 1; segment <= 3; segment++)
+                server.Execute("insert into [991 RdSAP2009-P_Data_RDSAP_991_" + segment + "] (" + calc.FormatReducedEnergyFieldNames(segment) + ") values (" + calc.FormatReducedEnergyFieldValues(survey, segment) + ")");
+        }
+
+        // Energy 1d: View Last Lodged EPC downloads the lodged certificate of the RdSAP 2009 survey from the register into the temporary folder.
+        [Fact]
+        public void RdSAP2009LastLodgedEpcIsDownloaded()
+        {
+            new EnergyScreenMoreTests(database);
+            RdSAP2009.SAP2009sqlInterface.sqlSetConnectionString(database.ConnectionString);
+            using (var server = new SQLServer(database.ConnectionString))
+            using (var screen = new UserControlRdSAP2009())
+            {
+                int code = Property("S-1D", server);
+                var sap = new RdSAP2009.RdSAP2009Calculations();
+                server.Execute("insert into [P_Data_RdSAP] (" + sap.FormatReducedEnergyFieldNames() + ") values (" + sap.FormatReducedEnergyFieldValues(GasSemi(code)) + ")");
+                server.Execute("insert into [Sap - Lodged] ([PropertyCode], [RRN], [LodgedDate], [SAPVersion], [AddedByUser]) values (@code, '0920-0040-0000-0000-2009', @date, 'RdSAP 2009', 0)",
+                    new System.Data.SqlClient.SqlParameter("@code", code), new System.Data.SqlClient.SqlParameter("@date", DateTime.Today));
+                screen.LoadFormData(code);
+                RdSAP2009.SAP2009sqlInterface.sqlSetConnectionString(null);
+                Call(screen, "contextMenuStripRdSAP2005_Opening", null, new System.ComponentModel.CancelEventArgs());
+                // The program then opens the file with the desktop's program, which Mono refuses (see the README).
+                Record.Exception(() => EnergyScreenMoreTests.Answer(() => Click(screen, "viewLastLodgedEPCToolStripMenuItem_Click"), "OK"));
+                byte[] pdf = File.ReadAllBytes(Path.Combine(SystemSettings.TempPath, "0920-0040-0000-0000-2009.pdf"));
+                Assert.Equal("%PDF", System.Text.Encoding.ASCII.GetString(pdf, 0, 4));
+            }
+        }
+
+        // Energy 1g: Copy writes the RdSAP 9.91 survey to the ticked properties of the filter.
+        [Fact]
+        public void RdSAP991SurveyIsCopiedToTheTickedProperties()
+        {
+            using (var server = new SQLServer(database.ConnectionString))
+            using (var screen = new UserControlRdSAP2009_991())
+            {
+                int source = Property("S-1G-1", server), ticked = Property("S-1G-2", server), other = Property("S-1G-3", server);
+                Save991(GasSemi(source), server);
+                ListViewItem[] list = null;
+                Utilities.PropertyFilter = new PropertyListFilter(server, ref list);
+                Utilities.PropertyFilter.CustomFilters.Add(new Lifespan.Business_Objects.ConventionalFilter(new Lifespan.Business_Objects.DataDictionary.SurveyModuleItem(
+                    Lifespan.Business_Objects.DataDictionary.LifespanDataSets.PropertyAddress), "[Surveys - Properties].[UPRN] like 'S-1G-%'", "S-1G-"));
+                Utilities.PropertyFilter.GetProperties();
+                Utilities.PropertyFilter.AddressItemArray.First(item => item.Text == "S-1G-2").Checked = true;
+                screen.LoadFormData(source);
+                EnergyScreenMoreTests.Answer(() => Click(screen, "ToolStripMenuItemCopy_Click"), "OK", "Ok", "Yes");
+                Assert.Equal(new[] { 1, 0 }, new[] { ticked, other }.Select(code => ConvertAdapter.ToInt32(server.ExecuteScalar(
+                    "select count(*) from [991 RdSAP2009-P_Data_RDSAP_991_1] d inner join [991 RdSAP2009-P_Data_RDSAP_991_3] t on t.[PropertyCode] = d.[PropertyCode] where d.[DwellingType2] = 'Semi-Detached' and d.[PropertyCode] = " + code))));
+            }
+        }
+
+        // Energy 1g: Manually Assign RRN records the lodgement of a property without a 9.91 survey with the ratings entered, and the panel shows it.
+        [Fact]
+        public void RdSAP991ManualRrnIsRecordedWithItsRatings()
+        {
+            using (var server = new SQLServer(database.ConnectionString))
+            using (var screen = new UserControlRdSAP2009_991())
+            {
+                int code = Property("S-1G-R", server);
+                screen.LoadFormData(code);
+                Answering(() => Click(screen, "manuallyAssignRRNToolStripMenuItem_Click"), "RRN", "0991-0000-1111-2222-3333", "Current_SAPvalue", "64");
+                Assert.Equal(new object[] { "0991-0000-1111-2222-3333", "0991-0000-1111-2222-3333", 64 }, new object[] { Field<Control>(screen, "RRN").Text,
+                    ConvertAdapter.ToString(server.ExecuteScalar("select [RRN] from [Sap - Lodged] where [PropertyCode] = " + code)),
+                    ConvertAdapter.ToInt32(server.ExecuteScalar("select [Current_SAPrating] from [991 RdSAP2009-P_Improvements_RDSAP] where [PropertyCode] = " + code)) });
+            }
+        }
+
+        // Energy 1g: Calculate Outstanding rates the chosen properties' RdSAP 9.91 surveys that have no rating yet and saves their measures.
+        [Fact]
+        public void RdSAP991CalculateOutstandingRatesTheUnratedSurvey()
+        {
+            RdSAP2009.SAP2009sqlInterface.sqlSetConnectionString(database.ConnectionString);
+            SystemSettings.TempPath = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), "batch991-" + Guid.NewGuid().ToString("N"))).FullName;
+            using (var server = new SQLServer(database.ConnectionString))
+            using (var form = new FormRdSAP2009_991Calculate())
+            {
+                int code = Property("S-1G-C", server);
+                Save991(GasSemi(code), server);
+                Field<System.Collections.ArrayList>(form, "aPropertyCodes").Add(code);
+                form.SaveUncalculatedOnly.Checked = true;
+                // The progress window that OK opens before it starts the worker thread.
+                var progress = new PropertyAssetsProgressBar();
+                progress.LoadFormData(PropertyAssetsProgressBar.OperationType.ProgressBarOnly);
+                typeof(FormRdSAP2009Calculate).GetField("frmProgress", System.Reflection.BindingFlags.NonPublic | System.Reflection.BindingFlags.Instance).SetValue(form, progress);
+                EnergyScreenMoreTests.Answer(() => Call(form, "BatchCalculateRdSAP"));
+                RdSAP2009.SAP2009sqlInterface.sqlSetConnectionString(null);
+                Assert.Equal(new[] { true, true }, new[] { ConvertAdapter.ToInt32(server.ExecuteScalar("select [SAPrating] from [991 RdSAP2009-P_Data_RDSAP_991_1] where [PropertyCode] = " + code)) > 0,
+                    ConvertAdapter.ToInt32(server.ExecuteScalar("select [Current_SAPrating] from [991 RdSAP2009-P_Improvements_RDSAP] where [PropertyCode] = " + code)) > 0 });
+            }
+            Directory.Delete(SystemSettings.TempPath, true);
+        }
     }
 }
