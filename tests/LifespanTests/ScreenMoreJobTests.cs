@@ -278,5 +278,32 @@ namespace LifespanTests
             }
             Directory.Delete(SystemSettings.TempPath, true);
         }
+        // Energy 1h: Calculate Reference rates the surveys of the chosen district with the chosen measure and saves the assessment and its reference results.
+        [Fact]
+        public void CiHAReferenceAssessmentIsCalculatedAndSaved()
+        {
+            RdSAP2009.SAP2009sqlInterface.sqlSetConnectionString(database.ConnectionString);
+            using (var server = new SQLServer(database.ConnectionString))
+            using (var form = new FormRdSAP2009_ALTAZO())
+            {
+                int code = Property("S-1H", server);
+                int district = ConvertAdapter.ToInt32(server.ExecuteScalar("insert into [Surveys - Districts] ([DistrictName]) values ('S-1H District'); select @@IDENTITY"));
+                server.Execute("update [Surveys - Properties] set [DistrictCode] = " + district + " where [PropertyCode] = " + code);
+                var sap = new RdSAP2009.RdSAP2009Calculations();
+                var survey = GasSemi(code);
+                survey.RoofInsulationThicknessMain = "25mm";  // a loft that loft insulation (A) improves
+                server.Execute("insert into [P_Data_RdSAP] (" + sap.FormatReducedEnergyFieldNames() + ") values (" + sap.FormatReducedEnergyFieldValues(survey) + ")");
+                form.Show();
+                Field<ComboBox>(form, "AssessmentName").Text = "S-1H Estate";
+                Field<ComboBox>(form, "AssessmentType").SelectedItem = "Potential Assessment";
+                Field<ComboBox>(form, "SubsetType").SelectedItem = "District Name";
+                Field<ComboBox>(form, "SubsetName").Text = "S-1H District";
+                Field<CheckBox>(form, "A_Selected").Checked = true;
+                EnergyScreenMoreTests.Answer(() => Click(form, "btnCalculateReference_Click"), "OK", "Yes");
+                RdSAP2009.SAP2009sqlInterface.sqlSetConnectionString(null);
+                System.Data.DataRow saved = server.GetDataRow("select r.[TotalCount], r.[A_AffectedCount], d.[A_Selected] from [P_CarbonInHomes_Def] d inner join [P_CarbonInHomes_Results] r on r.[ProjectCode] = d.[ProjectCode] where d.[AssessmentName] = 'S-1H Estate' and r.[DatasetType] = 'Reference Data'");
+                Assert.Equal(new object[] { 1, 1, true }, new object[] { ConvertAdapter.ToInt32(saved["TotalCount"]), ConvertAdapter.ToInt32(saved["A_AffectedCount"]), ConvertAdapter.ToBoolean(saved["A_Selected"]) });
+            }
+        }
     }
 }
