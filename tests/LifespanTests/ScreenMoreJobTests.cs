@@ -278,31 +278,84 @@ namespace LifespanTests
             }
             Directory.Delete(SystemSettings.TempPath, true);
         }
+        /// <summary>A CiHA potential assessment named after the prefix, of the district holding one surveyed property, loft insulation (A) chosen, calculated and saved on the form as Calculate Reference does it.</summary>
+        void CalculatedCiHA(string prefix, SQLServer server, FormRdSAP2009_ALTAZO form)
+        {
+            RdSAP2009.SAP2009sqlInterface.sqlSetConnectionString(database.ConnectionString);
+            int code = Property(prefix, server);
+            int district = ConvertAdapter.ToInt32(server.ExecuteScalar("insert into [Surveys - Districts] ([DistrictName]) values (@name); select @@IDENTITY", new System.Data.SqlClient.SqlParameter("@name", prefix + " District")));
+            server.Execute("update [Surveys - Properties] set [DistrictCode] = " + district + " where [PropertyCode] = " + code);
+            var survey = GasSemi(code);
+            survey.RoofInsulationThicknessMain = "25mm";  // a loft that loft insulation (A) improves
+            var sap = new RdSAP2009.RdSAP2009Calculations();
+            server.Execute("insert into [P_Data_RdSAP] (" + sap.FormatReducedEnergyFieldNames() + ") values (" + sap.FormatReducedEnergyFieldValues(survey) + ")");
+            form.Show();
+            Field<ComboBox>(form, "AssessmentName").Text = prefix + " Estate";
+            Field<ComboBox>(form, "AssessmentType").SelectedItem = "Potential Assessment";
+            Field<ComboBox>(form, "SubsetType").SelectedItem = "District Name";
+            Field<ComboBox>(form, "SubsetName").Text = prefix + " District";
+            Field<CheckBox>(form, "A_Selected").Checked = true;
+            EnergyScreenMoreTests.Answer(() => Click(form, "btnCalculateReference_Click"), "OK", "Yes");
+            RdSAP2009.SAP2009sqlInterface.sqlSetConnectionString(null);
+        }
+
         // Energy 1h: Calculate Reference rates the surveys of the chosen district with the chosen measure and saves the assessment and its reference results.
         [Fact]
         public void CiHAReferenceAssessmentIsCalculatedAndSaved()
         {
-            RdSAP2009.SAP2009sqlInterface.sqlSetConnectionString(database.ConnectionString);
             using (var server = new SQLServer(database.ConnectionString))
             using (var form = new FormRdSAP2009_ALTAZO())
             {
-                int code = Property("S-1H", server);
-                int district = ConvertAdapter.ToInt32(server.ExecuteScalar("insert into [Surveys - Districts] ([DistrictName]) values ('S-1H District'); select @@IDENTITY"));
-                server.Execute("update [Surveys - Properties] set [DistrictCode] = " + district + " where [PropertyCode] = " + code);
-                var sap = new RdSAP2009.RdSAP2009Calculations();
-                var survey = GasSemi(code);
-                survey.RoofInsulationThicknessMain = "25mm";  // a loft that loft insulation (A) improves
-                server.Execute("insert into [P_Data_RdSAP] (" + sap.FormatReducedEnergyFieldNames() + ") values (" + sap.FormatReducedEnergyFieldValues(survey) + ")");
-                form.Show();
-                Field<ComboBox>(form, "AssessmentName").Text = "S-1H Estate";
-                Field<ComboBox>(form, "AssessmentType").SelectedItem = "Potential Assessment";
-                Field<ComboBox>(form, "SubsetType").SelectedItem = "District Name";
-                Field<ComboBox>(form, "SubsetName").Text = "S-1H District";
-                Field<CheckBox>(form, "A_Selected").Checked = true;
-                EnergyScreenMoreTests.Answer(() => Click(form, "btnCalculateReference_Click"), "OK", "Yes");
-                RdSAP2009.SAP2009sqlInterface.sqlSetConnectionString(null);
+                CalculatedCiHA("S-1H", server, form);
                 System.Data.DataRow saved = server.GetDataRow("select r.[TotalCount], r.[A_AffectedCount], d.[A_Selected] from [P_CarbonInHomes_Def] d inner join [P_CarbonInHomes_Results] r on r.[ProjectCode] = d.[ProjectCode] where d.[AssessmentName] = 'S-1H Estate' and r.[DatasetType] = 'Reference Data'");
                 Assert.Equal(new object[] { 1, 1, true }, new object[] { ConvertAdapter.ToInt32(saved["TotalCount"]), ConvertAdapter.ToInt32(saved["A_AffectedCount"]), ConvertAdapter.ToBoolean(saved["A_Selected"]) });
+            }
+        }
+
+        // Energy 1h: choosing a saved assessment by its name loads its subset, measures and results.
+        [Fact]
+        public void CiHASavedAssessmentIsOpenedWithItsResults()
+        {
+            using (var server = new SQLServer(database.ConnectionString))
+            {
+                using (var first = new FormRdSAP2009_ALTAZO())
+                    CalculatedCiHA("S-1HO", server, first);
+                using (var form = new FormRdSAP2009_ALTAZO())
+                {
+                    form.Show();
+                    Field<ComboBox>(form, "AssessmentName").Text = "S-1HO Estate";
+                    Click(form, "AssessmentName_SelectedIndexChanged");
+                    Assert.Equal(new object[] { "S-1HO District", true, "1", true }, new object[] { Field<ComboBox>(form, "SubsetName").Text, Field<CheckBox>(form, "A_Selected").Checked,
+                        Field<Control>(form, "TotalCount").Text, Field<Button>(form, "btnViewChart").Enabled });
+                }
+            }
+        }
+
+        // Energy 1i: View Chart draws the assessment's charts: its dwellings and a bar of CO2 saved for the chosen measure.
+        [Fact]
+        public void CiHAChartsShowTheAssessmentsMeasures()
+        {
+            using (var server = new SQLServer(database.ConnectionString))
+            using (var form = new FormRdSAP2009_ALTAZO())
+            {
+                CalculatedCiHA("S-1I", server, form);
+                string dwellings = null;
+                int bars = -1;
+                using (var timer = new Timer { Interval = 100 })
+                {
+                    timer.Tick += (s, e) =>
+                    {
+                        var charts = Application.OpenForms.OfType<FormRdSAP2009_ALTAZO_Charts>().FirstOrDefault(f => f.Visible);
+                        if (charts == null) return;
+                        timer.Stop();
+                        dwellings = Field<Label>(charts, "lblNoOfProperties").Text;
+                        bars = Field<dotnetCHARTING.WinForms.Chart>(charts, "chartSaved").SeriesCollection.Sum(series => series.Elements.Count);
+                        charts.Close();
+                    };
+                    timer.Start();
+                    Click(form, "btnViewChart_Click");
+                }
+                Assert.Equal(new object[] { "Total No of Dwellings = 1", true }, new object[] { dwellings, bars > 0 });
             }
         }
     }
