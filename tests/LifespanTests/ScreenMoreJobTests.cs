@@ -358,5 +358,41 @@ namespace LifespanTests
                 Assert.Equal(new object[] { "Total No of Dwellings = 1", true }, new object[] { dwellings, bars > 0 });
             }
         }
+        // Energy 1a: Bulk Address Matching looks each chosen property up in the address gazetteer and saves the chosen match's UPRN.
+        [Fact]
+        public void BulkAddressMatchingSavesTheChosenGovernmentUprn()
+        {
+            new EnergyScreenMoreTests(database);
+            Lifespan.Properties.Settings.Default["Lifespan_GovernmentUPRNLookup_UPRNLookupService"] = ((string)Lifespan.Properties.Settings.Default["Lifespan_RdSAP2005WS_TransferData"]).Replace("RdSAP2005", "GovernmentUPRNLookup");
+            using (var server = new SQLServer(database.ConnectionString))
+            using (var form = new FormAddress_Lookup())
+            {
+                // The gazetteer's entry for the address, and the property to match with it.
+                new AddressDao().CreateAddress(new Address { UPRN = "S-1A-G", Address1 = "7 Quayside Walk", Town = "Hull", Postcode = "HU1 1QW" }, server);
+                server.Execute("update [Surveys - Properties] set [GovernmentUPRN] = '100050000007' where [UPRN] = 'S-1A-G'");
+                new AddressDao().CreateAddress(new Address { UPRN = "S-1A-1", Address1 = "7 Quayside Walk", Town = "Hull", Postcode = "HU1 1QW" }, server);
+                ListViewItem[] list = null;
+                Utilities.PropertyFilter = new PropertyListFilter(server, ref list);
+                Utilities.PropertyFilter.CustomFilters.Add(new Lifespan.Business_Objects.ConventionalFilter(new Lifespan.Business_Objects.DataDictionary.SurveyModuleItem(
+                    Lifespan.Business_Objects.DataDictionary.LifespanDataSets.PropertyAddress), "[Surveys - Properties].[UPRN] = 'S-1A-1'", "S-1A-1"));
+                Utilities.PropertyFilter.GetProperties();
+                form.LoadFormData(Utilities.paApply.paApplyAll);
+                form.Show();
+                using (var timer = new Timer { Interval = 100 })
+                {
+                    timer.Tick += (s, e) =>
+                    {
+                        var choice = Application.OpenForms.OfType<FormAddress_LookupSelect>().FirstOrDefault(f => f.Visible);
+                        if (choice == null) return;
+                        timer.Stop();
+                        FindAll(choice).OfType<ListView>().First().Items[0].Selected = true;
+                        FindAll(choice).OfType<Button>().First(b => b.Text == "Save").PerformClick();
+                    };
+                    timer.Start();
+                    Click(form, "buttonStart_Click");
+                }
+                Assert.Equal("100050000007", ConvertAdapter.ToString(server.ExecuteScalar("select [GovernmentUPRN] from [Surveys - Properties] where [UPRN] = 'S-1A-1'")));
+            }
+        }
     }
 }
