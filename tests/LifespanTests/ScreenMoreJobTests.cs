@@ -394,5 +394,70 @@ namespace LifespanTests
                 Assert.Equal("100050000007", ConvertAdapter.ToString(server.ExecuteScalar("select [GovernmentUPRN] from [Surveys - Properties] where [UPRN] = 'S-1A-1'")));
             }
         }
+        /// <summary>The RdSAP 2009 edit form, its survey loaded as New/Edit on the panel loads it (EnergyScreenTests' save does the same).</summary>
+        FormRdSAP2009_Modify RdSAP2009Form(string uprn, SQLServer server, out int code)
+        {
+            RdSAP2009.SAP2009sqlInterface.sqlSetConnectionString(database.ConnectionString);
+            code = Property(uprn, server);
+            var sap = new RdSAP2009.RdSAP2009Calculations();
+            server.Execute("insert into [P_Data_RdSAP] (" + sap.FormatReducedEnergyFieldNames() + ") values (" + sap.FormatReducedEnergyFieldValues(GasSemi(code)) + ")");
+            var form = new FormRdSAP2009_Modify();
+            form.SetMode_Normal();
+            form.LoadData(code, false);
+            form.Show();
+            return form;
+        }
+
+        // Energy 1e: Calculate on a survey without its postcode stops at the check, names the field on its page and rates nothing.
+        [Fact]
+        public void RdSAP2009CheckStopsTheCalculationAtTheMissingPostcode()
+        {
+            SystemSettings.TempPath = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), "e1e-" + Guid.NewGuid().ToString("N"))).FullName;
+            using (var server = new SQLServer(database.ConnectionString))
+            using (var form = RdSAP2009Form("S-1EV", server, out int code))
+            {
+                form.Postcode.Text = "";
+                Field<TabControl>(form, "tcMain").SelectedIndex = 3;
+                string message = null;
+                using (var timer = new Timer { Interval = 100 })
+                {
+                    timer.Tick += (s, e) =>
+                    {
+                        Form dialog = Application.OpenForms.Cast<Form>().LastOrDefault(f => f.Modal && f.Visible);
+                        if (dialog == null) return;
+                        message = Convert.ToString(dialog.GetType().GetField("msgbox_text", System.Reflection.BindingFlags.NonPublic | System.Reflection.BindingFlags.Instance).GetValue(dialog));  // Mono's message box
+                        dialog.Close();
+                    };
+                    timer.Start();
+                    ((Button)form.Controls.Find("btnCalculate", true)[0]).PerformClick();
+                }
+                RdSAP2009.SAP2009sqlInterface.sqlSetConnectionString(null);
+                Assert.Equal(new object[] { true, 0, 0 }, new object[] { message.Contains("Invalid Postcode"), Field<TabControl>(form, "tcMain").SelectedIndex,
+                    ConvertAdapter.ToInt32(server.ExecuteScalar("select count(*) from [P_Improvements_RdSAP] where [PropertyCode] = " + code)) });
+            }
+        }
+
+        // Energy 1e: View Boiler Details writes the details report of the survey's main boiler, chosen from the product database, into the survey's output folder.
+        [Fact]
+        public void RdSAP2009BoilerDetailsReportIsWritten()
+        {
+            new EnergyScreenMoreTests(database);
+            SystemSettings.TempPath = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), "e1e-" + Guid.NewGuid().ToString("N"))).FullName;
+            using (var server = new SQLServer(database.ConnectionString))
+            using (var form = RdSAP2009Form("S-1EB", server, out int code))
+            {
+                // The product database loaded from the web site as Tools > RdSAP 2009 > Update Boiler Database loads it, and its gas boiler 9001 chosen for the main heating.
+                RdSAP2009.SAP2009Calculations.ProductDatabaseAddress = ((string)Lifespan.Properties.Settings.Default["Lifespan_RdSAP2005WS_TransferData"]).Replace("RdSAP2005", "ProductDatabase");
+                new RdSAP2009.SAP2009Calculations().UpdateProductTables();
+                form.BoilerSelect.Text = RdSAP2009.SAP2009.BOILER_SOURCE_DATABASE_GAS;
+                object heating = Field<object>(form, "objHeatingValues");
+                ((long[])heating.GetType().GetField("lngBoilerCode").GetValue(heating))[1] = 9001;
+                // The program then opens the file with the desktop's program, which Mono refuses (see the README).
+                Record.Exception(() => Click(form, "ViewBoilerDetails_Click"));
+                RdSAP2009.SAP2009sqlInterface.sqlSetConnectionString(null);
+                string report = Directory.GetFiles(Path.Combine(SystemSettings.TempPath, "RdSAP2009Outputs"), "BoilerDetails1.pdf", SearchOption.AllDirectories).Single();
+                Assert.True(new FileInfo(report).Length > 1000);
+            }
+        }
     }
 }
