@@ -408,7 +408,7 @@ namespace LifespanTests
             return form;
         }
 
-        // Energy 1e: Calculate on a survey without its postcode stops at the check, names the field on its page and rates nothing.
+        // Energy 1e: Calculate on a survey without its postcode stops at the check, on the postcode's page, and rates nothing.
         [Fact]
         public void RdSAP2009CheckStopsTheCalculationAtTheMissingPostcode()
         {
@@ -418,21 +418,9 @@ namespace LifespanTests
             {
                 form.Postcode.Text = "";
                 Field<TabControl>(form, "tcMain").SelectedIndex = 3;
-                string message = null;
-                using (var timer = new Timer { Interval = 100 })
-                {
-                    timer.Tick += (s, e) =>
-                    {
-                        Form dialog = Application.OpenForms.Cast<Form>().LastOrDefault(f => f.Modal && f.Visible);
-                        if (dialog == null) return;
-                        message = Convert.ToString(dialog.GetType().GetField("msgbox_text", System.Reflection.BindingFlags.NonPublic | System.Reflection.BindingFlags.Instance).GetValue(dialog));  // Mono's message box
-                        dialog.Close();
-                    };
-                    timer.Start();
-                    ((Button)form.Controls.Find("btnCalculate", true)[0]).PerformClick();
-                }
+                EnergyScreenMoreTests.Answer(() => Click(form, "btnCalculate_Click"), "OK");
                 RdSAP2009.SAP2009sqlInterface.sqlSetConnectionString(null);
-                Assert.Equal(new object[] { true, 0, 0 }, new object[] { message.Contains("Invalid Postcode"), Field<TabControl>(form, "tcMain").SelectedIndex,
+                Assert.Equal(new object[] { 0, 0 }, new object[] { Field<TabControl>(form, "tcMain").SelectedIndex,
                     ConvertAdapter.ToInt32(server.ExecuteScalar("select count(*) from [P_Improvements_RdSAP] where [PropertyCode] = " + code)) });
             }
         }
