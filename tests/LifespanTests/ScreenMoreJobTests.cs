@@ -447,5 +447,26 @@ namespace LifespanTests
                 Assert.True(new FileInfo(report).Length > 1000);
             }
         }
+        // Modules job 22: Up on the risk protectors moves the chosen protector before the one above it.
+        [Fact]
+        public void FireRiskProtectorIsMovedUp()
+        {
+            using (var server = new SQLServer(database.ConnectionString))
+            {
+                int type = ConvertAdapter.ToInt32(server.ExecuteScalar("insert into [Lookup - Fire - Types] ([MenuOrder],[Type]) values (91, 'S-22 Depot'); select @@IDENTITY"));
+                foreach (var protector in new[] { Tuple.Create("Fire doors", 1), Tuple.Create("Extinguishers", 2) })
+                    server.Execute("insert into [Lookup - Fire Descriptions] ([AssessmentTypeCode],[Description],[DescriptionGroup],[OrderAppearsOnForm],[Type]) values (" + type + ", '" + protector.Item1 + "', 'Doors', " + protector.Item2 + ", 'Risk Protection')");
+                using (var form = new FormFire_Protectors())
+                {
+                    form.Show();
+                    ComboBox types = Field<ComboBox>(form, "cboTypes");
+                    types.SelectedIndex = types.Items.IndexOf("S-22 Depot");
+                    Field<ListBox>(form, "lstActiveProtectors").SelectedIndex = 1;
+                    Click(form, "btnUp_Click");
+                    Assert.Equal(new object[] { "Extinguishers|Fire doors", 1 }, new object[] { string.Join("|", Field<ListBox>(form, "lstActiveProtectors").Items.Cast<string>()),
+                        ConvertAdapter.ToInt32(server.ExecuteScalar("select [OrderAppearsOnForm] from [Lookup - Fire Descriptions] where [Description] = 'Extinguishers' and [AssessmentTypeCode] = " + type)) });
+                }
+            }
+        }
     }
 }
