@@ -18,6 +18,7 @@ namespace LifespanTests
         {
             this.database = database;
             database.LogOn();
+            RdSAP2009.SAP2009sqlInterface.sqlCloseConnection();  // 001 keeps its connection open: one to an earlier class's database is not reused
             RdSAP2009.SAP2009sqlInterface.sqlSetConnectionString(database.ConnectionString);
         }
 

@@ -22,6 +22,7 @@ namespace LifespanTests
         {
             this.database = database;
             database.LogOn();
+            RdSAP2009.SAP2009sqlInterface.sqlCloseConnection();  // 001 keeps its connection open: one to another database is not reused
         }
 
         static int Property(string uprn, SQLServer server)
