@@ -469,5 +469,29 @@ namespace LifespanTests
                 }
             }
         }
+        // Modules job 28: New on the planned maintenance panel saves the component chosen from the schedule of rates, priced at the rate, and lists it.
+        [Fact]
+        public void PlannedMaintenanceComponentIsSavedFromThePanelAndListed()
+        {
+            using (var server = new SQLServer(database.ConnectionString))
+            using (var screen = new UserControlPlannedMaintenance())
+            {
+                int code = Property("S-28", server);
+                // A rate of the schedule: type, collection, location, component, material and its replacement figures.
+                int type = ConvertAdapter.ToInt32(server.ExecuteScalar("insert into [Lookup - Rates Types] ([MenuOrder],[Type]) values (90, 'S-28 Planned'); select @@IDENTITY"));
+                int group = ConvertAdapter.ToInt32(server.ExecuteScalar("insert into [Lookup - Rates Groups] ([RatesGroup],[RatesTypeCode]) values ('Roofs', " + type + "); select @@IDENTITY"));
+                server.Execute("insert into [Lookup - Maintenance Groups] ([MaintenanceGroup],[RatesGroupCode]) values ('S-28 Roof', " + group + ")");
+                int item = ConvertAdapter.ToInt32(server.ExecuteScalar("insert into [Lookup - Rates Items] ([Item],[RatesGroupCode]) values ('Pitched roof', " + group + "); select @@IDENTITY"));
+                int header = ConvertAdapter.ToInt32(server.ExecuteScalar("insert into [Lookup - Rates Header] ([Material],[RatesItemCode],[ElementCode],[SubelementCode]) values ('Slate', " + item + ", 0, 0); select @@IDENTITY"));
+                server.Execute("insert into [Lookup - Rates Data] ([RatesHeaderCode],[ActionType],[Cost],[Life],[UOM],[Category1Code],[Category2Code],[Category3Code],[Category4Code]) values (" + header + ", 'Replace', 60, 40, 'm2', 0, 0, 0, 0)");
+                server.Execute("insert into [Lookup - Priority Codes] ([Priority],[MenuOrder]) values ('P1', 1)");  // the organisation's priority codes (none ship)
+                Call(screen, "LoadFormData", code);
+                Answering(() => Click(screen, "toolStripMenuItemNew_Click"), "Type", "S-28 Planned", "Group", "S-28 Roof", "Item", "Pitched roof", "MaterialList", "Slate",
+                    "ActionType", "Replace Only", "ReplaceYear", (DateTime.Today.Year + 40).ToString(), "ReplaceQuantity", "10");  // due when the material's life of 40 years ends
+                System.Data.DataRow saved = server.GetDataRow("select [ActionYear], [Cost] from [Surveys - Maintenance - Data] where [PropertyCode] = " + code);
+                ListViewItem listed = Field<ListView>(screen, "listViewMaintenance").Items[0];
+                Assert.Equal(new object[] { DateTime.Today.Year + 40, 600.0, "Pitched roof", "Slate" }, new object[] { ConvertAdapter.ToInt32(saved["ActionYear"]), ConvertAdapter.ToDouble(saved["Cost"]), listed.Text, listed.SubItems[1].Text });
+            }
+        }
     }
 }
