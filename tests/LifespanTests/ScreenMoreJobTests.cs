@@ -1,4 +1,5 @@
 using System;
+using System.Data.SqlClient;
 using System.IO;
 using System.Linq;
 using System.Windows.Forms;
@@ -122,7 +123,7 @@ namespace LifespanTests
             {
                 int code = WithFireSummary("S-18", server, out int summary);
                 server.Execute("insert into [Surveys - Documents] ([PropertyCode], [Description], [Filename], [FileType], [SpecialistCode]) values (@p, 'Evacuation plan', 's18.txt', 'Fire', @s)",
-                    new System.Data.SqlClient.SqlParameter("@p", code), new System.Data.SqlClient.SqlParameter("@s", summary));
+                    new SqlParameter("@p", code), new SqlParameter("@s", summary));
                 Call(screen, "LoadFormData", code);
                 DataGridView grid = Field<DataGridView>(screen, "dataGridViewAttachments");
                 IntPtr handle = grid.Handle;
@@ -206,7 +207,7 @@ namespace LifespanTests
                 var sap = new RdSAP2009.RdSAP2009Calculations();
                 server.Execute("insert into [P_Data_RdSAP] (" + sap.FormatReducedEnergyFieldNames() + ") values (" + sap.FormatReducedEnergyFieldValues(GasSemi(code)) + ")");
                 server.Execute("insert into [Sap - Lodged] ([PropertyCode], [RRN], [LodgedDate], [SAPVersion], [AddedByUser]) values (@code, '0920-0040-0000-0000-2009', @date, 'RdSAP 2009', 0)",
-                    new System.Data.SqlClient.SqlParameter("@code", code), new System.Data.SqlClient.SqlParameter("@date", DateTime.Today));
+                    new SqlParameter("@code", code), new SqlParameter("@date", DateTime.Today));
                 screen.LoadFormData(code);
                 RdSAP2009.SAP2009sqlInterface.sqlSetConnectionString(null);
                 Call(screen, "contextMenuStripRdSAP2005_Opening", null, new System.ComponentModel.CancelEventArgs());
@@ -235,7 +236,7 @@ namespace LifespanTests
                 screen.LoadFormData(source);
                 EnergyScreenMoreTests.Answer(() => Click(screen, "ToolStripMenuItemCopy_Click"), "OK", "Ok", "Yes");
                 Assert.Equal(new[] { 1, 0 }, new[] { ticked, other }.Select(code => ConvertAdapter.ToInt32(server.ExecuteScalar(
-                    "select count(*) from [991 RdSAP2009-P_Data_RDSAP_991_1] d inner join [991 RdSAP2009-P_Data_RDSAP_991_3] t on t.[PropertyCode] = d.[PropertyCode] where d.[DwellingType2] = 'Semi-Detached' and d.[PropertyCode] = " + code))));
+                    "select count(*) from [991 RdSAP2009-P_Data_RDSAP_991_1] d inner join [991 RdSAP2009-P_Data_RDSAP_991_3] t on t.[PropertyCode] = d.[PropertyCode] where d.[DwellingType2] = 'Semi-Detached' and d.[PropertyCode] = @code", new SqlParameter("@code", code)))));
             }
         }
 
@@ -250,8 +251,8 @@ namespace LifespanTests
                 screen.LoadFormData(code);
                 Answering(() => Click(screen, "manuallyAssignRRNToolStripMenuItem_Click"), "RRN", "0991-0000-1111-2222-3333", "Current_SAPvalue", "64");
                 Assert.Equal(new object[] { "0991-0000-1111-2222-3333", "0991-0000-1111-2222-3333", 64 }, new object[] { Field<Control>(screen, "RRN").Text,
-                    ConvertAdapter.ToString(server.ExecuteScalar("select [RRN] from [Sap - Lodged] where [PropertyCode] = " + code)),
-                    ConvertAdapter.ToInt32(server.ExecuteScalar("select [Current_SAPrating] from [991 RdSAP2009-P_Improvements_RDSAP] where [PropertyCode] = " + code)) });
+                    ConvertAdapter.ToString(server.ExecuteScalar("select [RRN] from [Sap - Lodged] where [PropertyCode] = @code", new SqlParameter("@code", code))),
+                    ConvertAdapter.ToInt32(server.ExecuteScalar("select [Current_SAPrating] from [991 RdSAP2009-P_Improvements_RDSAP] where [PropertyCode] = @code", new SqlParameter("@code", code))) });
             }
         }
 
@@ -274,8 +275,8 @@ namespace LifespanTests
                 typeof(FormRdSAP2009Calculate).GetField("frmProgress", System.Reflection.BindingFlags.NonPublic | System.Reflection.BindingFlags.Instance).SetValue(form, progress);
                 EnergyScreenMoreTests.Answer(() => Call(form, "BatchCalculateRdSAP"));
                 RdSAP2009.SAP2009sqlInterface.sqlSetConnectionString(null);
-                Assert.Equal(new[] { true, true }, new[] { ConvertAdapter.ToInt32(server.ExecuteScalar("select [SAPrating] from [991 RdSAP2009-P_Data_RDSAP_991_1] where [PropertyCode] = " + code)) > 0,
-                    ConvertAdapter.ToInt32(server.ExecuteScalar("select [Current_SAPrating] from [991 RdSAP2009-P_Improvements_RDSAP] where [PropertyCode] = " + code)) > 0 });
+                Assert.Equal(new[] { true, true }, new[] { ConvertAdapter.ToInt32(server.ExecuteScalar("select [SAPrating] from [991 RdSAP2009-P_Data_RDSAP_991_1] where [PropertyCode] = @code", new SqlParameter("@code", code))) > 0,
+                    ConvertAdapter.ToInt32(server.ExecuteScalar("select [Current_SAPrating] from [991 RdSAP2009-P_Improvements_RDSAP] where [PropertyCode] = @code", new SqlParameter("@code", code))) > 0 });
             }
             Directory.Delete(SystemSettings.TempPath, true);
         }
@@ -284,8 +285,8 @@ namespace LifespanTests
         {
             RdSAP2009.SAP2009sqlInterface.sqlSetConnectionString(database.ConnectionString);
             int code = Property(prefix, server);
-            int district = ConvertAdapter.ToInt32(server.ExecuteScalar("insert into [Surveys - Districts] ([DistrictName]) values (@name); select @@IDENTITY", new System.Data.SqlClient.SqlParameter("@name", prefix + " District")));
-            server.Execute("update [Surveys - Properties] set [DistrictCode] = " + district + " where [PropertyCode] = " + code);
+            int district = ConvertAdapter.ToInt32(server.ExecuteScalar("insert into [Surveys - Districts] ([DistrictName]) values (@name); select @@IDENTITY", new SqlParameter("@name", prefix + " District")));
+            server.Execute("update [Surveys - Properties] set [DistrictCode] = @district where [PropertyCode] = @code", new SqlParameter("@district", district), new SqlParameter("@code", code));
             var survey = GasSemi(code);
             survey.RoofInsulationThicknessMain = "25mm";  // a loft that loft insulation (A) improves
             var sap = new RdSAP2009.RdSAP2009Calculations();
@@ -422,7 +423,7 @@ namespace LifespanTests
                 EnergyScreenMoreTests.Answer(() => Click(form, "btnCalculate_Click"), "OK");
                 RdSAP2009.SAP2009sqlInterface.sqlSetConnectionString(null);
                 Assert.Equal(new object[] { 0, 0 }, new object[] { Field<TabControl>(form, "tcMain").SelectedIndex,
-                    ConvertAdapter.ToInt32(server.ExecuteScalar("select count(*) from [P_Improvements_RdSAP] where [PropertyCode] = " + code)) });
+                    ConvertAdapter.ToInt32(server.ExecuteScalar("select count(*) from [P_Improvements_RdSAP] where [PropertyCode] = @code", new SqlParameter("@code", code))) });
             }
         }
 
@@ -456,7 +457,8 @@ namespace LifespanTests
             {
                 int type = ConvertAdapter.ToInt32(server.ExecuteScalar("insert into [Lookup - Fire - Types] ([MenuOrder],[Type]) values (91, 'S-22 Depot'); select @@IDENTITY"));
                 foreach (var protector in new[] { Tuple.Create("Fire doors", 1), Tuple.Create("Extinguishers", 2) })
-                    server.Execute("insert into [Lookup - Fire Descriptions] ([AssessmentTypeCode],[Description],[DescriptionGroup],[OrderAppearsOnForm],[Type]) values (" + type + ", '" + protector.Item1 + "', 'Doors', " + protector.Item2 + ", 'Risk Protection')");
+                    server.Execute("insert into [Lookup - Fire Descriptions] ([AssessmentTypeCode],[Description],[DescriptionGroup],[OrderAppearsOnForm],[Type]) values (@type, @description, 'Doors', @order, 'Risk Protection')",
+                        new SqlParameter("@type", type), new SqlParameter("@description", protector.Item1), new SqlParameter("@order", protector.Item2));
                 using (var form = new FormFire_Protectors())
                 {
                     form.Show();
@@ -465,7 +467,7 @@ namespace LifespanTests
                     Field<ListBox>(form, "lstActiveProtectors").SelectedIndex = 1;
                     Click(form, "btnUp_Click");
                     Assert.Equal(new object[] { "Extinguishers|Fire doors", 1 }, new object[] { string.Join("|", Field<ListBox>(form, "lstActiveProtectors").Items.Cast<string>()),
-                        ConvertAdapter.ToInt32(server.ExecuteScalar("select [OrderAppearsOnForm] from [Lookup - Fire Descriptions] where [Description] = 'Extinguishers' and [AssessmentTypeCode] = " + type)) });
+                        ConvertAdapter.ToInt32(server.ExecuteScalar("select [OrderAppearsOnForm] from [Lookup - Fire Descriptions] where [Description] = 'Extinguishers' and [AssessmentTypeCode] = @type", new SqlParameter("@type", type))) });
                 }
             }
         }
@@ -479,16 +481,16 @@ namespace LifespanTests
                 int code = Property("S-28", server);
                 // A rate of the schedule: type, collection, location, component, material and its replacement figures.
                 int type = ConvertAdapter.ToInt32(server.ExecuteScalar("insert into [Lookup - Rates Types] ([MenuOrder],[Type]) values (90, 'S-28 Planned'); select @@IDENTITY"));
-                int group = ConvertAdapter.ToInt32(server.ExecuteScalar("insert into [Lookup - Rates Groups] ([RatesGroup],[RatesTypeCode]) values ('Roofs', " + type + "); select @@IDENTITY"));
-                server.Execute("insert into [Lookup - Maintenance Groups] ([MaintenanceGroup],[RatesGroupCode]) values ('S-28 Roof', " + group + ")");
-                int item = ConvertAdapter.ToInt32(server.ExecuteScalar("insert into [Lookup - Rates Items] ([Item],[RatesGroupCode]) values ('Pitched roof', " + group + "); select @@IDENTITY"));
-                int header = ConvertAdapter.ToInt32(server.ExecuteScalar("insert into [Lookup - Rates Header] ([Material],[RatesItemCode],[ElementCode],[SubelementCode]) values ('Slate', " + item + ", 0, 0); select @@IDENTITY"));
-                server.Execute("insert into [Lookup - Rates Data] ([RatesHeaderCode],[ActionType],[Cost],[Life],[UOM],[Category1Code],[Category2Code],[Category3Code],[Category4Code]) values (" + header + ", 'Replace', 60, 40, 'm2', 0, 0, 0, 0)");
+                int group = ConvertAdapter.ToInt32(server.ExecuteScalar("insert into [Lookup - Rates Groups] ([RatesGroup],[RatesTypeCode]) values ('Roofs', @type); select @@IDENTITY", new SqlParameter("@type", type)));
+                server.Execute("insert into [Lookup - Maintenance Groups] ([MaintenanceGroup],[RatesGroupCode]) values ('S-28 Roof', @group)", new SqlParameter("@group", group));
+                int item = ConvertAdapter.ToInt32(server.ExecuteScalar("insert into [Lookup - Rates Items] ([Item],[RatesGroupCode]) values ('Pitched roof', @group); select @@IDENTITY", new SqlParameter("@group", group)));
+                int header = ConvertAdapter.ToInt32(server.ExecuteScalar("insert into [Lookup - Rates Header] ([Material],[RatesItemCode],[ElementCode],[SubelementCode]) values ('Slate', @item, 0, 0); select @@IDENTITY", new SqlParameter("@item", item)));
+                server.Execute("insert into [Lookup - Rates Data] ([RatesHeaderCode],[ActionType],[Cost],[Life],[UOM],[Category1Code],[Category2Code],[Category3Code],[Category4Code]) values (@header, 'Replace', 60, 40, 'm2', 0, 0, 0, 0)", new SqlParameter("@header", header));
                 server.Execute("insert into [Lookup - Priority Codes] ([Priority],[MenuOrder]) values ('P1', 1)");  // the organisation's priority codes (none ship)
                 Call(screen, "LoadFormData", code);
                 Answering(() => Click(screen, "toolStripMenuItemNew_Click"), "Type", "S-28 Planned", "Group", "S-28 Roof", "Item", "Pitched roof", "MaterialList", "Slate",
                     "ActionType", "Replace Only", "ReplaceYear", (DateTime.Today.Year + 40).ToString(), "ReplaceQuantity", "10");  // due when the material's life of 40 years ends
-                System.Data.DataRow saved = server.GetDataRow("select [ActionYear], [Cost] from [Surveys - Maintenance - Data] where [PropertyCode] = " + code);
+                System.Data.DataRow saved = server.GetDataTable("select [ActionYear], [Cost] from [Surveys - Maintenance - Data] where [PropertyCode] = @code", new SqlParameter("@code", code)).Rows[0];
                 ListViewItem listed = Field<ListView>(screen, "listViewMaintenance").Items[0];
                 Assert.Equal(new object[] { DateTime.Today.Year + 40, 600.0, "Pitched roof", "Slate" }, new object[] { ConvertAdapter.ToInt32(saved["ActionYear"]), ConvertAdapter.ToDouble(saved["Cost"]), listed.Text, listed.SubItems[1].Text });
             }
