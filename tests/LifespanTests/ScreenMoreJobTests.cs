@@ -495,5 +495,21 @@ namespace LifespanTests
                 Assert.Equal(new object[] { DateTime.Today.Year + 40, 600.0, "Pitched roof", "Slate" }, new object[] { ConvertAdapter.ToInt32(saved["ActionYear"]), ConvertAdapter.ToDouble(saved["Cost"]), listed.Text, listed.SubItems[1].Text });
             }
         }
+        // Energy 1b: Save on an RdSAP 2005 survey without its number of rooms stops at the check, on the dwelling's page, and sends nothing to be rated.
+        [Fact]
+        public void RdSAP2005CheckStopsTheSaveAtTheMissingNumberOfRooms()
+        {
+            using (var server = new SQLServer(database.ConnectionString))
+            using (var form = new FormRdSAP2005_Modify())
+            {
+                int code = EnergyScreenMoreTests.Surveyed("S-1B", server);
+                form.LoadFormData(code, Utilities.EditMode.Update);
+                EnergyScreenMoreTests.Answer(form.ForceForm_ShownInBackground, "OK");
+                Field<ComboBox>(form, "TransactionType").SelectedIndex = 0;  // the survey's transaction, which the test survey lacks
+                Field<Control>(form, "NoOfRooms").Text = "";
+                EnergyScreenMoreTests.Answer(() => Click(form, "btnSave_Click"), "OK");
+                Assert.Equal(new[] { 1, 0 }, new[] { Field<TabControl>(form, "InputTabControl").SelectedIndex, EnergyScreenMoreTests.Rated(server, code) });
+            }
+        }
     }
 }
