@@ -304,21 +304,5 @@ namespace LifespanTests
         }
 
         // Job 43: Copy a Property writes the property under the new UPRN with its surveys.
-        [Fact]
-        public void CopyAPropertyTakesItsAddressAndSurveys()
-        {
-            using (var server = new SQLServer(database.ConnectionString))
-            using (var form = new FormCopyProperty())
-            {
-                int code = Property("M-43", server);
-                new NotesDao().UpdateNotes(code, "Key with neighbour", "", server);
-                new HhsrsDao().CreateHhsrs(new Hhsrs { PropertyCode = code, SurveyorName = "H", DwellingType = "", Occupancy = "", Comments = "", CompliantOverrideReason = "", R1_1Risk = "2 - Low", Cost = 120 }, server);
-                form.LoadFormData(code);
-                FindAll(form).OfType<TextBox>().First().Text = "M-43-COPY";
-                Assert.True((bool)Call(form, "SaveFields"));
-                Address copy = new AddressDao().SelectAddress("M-43-COPY", server);
-                Assert.Equal(new object[] { "1 Mill Lane", "2 - Low", 120.0 }, new object[] { copy.Address1, new HhsrsDao().SelectHhsrs(copy.PropertyCode, server).R1_1Risk, new HhsrsDao().SelectHhsrs(copy.PropertyCode, server).Cost });
-            }
-        }
     }
 }

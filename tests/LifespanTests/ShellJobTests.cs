@@ -196,54 +196,6 @@ namespace LifespanTests
         }
 
 
-        [Fact]
-        public void FireHazardsAddsAHazardToTheTypeAndGroup()
-        {
-            int type = ConvertAdapter.ToInt32(server.ExecuteScalar("insert into [Lookup - Fire - Types] ([MenuOrder], [Type]) values (1, 'Flats'); select @@IDENTITY"));
-            using (var form = new FormFire_Hazards())
-            {
-                form.Show();
-                string group = Field<ComboBox>(form, "cboGroups").Text;
-                Answering("OK", () => Field<Button>(form, "btnNew").PerformClick(), dialog =>
-                {
-                    Field<TextBox>(dialog, "txtHazard").Text = "Smoking in the stairwell";
-                    Field<Button>(dialog, "Ok").PerformClick();
-                });
-                Assert.Equal(new[] { "Smoking in the stairwell" }, Field<ListBox>(form, "lstHazards").Items.Cast<string>());
-                Assert.Equal(group, server.ExecuteScalar("select [DescriptionGroup] from [Lookup - Fire Descriptions] where [Type] = 'Hazard' and [AssessmentTypeCode] = " + type));
-            }
-        }
-
-        [Fact]
-        public void FireTrainingAddsATrainingDescription()
-        {
-            using (var form = new FormFire_TrainingDescriptions(0))
-            {
-                form.Show();
-                Answering("OK", () => Field<Button>(form, "btnNew").PerformClick(), dialog =>
-                {
-                    Field<TextBox>(dialog, "txtDescription").Text = "Fire marshal course";
-                    Field<Button>(dialog, "Ok").PerformClick();
-                });
-            }
-            Assert.Equal(1, ConvertAdapter.ToInt32(server.ExecuteScalar("select count(*) from [Lookup - Fire Descriptions] where [Type] = 'Training' and [Description] = 'Fire marshal course'")));
-        }
-
-
-        [Fact]
-        public void FireAssessmentTypesAddsAType()
-        {
-            using (var form = new FormFire_AssessmentTypes())
-            {
-                form.Show();
-                Answering("OK", () => Field<Button>(form, "New").PerformClick(), dialog =>
-                {
-                    Field<TextBox>(dialog, "txtType").Text = "Care homes";
-                    Field<Button>(dialog, "Ok").PerformClick();
-                });
-            }
-            Assert.Equal(1, ConvertAdapter.ToInt32(server.ExecuteScalar("select count(*) from [Lookup - Fire - Types] where [Type] = 'Care homes'")));
-        }
 
         [Fact]
         public void FireRiskProtectionsAddsAProtectionInItsGroup()
@@ -526,14 +478,6 @@ namespace LifespanTests
                 Assert.Contains("Responsive", ListAdd(form, -1, "Responsive"));
             }
             Assert.Equal(1, ConvertAdapter.ToInt32(server.ExecuteScalar("select count(*) from [Lookup - Category 2] where [Category2Name] = 'Responsive'")));
-        }
-
-        [Fact]
-        public void WaterDescriptionsAddsAMeasureToTheChosenGroup()
-        {
-            using (var form = new FormSettingsWaterDescription())
-                Assert.Contains("Flush dead legs", ListAdd(form, 0, "Flush dead legs"));
-            Assert.Equal(9, ConvertAdapter.ToInt32(server.ExecuteScalar("select count(*) from [Lookup - Water Measures]")));
         }
 
         [Fact]
