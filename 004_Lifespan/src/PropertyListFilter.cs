@@ -137,6 +137,8 @@ namespace Lifespan
                 string human = CustomFilters.BuildHumanQuery();
                 if (!CurrentAssetFilter.IsDefaulted) human += CurrentAssetFilter.BuildHumanQuery();
                 OnHumanReadableQuery(human.Trim());
+                // With auto rank on, the loaded list is ranked into its ranking column (4).
+                if (AutoRank) StartPropertyRatingsThread(4, query.sql, false);
 
                 if (StatsticsCalculated != null)
                 {
