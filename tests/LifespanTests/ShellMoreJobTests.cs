@@ -37,6 +37,30 @@ namespace LifespanTests
             for (int wait = 0; !done() && wait < 600; wait++) { Application.DoEvents(); System.Threading.Thread.Sleep(50); }
         }
 
+        /// <summary>Presses a list button of the shown window and waits for the list to load; returns the UPRNs listed that start with prefix.</summary>
+        static string[] Listed(PropertyAssets window, string button, string prefix)
+        {
+            Field<Button>(window, button).PerformClick();
+            Loaded(window);
+            return Utilities.PropertyFilter.AddressItemArray.Select(i => i.Text).Where(t => t.StartsWith(prefix)).OrderBy(t => t).ToArray();
+        }
+
+        /// <summary>Waits for the window's list load to end.</summary>
+        static void Loaded(PropertyAssets window)
+        {
+            WaitFor(() => { var load = Field<System.Threading.Thread>(window, "PropertyAddressList"); return load == null || !load.IsAlive; });
+        }
+
+        /// <summary>The main window shown as after log on (its Load run, its first list loaded), without the review notification.</summary>
+        static PropertyAssets Shown()
+        {
+            SystemSettings.ShowReviewNotificationsOnStartup = false;
+            PropertyAssets window = MainWindow();
+            window.Show();
+            Loaded(window);
+            return window;
+        }
+
         [Fact]
         public void AutoRankRanksThePropertyListAsItLoads()
         {
@@ -49,8 +73,10 @@ namespace LifespanTests
                 Field<Button>(window, "buttonAll").PerformClick();
                 Func<ListViewItem[]> ours = () => Utilities.PropertyFilter.AddressItemArray.Where(i => codes.Contains((int)i.Tag)).ToArray();
                 WaitFor(() => ours().Length == 2 && ours().All(i => i.SubItems[4].Text != ""));
-                Assert.All(ours(), i => Assert.InRange(int.Parse(i.SubItems[4].Text), 1, Utilities.PropertyFilter.AddressItemArray.Length));
+                Loaded(window);
                 Utilities.PropertyFilter.StopPropertyRatingsThread();
+                SystemSettings.AutoRank = false;
+                Assert.All(ours(), i => Assert.InRange(int.Parse(i.SubItems[4].Text), 1, Utilities.PropertyFilter.AddressItemArray.Length));
             }
         }
 
@@ -74,6 +100,132 @@ namespace LifespanTests
             using (PropertyAssets window = MainWindow())
                 Answering("OK", () => Run(window, "aboutLifespanToolStripMenuItem_Click"), dialog => { shown = (About)dialog; dialog.Close(); });
             Assert.Equal(new[] { "Version 6.6.5.0", "Copyright ©  2017" }, new[] { Field<Label>(shown, "labelVersion").Text, Field<Label>(shown, "labelCopyright").Text });
+        }
+
+        [Fact]
+        public void SelectedListsOnlyTheTickedProperties()
+        {
+            int ticked = Property(server, "SL-1");
+            Property(server, "SL-2");
+            new Lifespan.Data_Access_Objects.SelectedPropertiesDao().UpdateSelected(true, ticked, server);
+            using (PropertyAssets window = Shown())
+                Assert.Equal(new[] { "SL-1" }, Listed(window, "buttonSelected", "SL-"));
+        }
+
+        [Fact]
+        public void TickingAListedPropertyKeepsItSelectedForTheUser()
+        {
+            int code = Property(server, "TK-1");
+            using (PropertyAssets window = MainWindow())
+                window.GetType().GetMethod("dynamicPropertyList_ItemChecked", BindingFlags.NonPublic | BindingFlags.Instance)
+                    .Invoke(window, new object[] { window, new ItemCheckedEventArgs(new ListViewItem("TK-1") { Tag = code, Checked = true }) });
+            Assert.Equal(1, ConvertAdapter.ToInt32(server.ExecuteScalar("select count(*) from [Property Details - Selected Properties - List] where [UserName] = 'admin' and [PropertyCode] = " + code)));
+        }
+
+        [Fact]
+        public void FindHighlightsTheListedPropertyHoldingTheText()
+        {
+            Property(server, "FP-1");
+            int code = Property(server, "FP-2");
+            using (PropertyAssets window = Shown())
+            {
+                Listed(window, "buttonAll", "FP-");
+                Answering("OK", () => Run(window, "buttonFind_Click"), dialog =>
+                {
+                    Field<TextBox>(dialog, "textFind").Text = "fp-2";
+                    Field<Button>(dialog, "buttonFindNext").PerformClick();
+                    dialog.Close();
+                });
+                ListView list = Field<ListView>(window, "dynamicPropertyList");
+                Assert.Equal(code, (int)list.Items[list.SelectedIndices[0]].Tag);
+            }
+        }
+
+        [Fact]
+        public void ModuleButtonShowsItsPanelWithTheSelectedProperty()
+        {
+            Property(server, "MB-1");
+            using (PropertyAssets window = Shown())
+            {
+                Listed(window, "buttonAll", "MB-");
+                ListView list = Field<ListView>(window, "dynamicPropertyList");
+                list.Items[Array.FindIndex(Utilities.PropertyFilter.AddressItemArray, i => i.Text == "MB-1")].Selected = true;
+                Run(window, "toolStripAddress_Click");
+                var panel = (UserControlAddress)Field<SplitContainer>(window, "splitContainer1").Panel2.Controls[0];
+                Assert.Equal("MB-1", Field<Control[]>(panel, "values")[0].Text);
+            }
+        }
+
+        [Fact]
+        public void HidingTheSummaryWindowCollapsesItAndIsKept()
+        {
+            using (PropertyAssets window = MainWindow())
+            {
+                Field<ToolStripMenuItem>(window, "ShowSummaryWindowToolStripMenuItem").Checked = false;
+                Run(window, "hideSummaryWindowToolStripMenuItem_CheckedChanged");
+                Assert.True(Field<SplitContainer>(window, "splitContainer2").Panel2Collapsed);
+            }
+            Assert.True(new SystemUserSettings().SummaryWindowHidden);
+        }
+
+        [Fact]
+        public void WhqsVersionShowsTheWhqsModuleAndSummary()
+        {
+            using (PropertyAssets window = Shown())
+            {
+                try
+                {
+                    Field<ToolStripComboBox>(window, "toolStripDecentHomesVersion").SelectedItem = "WHQS";
+                    Loaded(window);
+                    Assert.Equal(new object[] { SystemSettings.ApplicationMode.WHQS, true, false, "Welsh Housing Quality Standard Summary" },
+                        new object[] { SystemSettings.DecentHomesVersion, Field<ToolStripButton>(window, "toolStripButtonWHQS").Visible, Field<ToolStripButton>(window, "toolStripDecentHomes").Visible, Field<GroupBox>(window, "groupBox1").Text });
+                }
+                finally { SystemSettings.DecentHomesVersion = SystemSettings.ApplicationMode.DH2; }
+            }
+        }
+
+        [Fact]
+        public void ExitClosesTheMainWindow()
+        {
+            PropertyAssets window = Shown();
+            Run(window, "exitToolStripMenuItem_Click");
+            Assert.True(window.IsDisposed);
+        }
+
+        [Fact]
+        public void LogOffAndOnAgainReloadsTheListForTheNewUser()
+        {
+            Property(server, "LO-1");
+            using (PropertyAssets window = Shown())
+            {
+                Answering("OK", () => Run(window, "logOffToolStripMenuItem_Click"), dialog =>
+                {
+                    Field<TextBox>(dialog, "textUserName").Text = "admin";
+                    Field<TextBox>(dialog, "textPassword").Text = "admin";
+                    Field<Button>(dialog, "buttonOK").PerformClick();
+                });
+                Loaded(window);
+                Assert.Equal(new object[] { true, "admin", "LO-1" }, new object[] { window.Visible, SystemSettings.CurrentUser.UserName,
+                    Utilities.PropertyFilter.AddressItemArray.Select(i => i.Text).FirstOrDefault(t => t == "LO-1") });
+            }
+        }
+
+        [Fact]
+        public void ItDataSupportKeepsTheUsersSupportAddress()
+        {
+            using (PropertyAssets window = MainWindow())
+            {
+                try
+                {
+                    Answering("OK", () => Run(window, "iTDataSupportToolStripMenuItem_Click"), dialog =>
+                    {
+                        Field<TextBox>(dialog, "email").Text = "support@example.org";
+                        Field<Button>(dialog, "buttonOk").PerformClick();
+                    });
+                }
+                catch (TargetInvocationException opening) when (opening.InnerException is System.ComponentModel.Win32Exception) { }
+            }
+            Assert.Equal("support@example.org", new SystemUserSettings().SupportEmail);
         }
     }
 }
