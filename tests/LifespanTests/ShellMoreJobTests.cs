@@ -21,9 +21,9 @@ namespace LifespanTests
 
         public ShellMoreJobTests(ShippedDatabase database) { server = LogOn(database); }
 
-        static void Run(object window, string handler, object sender = null)
+        static void Run(object window, string handler, object sender = null, EventArgs args = null)
         {
-            window.GetType().GetMethod(handler, BindingFlags.NonPublic | BindingFlags.Instance).Invoke(window, new[] { sender ?? window, EventArgs.Empty });
+            window.GetType().GetMethod(handler, BindingFlags.NonPublic | BindingFlags.Instance).Invoke(window, new[] { sender ?? window, args ?? EventArgs.Empty });
         }
 
         /// <summary>The main window as the program shows it, on the test constructor's connection.</summary>
@@ -226,6 +226,98 @@ namespace LifespanTests
                 catch (TargetInvocationException opening) when (opening.InnerException is System.ComponentModel.Win32Exception) { }
             }
             Assert.Equal("support@example.org", new SystemUserSettings().SupportEmail);
+        }
+
+        /// <summary>A property in the given town, as the Address panel saves it.</summary>
+        int InTown(string uprn, string town)
+        {
+            new Lifespan.Data_Access_Objects.AddressDao().CreateAddress(new Lifespan.Transfer_Objects.Address { UPRN = uprn, Address1 = "1 High Street", Town = town }, server);
+            return new Lifespan.Data_Access_Objects.AddressDao().GetPropertyCode(uprn, server);
+        }
+
+        static Lifespan.Business_Objects.ConventionalFilter UprnFilter(string uprn)
+        {
+            return new Lifespan.Business_Objects.ConventionalFilter(new Lifespan.Business_Objects.DataDictionary.SurveyModuleItem(Lifespan.Business_Objects.DataDictionary.LifespanDataSets.PropertyAddress), "[Surveys - Properties].[UPRN] = '" + uprn + "'", uprn);
+        }
+
+        [Fact]
+        public void SortOrdersTheListByTheChosenColumnAndDirection()
+        {
+            foreach (string uprn in new[] { "SO-1", "SO-3", "SO-2" }) Property(server, uprn);
+            using (PropertyAssets window = Shown())
+            {
+                Answering("OK", () => Run(window, "buttonSort_Click"), dialog =>
+                {
+                    Field<RadioButton>(dialog, "radioDescending").Checked = true;
+                    Field<Button>(dialog, "buttonOk").PerformClick();
+                });
+                Loaded(window);
+                Assert.Equal(new[] { "SO-3", "SO-2", "SO-1" }, Utilities.PropertyFilter.AddressItemArray.Select(i => i.Text).Where(t => t.StartsWith("SO-")));
+            }
+        }
+
+        [Fact]
+        public void SubsetOfATownListsItsPropertiesOnly()
+        {
+            InTown("ST-1", "Whitby");
+            InTown("ST-2", "Selby");
+            using (PropertyAssets window = Shown())
+            {
+                Field<ComboBox>(window, "SubsetType").SelectedIndex = 8;
+                ComboBox towns = Field<ComboBox>(window, "SubsetList");
+                towns.SelectedIndex = towns.Items.Cast<object>().Select(t => t.ToString()).ToList().IndexOf("Whitby");
+                Loaded(window);
+                Assert.Equal(new[] { "ST-1" }, Utilities.PropertyFilter.AddressItemArray.Select(i => i.Text).Where(t => t.StartsWith("ST-")));
+            }
+        }
+
+        [Fact]
+        public void ClearAllFiltersListsEveryPropertyAgain()
+        {
+            Property(server, "CA-1");
+            Property(server, "CA-2");
+            using (PropertyAssets window = Shown())
+            {
+                Utilities.PropertyFilter.CustomFilters.Add(UprnFilter("CA-1"));
+                Run(window, "contextFilterCriteria_Opening", window, new System.ComponentModel.CancelEventArgs());
+                ToolStripItem clear = Field<ContextMenuStrip>(window, "contextFilterCriteria").Items.Cast<ToolStripItem>().Single(i => i.Text == "Clear All Filters");
+                clear.PerformClick();
+                Loaded(window);
+                Assert.Equal(new[] { "CA-1", "CA-2" }, Utilities.PropertyFilter.AddressItemArray.Select(i => i.Text).Where(t => t.StartsWith("CA-")).OrderBy(t => t));
+            }
+        }
+
+        [Fact]
+        public void CustomFilterFindListsThePropertiesOfItsConditions()
+        {
+            Property(server, "CF-1");
+            Property(server, "CF-2");
+            using (PropertyAssets window = Shown())
+            {
+                Utilities.PropertyFilter.CustomFilters.Add(UprnFilter("CF-2"));
+                Run(window, "buttonCustomFilter_Click");
+                using (Form filters = Application.OpenForms.OfType<CustomFilters>().Single())
+                {
+                    Field<Button>(filters, "Find").PerformClick();
+                    Loaded(window);
+                }
+                Assert.Equal(new[] { "CF-2" }, Utilities.PropertyFilter.AddressItemArray.Select(i => i.Text).Where(t => t.StartsWith("CF-")));
+            }
+        }
+
+        [Fact]
+        public void CustomFilterSavedForJustMeIsKeptUnderTheUsersName()
+        {
+            ShellJobTests.PropertyList(server, new int[0]);
+            Utilities.PropertyFilter.CustomFilters.Add(UprnFilter("JM-1"));
+            using (var form = new CustomFilters())
+            {
+                form.Show();
+                Field<TextBox>(form, "FilterName").Text = "Just JM-1";
+                Answering("OK", () => Field<Button>(form, "SaveForJustMe").PerformClick());
+            }
+            var saved = new Lifespan.Data_Access_Objects.CustomFilterDesignDao().SelectMultipleCustomFilterDesign(server).Single(d => d.Name == "Just JM-1");
+            Assert.Equal(new object[] { "admin", "JM-1" }, new object[] { saved.UserName, saved.DeserialiseCustomFilterContainer(saved.FilterDesignXml).CustomFilters[0].BuildHumanQuery().Trim() });
         }
     }
 }
