@@ -319,5 +319,49 @@ namespace LifespanTests
             var saved = new Lifespan.Data_Access_Objects.CustomFilterDesignDao().SelectMultipleCustomFilterDesign(server).Single(d => d.Name == "Just JM-1");
             Assert.Equal(new object[] { "admin", "JM-1" }, new object[] { saved.UserName, saved.DeserialiseCustomFilterContainer(saved.FilterDesignXml).CustomFilters[0].BuildHumanQuery().Trim() });
         }
+
+        [Fact]
+        public void ClassicFilterFindListsThePropertiesOfThePostcode()
+        {
+            new Lifespan.Data_Access_Objects.AddressDao().CreateAddress(new Lifespan.Transfer_Objects.Address { UPRN = "FS-1", Address1 = "1 Low Road", Postcode = "ZZ9 9ZZ" }, server);
+            Property(server, "FS-2");
+            using (PropertyAssets window = Shown())
+            {
+                Run(window, "buttonFilter_Click");
+                Form search = Application.OpenForms.OfType<FilterSearch>().Single();
+                Field<CheckBox>(search, "checkBoxClassicSearch").Checked = true;
+                Field<RadioButton>(search, "radioLookupPostCode").Checked = true;
+                Field<ComboBox>(search, "comboSubsetTypesSelector").Text = "ZZ9 9ZZ";
+                Field<Button>(search, "buttonFind").PerformClick();
+                Loaded(window);
+                search.Dispose();
+                Assert.Equal(new[] { "FS-1" }, Utilities.PropertyFilter.AddressItemArray.Select(i => i.Text).Where(t => t.StartsWith("FS-")));
+            }
+        }
+
+        [Fact]
+        public void StaffToolsGivesAFireAssessmentWithoutSummaryItsSummary()
+        {
+            int code = Property(server, "FM-1");
+            server.Execute("insert into [Surveys - Fire - Assessments] ([PropertyCode]) values (" + code + ")");
+            using (var tools = new StaffTools())
+            {
+                tools.Show();
+                Answering("OK", () => Field<Button>(tools, "button1").PerformClick());
+            }
+            Assert.Equal(1, ConvertAdapter.ToInt32(server.ExecuteScalar("select count(*) from [Surveys - Fire - Summary2] where [PropertyCode] = " + code)));
+        }
+
+        [Fact]
+        public void SavePackageKeepsThePackageAsACustomReport()
+        {
+            using (var form = new CustomReports_ProjectManagement { IsEmpty = true })
+            {
+                Field<Lifespan.Business_Objects.AbstractReport>(form, "CurrentReport").ReportName = "Roof package";
+                Run(form, "savePackageToolStripMenuItem_Click");
+            }
+            var saved = new Lifespan.Data_Access_Objects.CustomReportDesignDao().SelectMultipleCustomReport(server).Single(d => d.ReportName == "Roof package");
+            Assert.Contains("Roof package", saved.ReportDesignXml);
+        }
     }
 }
