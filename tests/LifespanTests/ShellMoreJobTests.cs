@@ -363,5 +363,60 @@ namespace LifespanTests
             var saved = new Lifespan.Data_Access_Objects.CustomReportDesignDao().SelectMultipleCustomReport(server).Single(d => d.ReportName == "Roof package");
             Assert.Contains("Roof package", saved.ReportDesignXml);
         }
+
+        [Fact]
+        public void NewFilterConditionIsAddedToTheCustomFilter()
+        {
+            ShellJobTests.PropertyList(server, new int[0]);
+            using (var form = new CustomFilters())
+            {
+                form.Show();
+                Answering("OK", () => Run(form, "MenuItemNew_Click"), dialog =>
+                {
+                    Field<ComboBox>(dialog, "FilterCondition").SelectedIndex = 0;
+                    Field<ComboBox>(dialog, "FilterDataSet").SelectedItem = new Lifespan.Business_Objects.DataDictionary.SurveyModuleItem(Lifespan.Business_Objects.DataDictionary.LifespanDataSets.PropertyAddress);
+                    ListView fields = Field<ListView>(dialog, "FilterFieldListView");
+                    fields.Items[Array.FindIndex(Field<ListViewItem[]>(dialog, "Fields"), f => f.Text == SystemSettings.TownPrompt)].Selected = true;
+                    Field<TextBox>(dialog, "FilterValueTextBox").Text = "Whitby";
+                    Field<Button>(dialog, "Ok").PerformClick();
+                });
+                Assert.Contains("Whitby", Field<ListView>(form, "FilterList").Items.Cast<ListViewItem>().Single().SubItems.Cast<ListViewItem.ListViewSubItem>().Select(i => i.Text).Aggregate((a, b) => a + " " + b));
+            }
+        }
+
+        [Fact]
+        public void SmartSearchUnselectAllUnticksEveryModuleAndStopsTheSearch()
+        {
+            ShellJobTests.PropertyList(server, new int[0]);
+            using (var search = new SmartSearch())
+            {
+                search.Show();
+                Field<ComboBox>(search, "SearchString").Text = "damp";
+                Field<Button>(search, "buttonUnSelect").PerformClick();
+                Assert.Equal(new object[] { false, false, false }, new object[] { Field<CheckBox>(search, "ModulePropertyAddress").Checked, Field<CheckBox>(search, "ModuleAppliance").Checked, Field<Button>(search, "buttonSearch").Enabled });
+            }
+        }
+
+        [Fact]
+        public void FilterClearListsEveryPropertyAgain()
+        {
+            new Lifespan.Data_Access_Objects.AddressDao().CreateAddress(new Lifespan.Transfer_Objects.Address { UPRN = "FC-1", Address1 = "1 Low Road", Postcode = "ZZ8 8ZZ" }, server);
+            Property(server, "FC-2");
+            using (PropertyAssets window = Shown())
+            {
+                Run(window, "buttonFilter_Click");
+                using (Form search = Application.OpenForms.OfType<FilterSearch>().Single())
+                {
+                    Field<CheckBox>(search, "checkBoxClassicSearch").Checked = false;
+                    Field<RadioButton>(search, "radioLookupPostCode").Checked = true;
+                    Field<ComboBox>(search, "comboSubsetTypesSelector").Text = "ZZ8 8ZZ";
+                    Field<Button>(search, "buttonFind").PerformClick();
+                    Loaded(window);
+                    Field<Button>(search, "buttonClearFilter").PerformClick();
+                    Loaded(window);
+                }
+                Assert.Equal(new[] { "FC-1", "FC-2" }, Utilities.PropertyFilter.AddressItemArray.Select(i => i.Text).Where(t => t.StartsWith("FC-")).OrderBy(t => t));
+            }
+        }
     }
 }
