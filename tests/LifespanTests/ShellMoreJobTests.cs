@@ -418,5 +418,97 @@ namespace LifespanTests
                 Assert.Equal(new[] { "FC-1", "FC-2" }, Utilities.PropertyFilter.AddressItemArray.Select(i => i.Text).Where(t => t.StartsWith("FC-")).OrderBy(t => t));
             }
         }
+
+        [Fact]
+        public void ArcHouseFoldersAreKeptForTheOrganisation()
+        {
+            using (var form = new Lifespan.arcHouseInterface.Configuration())
+            {
+                form.Show();
+                Field<TextBox>(form, "ArchousePropertyImportFolder").Text = "/data/archouse/in";
+                Field<Button>(form, "Save").PerformClick();
+            }
+            Assert.Equal("/data/archouse/in", new SystemOrganisationSettings().ArchousePropertyImportFolder);
+        }
+
+        [Fact]
+        public void TypedPostcodeSubsetListsThePostcodesStartingWithIt()
+        {
+            foreach (string[] p in new[] { new[] { "TP-1", "ZZ7 1AA" }, new[] { "TP-2", "ZZ6 1AA" } })
+                new Lifespan.Data_Access_Objects.AddressDao().CreateAddress(new Lifespan.Transfer_Objects.Address { UPRN = p[0], Address1 = "1 Low Road", Postcode = p[1] }, server);
+            using (PropertyAssets window = Shown())
+            {
+                Field<ComboBox>(window, "SubsetType").SelectedIndex = 9;
+                Field<ComboBox>(window, "SubsetList").Text = "ZZ7";
+                Run(window, "SubsetList_KeyUp", window, new KeyEventArgs(Keys.Enter));
+                Loaded(window);
+                Assert.Equal(new[] { "TP-1" }, Utilities.PropertyFilter.AddressItemArray.Select(i => i.Text).Where(t => t.StartsWith("TP-")));
+            }
+        }
+
+        [Fact]
+        public void SurveyDateFilterListsThePropertiesSurveyedInTheRange()
+        {
+            // The program runs under a British culture (start.sh): its SQL dates are dd/mm/yyyy.
+            System.Globalization.CultureInfo culture = System.Threading.Thread.CurrentThread.CurrentCulture;
+            System.Threading.Thread.CurrentThread.CurrentCulture = new System.Globalization.CultureInfo("en-GB");
+            try { SurveyDateFilter(); }
+            finally { System.Threading.Thread.CurrentThread.CurrentCulture = culture; }
+        }
+
+        void SurveyDateFilter()
+        {
+            var addresses = new Lifespan.Data_Access_Objects.AddressDao();
+            addresses.CreateAddress(new Lifespan.Transfer_Objects.Address { UPRN = "SD-1", Address1 = "1 Low Road", SurveyDate = new DateTime(2031, 5, 6) }, server);
+            addresses.CreateAddress(new Lifespan.Transfer_Objects.Address { UPRN = "SD-2", Address1 = "2 Low Road", SurveyDate = new DateTime(2031, 8, 6) }, server);
+            using (PropertyAssets window = Shown())
+            {
+                Run(window, "buttonFilter_Click");
+                using (Form search = Application.OpenForms.OfType<FilterSearch>().Single())
+                {
+                    Field<CheckBox>(search, "checkBoxClassicSearch").Checked = true;
+                    Answering("OK", () => Field<RadioButton>(search, "radioLookupSurveyDate").PerformClick(), dialog =>
+                    {
+                        Field<DateTimePicker>(dialog, "pickerFrom").Value = new DateTime(2031, 5, 1);
+                        Field<DateTimePicker>(dialog, "pickerTo").Value = new DateTime(2031, 5, 31);
+                        Field<Button>(dialog, "buttonOK").PerformClick();
+                    });
+                    Field<Button>(search, "buttonFind").PerformClick();
+                    Loaded(window);
+                }
+                Assert.Equal(new[] { "SD-1" }, Utilities.PropertyFilter.AddressItemArray.Select(i => i.Text).Where(t => t.StartsWith("SD-")));
+            }
+        }
+
+        [Fact]
+        public void DeletedFilterConditionLeavesTheCustomFilter()
+        {
+            ShellJobTests.PropertyList(server, new int[0]);
+            Utilities.PropertyFilter.CustomFilters.Add(UprnFilter("DC-1"));
+            using (var form = new CustomFilters())
+            {
+                form.Show();
+                ListView conditions = Field<ListView>(form, "FilterList");
+                conditions.Items[0].Selected = true;
+                Run(form, "MenuItemDelete_Click");
+                Assert.Empty(conditions.Items);
+            }
+        }
+
+        [Fact]
+        public void StaffToolsPreserveUpdatedFlagsTakesTheChosenDates()
+        {
+            using (var tools = new StaffTools())
+            {
+                tools.Show();
+                Answering("OK", () => Field<CheckBox>(tools, "PreserveUpdatedFlags").Checked = true, dialog =>
+                {
+                    Field<DateTimePicker>(dialog, "pickerFrom").Value = new DateTime(2030, 1, 2);
+                    Field<DateTimePicker>(dialog, "pickerTo").Value = new DateTime(2030, 3, 4);
+                    Field<Button>(dialog, "buttonOK").PerformClick();
+                });
+                Assert.Equal(new[] { "02/01/2030", "04/03/2030" }, new[] { Field<TextBox>(tools, "Start").Text, Field<TextBox>(tools, "End").Text });
+            }
+        }
     }
 }
