@@ -1,3 +1,4 @@
+extern alias services;
 using System;
 using System.IO;
 using System.Linq;
@@ -509,6 +510,80 @@ namespace LifespanTests
                 });
                 Assert.Equal(new[] { "02/01/2030", "04/03/2030" }, new[] { Field<TextBox>(tools, "Start").Text, Field<TextBox>(tools, "End").Text });
             }
+        }
+
+        /// <summary>
+        /// The Lifesurvey transfer service stand-in on a free loopback port with company user boss and surveyor sam,
+        /// the program's setting pointed at it; returns its data folder.
+        /// </summary>
+        static string TransferService(out Lifespan.LifesurveyTransferService.TransferService service)
+        {
+            var free = new System.Net.Sockets.TcpListener(System.Net.IPAddress.Loopback, 0);
+            free.Start();
+            int port = ((System.Net.IPEndPoint)free.LocalEndpoint).Port;
+            free.Stop();
+            string data = Path.Combine(Path.GetTempPath(), "svc" + Guid.NewGuid().ToString("N"));
+            Directory.CreateDirectory(Path.Combine(data, "Lifesurvey"));
+            Directory.CreateDirectory(Path.Combine(data, "local"));
+            File.WriteAllText(Path.Combine(data, "Lifesurvey", "users.txt"), "company\tAcme\tboss\tpw\ndea\tAcme\tsam\tspw\n");
+            new System.Threading.Thread(() => services::LifespanServices.Program.Main(new[] { port.ToString(), data, "" })) { IsBackground = true }.Start();
+            Lifespan.Properties.Settings.Default["Lifespan_LifesurveyTransferService_TransferService"] = "http://localhost:" + port + "/LifesurveyTransferService";
+            var proxy = new Lifespan.LifesurveyTransferService.TransferService();
+            WaitFor(() => { try { return proxy.AuthenticateCompanyUser("boss", "pw"); } catch (System.Net.WebException) { return false; } });
+            service = proxy;
+            return data;
+        }
+
+        /// <summary>Fills in a send or receive window for company user boss and presses Start; waits for the transfer to finish.</summary>
+        static void Transfer(FormSendSurveys form, string local, Func<bool> done)
+        {
+            form.Show();
+            Field<TextBox>(form, "textLocal").Text = local;
+            Field<TextBox>(form, "textUser").Text = "boss";
+            Field<TextBox>(form, "textPassword").Text = "pw";
+            Field<TextBox>(form, "textDevice").Text = "sam";
+            Field<CheckBox>(form, "checkFirst").Checked = Field<CheckBox>(form, "checkSecond").Checked = true;
+            Answering("OK", () =>
+            {
+                Field<Button>(form, "buttonStart").PerformClick();
+                WaitFor(() => done() && Field<Button>(form, "buttonStart").Enabled);
+            }, transfer => { });
+        }
+
+        [Fact]
+        public void SendViaServiceUploadsTheSurveysToTheSurveyor()
+        {
+            Lifespan.LifesurveyTransferService.TransferService service;
+            string data = TransferService(out service);
+            new Lifespan.Data_Access_Objects.SelectedPropertiesDao().UpdateSelected(true, Property(server, "WS-1"), server);
+            using (var form = new FormSendSurveysViaService())
+                Transfer(form, Path.Combine(data, "local"), () => service.SurveyorRequestAllOutstandingUploads("sam", "spw").Length == 2);
+            Assert.Equal(new[] { "lsEPC.sdf", "surveys.sdf" }, service.SurveyorRequestAllOutstandingUploads("sam", "spw").OrderBy(f => f));
+        }
+
+        [Fact]
+        public void ReceiveViaServiceImportsTheSurveysTheSurveyorSent()
+        {
+            Lifespan.LifesurveyTransferService.TransferService service;
+            string data = TransferService(out service), sent = Path.Combine(data, "Lifesurvey", "ToCompany", "Acme");
+            var addresses = new Lifespan.Data_Access_Objects.AddressDao();
+            foreach (Utilities.LocationDescription location in Enum.GetValues(typeof(Utilities.LocationDescription)).Cast<Utilities.LocationDescription>().Take(8))
+                if (addresses.SelectMultipleLocationCategory(location, server).Count == 0)
+                    addresses.CreateLocationCategory(location, new Lifespan.Transfer_Objects.LocationCategory { Name = location + " one" }, server);
+            addresses.CreateAddress(new Lifespan.Transfer_Objects.Address { UPRN = "WR-1", Address1 = "WR-1 Mill Lane", DistrictCode = 1, EstateCode = 1, BlockCode = 1, ArchetypeCode = 1,
+                Analysis1Code = 1, Analysis2Code = 1, Analysis3Code = 1, Analysis4Code = 1 }, server);
+            int code = addresses.GetPropertyCode("WR-1", server);
+            new Lifespan.Data_Access_Objects.SelectedPropertiesDao().UpdateSelected(true, code, server);
+            FormSendSurveys.FlagTickedProperties(CheckMode.Resurvey, server);
+            var provider = new Lifespan.Data_Access_Objects.LifesurveyDataProvider { LocalPath = sent, FinishSilently = true, ExportOutOfLifespan = true };
+            provider.FinishedEvent += silent => { };
+            Directory.CreateDirectory(sent);
+            provider.ExportSQLToSDF();
+            using (var surveys = new SQLCeServer("Data Source=" + Path.Combine(sent, "surveys.sdf")))
+                surveys.Execute("update [lsSurveysAddresses] set [Address1] = '1 Mill Lane (rear)', [Updated] = 1 where [UPRN] = 'WR-1'");
+            using (var form = new FormReceiveSurveysViaService())
+                Transfer(form, Path.Combine(data, "local"), () => service.LifespanRequestAllOutstandingUploads("boss", "pw").Length == 0);
+            Assert.Equal("1 Mill Lane (rear)", addresses.SelectAddress("WR-1", server).Address1);
         }
     }
 }
