@@ -585,5 +585,55 @@ namespace LifespanTests
                 Transfer(form, Path.Combine(data, "local"), () => service.LifespanRequestAllOutstandingUploads("boss", "pw").Length == 0);
             Assert.Equal("1 Mill Lane (rear)", addresses.SelectAddress("WR-1", server).Address1);
         }
+
+        [Fact]
+        public void FilterManagerLoadsTheChosenSavedFilterIntoTheList()
+        {
+            Property(server, "FM-A");
+            Property(server, "FM-B");
+            var design = new Lifespan.Transfer_Objects.CustomFilterDesign { Name = "Only FM-B", UserName = "admin" };
+            var container = new Lifespan.Transfer_Objects.CustomFilterContainer();
+            container.CustomFilters.Add(UprnFilter("FM-B"));
+            design.FilterDesignXml = design.SerialiseCustomFilterContainer(container);
+            new Lifespan.Data_Access_Objects.CustomFilterDesignDao().CreateCustomFilterDesign(design, server);
+            using (PropertyAssets window = Shown())
+            {
+                Answering("OK", () => Run(window, "openFilterManagerToolStripMenuItem_Click"), manager =>
+                {
+                    Field<ListView>(manager, "listFilters").Items.Cast<ListViewItem>().Single(i => i.Text == "Only FM-B").Selected = true;
+                    Field<Button>(manager, "buttonLoad").PerformClick();
+                });
+                Loaded(window);
+                Assert.Equal(new[] { "FM-B" }, Utilities.PropertyFilter.AddressItemArray.Select(i => i.Text).Where(t => t.StartsWith("FM-")));
+            }
+        }
+
+        [Fact]
+        public void EditedFilterConditionTakesTheNewValue()
+        {
+            ShellJobTests.PropertyList(server, new int[0]);
+            var town = new Lifespan.Business_Objects.DataDictionary.SurveyModuleItem(Lifespan.Business_Objects.DataDictionary.LifespanDataSets.PropertyAddress);
+            Utilities.PropertyFilter.CustomFilters.Add(new Lifespan.Business_Objects.ConventionalFilter(Lifespan.Business_Objects.DataDictionary.And, town, town.GetFieldItem("Town"), Lifespan.Business_Objects.DataDictionary.EqualTo, new Lifespan.Business_Objects.DataDictionary.FieldValue("Whitby", "Whitby")));
+            using (var form = new CustomFilters())
+            {
+                form.Show();
+                ListView conditions = Field<ListView>(form, "FilterList");
+                conditions.Items[0].Selected = true;
+                Answering("OK", () => Run(form, "MenuItemEdit_Click"), dialog =>
+                {
+                    Field<TextBox>(dialog, "FilterValueTextBox").Text = "Selby";
+                    Field<Button>(dialog, "Ok").PerformClick();
+                });
+                string shown = string.Join(" ", conditions.Items[0].SubItems.Cast<ListViewItem.ListViewSubItem>().Select(i => i.Text));
+                Assert.True(shown.Contains("Selby") && !shown.Contains("Whitby"), shown);
+            }
+        }
+
+        [Fact]
+        public void EditHomeFinderTemplateOpensTheTemplateBesideTheProgram()
+        {
+            using (PropertyAssets window = MainWindow())
+                Assert.DoesNotContain(Answering("OK", () => Run(window, "editHomeFinderTemplateToolStripMenuItem_Click")), m => m.StartsWith("Could not find"));
+        }
     }
 }
