@@ -613,19 +613,20 @@ namespace LifespanTests
         {
             ShellJobTests.PropertyList(server, new int[0]);
             var town = new Lifespan.Business_Objects.DataDictionary.SurveyModuleItem(Lifespan.Business_Objects.DataDictionary.LifespanDataSets.PropertyAddress);
-            Utilities.PropertyFilter.CustomFilters.Add(new Lifespan.Business_Objects.ConventionalFilter(Lifespan.Business_Objects.DataDictionary.And, town, town.GetFieldItem("Town"), Lifespan.Business_Objects.DataDictionary.EqualTo, new Lifespan.Business_Objects.DataDictionary.FieldValue("Whitby", "Whitby")));
+            Utilities.PropertyFilter.CustomFilters.Add(new Lifespan.Business_Objects.ConventionalFilter(Lifespan.Business_Objects.DataDictionary.And, town, town.GetFieldItem("Town"), Lifespan.Business_Objects.DataDictionary.EqualTo, new Lifespan.Business_Objects.DataDictionary.FieldValue("Whitby", "Whitby")) { IsFreeTextValue = true });
             using (var form = new CustomFilters())
             {
                 form.Show();
                 ListView conditions = Field<ListView>(form, "FilterList");
                 conditions.Items[0].Selected = true;
-                Answering("OK", () => Run(form, "MenuItemEdit_Click"), dialog =>
+                var messages = Answering("OK", () => Run(form, "MenuItemEdit_Click"), dialog =>
                 {
                     Field<TextBox>(dialog, "FilterValueTextBox").Text = "Selby";
                     Field<Button>(dialog, "Ok").PerformClick();
+                    dialog.Close();
                 });
                 string shown = string.Join(" ", conditions.Items[0].SubItems.Cast<ListViewItem.ListViewSubItem>().Select(i => i.Text));
-                Assert.True(shown.Contains("Selby") && !shown.Contains("Whitby"), shown);
+                Assert.True(shown.Contains("Selby") && !shown.Contains("Whitby"), shown + string.Join("; ", messages));
             }
         }
 
