@@ -636,5 +636,52 @@ namespace LifespanTests
             using (PropertyAssets window = MainWindow())
                 Assert.DoesNotContain(Answering("OK", () => Run(window, "editHomeFinderTemplateToolStripMenuItem_Click")), m => m.StartsWith("Could not find"));
         }
+
+        [Fact]
+        public void ImportCompletedWorksCompletesTheVisitDoneInProjectManagement()
+        {
+            int code = Property(server, "PI-1");
+            int visit = ConvertAdapter.ToInt32(server.ExecuteScalar("insert into [Surveys - Maintenance - Cyclical Data] ([MaintenanceHeaderCode], [PropertyCode], [Cost], [ScheduledDate], [IsCompleted], [ContractorID]) values (0, " + code + ", 50, '2030-01-10', 0, 0); select @@IDENTITY"));
+            var free = new System.Net.Sockets.TcpListener(System.Net.IPAddress.Loopback, 0);
+            free.Start();
+            int port = ((System.Net.IPEndPoint)free.LocalEndpoint).Port;
+            free.Stop();
+            string data = Path.Combine(Path.GetTempPath(), "pm-" + Guid.NewGuid().ToString("N")), url = "http://localhost:" + port + "/ProjectManagement";
+            Directory.CreateDirectory(data);
+            File.WriteAllText(Path.Combine(data, "users.xml"), "<Users><User><Name>pm</Name><Password>pw</Password><UserID>7</UserID></User></Users>");
+            File.WriteAllText(Path.Combine(data, "projects-7.xml"), "<ProjectCollection><Project><ProjectID>3</ProjectID><Name>Roofs 2027</Name></Project></ProjectCollection>");
+            var dir = new DirectoryInfo(Path.GetDirectoryName(typeof(StandInServer).Assembly.Location));
+            while (!Directory.Exists(Path.Combine(dir.FullName, "stubs"))) dir = dir.Parent;
+            var stand = System.Diagnostics.Process.Start(new System.Diagnostics.ProcessStartInfo("mono", "\"" + Path.Combine(dir.FullName, "stubs/ProjectManagementService/bin/Debug/net48/ProjectManagementService.exe") + "\" " + port + " \"" + data + "\"") { UseShellExecute = false, RedirectStandardOutput = true });
+            try
+            {
+                WaitFor(() => { try { new System.Net.Sockets.TcpClient("127.0.0.1", port).Close(); return true; } catch (System.Net.Sockets.SocketException) { return false; } });
+                Lifespan.Properties.Settings.Default["Lifespan_ProjectManagement_Service"] = url;
+                SystemSettings.ProjectManagementUserName = "pm";
+                SystemSettings.ProjectManagementPassword = "pw";
+                // The work as project management keeps it once the contractor has done it.
+                var done = new HttpWrapperRequest(HttpMethod.POST);
+                done.AddBody(new Lifespan.Transfer_Objects.ProgrammeCollection { new Lifespan.Transfer_Objects.Programme { UPRN = "PI-1", Work = "Gutters", ExternalReference = "CM0^" + visit,
+                    StartDate = new DateTime(2030, 1, 10), InstallationDate = new DateTime(2030, 1, 20), ActualCost = 65 } });
+                done.SetCredentials("pm", "pw");
+                new HttpWrapper().Send(done, url + "/Programme/3");
+                using (var form = new CustomReports_ProjectManagement { IsEmpty = true })
+                {
+                    form.Show();
+                    ComboBox projects = Field<ComboBox>(form, "ProjectList");
+                    WaitFor(() => projects.Items.Count > 0 && projects.Enabled);
+                    projects.SelectedIndex = 0;
+                    Answering("OK", () => Run(form, "importCompletedToolStripMenuItem_Click"), import =>
+                    {
+                        foreach (ListViewItem work in Field<ListView>(import, "listWorks").Items) work.Checked = true;
+                        Field<Button>(import, "buttonImport").PerformClick();
+                        import.Close();
+                    });
+                }
+            }
+            finally { stand.Kill(); }
+            var completed = new Lifespan.Data_Access_Objects.CyclicalDataDao().SelectCyclicalData(visit, server);
+            Assert.Equal(new object[] { true, new DateTime(2030, 1, 20), 65.0 }, new object[] { completed.IsCompleted, completed.CompletedDate, completed.Cost });
+        }
     }
 }
