@@ -512,6 +512,18 @@ namespace LifespanTests
             }
         }
 
+        /// <summary>A property in the first row of each location list (made when missing), as a surveyed property has them.</summary>
+        int Located(string uprn)
+        {
+            var addresses = new Lifespan.Data_Access_Objects.AddressDao();
+            foreach (Utilities.LocationDescription location in Enum.GetValues(typeof(Utilities.LocationDescription)).Cast<Utilities.LocationDescription>().Take(8))
+                if (addresses.SelectMultipleLocationCategory(location, server).Count == 0)
+                    addresses.CreateLocationCategory(location, new Lifespan.Transfer_Objects.LocationCategory { Name = location + " one" }, server);
+            addresses.CreateAddress(new Lifespan.Transfer_Objects.Address { UPRN = uprn, Address1 = uprn + " Mill Lane", DistrictCode = 1, EstateCode = 1, BlockCode = 1, ArchetypeCode = 1,
+                Analysis1Code = 1, Analysis2Code = 1, Analysis3Code = 1, Analysis4Code = 1 }, server);
+            return addresses.GetPropertyCode(uprn, server);
+        }
+
         /// <summary>
         /// The Lifesurvey transfer service stand-in on a free loopback port with company user boss and surveyor sam,
         /// the program's setting pointed at it; returns its data folder.
@@ -567,12 +579,7 @@ namespace LifespanTests
             Lifespan.LifesurveyTransferService.TransferService service;
             string data = TransferService(out service), sent = Path.Combine(data, "Lifesurvey", "ToCompany", "Acme");
             var addresses = new Lifespan.Data_Access_Objects.AddressDao();
-            foreach (Utilities.LocationDescription location in Enum.GetValues(typeof(Utilities.LocationDescription)).Cast<Utilities.LocationDescription>().Take(8))
-                if (addresses.SelectMultipleLocationCategory(location, server).Count == 0)
-                    addresses.CreateLocationCategory(location, new Lifespan.Transfer_Objects.LocationCategory { Name = location + " one" }, server);
-            addresses.CreateAddress(new Lifespan.Transfer_Objects.Address { UPRN = "WR-1", Address1 = "WR-1 Mill Lane", DistrictCode = 1, EstateCode = 1, BlockCode = 1, ArchetypeCode = 1,
-                Analysis1Code = 1, Analysis2Code = 1, Analysis3Code = 1, Analysis4Code = 1 }, server);
-            int code = addresses.GetPropertyCode("WR-1", server);
+            int code = Located("WR-1");
             new Lifespan.Data_Access_Objects.SelectedPropertiesDao().UpdateSelected(true, code, server);
             FormSendSurveys.FlagTickedProperties(CheckMode.Resurvey, server);
             var provider = new Lifespan.Data_Access_Objects.LifesurveyDataProvider { LocalPath = sent, FinishSilently = true, ExportOutOfLifespan = true };
@@ -642,23 +649,10 @@ namespace LifespanTests
         {
             int code = Property(server, "PI-1");
             int visit = ConvertAdapter.ToInt32(server.ExecuteScalar("insert into [Surveys - Maintenance - Cyclical Data] ([MaintenanceHeaderCode], [PropertyCode], [Cost], [ScheduledDate], [IsCompleted], [ContractorID]) values (0, " + code + ", 50, '2030-01-10', 0, 0); select @@IDENTITY"));
-            var free = new System.Net.Sockets.TcpListener(System.Net.IPAddress.Loopback, 0);
-            free.Start();
-            int port = ((System.Net.IPEndPoint)free.LocalEndpoint).Port;
-            free.Stop();
-            string data = Path.Combine(Path.GetTempPath(), "pm-" + Guid.NewGuid().ToString("N")), url = "http://localhost:" + port + "/ProjectManagement";
-            Directory.CreateDirectory(data);
-            File.WriteAllText(Path.Combine(data, "users.xml"), "<Users><User><Name>pm</Name><Password>pw</Password><UserID>7</UserID></User></Users>");
-            File.WriteAllText(Path.Combine(data, "projects-7.xml"), "<ProjectCollection><Project><ProjectID>3</ProjectID><Name>Roofs 2027</Name></Project></ProjectCollection>");
-            var dir = new DirectoryInfo(Path.GetDirectoryName(typeof(StandInServer).Assembly.Location));
-            while (!Directory.Exists(Path.Combine(dir.FullName, "stubs"))) dir = dir.Parent;
-            var stand = System.Diagnostics.Process.Start(new System.Diagnostics.ProcessStartInfo("mono", "\"" + Path.Combine(dir.FullName, "stubs/ProjectManagementService/bin/Debug/net48/ProjectManagementService.exe") + "\" " + port + " \"" + data + "\"") { UseShellExecute = false, RedirectStandardOutput = true });
+            string url;
+            var stand = ProjectManagement(out url);
             try
             {
-                WaitFor(() => { try { new System.Net.Sockets.TcpClient("127.0.0.1", port).Close(); return true; } catch (System.Net.Sockets.SocketException) { return false; } });
-                Lifespan.Properties.Settings.Default["Lifespan_ProjectManagement_Service"] = url;
-                SystemSettings.ProjectManagementUserName = "pm";
-                SystemSettings.ProjectManagementPassword = "pw";
                 // The work as project management keeps it once the contractor has done it.
                 var done = new HttpWrapperRequest(HttpMethod.POST);
                 done.AddBody(new Lifespan.Transfer_Objects.ProgrammeCollection { new Lifespan.Transfer_Objects.Programme { UPRN = "PI-1", Work = "Gutters", ExternalReference = "CM0^" + visit,
@@ -668,9 +662,7 @@ namespace LifespanTests
                 using (var form = new CustomReports_ProjectManagement { IsEmpty = true })
                 {
                     form.Show();
-                    ComboBox projects = Field<ComboBox>(form, "ProjectList");
-                    WaitFor(() => projects.Items.Count > 0 && projects.Enabled);
-                    projects.SelectedIndex = 0;
+                    PickProject(form);
                     Answering("OK", () => Run(form, "importCompletedToolStripMenuItem_Click"), import =>
                     {
                         foreach (ListViewItem work in Field<ListView>(import, "listWorks").Items) work.Checked = true;
@@ -682,6 +674,71 @@ namespace LifespanTests
             finally { stand.Kill(); }
             var completed = new Lifespan.Data_Access_Objects.CyclicalDataDao().SelectCyclicalData(visit, server);
             Assert.Equal(new object[] { true, new DateTime(2030, 1, 20), 65.0 }, new object[] { completed.IsCompleted, completed.CompletedDate, completed.Cost });
+        }
+
+        /// <summary>
+        /// The project-management service stand-in on a free loopback port with user pm (project 3, "Roofs 2027"),
+        /// the program's settings pointed at it.
+        /// </summary>
+        static System.Diagnostics.Process ProjectManagement(out string url)
+        {
+            var free = new System.Net.Sockets.TcpListener(System.Net.IPAddress.Loopback, 0);
+            free.Start();
+            int port = ((System.Net.IPEndPoint)free.LocalEndpoint).Port;
+            free.Stop();
+            string data = Path.Combine(Path.GetTempPath(), "pm-" + Guid.NewGuid().ToString("N"));
+            url = "http://localhost:" + port + "/ProjectManagement";
+            Directory.CreateDirectory(data);
+            File.WriteAllText(Path.Combine(data, "users.xml"), "<Users><User><Name>pm</Name><Password>pw</Password><UserID>7</UserID></User></Users>");
+            File.WriteAllText(Path.Combine(data, "projects-7.xml"), "<ProjectCollection><Project><ProjectID>3</ProjectID><Name>Roofs 2027</Name></Project></ProjectCollection>");
+            var dir = new DirectoryInfo(Path.GetDirectoryName(typeof(StandInServer).Assembly.Location));
+            while (!Directory.Exists(Path.Combine(dir.FullName, "stubs"))) dir = dir.Parent;
+            var stand = System.Diagnostics.Process.Start(new System.Diagnostics.ProcessStartInfo("mono", "\"" + Path.Combine(dir.FullName, "stubs/ProjectManagementService/bin/Debug/net48/ProjectManagementService.exe") + "\" " + port + " \"" + data + "\"") { UseShellExecute = false, RedirectStandardOutput = true });
+            WaitFor(() => { try { new System.Net.Sockets.TcpClient("127.0.0.1", port).Close(); return true; } catch (System.Net.Sockets.SocketException) { return false; } });
+            Lifespan.Properties.Settings.Default["Lifespan_ProjectManagement_Service"] = url;
+            SystemSettings.ProjectManagementUserName = "pm";
+            SystemSettings.ProjectManagementPassword = "pw";
+            return stand;
+        }
+
+        /// <summary>Waits for the project list of a shown project-management window and picks the project.</summary>
+        static void PickProject(CustomReports_ProjectManagement form)
+        {
+            ComboBox projects = Field<ComboBox>(form, "ProjectList");
+            WaitFor(() => projects.Items.Count > 0 && projects.Enabled);
+            projects.SelectedIndex = 0;
+        }
+
+        [Fact]
+        public void SendPackagePostsTheTickedPropertysWorksToTheProject()
+        {
+            int code = Located("PS-1");
+            int type = ConvertAdapter.ToInt32(server.ExecuteScalar("insert into [Lookup - Rates Types] ([Type], [MenuOrder]) values ('Servicing', 9); select @@IDENTITY"));
+            int group = ConvertAdapter.ToInt32(server.ExecuteScalar("insert into [Lookup - Rates Groups] ([Group], [RatesTypeCode]) values ('Rainwater', " + type + "); select @@IDENTITY"));
+            int item = ConvertAdapter.ToInt32(server.ExecuteScalar("insert into [Lookup - Rates Items] ([Item], [RatesGroupCode]) values ('Gutters', " + group + "); select @@IDENTITY"));
+            int header = ConvertAdapter.ToInt32(server.ExecuteScalar("insert into [Surveys - Maintenance - Header] ([PropertyCode], [RatesItemCode], [MaintenanceGroupCode]) values (" + code + ", " + item + ", 0); select @@IDENTITY"));
+            int visit = ConvertAdapter.ToInt32(server.ExecuteScalar("insert into [Surveys - Maintenance - Cyclical Data] ([MaintenanceHeaderCode], [PropertyCode], [Cost], [ScheduledDate], [IsCompleted], [ContractorID]) values (" + header + ", " + code + ", 80, '2031-03-10', 0, 0); select @@IDENTITY"));
+            string url;
+            var stand = ProjectManagement(out url);
+            try
+            {
+                var report = new Lifespan.Business_Objects.ProjectManagementPackageReport { IsCyclical = true, StartYear = 2031, EndYear = 2031, SelectedUPRNs = new System.Collections.Generic.List<string> { "PS-1" } };
+                report.ReportGroupings = report.GetDefaultCustomGroupings();
+                report.ReportFilters.Add(UprnFilter("PS-1"));
+                using (var form = new CustomReports_ProjectManagement())
+                {
+                    form.LoadFormData(report, new Lifespan.Transfer_Objects.CustomReportDesign());
+                    form.Show();
+                    PickProject(form);
+                    WaitFor(() => report.ReportTable.Rows.Count > 1 && Field<ComboBox>(form, "ProjectList").Enabled);
+                    Answering("Yes", () => Run(form, "sendToolStripMenuItem_Click"));
+                }
+                var sent = new HttpWrapperRequest(HttpMethod.GET);
+                sent.SetCredentials("pm", "pw");
+                var works = new HttpWrapper { UseNamespaces = true }.Send<Lifespan.Transfer_Objects.ProgrammeCollection>(sent, url + "/Programme/3").Result;
+                Assert.Equal(new object[] { "PS-1", "CM0^" + visit, 80.0 }, new object[] { works[0].UPRN, works[0].ExternalReference, works[0].Cost });
+            }
+            finally { stand.Kill(); }
         }
     }
 }
