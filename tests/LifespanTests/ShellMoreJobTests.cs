@@ -709,22 +709,33 @@ namespace LifespanTests
             projects.SelectedIndex = 0;
         }
 
-        [Fact]
-        public void SendPackagePostsTheTickedPropertysWorksToTheProject()
+        /// <summary>
+        /// A cyclical project-management package over one property with a visit due in the year (the rates item made);
+        /// returns the report as the wizard leaves it, with its visit's code.
+        /// </summary>
+        Lifespan.Business_Objects.ProjectManagementPackageReport Package(string uprn, int year, out int visit)
         {
-            int code = Located("PS-1");
-            int type = ConvertAdapter.ToInt32(server.ExecuteScalar("insert into [Lookup - Rates Types] ([Type], [MenuOrder]) values ('Servicing', 9); select @@IDENTITY"));
+            int code = Located(uprn);
+            int type = ConvertAdapter.ToInt32(server.ExecuteScalar("insert into [Lookup - Rates Types] ([Type], [MenuOrder]) values ('Servicing " + uprn + "', 9); select @@IDENTITY"));
             int group = ConvertAdapter.ToInt32(server.ExecuteScalar("insert into [Lookup - Rates Groups] ([Group], [RatesTypeCode]) values ('Rainwater', " + type + "); select @@IDENTITY"));
             int item = ConvertAdapter.ToInt32(server.ExecuteScalar("insert into [Lookup - Rates Items] ([Item], [RatesGroupCode]) values ('Gutters', " + group + "); select @@IDENTITY"));
             int header = ConvertAdapter.ToInt32(server.ExecuteScalar("insert into [Surveys - Maintenance - Header] ([PropertyCode], [RatesItemCode], [MaintenanceGroupCode]) values (" + code + ", " + item + ", 0); select @@IDENTITY"));
-            int visit = ConvertAdapter.ToInt32(server.ExecuteScalar("insert into [Surveys - Maintenance - Cyclical Data] ([MaintenanceHeaderCode], [PropertyCode], [Cost], [ScheduledDate], [IsCompleted], [ContractorID]) values (" + header + ", " + code + ", 80, '2031-03-10', 0, 0); select @@IDENTITY"));
+            visit = ConvertAdapter.ToInt32(server.ExecuteScalar("insert into [Surveys - Maintenance - Cyclical Data] ([MaintenanceHeaderCode], [PropertyCode], [Cost], [ScheduledDate], [IsCompleted], [ContractorID]) values (" + header + ", " + code + ", 80, '" + year + "-03-10', 0, 0); select @@IDENTITY"));
+            var report = new Lifespan.Business_Objects.ProjectManagementPackageReport { IsCyclical = true, StartYear = year, EndYear = year, SelectedUPRNs = new System.Collections.Generic.List<string> { uprn } };
+            report.ReportGroupings = report.GetDefaultCustomGroupings();
+            report.ReportFilters.Add(UprnFilter(uprn));
+            return report;
+        }
+
+        [Fact]
+        public void SendPackagePostsTheTickedPropertysWorksToTheProject()
+        {
+            int visit;
+            var report = Package("PS-1", 2031, out visit);
             string url;
             var stand = ProjectManagement(out url);
             try
             {
-                var report = new Lifespan.Business_Objects.ProjectManagementPackageReport { IsCyclical = true, StartYear = 2031, EndYear = 2031, SelectedUPRNs = new System.Collections.Generic.List<string> { "PS-1" } };
-                report.ReportGroupings = report.GetDefaultCustomGroupings();
-                report.ReportFilters.Add(UprnFilter("PS-1"));
                 using (var form = new CustomReports_ProjectManagement())
                 {
                     form.LoadFormData(report, new Lifespan.Transfer_Objects.CustomReportDesign());
@@ -739,6 +750,49 @@ namespace LifespanTests
                 Assert.Equal(new object[] { "PS-1", "CM0^" + visit, 80.0 }, new object[] { works[0].UPRN, works[0].ExternalReference, works[0].Cost });
             }
             finally { stand.Kill(); }
+        }
+
+        [Fact]
+        public void ReportManagerReopensASavedPackage()
+        {
+            int visit;
+            var report = Package("RM-1", 2032, out visit);
+            report.ReportName = "Saved package";
+            new Lifespan.Data_Access_Objects.CustomReportDesignDao().CreateCustomReport(new Lifespan.Transfer_Objects.CustomReportDesign { ReportName = "Saved package", ReportType = report.ReportType, ReportDesignXml = report.SerialiseCustomReport(report) }, server);
+            using (var form = new CustomReports_ProjectManagement { IsEmpty = true })
+            {
+                form.Show();
+                Answering("OK", () => Run(form, "reportManagerToolStripMenuItem_Click"), manager =>
+                {
+                    Field<ListView>(manager, "listReports").Items.Cast<ListViewItem>().Single(i => i.Text == "Saved package").Selected = true;
+                    Field<Button>(manager, "buttonOpen").PerformClick();
+                });
+                Func<System.Data.DataTable> shown = () => Field<Lifespan.Business_Objects.AbstractReport>(form, "CurrentReport").ReportTable;
+                WaitFor(() => shown().Rows.Count > 1);
+                Assert.Equal("RM-1", shown().Rows[1][1]);
+            }
+        }
+
+        [Fact]
+        public void ReportWizardRunsThePackageItDesigns()
+        {
+            int visit;
+            var report = Package("RW-1", 2033, out visit);
+            using (var form = new CustomReports_ProjectManagement { IsEmpty = true })
+            {
+                form.LoadFormData(report, new Lifespan.Transfer_Objects.CustomReportDesign());
+                form.Show();
+                Answering("OK", () => Run(form, "reportWizardToolStripMenuItem_Click"), wizard =>
+                {
+                    Field<TextBox>(wizard, "textReportName").Text = "Gutters 2033";
+                    CheckedListBox components = Field<CheckedListBox>(wizard, "listComponents");
+                    components.SetItemChecked(components.Items.Cast<ListItem>().ToList().FindIndex(i => i.Text.StartsWith("Servicing RW-1")), true);
+                    Field<Button>(wizard, "buttonOK").PerformClick();
+                });
+                Func<Lifespan.Business_Objects.AbstractReport> shown = () => Field<Lifespan.Business_Objects.AbstractReport>(form, "CurrentReport");
+                WaitFor(() => shown().ReportTable.Rows.Count > 1);
+                Assert.Equal(new object[] { "Gutters 2033", "RW-1" }, new object[] { shown().ReportName, shown().ReportTable.Rows[1][1] });
+            }
         }
     }
 }
