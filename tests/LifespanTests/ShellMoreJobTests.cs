@@ -794,5 +794,21 @@ namespace LifespanTests
                 Assert.Equal(new object[] { "Gutters 2033", "RW-1" }, new object[] { shown().ReportName, shown().ReportTable.Rows[1][1] });
             }
         }
+
+        [Fact]
+        public void PastedUprnsAreTickedForTheUser()
+        {
+            int[] codes = { Property(server, "PU-1"), Property(server, "PU-2"), Property(server, "PU-3") };
+            using (PropertyAssets window = Shown())
+            {
+                Answering("OK", () => Run(window, "PasteUprnsToolStripMenuItem_Click"), paste =>
+                {
+                    Field<TextBox>(paste, "uprns").Text = "PU-1\r\nPU-3";
+                    Field<Button>(paste, "buttonOk").PerformClick();
+                });
+                Loaded(window);
+            }
+            Assert.Equal(new[] { codes[0], codes[2] }, server.GetDataTable("select [PropertyCode] from [Property Details - Selected Properties - List] where [UserName] = 'admin' and [PropertyCode] in (" + string.Join(",", codes) + ") order by [PropertyCode]").Rows.Cast<System.Data.DataRow>().Select(r => ConvertAdapter.ToInt32(r[0])));
+        }
     }
 }
