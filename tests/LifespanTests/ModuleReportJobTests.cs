@@ -1,0 +1,348 @@
+using System;
+using System.Data.SqlClient;
+using System.Drawing;
+using System.IO;
+using System.Linq;
+using System.Reflection;
+using System.Runtime.Serialization;
+using System.Windows.Forms;
+using Lifespan;
+using Lifespan.Business_Objects;
+using Lifespan.Common;
+using Lifespan.Core;
+using Lifespan.Data_Access_Objects;
+using Lifespan.Transfer_Objects;
+using Xunit;
+using static LifespanTests.ModuleScreenTests;
+
+namespace LifespanTests
+{
+    /// <summary>The module screens' reports and the fire summary's and settings' remaining jobs: the reports begun
+    /// behind the Aspose licence check (as AsposeJobTests), the rest through their handlers on the shipped database.</summary>
+    public class ModuleReportJobTests : IClassFixture<ShippedDatabase>, IDisposable
+    {
+        readonly ShippedDatabase database;
+        readonly string folder = Path.Combine(Path.GetTempPath(), "reports-" + Guid.NewGuid().ToString("N"));
+
+        public ModuleReportJobTests(ShippedDatabase database)
+        {
+            this.database = database;
+            Directory.CreateDirectory(folder);
+            database.LogOn();
+        }
+
+        public void Dispose() { Directory.Delete(folder, true); }
+
+        /// <summary>The wrapper its constructor would make, after the licence line.</summary>
+        static AsposeCellsWrapper Wrapper(string sql, string title, bool humanNames, DataDictionary.LifespanDataSets module, string file)
+        {
+            var wrapper = (AsposeCellsWrapper)FormatterServices.GetUninitializedObject(typeof(AsposeCellsWrapper));
+            var flags = BindingFlags.NonPublic | BindingFlags.Instance;
+            typeof(AsposeCellsWrapper).GetField("Sql", flags).SetValue(wrapper, sql);
+            typeof(AsposeCellsWrapper).GetField("ReportTitle", flags).SetValue(wrapper, title);
+            typeof(AsposeCellsWrapper).GetField("ShowsHeaderAndFooter", flags).SetValue(wrapper, true);
+            typeof(AsposeCellsWrapper).GetField("format", flags).SetValue(wrapper, Aspose.Cells.SaveFormat.Excel97To2003);
+            wrapper.UseHumanFieldNames = humanNames;
+            wrapper.SurveyModule = module;
+            wrapper.CustomReportName = file;
+            return wrapper;
+        }
+
+        /// <summary>The cells of the first sheet of a written workbook as text.</summary>
+        static Func<int, int, string> Cells(string file)
+        {
+            var cells = new Aspose.Cells.Workbook(file).Worksheets[0].Cells;
+            return (row, column) => Convert.ToString(cells[row, column].Value);
+        }
+
+        /// <summary>Runs a handler; each dialog it opens takes the named boxes' values and has the first of the buttons pressed that it has.</summary>
+        static void Answering(Action handler, string[] buttons, params string[] namesAndValues)
+        {
+            var answered = new System.Collections.Generic.HashSet<Form>();
+            using (var timer = new Timer { Interval = 50 })
+            {
+                timer.Tick += (s, e) =>
+                {
+                    Form dialog = Application.OpenForms.Cast<Form>().LastOrDefault(f => f.Modal && f.Visible);
+                    if (dialog == null || !answered.Add(dialog)) return;
+                    dialog.BeginInvoke((Action)(() =>  // after the dialog's own Shown step has filled it
+                    {
+                        for (int i = 0; i < namesAndValues.Length; i += 2)
+                            foreach (Control box in dialog.Controls.Find(namesAndValues[i], true)) box.Text = namesAndValues[i + 1];
+                        Button button = FindAll(dialog).OfType<Button>().FirstOrDefault(b => buttons.Contains(b.Text.Replace("&", "")));
+                        if (button == null) dialog.Close(); else button.PerformClick();
+                    }));
+                };
+                timer.Start();
+                handler();
+            }
+        }
+
+        /// <summary>A property with a fire summary; returns its code.</summary>
+        static int WithFireSummary(string uprn, SQLServer server, out int summary)
+        {
+            int code = ShellJobTests.Property(server, uprn);
+            new FireDAO().CreateFireSummary(new FireSummary { PropertyCode = code, ResponsiblePerson = "J Warden" }, server);
+            summary = new FireDAO().SelectFireSummary(code, server).FireSummaryCode;
+            return code;
+        }
+
+        // Modules job 9: WHQS > Summary (Excel), after the wrapper's licence line: a row per property, each sub-item class under its name.
+        [Fact]
+        public void WhqsSummaryWorkbookListsEachPropertysClasses()
+        {
+            using (var server = new SQLServer(database.ConnectionString))
+            {
+                int first = ShellJobTests.Property(server, "WS-1"), second = ShellJobTests.Property(server, "WS-2");
+                new WHQSDao().CreateWhqs(new Whqs { PropertyCode = first, SurveyDate = DateTime.Today, SurveyorName = "W", Comments = "", CompliantOverrideReason = "", Compliant = true, R1_1Class = "Acceptable Fail" }, server);
+                new WHQSDao().CreateWhqs(new Whqs { PropertyCode = second, SurveyDate = DateTime.Today, SurveyorName = "W", Comments = "", CompliantOverrideReason = "", R7_9Class = "Fail" }, server);
+                string query = "select [Surveys - Properties].[UPRN], [Surveys - Properties].[Address1], [Surveys - Properties].[Address2], [Surveys - Properties].[Town], [Surveys - Properties].[County], [Surveys - Properties].[Postcode], [Surveys - WHQS].Compliant, [Surveys - WHQS].CompliantOverride, ";
+                query += "[R1_1Class],[R1_2Class],[R1_3Class],[R1_4Class],[R1_5Class],[R1_6Class],[R1_7Class],[R1_8Class],[R1_9Class],[R1_10Class],";
+                query += "[R2_1Class],[R2_2Class],[R2_3Class],[R2_4Class],[R2_5Class],[R2_6Class],[R2_7Class],[R2_7aClass],[R2_8Class],[R2_9Class],[R2_10Class],[R2_11Class],[R2_12Class],[R2_13Class],[R2_14Class],[R2_15Class],[R2_16Class],[R2_17Class],";
+                query += "[R3_1Class],[R3_2Class],[R3_3Class],[R3_4Class],[R3_5Class],[R3_6Class],[R3_7Class],[R3_8Class],[R3_9Class],[R3_10Class],[R3_10aClass],";
+                query += "[R4_1Class],[R4_2Class],[R4_3Class],[R4_4Class],[R4_5Class],[R4_6Class],[R4_7Class],[R4_8Class],[R4_9Class],[R4_10Class],[R4_11Class],";
+                query += "[R5_1Class],";
+                query += "[R6_1Class],[R6_2Class],[R6_3Class],[R6_4Class],[R6_5Class],[R6_6Class],[R6_7Class],[R6_8Class],";
+                query += "[R7_1Class],[R7_2Class],[R7_3Class],[R7_4Class],[R7_5Class],[R7_6Class],[R7_7Class],[R7_8Class],[R7_9Class]";
+                query += " from [Surveys - WHQS] inner join [Surveys - Properties] on [Surveys - Properties].[PropertyCode] = [Surveys - WHQS].[PropertyCode] ";
+                query += " where [Surveys - Properties].[PropertyCode] IN (" + first + "," + second + ")";
+                query += " order by [UPRN]";
+                string file = Path.Combine(folder, "whqs summary.xls");
+                var dialogs = ModuleJobTests.Dialogs(Wrapper(query, "WHQS Summary", true, DataDictionary.LifespanDataSets.WHQS, file).GenerateExcelDocument);
+
+                var cell = Cells(file);
+                Assert.True(new[] { "Dwelling (Compliant)", "Structurally Stable", "Paved Access to the Drying Line and Any Garden Gate", "WS-1", "True", "Acceptable Fail", "WS-2", "False", "Fail" }
+                    .SequenceEqual(new[] { cell(2, 6), cell(2, 8), cell(2, 75), cell(4, 0), cell(4, 6), cell(4, 8), cell(5, 0), cell(5, 6), cell(5, 75) }), string.Join("\n", dialogs));
+            }
+        }
+
+        // Modules job 16: Fire > Action Plan, after the wrapper's licence line: the protectors not complied with, and those of the property alone, by priority.
+        [Fact]
+        public void FireActionPlanListsTheProtectorsToActOnByPriority()
+        {
+            using (var server = new SQLServer(database.ConnectionString))
+            {
+                int first = WithFireSummary("FA-1", server, out _), second = WithFireSummary("FA-2", server, out _);
+                int closers = ConvertAdapter.ToInt32(server.ExecuteScalar("insert into [Lookup - Fire Descriptions] ([Description], [DescriptionGroup], [Type]) values ('Door closers', 'Doors', 'Risk Protection'); select @@IDENTITY"));
+                int assessment = new FireDAO().CreateFireAssessment(new FireAssessment { PropertyCode = first, FloorNumber = "1", RoomLocation = "Stairwell", SurveyorName = "F", ConsultantName = "" }, server);
+                string insert = "insert into [Surveys - Fire - Risk Protectors] ([PropertyCode], [FireAssessmentCode], [FireDescriptionCode], [Compliant], [Priority], [Action], [Cost], [Completed]) values (@p, @a, @d, @compliant, @priority, @action, 250, 0)";
+                foreach (var row in new[] { Tuple.Create(first, (object)assessment, "No", "High", "Fit closer"), Tuple.Create(first, (object)assessment, "Yes", "Medium", "None"), Tuple.Create(second, (object)DBNull.Value, "Yes", "Low", "Check closer") })
+                    server.Execute(insert, new SqlParameter("@p", row.Item1), new SqlParameter("@a", row.Item2), new SqlParameter("@d", closers), new SqlParameter("@compliant", row.Item3),
+                        new SqlParameter("@priority", row.Item4), new SqlParameter("@action", row.Item5));
+                string query = @"
+select
+[Surveys - Properties].[UPRN],
+[Surveys - Properties].[Address1],
+[Surveys - Properties].[Address2],
+[Surveys - Properties].[Town],
+[Surveys - Properties].[County],
+[Surveys - Properties].[Postcode],
+(
+	select 
+	[Surveys - Fire - Assessments].[FloorNumber]
+	from [Surveys - Fire - Assessments]
+	where [Surveys - Fire - Assessments].[FireAssessmentCode] = [Surveys - Fire - Risk Protectors].[FireAssessmentCode]
+) as [FloorNumber],
+(
+	select 
+	[Surveys - Fire - Assessments].[RoomLocation]
+	from [Surveys - Fire - Assessments]
+	where [Surveys - Fire - Assessments].[FireAssessmentCode] = [Surveys - Fire - Risk Protectors].[FireAssessmentCode]
+) as [RoomLocation],
+(
+	select 
+	[Surveys - Fire - Assessments].[AssessmentDate]
+	from [Surveys - Fire - Assessments]
+	where [Surveys - Fire - Assessments].[FireAssessmentCode] = [Surveys - Fire - Risk Protectors].[FireAssessmentCode]
+) as [AssessmentDate],
+[Lookup - Fire Descriptions].[Description],
+[Surveys - Fire - Risk Protectors].[Quantity],
+[Surveys - Fire - Risk Protectors].[Priority],
+[Surveys - Fire - Risk Protectors].[Action],
+[Surveys - Fire - Risk Protectors].[Cost],
+CASE WHEN [Surveys - Fire - Risk Protectors].[Completed] = 1 THEN 'Yes' ELSE 'No' END as Completed,
+[Surveys - Fire - Risk Protectors].[CompletedDate]
+
+from
+[Surveys - Fire - Summary2] 
+inner join [Surveys - Properties] on ([Surveys - Properties].[PropertyCode] = [Surveys - Fire - Summary2].[PropertyCode]) 
+inner join [Surveys - Fire - Risk Protectors] on ([Surveys - Fire - Risk Protectors].[PropertyCode] = [Surveys - Fire - Summary2].[PropertyCode]) 
+inner join [Lookup - Fire Descriptions] on ([Lookup - Fire Descriptions].[FireDescriptionCode] = [Surveys - Fire - Risk Protectors].[FireDescriptionCode]) 
+
+where 
+([Surveys - Fire - Risk Protectors].[Compliant] = 'No' 
+or  ([Surveys - Fire - Risk Protectors].[FireAssessmentCode] = 0 or [Surveys - Fire - Risk Protectors].[FireAssessmentCode] is null)) 
+and [Surveys - Fire - Summary2].PropertyCode in (" + first + "," + second + @")
+
+order by
+[Surveys - Fire - Risk Protectors].[Priority]
+";
+                string file = Path.Combine(folder, "action plan.xls");
+                var dialogs = ModuleJobTests.Dialogs(Wrapper(query, "Action Plan", false, DataDictionary.LifespanDataSets.PropertyAddress, file).GenerateExcelDocument);
+
+                var cell = Cells(file);
+                Assert.True(new[] { "UPRN", "Priority", "FA-1", "Stairwell", "Door closers", "High", "Fit closer", "No", "FA-2", "", "Low", "Check closer", "" }
+                    .SequenceEqual(new[] { cell(2, 0), cell(2, 11), cell(4, 0), cell(4, 7), cell(4, 9), cell(4, 11), cell(4, 12), cell(4, 14), cell(5, 0), cell(5, 7), cell(5, 11), cell(5, 12), cell(6, 0) }),
+                    string.Join("\n", dialogs));
+            }
+        }
+
+        // Modules job 18: Edit Attachment saves the attachment's new description, under the same summary and file, and the list shows it.
+        [Fact]
+        public void FireSummaryAttachmentIsEditedFromThePanel()
+        {
+            SystemSettings.DocumentPath = folder;
+            using (var server = new SQLServer(database.ConnectionString))
+            using (var screen = new UserControlFireAssesment2())
+            {
+                int code = WithFireSummary("FE-18", server, out int summary);
+                File.WriteAllText(Path.Combine(folder, "plan.txt"), "Assemble at the gate");
+                server.Execute("insert into [Surveys - Documents] ([PropertyCode], [Description], [Filename], [FileType], [SpecialistCode]) values (@p, 'Evacuation plan', 'plan.txt', 'Fire', @s)",
+                    new SqlParameter("@p", code), new SqlParameter("@s", summary));
+                Call(screen, "LoadFormData", code);
+                DataGridView grid = Field<DataGridView>(screen, "dataGridViewAttachments");
+                IntPtr handle = grid.Handle;
+                grid.Rows[0].Selected = true;
+                Answering(() => Click(screen, "editAttachmentToolStripMenuItem_Click"), new[] { "Ok" }, "Description", "Evacuation plan, ground floor");
+                FireDocument saved = new FireDAO().GetAttachedDocuments(summary, server).Single();
+                Assert.Equal(new object[] { "Evacuation plan, ground floor", "plan.txt", "Evacuation plan, ground floor" },
+                    new object[] { saved.Description, saved.Filename, ((FireDocument)grid.Rows[0].Tag).Description });
+            }
+        }
+
+        // Modules job 18: View Attachment shows an image attachment from the document folder in the photograph viewer.
+        [Fact]
+        public void FireSummaryImageAttachmentIsViewed()
+        {
+            SystemSettings.DocumentPath = folder;
+            using (var server = new SQLServer(database.ConnectionString))
+            using (var screen = new UserControlFireAssesment2())
+            {
+                int code = WithFireSummary("FV-18", server, out int summary);
+                using (var bitmap = new Bitmap(120, 80)) bitmap.Save(Path.Combine(folder, "hall.png"), System.Drawing.Imaging.ImageFormat.Png);
+                server.Execute("insert into [Surveys - Documents] ([PropertyCode], [Description], [Filename], [FileType], [SpecialistCode]) values (@p, 'Hall', 'hall.png', 'Fire', @s)",
+                    new SqlParameter("@p", code), new SqlParameter("@s", summary));
+                Call(screen, "LoadFormData", code);
+                DataGridView grid = Field<DataGridView>(screen, "dataGridViewAttachments");
+                IntPtr handle = grid.Handle;
+                grid.Rows[0].Selected = true;
+                string shown = null;
+                using (var timer = new Timer { Interval = 50 })
+                {
+                    timer.Tick += (s, e) =>
+                    {
+                        Form viewer = Application.OpenForms.Cast<Form>().LastOrDefault(f => f.Modal && f.Visible);
+                        if (viewer == null) return;
+                        timer.Stop();
+                        Image image = Field<PictureBox>(viewer, "pictureBox").Image;
+                        shown = viewer.GetType().Name + " " + viewer.Text + " " + (image == null ? "" : image.Width + "x" + image.Height);
+                        viewer.Close();
+                    };
+                    timer.Start();
+                    Click(screen, "viewAttachmentToolStripMenuItem_Click");
+                }
+                Assert.Equal("FormViewPhotograph hall.png 120x80", shown);
+            }
+        }
+
+        // Modules job 19: Edit Event saves the chosen event's new comments and the list shows them (the summary review declined).
+        [Fact]
+        public void FireSummaryEventIsEditedFromThePanel()
+        {
+            using (var server = new SQLServer(database.ConnectionString))
+            using (var screen = new UserControlFireAssesment2())
+            {
+                int code = WithFireSummary("FE-19", server, out int summary);
+                var events = new FireDAO.FireSummaryEventDao();
+                events.CreateFireSummaryEvent(new FireSummaryEvent { PropertyCode = code, FireSummaryCode = summary, Comments = "Drill held", ConsultantName = "C", SurveyorName = "S", EventDate = DateTime.Today }, server);
+                Call(screen, "LoadFormData", code);
+                ListView list = Field<ListView>(screen, "listViewEvents");
+                IntPtr handle = list.Handle;
+                list.Items[0].Selected = true;
+                screen.CreateControl(); Application.DoEvents();  // as when the page is first shown (its Load reports that this test has no main window)
+                Answering(() => Click(screen, "toolStripMenuItemEditEvent_Click"), new[] { "OK", "No" }, "Comments", "Drill held, all out in 3 minutes");
+                FireSummaryEvent saved = events.SelectMultipleFireSummaryEvent(summary, server).Single();
+                Assert.Equal(new object[] { "Drill held, all out in 3 minutes", "C", 1, "Drill held, all out in 3 minutes" },
+                    new object[] { saved.Comments, saved.ConsultantName, list.Items.Count, list.Items[0].SubItems[4].Text });
+            }
+        }
+
+        // Modules job 20: Up on the fire assessment types moves the chosen type before the one above it and keeps it chosen, so a second Up moves it again.
+        [Fact]
+        public void FireAssessmentTypeIsMovedUpTwice()
+        {
+            using (var server = new SQLServer(database.ConnectionString))
+            {
+                foreach (string type in new[] { "Houses", "Bungalows", "Tower blocks" })
+                    server.Execute("insert into [Lookup - Fire - Types] ([MenuOrder],[Type]) values (@order, @t)", new SqlParameter("@t", type),
+                        new SqlParameter("@order", ConvertAdapter.ToInt32(server.ExecuteScalar("select count(*) from [Lookup - Fire - Types]")) + 1));
+                using (var form = new FormFire_AssessmentTypes())
+                {
+                    form.Show();
+                    ListBox list = Field<ListBox>(form, "ListAssessmentTypes");
+                    list.SelectedItem = "Tower blocks";
+                    Click(form, "btnUp_Click");
+                    Click(form, "btnUp_Click");
+                    Assert.Equal(new[] { "Tower blocks", "Houses", "Bungalows", "Tower blocks" }, server.GetDataTable("select [Type] from [Lookup - Fire - Types] where [Type] in ('Houses', 'Bungalows', 'Tower blocks') order by [MenuOrder]")
+                        .Rows.Cast<System.Data.DataRow>().Select(r => (string)r[0]).Concat(new[] { (string)list.SelectedItem }));
+                }
+            }
+        }
+
+        // Modules job 20: Print Preview on the fire assessment types, after its licence line: the types in their order on a sheet of their own.
+        [Fact]
+        public void FireAssessmentTypesArePrintedInTheirOrder()
+        {
+            using (var server = new SQLServer(database.ConnectionString))
+            {
+                foreach (string type in new[] { "Offices", "Flats" })
+                    server.Execute("insert into [Lookup - Fire - Types] ([MenuOrder],[Type]) values (@order, @t)", new SqlParameter("@t", type),
+                        new SqlParameter("@order", ConvertAdapter.ToInt32(server.ExecuteScalar("select count(*) from [Lookup - Fire - Types]")) + 1));
+                var wrapper = (AsposeCellsWrapper)FormatterServices.GetUninitializedObject(typeof(AsposeCellsWrapper));
+                Aspose.Cells.Workbook wb = new Aspose.Cells.Workbook();
+                wb.Worksheets.RemoveAt(0);
+                wrapper.ExcelTable(wb, "select [Type] from [Lookup - Fire - Types] order by [MenuOrder];", "Fire Assessment Types");
+                string ftmp = Path.Combine(folder, DateTime.Now.Ticks.ToString()) + ".xls";
+                wb.Save(ftmp, Aspose.Cells.SaveFormat.Excel97To2003);
+
+                var sheet = new Aspose.Cells.Workbook(ftmp).Worksheets[0];
+                var types = Enumerable.Range(1, 20).Select(r => Convert.ToString(sheet.Cells[r, 0].Value)).Where(t => t == "Offices" || t == "Flats");
+                Assert.Equal(new[] { "Fire Assessment Types", "Type", "Offices", "Flats" }, new[] { sheet.Name, Convert.ToString(sheet.Cells[0, 0].Value) }.Concat(types));
+            }
+        }
+
+        // Modules job 27: Ecohomes analysis > Selected Improvements, after the wrapper's licence line: each assessed property marked where a ticked credit improves it.
+        [Fact]
+        public void EcohomesSelectedImprovementsMarksThePropertiesImproved()
+        {
+            using (var server = new SQLServer(database.ConnectionString))
+            using (var form = new FormEcohomes_Analysis())
+            {
+                int first = ShellJobTests.Property(server, "EI-1"), second = ShellJobTests.Property(server, "EI-2");
+                new EcohomesDao().CreateEcohomes(new Ecohomes { PropertyCode = first, SiteReference = "", HouseType = "", AgeBand = "" }, server);
+                new EcohomesDao().CreateEcohomes(new Ecohomes { PropertyCode = second, SiteReference = "", HouseType = "", AgeBand = "", Wat1a = new EcohomesBusObj().GetAvailableCredits("Wat1a") }, server);
+                ListViewItem[] list = null;
+                Utilities.PropertyFilter = new PropertyListFilter(server, ref list);
+                Utilities.PropertyFilter.GetProperties();
+                form.LoadFormData();
+                Field<CheckBox>(form, "Wat1aCompliant").Checked = true;
+                string personal = Environment.GetFolderPath(Environment.SpecialFolder.Personal);
+                var before = Directory.GetFiles(personal, "*.xls");
+
+                var eco = new EcohomesBusObj();
+                eco.SelectedImprovements = Field<System.Collections.ArrayList>(form, "SelectedImprovements");
+                eco.CurrentEcohomesAssessments = Field<System.Data.DataTable>(form, "CurrentEcohomesAssessments");
+                eco.WhatIfEcohomesAssessments = Field<System.Data.DataTable>(form, "WhatIfEcohomesAssessments");
+                eco.TotalAwaitingImprovement = Field<Ecohomes>(form, "TotalAwaiting");
+                typeof(EcohomesBusObj).GetField("cellsWrapper", BindingFlags.NonPublic | BindingFlags.Instance).SetValue(eco, FormatterServices.GetUninitializedObject(typeof(AsposeCellsWrapper)));
+                var dialogs = ModuleJobTests.Dialogs(eco.GenerateWhatIfImprovementsReport);  // then opened with the desktop's program, which Mono refuses (see the README)
+
+                string file = Directory.GetFiles(personal, "*.xls").Except(before).Single();
+                var cell = Cells(file);
+                File.Delete(file);
+                Assert.True(new[] { "Toilet Flush no more than 6 Litres", "EI-1", "Improve", "EI-2", "", "Properties Awaiting Improvement", "1" }
+                    .SequenceEqual(new[] { cell(2, 6), cell(4, 0), cell(4, 6), cell(5, 0), cell(5, 6), cell(8, 5), cell(8, 6) }), string.Join("\n", dialogs));
+            }
+        }
+    }
+}
