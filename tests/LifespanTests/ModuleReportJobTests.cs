@@ -311,18 +311,19 @@ order by
             }
         }
 
-        // Modules job 27: Ecohomes analysis > Selected Improvements, after the wrapper's licence line: each assessed property marked where a ticked credit improves it.
-        [Fact]
-        public void EcohomesSelectedImprovementsMarksThePropertiesImproved()
+        /// <summary>The analysis of two Ecohomes assessments (the second already has the toilet-flush credit) with that credit ticked, one of its reports
+        /// then run as its menu item runs it after the wrapper's licence line; returns the cells of the written workbook and the dialogs' texts.</summary>
+        Func<int, int, string> EcohomesReport(string prefix, Func<EcohomesBusObj, System.Threading.ThreadStart> report, out string dialogs)
         {
             using (var server = new SQLServer(database.ConnectionString))
             using (var form = new FormEcohomes_Analysis())
             {
-                int first = ShellJobTests.Property(server, "EI-1"), second = ShellJobTests.Property(server, "EI-2");
+                int first = ShellJobTests.Property(server, prefix + "-1"), second = ShellJobTests.Property(server, prefix + "-2");
                 new EcohomesDao().CreateEcohomes(new Ecohomes { PropertyCode = first, SiteReference = "", HouseType = "", AgeBand = "" }, server);
                 new EcohomesDao().CreateEcohomes(new Ecohomes { PropertyCode = second, SiteReference = "", HouseType = "", AgeBand = "", Wat1a = new EcohomesBusObj().GetAvailableCredits("Wat1a") }, server);
                 ListViewItem[] list = null;
                 Utilities.PropertyFilter = new PropertyListFilter(server, ref list);
+                Utilities.PropertyFilter.CustomFilters.Add(new ConventionalFilter(new DataDictionary.SurveyModuleItem(DataDictionary.LifespanDataSets.PropertyAddress), "[Surveys - Properties].[UPRN] like '" + prefix + "-%'", prefix));
                 Utilities.PropertyFilter.GetProperties();
                 form.LoadFormData();
                 Field<CheckBox>(form, "Wat1aCompliant").Checked = true;
@@ -335,14 +336,32 @@ order by
                 eco.WhatIfEcohomesAssessments = Field<System.Data.DataTable>(form, "WhatIfEcohomesAssessments");
                 eco.TotalAwaitingImprovement = Field<Ecohomes>(form, "TotalAwaiting");
                 typeof(EcohomesBusObj).GetField("cellsWrapper", BindingFlags.NonPublic | BindingFlags.Instance).SetValue(eco, FormatterServices.GetUninitializedObject(typeof(AsposeCellsWrapper)));
-                var dialogs = ModuleJobTests.Dialogs(eco.GenerateWhatIfImprovementsReport);  // then opened with the desktop's program, which Mono refuses (see the README)
+                dialogs = string.Join("\n", ModuleJobTests.Dialogs(() => report(eco)()));  // then opened with the desktop's program, which Mono refuses (see the README)
 
-                string file = Directory.GetFiles(personal, "*.xls").Except(before).Single();
-                var cell = Cells(file);
+                string file = Directory.GetFiles(personal, "*.xls").Except(before).SingleOrDefault();
+                if (file == null) return (row, column) => null;
+                var cells = Cells(file);
                 File.Delete(file);
-                Assert.True(new[] { "Toilet Flush no more than 6 Litres", "EI-1", "Improve", "EI-2", "", "Properties Awaiting Improvement", "1" }
-                    .SequenceEqual(new[] { cell(2, 6), cell(4, 0), cell(4, 6), cell(5, 0), cell(5, 6), cell(8, 5), cell(8, 6) }), string.Join("\n", dialogs));
+                return cells;
             }
+        }
+
+        // Modules job 27: Ecohomes analysis > Selected Improvements: each assessed property marked where the ticked credit improves it.
+        [Fact]
+        public void EcohomesSelectedImprovementsMarksThePropertiesImproved()
+        {
+            var cell = EcohomesReport("EI", eco => eco.GenerateWhatIfImprovementsReport, out string dialogs);
+            Assert.True(new[] { "Toilet Flush no more than 6 Litres", "EI-1", "Improve", "EI-2", "", "Properties Awaiting Improvement", "1" }
+                .SequenceEqual(new[] { cell(2, 6), cell(4, 0), cell(4, 6), cell(5, 0), cell(5, 6), cell(8, 5), cell(8, 6) }), dialogs);
+        }
+
+        // Modules job 27: Ecohomes analysis > Linked Maintenance: the ticked credit's linked rates (none here) and a row per assessed property.
+        [Fact]
+        public void EcohomesLinkedMaintenanceListsEachPropertyAndTheCreditsLinks()
+        {
+            var cell = EcohomesReport("EL", eco => eco.GenerateWhatIfLinkedWorksReport, out string dialogs);
+            Assert.True(new[] { "Not Linked", "Linked Rates (Collection; Component; Material)", "EL-1", "EL-2", "Properties Awaiting Improvement", "1" }
+                .SequenceEqual(new[] { cell(2, 0), cell(3, 0), cell(4, 0), cell(5, 0), cell(8, 5), cell(8, 6) }), dialogs);
         }
     }
 }

@@ -2853,7 +2853,7 @@ namespace Lifespan.Business_Objects
 					if (BW1 >= 6)
 					{
 						ArrayList rates =
-							ratesDao.SelectLinkedRatesData(CurrentEcohomesAssessments.Columns[BW1].ColumnName, server);
+							ratesDao.SelectLinkedRatesData((string)Headers[BW1], server);
 
 						if (rates.Count == 0)
 						{
