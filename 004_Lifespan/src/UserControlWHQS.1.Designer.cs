@@ -15,6 +15,10 @@ namespace Lifespan
             this.InitializeComponentPart5();
             this.InitializeComponentPart6();
             this.InitializeComponentPart7();
+            // Mono's text boxes carry an edit menu of their own, which would show instead of the assessment's menu.
+            foreach (System.Reflection.FieldInfo fi in typeof(UserControlWHQS).GetFields(System.Reflection.BindingFlags.Instance | System.Reflection.BindingFlags.NonPublic))
+                if (fi.GetValue(this) is System.Windows.Forms.TextBox && ((System.Windows.Forms.Control)fi.GetValue(this)).ContextMenuStrip == this.contextMenuStripWHQS)
+                    ((System.Windows.Forms.Control)fi.GetValue(this)).ContextMenu = null;
         }
 
         private void InitializeComponentPart1()
