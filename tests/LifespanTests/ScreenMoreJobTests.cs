@@ -26,7 +26,7 @@ namespace LifespanTests
             RdSAP2009.SAP2009sqlInterface.sqlCloseConnection();  // 001 keeps its connection open: one to another database is not reused
         }
 
-        static int Property(string uprn, SQLServer server)
+        internal static int Property(string uprn, SQLServer server)
         {
             new AddressDao().CreateAddress(new Address { UPRN = uprn, Address1 = "5 Mill Lane", Town = "York", Postcode = "YO1 1AA" }, server);
             return new AddressDao().SelectAddress(uprn, server).PropertyCode;
@@ -174,7 +174,7 @@ namespace LifespanTests
             Directory.Delete(folder, true);
         }
         /// <summary>A 1930s gas semi as the RdSAP 2009 form saves it (the dwelling of EnergyScreenJobTests' batch), not yet rated.</summary>
-        static RdSAP2009.SAP2009.RdSAP2009Data GasSemi(int code)
+        internal static RdSAP2009.SAP2009.RdSAP2009Data GasSemi(int code)
         {
             return new RdSAP2009.SAP2009.RdSAP2009Data { PropertyCode = code, Competency = "Qualified DEA", SurveyDate = DateTime.Today, Region = "England and Wales", WindowAreaMain = "Typical", DoubleGlazingPercentageMain = 100,
                 RoofConstructionMain = "Pitched (Slates or Tiles)", RoofInsulationTypeMain = "Between Joists", GroundFloorInsulation = "As Built", WallInsulationMain = "As Built",
@@ -281,7 +281,7 @@ namespace LifespanTests
             Directory.Delete(SystemSettings.TempPath, true);
         }
         /// <summary>A CiHA potential assessment named after the prefix, of the district holding one surveyed property, loft insulation (A) chosen, calculated and saved on the form as Calculate Reference does it.</summary>
-        void CalculatedCiHA(string prefix, SQLServer server, FormRdSAP2009_ALTAZO form)
+        internal void CalculatedCiHA(string prefix, SQLServer server, FormRdSAP2009_ALTAZO form)
         {
             RdSAP2009.SAP2009sqlInterface.sqlSetConnectionString(database.ConnectionString);
             int code = Property(prefix, server);
@@ -397,7 +397,7 @@ namespace LifespanTests
             }
         }
         /// <summary>The RdSAP 2009 edit form, its survey loaded as New/Edit on the panel loads it (EnergyScreenTests' save does the same).</summary>
-        FormRdSAP2009_Modify RdSAP2009Form(string uprn, SQLServer server, out int code)
+        internal FormRdSAP2009_Modify RdSAP2009Form(string uprn, SQLServer server, out int code)
         {
             RdSAP2009.SAP2009sqlInterface.sqlSetConnectionString(database.ConnectionString);
             code = Property(uprn, server);
