@@ -1,0 +1,203 @@
+using System;
+using System.Collections.Generic;
+using System.Data;
+using System.Linq;
+using System.Reflection;
+using System.Windows.Forms;
+using Lifespan;
+using Lifespan.Business_Objects;
+using Lifespan.Common;
+using Lifespan.Core;
+using Lifespan.Data_Access_Objects;
+using Lifespan.Transfer_Objects;
+using Xunit;
+using static LifespanTests.ShellJobTests;
+
+namespace LifespanTests
+{
+    /// <summary>
+    /// More business jobs (cost-model drill-down and design import, the property ranking, the project-management
+    /// check at start), each run through the handler that reaches it, against the stand-in with the shipped schema.
+    /// </summary>
+    public class BusinessMoreJobTests : IClassFixture<ShippedDatabase>
+    {
+        readonly SQLServer server;
+
+        public BusinessMoreJobTests(ShippedDatabase database) { server = LogOn(database); }
+
+        /// <summary>A property with open replacement works in a district, "year, cost" each; returns its code.</summary>
+        int Works(string uprn, string district, params string[] works)
+        {
+            var addresses = new AddressDao();
+            int code = ConvertAdapter.ToInt32(server.ExecuteScalar("select [DistrictCode] from [Surveys - Districts] where [DistrictName] = @name", new System.Data.SqlClient.SqlParameter("@name", district)));
+            if (code == 0)
+            {
+                addresses.CreateLocationCategory(Utilities.LocationDescription.District, new LocationCategory { Name = district }, server);
+                code = ConvertAdapter.ToInt32(server.ExecuteScalar("select [DistrictCode] from [Surveys - Districts] where [DistrictName] = @name", new System.Data.SqlClient.SqlParameter("@name", district)));
+            }
+            addresses.CreateAddress(new Address { UPRN = uprn, Address1 = uprn + " Mill Lane", DistrictCode = code }, server);
+            int property = addresses.GetPropertyCode(uprn, server);
+            int header = ConvertAdapter.ToInt32(server.ExecuteScalar("insert into [Surveys - Maintenance - Header] ([PropertyCode]) values (" + property + "); select @@IDENTITY"));
+            int condition = ConvertAdapter.ToInt32(server.ExecuteScalar("insert into [Lookup - Condition Codes] ([Condition]) values ('CM'); select @@IDENTITY"));
+            int rate = ConvertAdapter.ToInt32(server.ExecuteScalar("insert into [Lookup - Rates Data] ([Cost], [Life], [ActionType]) values (10, 25, 'Replace'); select @@IDENTITY"));
+            foreach (string item in works)
+                server.Execute("insert into [Surveys - Maintenance - Data] ([MaintenanceHeaderCode], [PropertyCode], [ConditionCode], [RatesDataCode], [Completed], [Quantity], [ActionType], [ScaffoldCost], [ActionYear], [Cost]) values (" +
+                    header + ", " + property + ", " + condition + ", " + rate + ", 0, 1, 'Replace', 0, " + item + ")");
+            return property;
+        }
+
+        static void Click(object form, string handler, object sender = null)
+        {
+            form.GetType().GetMethod(handler, BindingFlags.NonPublic | BindingFlags.Instance).Invoke(form, new object[] { sender ?? form, EventArgs.Empty });
+        }
+
+        static void Wait(Func<bool> done)
+        {
+            for (int wait = 0; !done() && wait < 400; wait++) { Application.DoEvents(); System.Threading.Thread.Sleep(50); }
+        }
+
+        /// <summary>Runs a job of the cost-modelling window and waits for its standard and then enhanced runs (the enhanced grid gets its columns last).</summary>
+        static void RunModels(CostModelling form, Action job)
+        {
+            bool loaded = false;
+            Field<DataGridView>(form, "EnhancedGridView").ColumnAdded += (s, e) => loaded = true;
+            job();
+            Wait(() => loaded);
+        }
+
+        /// <summary>Runs a job that opens a file dialog, typing the path into the dialog and pressing its Open or Save.</summary>
+        static void ChoosingFile(string path, Action job)
+        {
+            using (var timer = new Timer { Interval = 100 })
+            {
+                var handled = new HashSet<Form>();
+                timer.Tick += (s, e) =>
+                {
+                    foreach (Form dialog in Application.OpenForms.Cast<Form>().Where(f => f.Modal && f.Visible && handled.Add(f)).ToList())
+                    {
+                        var all = new List<Control>();
+                        for (var next = new Queue<Control>(dialog.Controls.Cast<Control>()); next.Count > 0;)
+                        {
+                            Control control = next.Dequeue();
+                            all.Add(control);
+                            foreach (Control child in control.Controls) next.Enqueue(child);
+                        }
+                        all.OfType<ComboBox>().First(c => c.DropDownStyle != ComboBoxStyle.DropDownList).Text = path;
+                        Button press = all.OfType<Button>().First(b => b.Text.Replace("&", "") == "Open" || b.Text.Replace("&", "") == "Save");
+                        dialog.BeginInvoke((Action)press.PerformClick);
+                    }
+                };
+                timer.Start();
+                job();
+            }
+        }
+
+        [Fact]
+        public void ImportedDesignFileBringsBackTheExportedModelAndRunsIt()
+        {
+            PropertyList(server, new[] { Works("DF-1", "North", "2061, 80") });
+            string path = System.IO.Path.Combine(System.IO.Path.GetTempPath(), "design-" + Guid.NewGuid().ToString("N") + ".xml");
+            using (var form = new CostModelling())
+            {
+                form.Show();
+                var model = Field<CostModel>(form, "CurrentModel");
+                model.ModelName = "Exported design";
+                model.StartYear = 2061;
+                model.EndYear = 2061;
+                ChoosingFile(path, () => Click(form, "MenuItemExportDesignFile_Click"));
+            }
+            using (var form = new CostModelling())
+            {
+                form.Show();
+                RunModels(form, () => ChoosingFile(path, () => Click(form, "MenuItemImportDesignFile_Click")));
+                var model = Field<CostModel>(form, "CurrentModel");
+                Assert.Equal("Exported design", model.ModelName);
+                Assert.Equal(80.0, ConvertAdapter.ToDouble(model.StandardTable.Rows[model.StandardTable.Rows.Count - 1]["2061:Total"]));
+            }
+        }
+
+        [Fact]
+        public void DrillDownOpensTheClickedDistrictInANewWindowGroupedByUprn()
+        {
+            PropertyList(server, new[] { Works("DD-1", "Upper", "2062, 100"), Works("DD-2", "Lower", "2062, 900") });
+            using (var form = new CostModelling())
+            {
+                form.Show();
+                var model = Field<CostModel>(form, "CurrentModel");
+                model.StartYear = 2062;
+                model.EndYear = 2062;
+                var module = new DataDictionary.SurveyModuleItem(DataDictionary.LifespanDataSets.PropertyAddress);
+                model.ReportGroupings.Add(new ConventionalGrouping(module, module.GetFieldItem("DistrictCode")));
+                RunModels(form, () => Click(form, "MenuItemRefresh_Click"));
+                DataGridView grid = Field<DataGridView>(form, "StandardGridView");
+                grid.Rows.Cast<DataGridViewRow>().Single(r => Equals(r.Cells[0].Value, "Upper")).Cells["2062:Total"].Selected = true;
+                var menu = Field<ContextMenuStrip>(form, "GridContextMenu");
+                // A right click on the grid names it the menu's source control, then shows the menu.
+                typeof(ContextMenuStrip).GetMethod("SetSourceControl", BindingFlags.NonPublic | BindingFlags.Instance).Invoke(menu, new object[] { grid });
+                menu.Show(grid, System.Drawing.Point.Empty);
+                ToolStripItem estate = menu.Items.Cast<ToolStripItem>().Single(i => i.Text == "UPRN");
+                menu.Close();
+                estate.PerformClick();
+                CostModelling drill = Application.OpenForms.OfType<CostModelling>().Single(f => f != form);
+                Wait(() => Field<DataGridView>(drill, "EnhancedGridView").ColumnCount > 0);
+                DataTable table = Field<CostModel>(drill, "CurrentModel").StandardTable;
+                drill.Close();
+                Assert.Equal(new[] { "Total Costs||100", "Upper|DD-1|100" }, table.Rows.Cast<DataRow>().Select(r => r[0] + "|" + r[1] + "|" + r["2062:Total"]));
+            }
+        }
+
+        [Fact]
+        public void PropertyRankingPutsTheLeastInvestmentFirst()
+        {
+            int year = DateTime.Now.Year;
+            int low = Works("RK-1", "Ranked", year + ", 400"), high = Works("RK-2", "Ranked", year + ", 1000"), middle = Works("RK-3", "Ranked", year + ", 700");
+            ListViewItem[] list = null;
+            Utilities.PropertyFilter = new PropertyListFilter(server, ref list);
+            Utilities.PropertyFilter.CustomFilters.Add(new ConventionalFilter(new DataDictionary.SurveyModuleItem(DataDictionary.LifespanDataSets.PropertyAddress), "[Surveys - Properties].[UPRN] like 'RK-%'", "RK-"));
+            Utilities.PropertyFilter.GetProperties();
+            SystemSettings.UserSettings = new SystemUserSettings { PropertyAppraisalInvestmentRanking = true };
+            var ranks = new System.Collections.Concurrent.ConcurrentDictionary<int, uint>();
+            ListViewItem[] items = Utilities.PropertyFilter.AddressItemArray;
+            Utilities.PropertyFilter.UpdateAddressListEvent += (s, e) => { foreach (var ranked in e.PropertyRankings) ranks[Convert.ToInt32(items[ranked.Key].Tag)] = ranked.Value.OverallRanking; };
+            Utilities.PropertyFilter.StartPropertyRatingsThread(1, Utilities.PropertyFilter.QueryFilter, false, true);
+            Wait(() => ranks.Count == 3);
+            Assert.Equal(new uint[] { 1, 2, 3 }, new[] { ranks[low], ranks[middle], ranks[high] });
+        }
+
+        [Fact]
+        public void StartupCheckListsTheWorksTheServiceReportsCompleted()
+        {
+            var free = new System.Net.Sockets.TcpListener(System.Net.IPAddress.Loopback, 0);
+            free.Start();
+            int port = ((System.Net.IPEndPoint)free.LocalEndpoint).Port;
+            free.Stop();
+            string data = System.IO.Path.Combine(System.IO.Path.GetTempPath(), "pm-" + Guid.NewGuid().ToString("N"));
+            System.IO.Directory.CreateDirectory(System.IO.Path.Combine(data, "programmes", "3"));
+            System.IO.File.WriteAllText(System.IO.Path.Combine(data, "users.xml"), "<Users><User><Name>pm</Name><Password>pw</Password><UserID>7</UserID></User></Users>");
+            System.IO.File.WriteAllText(System.IO.Path.Combine(data, "projects-7.xml"), "<ProjectCollection><Project><ProjectID>3</ProjectID><Name>Roofs 2027</Name></Project></ProjectCollection>");
+            System.IO.File.WriteAllText(System.IO.Path.Combine(data, "programmes", "3", "1.xml"), "<ArrayOfProgramme>" +
+                "<Programme><UPRN>PC-1</UPRN><Work>Slate roof</Work><InstallationDate>2026-05-01T00:00:00</InstallationDate><ActualCost>4200</ActualCost></Programme>" +
+                "<Programme><UPRN>PC-2</UPRN><Work>Slate roof</Work></Programme></ArrayOfProgramme>");
+            var dir = new System.IO.DirectoryInfo(System.IO.Path.GetDirectoryName(typeof(StandInServer).Assembly.Location));
+            while (!System.IO.Directory.Exists(System.IO.Path.Combine(dir.FullName, "stubs"))) dir = dir.Parent;
+            var stand = System.Diagnostics.Process.Start(new System.Diagnostics.ProcessStartInfo("mono", "\"" + System.IO.Path.Combine(dir.FullName, "stubs/ProjectManagementService/bin/Debug/net48/ProjectManagementService.exe") + "\" " + port + " \"" + data + "\"") { UseShellExecute = false, RedirectStandardOutput = true });
+            try
+            {
+                Wait(() => { try { new System.Net.Sockets.TcpClient("127.0.0.1", port).Close(); return true; } catch (System.Net.Sockets.SocketException) { return false; } });
+                Lifespan.Properties.Settings.Default["Lifespan_ProjectManagement_Service"] = "http://localhost:" + port + "/ProjectManagement";
+                using (var window = (PropertyAssets)Activator.CreateInstance(typeof(PropertyAssets), true))
+                {
+                    IntPtr handle = window.Handle;
+                    // The main window's Shown steps when the check at start is on.
+                    var worker = new ProjectManagementProgrammeWorker(new ProjectManagementProgramme(), window, (ProjectManagementProgrammeWorker.ProgrammesRetrievedDelegate)
+                        Delegate.CreateDelegate(typeof(ProjectManagementProgrammeWorker.ProgrammesRetrievedDelegate), window, "ProgrammesRetrievedCallback"));
+                    new System.Threading.Thread(worker.GetCompletedWorks) { IsBackground = true }.Start(new ProjectManagementCredentials { Username = "pm", Password = "pw" });
+                    Wait(() => Application.OpenForms.OfType<FormProjectManagementImport>().Any());
+                    using (FormProjectManagementImport import = Application.OpenForms.OfType<FormProjectManagementImport>().Single())
+                        Assert.Equal(new[] { "PC-1 Slate roof 4,200.00" }, Field<ListView>(import, "listWorks").Items.Cast<ListViewItem>().Select(i => i.Text + " " + i.SubItems[2].Text + " " + i.SubItems[4].Text));
+                }
+            }
+            finally { stand.Kill(); }
+        }
+    }
+}
