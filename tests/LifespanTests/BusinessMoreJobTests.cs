@@ -199,5 +199,54 @@ namespace LifespanTests
             }
             finally { stand.Kill(); }
         }
+
+        [Fact]
+        public void StandardBreakdownIsExportedAsATable()
+        {
+            PropertyList(server, new[] { Works("SB-1", "Breakdown", "2063, 120") });
+            string personal = Environment.GetFolderPath(Environment.SpecialFolder.Personal);
+            string[] before = System.IO.Directory.GetFiles(personal, "*.csv");
+            using (var form = new CostModelling())
+            {
+                form.Show();
+                var model = Field<CostModel>(form, "CurrentModel");
+                model.StartYear = 2063;
+                model.EndYear = 2063;
+                var module = new DataDictionary.SurveyModuleItem(DataDictionary.LifespanDataSets.PropertyAddress);
+                model.ReportGroupings.Add(new ConventionalGrouping(module, module.GetFieldItem("DistrictCode")));
+                RunModels(form, () => Click(form, "MenuItemRefresh_Click"));
+                string file = null;
+                // The program then opens the file with the desktop's program, which Mono refuses (see the README): its error window is closed.
+                Answering("OK", () =>
+                {
+                    Click(form, "StandardBreakdownToolStripMenuItem_Click");
+                    Wait(() => (file = System.IO.Directory.GetFiles(personal, "*.csv").Except(before).FirstOrDefault()) != null && Application.OpenForms.OfType<Lifespan.Forms.FormErrorReporting>().Any());
+                }, dialog =>
+                {
+                    Field<ComboBox>(dialog, "comboFormat").SelectedIndex = 2;
+                    Field<Button>(dialog, "buttonOK").PerformClick();
+                });
+                Assert.Equal(new[] { "District,2063:Investment,2063:Compliance,2063:Future,2063:Total", "Total Costs,120,0,0,120", "Breakdown,120,0,0,120" }, System.IO.File.ReadAllLines(file));
+            }
+        }
+
+        [Fact]
+        public void ModelFilterSentToThePropertyListListsItsProperties()
+        {
+            Works("SF-1", "Sent", "2064, 50");
+            Works("SF-2", "Sent", "2064, 60");
+            PropertyList(server, new int[0]);
+            using (var window = (PropertyAssets)Activator.CreateInstance(typeof(PropertyAssets), true))
+            using (var form = new CostModelling())
+            {
+                // As the main window's Cost Modelling item opens the window.
+                form.SearchNow += (CostModelling.ReloadSearchResults)Delegate.CreateDelegate(typeof(CostModelling.ReloadSearchResults), window, "LoadPropertyAddressList");
+                form.Show();
+                Field<CostModel>(form, "CurrentModel").ReportFilters.Add(new ConventionalFilter(new DataDictionary.SurveyModuleItem(DataDictionary.LifespanDataSets.PropertyAddress), "[Surveys - Properties].[UPRN] = 'SF-2'", "SF-2"));
+                Click(form, "MenuItemSendFilterToPropertyAssets_Click");
+                Wait(() => Utilities.PropertyFilter.AddressItemArray.Length > 0);
+                Assert.Equal(new[] { "SF-2" }, Utilities.PropertyFilter.AddressItemArray.Select(i => i.Text));
+            }
+        }
     }
 }
