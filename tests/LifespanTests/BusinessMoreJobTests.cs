@@ -37,12 +37,15 @@ namespace LifespanTests
             }
             addresses.CreateAddress(new Address { UPRN = uprn, Address1 = uprn + " Mill Lane", DistrictCode = code }, server);
             int property = addresses.GetPropertyCode(uprn, server);
-            int header = ConvertAdapter.ToInt32(server.ExecuteScalar("insert into [Surveys - Maintenance - Header] ([PropertyCode]) values (" + property + "); select @@IDENTITY"));
+            int group = ConvertAdapter.ToInt32(server.ExecuteScalar("insert into [Lookup - Rates Groups] ([Group]) values ('Roofs'); select @@IDENTITY"));
+            int component = ConvertAdapter.ToInt32(server.ExecuteScalar("insert into [Lookup - Rates Items] ([Item], [RatesGroupCode]) values ('Pitched roof', " + group + "); select @@IDENTITY"));
+            int material = ConvertAdapter.ToInt32(server.ExecuteScalar("insert into [Lookup - Rates Header] ([Material], [RatesItemCode]) values ('Slate', " + component + "); select @@IDENTITY"));
+            int header = ConvertAdapter.ToInt32(server.ExecuteScalar("insert into [Surveys - Maintenance - Header] ([PropertyCode], [RatesHeaderCode]) values (" + property + ", " + material + "); select @@IDENTITY"));
             int condition = ConvertAdapter.ToInt32(server.ExecuteScalar("insert into [Lookup - Condition Codes] ([Condition]) values ('CM'); select @@IDENTITY"));
-            int rate = ConvertAdapter.ToInt32(server.ExecuteScalar("insert into [Lookup - Rates Data] ([Cost], [Life], [ActionType]) values (10, 25, 'Replace'); select @@IDENTITY"));
+            int rate = ConvertAdapter.ToInt32(server.ExecuteScalar("insert into [Lookup - Rates Data] ([RatesHeaderCode], [Cost], [Life], [ActionType]) values (" + material + ", 10, 25, 'Replace'); select @@IDENTITY"));
             foreach (string item in works)
-                server.Execute("insert into [Surveys - Maintenance - Data] ([MaintenanceHeaderCode], [PropertyCode], [ConditionCode], [RatesDataCode], [Completed], [Quantity], [ActionType], [ScaffoldCost], [ActionYear], [Cost]) values (" +
-                    header + ", " + property + ", " + condition + ", " + rate + ", 0, 1, 'Replace', 0, " + item + ")");
+                server.Execute("insert into [Surveys - Maintenance - Data] ([MaintenanceHeaderCode], [PropertyCode], [RatesHeaderCode], [ConditionCode], [RatesDataCode], [Completed], [Quantity], [ActionType], [ScaffoldCost], [ActionYear], [Cost]) values (" +
+                    header + ", " + property + ", " + material + ", " + condition + ", " + rate + ", 0, 1, 'Replace', 0, " + item + ")");
             return property;
         }
 
@@ -246,6 +249,30 @@ namespace LifespanTests
                 Click(form, "MenuItemSendFilterToPropertyAssets_Click");
                 Wait(() => Utilities.PropertyFilter.AddressItemArray.Length > 0);
                 Assert.Equal(new[] { "SF-2" }, Utilities.PropertyFilter.AddressItemArray.Select(i => i.Text));
+            }
+        }
+
+        [Fact]
+        public void RateChangeMadeInTheCommandsWizardRecostsTheEnhancedModel()
+        {
+            PropertyList(server, new[] { Works("CW-1", "Commands", "2065, 10") });
+            using (var form = new CostModelling())
+            {
+                form.Show();
+                var model = Field<CostModel>(form, "CurrentModel");
+                model.StartYear = 2065;
+                model.EndYear = 2065;
+                RunModels(form, () => Click(form, "MenuItemRefresh_Click"));
+                RunModels(form, () => Answering("OK", () => Click(form, "NewCommandItem_Clicked"), wizard =>
+                {
+                    Field<ComboBox>(wizard, "CommandType").SelectedItem = "Change a Rate";
+                    ListView rates = Field<ListView>(wizard, "ListViewRates");
+                    Wait(() => rates.VirtualListSize > 0);
+                    rates.Items[0].Selected = true;
+                    Field<TextBox>(wizard, "NewCost").Text = "25";
+                    Field<Button>(wizard, "Ok").PerformClick();
+                }));
+                Assert.Equal(25.0, ConvertAdapter.ToDouble(model.EnhancedTable.Rows[model.EnhancedTable.Rows.Count - 1]["2065:Total"]));
             }
         }
     }
