@@ -275,5 +275,58 @@ namespace LifespanTests
                 Assert.Equal(25.0, ConvertAdapter.ToDouble(model.EnhancedTable.Rows[model.EnhancedTable.Rows.Count - 1]["2065:Total"]));
             }
         }
+
+        [Fact]
+        public void ModelOpenedFromTheModelManagerIsRun()
+        {
+            PropertyList(server, new[] { Works("MO-1", "Opened", "2066, 35") });
+            int code = new CostModelDao().CreateCostModel(new CostModel { ModelName = "Opened model", StartYear = 2066, EndYear = 2066 }, server);
+            using (var form = new CostModelling())
+            {
+                form.Show();
+                RunModels(form, () => Answering("OK", () => Click(form, "MenuItemModelManager_Click"), manager =>
+                {
+                    Field<ListView>(manager, "ListViewModels").Items.Cast<ListViewItem>().Single(i => (int)i.Tag == code).Selected = true;
+                    Field<Button>(manager, "LoadModel").PerformClick();
+                }));
+                var model = Field<CostModel>(form, "CurrentModel");
+                Assert.Equal(new object[] { "Opened model", 35.0 }, new object[] { model.ModelName, ConvertAdapter.ToDouble(model.StandardTable.Rows[model.StandardTable.Rows.Count - 1]["2066:Total"]) });
+            }
+        }
+
+        [Fact]
+        public void ArchouseSettingsKeepTheFourFolders()
+        {
+            using (var form = new Lifespan.arcHouseInterface.Configuration())
+            {
+                form.Show();
+                Field<TextBox>(form, "ArchousePropertyImportFolder").Text = "/tmp/arc-properties";
+                Field<TextBox>(form, "ArchouseRatesExportFolder").Text = "/tmp/arc-rates";
+                Field<TextBox>(form, "ArchouseMaintenanceExportFolder").Text = "/tmp/arc-out";
+                Field<TextBox>(form, "ArchouseMaintenanceImportFolder").Text = "/tmp/arc-in";
+                Field<Button>(form, "Save").PerformClick();
+            }
+            var saved = new SystemOrganisationSettings();
+            Assert.Equal(new[] { "/tmp/arc-properties", "/tmp/arc-rates", "/tmp/arc-out", "/tmp/arc-in" },
+                new[] { saved.ArchousePropertyImportFolder, saved.ArchouseRatesExportFolder, saved.ArchouseMaintenanceExportFolder, saved.ArchouseMaintenanceImportFolder });
+        }
+
+        [Fact]
+        public void EditedSurveyTypeIsSavedUnderItsNewName()
+        {
+            server.Execute("insert into [Lookup - Rates Types] ([Type], [MenuOrder]) values ('Stock survey', 1)");
+            using (var form = new FormRatesTypes())
+            {
+                form.Show();
+                ListBox list = Field<ListBox>(form, "AttributeList");
+                list.SelectedIndex = list.Items.Cast<RatesType>().ToList().FindIndex(t => t.Type == "Stock survey");
+                Answering("OK", () => Field<Button>(form, "Edit").PerformClick(), dialog =>
+                {
+                    Field<TextBox>(dialog, "textType").Text = "Stock condition survey";
+                    Field<Button>(dialog, "buttonOK").PerformClick();
+                });
+            }
+            Assert.Equal(new[] { "Stock condition survey" }, server.GetDataTable("select [Type] from [Lookup - Rates Types] where [Type] like 'Stock%'").Rows.Cast<DataRow>().Select(r => (string)r[0]));
+        }
     }
 }
