@@ -38,7 +38,7 @@ namespace LifespanTests
 
 
         /// <summary>Tools > Generic Interface: the file type, direction and file chosen, Run pressed, every message answered OK.</summary>
-        static List<string> RunInterface(int fileType, bool import, string path)
+        internal static List<string> RunInterface(int fileType, bool import, string path)
         {
             using (var form = new Lifespan.Generic_Interface.FormInterface())
             {

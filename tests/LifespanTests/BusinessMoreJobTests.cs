@@ -328,5 +328,87 @@ namespace LifespanTests
             }
             Assert.Equal(new[] { "Stock condition survey" }, server.GetDataTable("select [Type] from [Lookup - Rates Types] where [Type] like 'Stock%'").Rows.Cast<DataRow>().Select(r => (string)r[0]));
         }
+
+        /// <summary>Tools > Generic Interface's export of the file type for the ticked property; returns the file's lines.</summary>
+        string[] Exported(int fileType, int property)
+        {
+            PropertyList(server, new[] { property }, property);
+            new SelectedPropertiesDao().UpdateSelected(true, property, server);
+            string path = System.IO.Path.GetTempFileName();
+            BusinessFunctionTests.RunInterface(fileType, false, path);
+            return System.IO.File.ReadAllLines(path);
+        }
+
+        static string Lines(params string[] lines)
+        {
+            string path = System.IO.Path.GetTempFileName();
+            System.IO.File.WriteAllLines(path, lines);
+            return path;
+        }
+
+        [Fact]
+        public void ApplianceExportWritesTheTickedPropertysAppliance()
+        {
+            int property = Property(server, "XA-1");
+            server.Execute("insert into [Surveys - Appliances] ([PropertyCode], [ApplianceID], [FuelType], [Appliance]) values (" + property + ", 'B-9', 'Gas', 'Boiler')");
+            string[] lines = Exported(1, property);
+            Assert.StartsWith("XA-1,B-9,Gas,Boiler,", lines.Single(l => l.StartsWith("XA-1,")));
+        }
+
+        [Fact]
+        public void AsbestosExportWritesTheTickedPropertysSample()
+        {
+            int property = Property(server, "XS-1");
+            server.Execute("insert into [Surveys - Asbestos - Header] ([PropertyCode], [SampleID]) values (" + property + ", 'XS-1-S-1')");
+            string[] lines = Exported(2, property);
+            Assert.StartsWith("XS-1,,,XS-1-S-1,", lines.Single(l => l.StartsWith("XS-1,")));
+        }
+
+        [Fact]
+        public void DecentHomesExportWritesTheTickedPropertysAssessment()
+        {
+            int property = Property(server, "XD-1");
+            new DecentHomesDao().CreateDecentHomes(new DecentHomes { PropertyCode = property, DwellingType = "Flat", Comments = "Exported" }, server);
+            string[] lines = Exported(3, property);
+            Assert.StartsWith("XD-1,Flat,,Exported,", lines.Single(l => l.StartsWith("XD-1,")));
+        }
+
+        [Fact]
+        public void PlannedMaintenanceExportWritesTheTickedPropertysWorks()
+        {
+            int property = Property(server, "XM-1");
+            server.Execute("insert into [Lookup - Condition Codes] ([Condition]) values ('C3')");
+            server.Execute("insert into [Lookup - Priority Codes] ([Priority]) values ('P3')");
+            BusinessFunctionTests.RunInterface(6, true, Lines("Exported,Gutters,Pitched roof,Slate,Replace,False,Replace,,40,m2,60,,,,"));
+            BusinessFunctionTests.RunInterface(4, true, Lines("XM-1,Exported,Gutters,Pitched roof,Slate,Slate,Replace,C3,P3,2067,10,Quantity multiplied by Unit Cost,,,,,,,,,"));
+            string[] lines = Exported(4, property);
+            Assert.StartsWith("XM-1,Exported,Gutters,Pitched roof,Slate,Slate,Replace,C3,P3,2067,10,400,", lines.Single(l => l.StartsWith("XM-1,")));
+        }
+
+        [Fact]
+        public void PropertyAttributeExportWritesTheTickedPropertysValues()
+        {
+            int property = Property(server, "XT-1");
+            server.Execute("insert into [Surveys - Property Attributes] ([PropertyCode], [Attribute], [Value]) values (" + property + ", 'Heating', 'Gas combi')");
+            string[] lines = Exported(5, property);
+            Assert.StartsWith("XT-1,Heating,Gas combi", lines.Single(l => l.StartsWith("XT-1,")));
+        }
+
+        [Fact]
+        public void ScheduleOfRatesExportWritesEachRate()
+        {
+            BusinessFunctionTests.RunInterface(6, true, Lines("Round trip,Roofs,Pitched roof,Slate,Replace,False,Replace,,45.5,m2,60,,,,"));
+            string[] lines = Exported(6, Property(server, "XR-1"));
+            Assert.StartsWith("Round trip,Roofs,Pitched roof,Slate,Replace,False,Replace,Not Applicable,45.5,m2,60,", lines.Single(l => l.StartsWith("Round trip,")));
+        }
+
+        [Fact]
+        public void WhqsExportWritesTheTickedPropertysAssessment()
+        {
+            int property = Property(server, "XW-1");
+            server.Execute("insert into [Surveys - WHQS] ([PropertyCode], [Comments]) values (" + property + ", 'Exported')");
+            string[] lines = Exported(7, property);
+            Assert.StartsWith("XW-1,,Exported,", lines.Single(l => l.StartsWith("XW-1,")));
+        }
     }
 }
