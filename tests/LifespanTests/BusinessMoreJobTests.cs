@@ -410,5 +410,32 @@ namespace LifespanTests
             string[] lines = Exported(7, property);
             Assert.StartsWith("XW-1,,Exported,", lines.Single(l => l.StartsWith("XW-1,")));
         }
+
+        [Fact]
+        public void CustomReportWindowRunsTheReportMadeInItsWizard()
+        {
+            var addresses = new AddressDao();
+            var codes = new List<int>();
+            foreach (Utilities.LocationDescription location in new[] { Utilities.LocationDescription.District, Utilities.LocationDescription.Estate,
+                Utilities.LocationDescription.Block, Utilities.LocationDescription.Archetype })
+            {
+                addresses.CreateLocationCategory(location, new LocationCategory { Name = "Window " + location }, server);
+                codes.Add(ConvertAdapter.ToInt32(server.ExecuteScalar("select max([" + location + "Code]) from " + addresses.GetTableName(location))));
+            }
+            addresses.CreateAddress(new Address { UPRN = "CW-1", Address1 = "1 Report Row", DistrictCode = codes[0], EstateCode = codes[1], BlockCode = codes[2], ArchetypeCode = codes[3] }, server);
+            using (var form = new CustomReports())
+            {
+                Answering("OK", () => { form.Show(); Wait(() => Field<DataTable>(form, "GridViewTable") != null); }, wizard =>
+                {
+                    var controls = wizard.Controls[0].Controls;
+                    controls.OfType<ComboBox>().Single().SelectedItem = CustomReportFactory.GetHumanReportType(CustomReportFactory.ReportType.PropertyCount);
+                    controls.OfType<TextBox>().First().Text = "Window count";
+                    wizard.GetType().GetMethod("buttonOK_Click", BindingFlags.NonPublic | BindingFlags.Instance).Invoke(wizard, new object[] { null, EventArgs.Empty });
+                });
+                DataTable table = Field<DataTable>(form, "GridViewTable");
+                DataRow row = table.Rows.Cast<DataRow>().Single(r => Equals(r["_Surveys___Properties_UPRN"], "CW-1"));
+                Assert.Equal("Window District|Window Archetype|1", row[0] + "|" + row[3] + "|" + row["Properties"]);
+            }
+        }
     }
 }
