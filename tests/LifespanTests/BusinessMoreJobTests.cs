@@ -437,5 +437,21 @@ namespace LifespanTests
                 Assert.Equal("Window District|Window Archetype|1", row[0] + "|" + row[3] + "|" + row["Properties"]);
             }
         }
+
+        [Fact]
+        public void RedoGoesForwardToTheLaterModelAfterAnUndo()
+        {
+            using (var form = new CostModelling())
+            {
+                form.Show();
+                object states = Field<object>(form, "UndoRedo");
+                foreach (var state in new[] { new CostModel { ModelName = "Earlier", StartYear = 2069, EndYear = 2069 }, new CostModel { ModelName = "Later", StartYear = 2070, EndYear = 2070 } })
+                    states.GetType().GetMethod("Add").Invoke(states, new object[] { state });
+                RunModels(form, () => Click(form, "MenuItemUndo_Click"));
+                RunModels(form, () => Click(form, "MenuItemRedo_Click"));
+                Assert.Equal("Later", Field<CostModel>(form, "CurrentModel").ModelName);
+                Assert.Contains("2070:Total", Field<DataGridView>(form, "StandardGridView").Columns.Cast<DataGridViewColumn>().Select(c => c.Name));
+            }
+        }
     }
 }
