@@ -167,27 +167,37 @@ namespace LifespanTests
             Assert.Equal(new uint[] { 1, 2, 3 }, new[] { ranks[low], ranks[middle], ranks[high] });
         }
 
-        [Fact]
-        public void StartupCheckListsTheWorksTheServiceReportsCompleted()
+        /// <summary>The project-management stand-in on a free loopback port over the data folder, with user pm (7) and project 3, the program's setting pointed at it.</summary>
+        static System.Diagnostics.Process ProjectManagementService(string data)
         {
             var free = new System.Net.Sockets.TcpListener(System.Net.IPAddress.Loopback, 0);
             free.Start();
             int port = ((System.Net.IPEndPoint)free.LocalEndpoint).Port;
             free.Stop();
-            string data = System.IO.Path.Combine(System.IO.Path.GetTempPath(), "pm-" + Guid.NewGuid().ToString("N"));
-            System.IO.Directory.CreateDirectory(System.IO.Path.Combine(data, "programmes", "3"));
+            System.IO.Directory.CreateDirectory(data);
             System.IO.File.WriteAllText(System.IO.Path.Combine(data, "users.xml"), "<Users><User><Name>pm</Name><Password>pw</Password><UserID>7</UserID></User></Users>");
             System.IO.File.WriteAllText(System.IO.Path.Combine(data, "projects-7.xml"), "<ProjectCollection><Project><ProjectID>3</ProjectID><Name>Roofs 2027</Name></Project></ProjectCollection>");
-            System.IO.File.WriteAllText(System.IO.Path.Combine(data, "programmes", "3", "1.xml"), "<ArrayOfProgramme>" +
-                "<Programme><UPRN>PC-1</UPRN><Work>Slate roof</Work><InstallationDate>2026-05-01T00:00:00</InstallationDate><ActualCost>4200</ActualCost></Programme>" +
-                "<Programme><UPRN>PC-2</UPRN><Work>Slate roof</Work></Programme></ArrayOfProgramme>");
             var dir = new System.IO.DirectoryInfo(System.IO.Path.GetDirectoryName(typeof(StandInServer).Assembly.Location));
             while (!System.IO.Directory.Exists(System.IO.Path.Combine(dir.FullName, "stubs"))) dir = dir.Parent;
             var stand = System.Diagnostics.Process.Start(new System.Diagnostics.ProcessStartInfo("mono", "\"" + System.IO.Path.Combine(dir.FullName, "stubs/ProjectManagementService/bin/Debug/net48/ProjectManagementService.exe") + "\" " + port + " \"" + data + "\"") { UseShellExecute = false, RedirectStandardOutput = true });
+            Wait(() => { try { new System.Net.Sockets.TcpClient("127.0.0.1", port).Close(); return true; } catch (System.Net.Sockets.SocketException) { return false; } });
+            Lifespan.Properties.Settings.Default["Lifespan_ProjectManagement_Service"] = "http://localhost:" + port + "/ProjectManagement";
+            SystemSettings.ProjectManagementUserName = "pm";
+            SystemSettings.ProjectManagementPassword = "pw";
+            return stand;
+        }
+
+        [Fact]
+        public void StartupCheckListsTheWorksTheServiceReportsCompleted()
+        {
+            string data = System.IO.Path.Combine(System.IO.Path.GetTempPath(), "pm-" + Guid.NewGuid().ToString("N"));
+            System.IO.Directory.CreateDirectory(System.IO.Path.Combine(data, "programmes", "3"));
+            System.IO.File.WriteAllText(System.IO.Path.Combine(data, "programmes", "3", "1.xml"), "<ArrayOfProgramme>" +
+                "<Programme><UPRN>PC-1</UPRN><Work>Slate roof</Work><InstallationDate>2026-05-01T00:00:00</InstallationDate><ActualCost>4200</ActualCost></Programme>" +
+                "<Programme><UPRN>PC-2</UPRN><Work>Slate roof</Work></Programme></ArrayOfProgramme>");
+            var stand = ProjectManagementService(data);
             try
             {
-                Wait(() => { try { new System.Net.Sockets.TcpClient("127.0.0.1", port).Close(); return true; } catch (System.Net.Sockets.SocketException) { return false; } });
-                Lifespan.Properties.Settings.Default["Lifespan_ProjectManagement_Service"] = "http://localhost:" + port + "/ProjectManagement";
                 using (var window = (PropertyAssets)Activator.CreateInstance(typeof(PropertyAssets), true))
                 {
                     IntPtr handle = window.Handle;
@@ -411,18 +421,25 @@ namespace LifespanTests
             Assert.StartsWith("XW-1,,Exported,", lines.Single(l => l.StartsWith("XW-1,")));
         }
 
-        [Fact]
-        public void CustomReportWindowRunsTheReportMadeInItsWizard()
+        /// <summary>A property with a district, estate, block and archetype of its own, each named by the prefix; returns its code.</summary>
+        int Located(string uprn, string prefix)
         {
             var addresses = new AddressDao();
             var codes = new List<int>();
             foreach (Utilities.LocationDescription location in new[] { Utilities.LocationDescription.District, Utilities.LocationDescription.Estate,
                 Utilities.LocationDescription.Block, Utilities.LocationDescription.Archetype })
             {
-                addresses.CreateLocationCategory(location, new LocationCategory { Name = "Window " + location }, server);
+                addresses.CreateLocationCategory(location, new LocationCategory { Name = prefix + location }, server);
                 codes.Add(ConvertAdapter.ToInt32(server.ExecuteScalar("select max([" + location + "Code]) from " + addresses.GetTableName(location))));
             }
-            addresses.CreateAddress(new Address { UPRN = "CW-1", Address1 = "1 Report Row", DistrictCode = codes[0], EstateCode = codes[1], BlockCode = codes[2], ArchetypeCode = codes[3] }, server);
+            addresses.CreateAddress(new Address { UPRN = uprn, Address1 = "1 Report Row", DistrictCode = codes[0], EstateCode = codes[1], BlockCode = codes[2], ArchetypeCode = codes[3] }, server);
+            return addresses.GetPropertyCode(uprn, server);
+        }
+
+        [Fact]
+        public void CustomReportWindowRunsTheReportMadeInItsWizard()
+        {
+            Located("CW-1", "Window ");
             using (var form = new CustomReports())
             {
                 Answering("OK", () => { form.Show(); Wait(() => Field<DataTable>(form, "GridViewTable") != null); }, wizard =>
@@ -452,6 +469,47 @@ namespace LifespanTests
                 Assert.Equal("Later", Field<CostModel>(form, "CurrentModel").ModelName);
                 Assert.Contains("2070:Total", Field<DataGridView>(form, "StandardGridView").Columns.Cast<DataGridViewColumn>().Select(c => c.Name));
             }
+        }
+
+        [Fact]
+        public void PackageSentToProjectManagementReachesTheChosenProject()
+        {
+            Located("PK-1", "Package ");
+            server.Execute("insert into [Lookup - Condition Codes] ([Condition]) values ('C4')");
+            server.Execute("insert into [Lookup - Priority Codes] ([Priority]) values ('P4')");
+            BusinessFunctionTests.RunInterface(6, true, Lines("Package,Chimneys,Stack,Brick,Replace,False,Replace,,30,m2,60,,,,"));
+            BusinessFunctionTests.RunInterface(4, true, Lines("PK-1,Package,Chimneys,Stack,Brick,Brick,Replace,C4,P4," + (DateTime.Now.Year + 1) + ",10,Quantity multiplied by Unit Cost,,,,,,,,,"));
+            FilterTo("PK-");
+            string data = System.IO.Path.Combine(System.IO.Path.GetTempPath(), "pm-" + Guid.NewGuid().ToString("N"));
+            var stand = ProjectManagementService(data);
+            try
+            {
+                var report = (ProjectManagementPackageReport)CustomReportFactory.CreateCustomReport(CustomReportFactory.ReportType.ProjectManagementReport);
+                report.ReportGroupings = report.GetDefaultCustomGroupings();
+                report.RatesItems.Add(new RatesItemDao().SelectRatesItem(ConvertAdapter.ToInt32(server.ExecuteScalar("select [RatesGroupCode] from [Lookup - Rates Groups] where [Group] = 'Chimneys'")), "Stack", server));
+                using (var form = new CustomReports_ProjectManagement())
+                {
+                    form.LoadFormData(report, new CustomReportDesign());
+                    form.Show();
+                    ComboBox projects = Field<ComboBox>(form, "ProjectList");
+                    Wait(() => projects.Items.Count > 0 && Field<DataTable>(form, "GridViewTable") != null && Field<DataTable>(form, "GridViewTable").Rows.Count > 0);
+                    projects.SelectedIndex = 0;
+                    // The package's properties come ticked; Yes sends them.
+                    Answering("Yes", () => Click(form, "sendToolStripMenuItem_Click"));
+                }
+                var sent = System.Xml.Linq.XDocument.Load(System.IO.Directory.GetFiles(System.IO.Path.Combine(data, "programmes", "3")).Single()).Root.Elements().Single();
+                Assert.Equal(new[] { "PK-1", "300", "Package - Chimneys - Stack" }, new[] { "UPRN", "Cost", "Work" }.Select(name => (string)sent.Element(name)));
+            }
+            finally { stand.Kill(); }
+        }
+
+        /// <summary>The main window's property list, filtered to the UPRNs starting with the prefix.</summary>
+        void FilterTo(string prefix)
+        {
+            ListViewItem[] list = null;
+            Utilities.PropertyFilter = new PropertyListFilter(server, ref list);
+            Utilities.PropertyFilter.CustomFilters.Add(new ConventionalFilter(new DataDictionary.SurveyModuleItem(DataDictionary.LifespanDataSets.PropertyAddress), "[Surveys - Properties].[UPRN] like '" + prefix + "%'", prefix));
+            Utilities.PropertyFilter.GetProperties();
         }
     }
 }
