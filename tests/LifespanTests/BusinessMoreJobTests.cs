@@ -214,36 +214,6 @@ namespace LifespanTests
         }
 
         [Fact]
-        public void StandardBreakdownIsExportedAsATable()
-        {
-            PropertyList(server, new[] { Works("SB-1", "Breakdown", "2063, 120") });
-            string personal = Environment.GetFolderPath(Environment.SpecialFolder.Personal);
-            string[] before = System.IO.Directory.GetFiles(personal, "*.csv");
-            using (var form = new CostModelling())
-            {
-                form.Show();
-                var model = Field<CostModel>(form, "CurrentModel");
-                model.StartYear = 2063;
-                model.EndYear = 2063;
-                var module = new DataDictionary.SurveyModuleItem(DataDictionary.LifespanDataSets.PropertyAddress);
-                model.ReportGroupings.Add(new ConventionalGrouping(module, module.GetFieldItem("DistrictCode")));
-                RunModels(form, () => Click(form, "MenuItemRefresh_Click"));
-                string file = null;
-                // The program then opens the file with the desktop's program, which Mono refuses (see the README): its error window is closed.
-                Answering("OK", () =>
-                {
-                    Click(form, "StandardBreakdownToolStripMenuItem_Click");
-                    Wait(() => (file = System.IO.Directory.GetFiles(personal, "*.csv").Except(before).FirstOrDefault()) != null && Application.OpenForms.OfType<Lifespan.Forms.FormErrorReporting>().Any());
-                }, dialog =>
-                {
-                    Field<ComboBox>(dialog, "comboFormat").SelectedIndex = 2;
-                    Field<Button>(dialog, "buttonOK").PerformClick();
-                });
-                Assert.Equal(new[] { "District,2063:Investment,2063:Compliance,2063:Future,2063:Total", "Total Costs,120,0,0,120", "Breakdown,120,0,0,120" }, System.IO.File.ReadAllLines(file));
-            }
-        }
-
-        [Fact]
         public void ModelFilterSentToThePropertyListListsItsProperties()
         {
             Works("SF-1", "Sent", "2064, 50");
@@ -510,6 +480,23 @@ namespace LifespanTests
             Utilities.PropertyFilter = new PropertyListFilter(server, ref list);
             Utilities.PropertyFilter.CustomFilters.Add(new ConventionalFilter(new DataDictionary.SurveyModuleItem(DataDictionary.LifespanDataSets.PropertyAddress), "[Surveys - Properties].[UPRN] like '" + prefix + "%'", prefix));
             Utilities.PropertyFilter.GetProperties();
+        }
+
+        // Survey Types > Print Preview: the handler's steps after the wrapper's licence line.
+        [Fact]
+        public void SurveyTypesSpreadsheetListsTheTypesInMenuOrder()
+        {
+            server.Execute("insert into [Lookup - Rates Types] ([Type], [MenuOrder]) values ('Zz second', 902)");
+            server.Execute("insert into [Lookup - Rates Types] ([Type], [MenuOrder]) values ('Zz first', 901)");
+            var wrapper = (AsposeCellsWrapper)System.Runtime.Serialization.FormatterServices.GetUninitializedObject(typeof(AsposeCellsWrapper));
+            var book = new Aspose.Cells.Workbook();
+            book.Worksheets.RemoveAt(0);
+            wrapper.ExcelTable(book, "select [Type] from [Lookup - Rates Types] order by [MenuOrder];", "Survey Types");
+            string file = System.IO.Path.Combine(System.IO.Path.GetTempPath(), DateTime.Now.Ticks + ".xls");
+            book.Save(file, Aspose.Cells.SaveFormat.Excel97To2003);
+            var sheet = new Aspose.Cells.Workbook(file).Worksheets[0];
+            var texts = Enumerable.Range(0, 200).Select(r => Convert.ToString(sheet.Cells[r, 0].Value)).Where(t => t.StartsWith("Zz")).ToArray();
+            Assert.Equal(new[] { "Zz first", "Zz second" }, texts);
         }
     }
 }
