@@ -498,5 +498,25 @@ namespace LifespanTests
             var texts = Enumerable.Range(0, 200).Select(r => Convert.ToString(sheet.Cells[r, 0].Value)).Where(t => t.StartsWith("Zz")).ToArray();
             Assert.Equal(new[] { "Zz first", "Zz second" }, texts);
         }
+
+        [Fact]
+        public void CyclicalMaintenanceReportTotalsTheOutstandingVisitsOfTheComponent()
+        {
+            int property = Property(server, "CY-1");
+            BusinessFunctionTests.RunInterface(6, true, Lines("Servicing,Heating,Gas boiler,Combi,Replace,False,Replace,,70,nr,1,,,,"));
+            RatesItem boiler = new RatesItemDao().SelectRatesItem(ConvertAdapter.ToInt32(server.ExecuteScalar("select [RatesGroupCode] from [Lookup - Rates Groups] where [Group] = 'Heating'")), "Gas boiler", server);
+            int header = ConvertAdapter.ToInt32(server.ExecuteScalar("insert into [Surveys - Maintenance - Header] ([PropertyCode], [RatesItemCode]) values (" + property + ", " + boiler.RatesItemCode + "); select @@IDENTITY"));
+            foreach (string visit in new[] { "'2071-03-01', 70, 0", "'2072-03-01', 75, 0", "'2071-09-01', 500, 1" })
+                server.Execute("insert into [Surveys - Maintenance - Cyclical Data] ([MaintenanceHeaderCode], [PropertyCode], [ContractorID], [ScheduledDate], [Cost], [IsCompleted]) values (" + header + ", " + property + ", 0, " + visit + ")");
+            var report = (CyclicalMaintenanceComponentReport)CustomReportFactory.CreateCustomReport(CustomReportFactory.ReportType.TotalMaintenance);
+            report.StartYear = 2071;
+            report.EndYear = 2072;
+            report.RatesItems.Add(boiler);
+            var module = new DataDictionary.SurveyModuleItem(DataDictionary.LifespanDataSets.PropertyAddress);
+            report.ReportGroupings.Add(new ConventionalGrouping(module, module.GetFieldItem("UPRN")));
+            report.RunReportQuery();
+            // The completed visit is left out.
+            Assert.Equal(new[] { "Totals|145", "CY-1|145" }, report.ReportTable.Rows.Cast<DataRow>().Select(r => r[0] + "|" + r["Servicing - Heating - Gas boiler : Cyclical"]));
+        }
     }
 }
