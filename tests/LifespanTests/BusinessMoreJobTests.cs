@@ -227,7 +227,7 @@ namespace LifespanTests
                 form.Show();
                 Field<CostModel>(form, "CurrentModel").ReportFilters.Add(new ConventionalFilter(new DataDictionary.SurveyModuleItem(DataDictionary.LifespanDataSets.PropertyAddress), "[Surveys - Properties].[UPRN] = 'SF-2'", "SF-2"));
                 Click(form, "MenuItemSendFilterToPropertyAssets_Click");
-                Wait(() => Utilities.PropertyFilter.AddressItemArray.Length > 0);
+                Wait(() => !Field<System.Threading.Thread>(window, "PropertyAddressList").IsAlive);
                 Assert.Equal(new[] { "SF-2" }, Utilities.PropertyFilter.AddressItemArray.Select(i => i.Text));
             }
         }
