@@ -2927,7 +2927,32 @@ namespace Lifespan
 			flp_tpNotes.AutoScroll = true;
 			this.tpNotes.Controls.Add(flp_tpNotes);
 			this.Comments.Name = "Comments";
-			this.Comments.Width = 160;
+			// The comments box takes the standard phrases from its menu (handlers in FormRdSAP2009_Modify.7.cs).
+			this.Comments.Multiline = true;
+			this.Comments.Size = new System.Drawing.Size(600, 200);
+			this.Comments.ScrollBars = System.Windows.Forms.ScrollBars.Vertical;
+			this.Comments.ContextMenu = null;  // Mono's text boxes carry an edit menu of their own, which would show instead
+			this.Comments.ContextMenuStrip = new System.Windows.Forms.ContextMenuStrip();
+			System.Windows.Forms.ToolStripMenuItem phrasesSystems = new System.Windows.Forms.ToolStripMenuItem("Heating and Hot Water Systems");
+			System.Windows.Forms.ToolStripMenuItem phrasesGlazing = new System.Windows.Forms.ToolStripMenuItem("Unusual Glazing");
+			System.Windows.Forms.ToolStripMenuItem phrasesGeneration = new System.Windows.Forms.ToolStripMenuItem("Small Scale Generation");
+			this.Comments.ContextMenuStrip.Items.Add("Calculation May Be Unrealistic", null, this.ContextItem1_Click);
+			this.Comments.ContextMenuStrip.Items.Add("Lack of Heating System", null, this.ContextItem5_Click);
+			this.Comments.ContextMenuStrip.Items.AddRange(new System.Windows.Forms.ToolStripItem[] { phrasesSystems, phrasesGlazing, phrasesGeneration });
+			phrasesSystems.DropDownItems.Add("Active Solar Space Heating or Other Thermal Panels", null, this.ContextItem4_1_Click);
+			phrasesSystems.DropDownItems.Add("Inter-Seasonal Heat Store", null, this.ContextItem4_2_Click);
+			phrasesSystems.DropDownItems.Add("Passive Solar Heating", null, this.ContextItem4_3_Click);
+			phrasesSystems.DropDownItems.Add("Dual Fired System", null, this.ContextItem4_4_Click);
+			phrasesSystems.DropDownItems.Add("Gas Fired, Chemical or Solar Assisted Heat Pump", null, this.ContextItem4_5_Click);
+			phrasesSystems.DropDownItems.Add("Pumped Secondary Circulation", null, this.ContextItem4_6_Click);
+			phrasesSystems.DropDownItems.Add("Multi Boiler System", null, this.ContextItem4_7_Click);
+			phrasesSystems.DropDownItems.Add("Micro-CHP System", null, this.ContextItem4_8_Click);
+			phrasesGlazing.DropDownItems.Add("Large South Facing Windows", null, this.ContextItem2_1_Click);
+			phrasesGlazing.DropDownItems.Add("Very Large Conservatories", null, this.ContextItem2_2_Click);
+			phrasesGlazing.DropDownItems.Add("Tombe Walls", null, this.ContextItem2_3_Click);
+			phrasesGeneration.DropDownItems.Add("Small Scale Wind Generation", null, this.ContextItem3_1_Click);
+			phrasesGeneration.DropDownItems.Add("Small Scale Hydro Generation", null, this.ContextItem3_2_Click);
+			this.Comments.ContextMenuStrip.Items.Add("Clear", null, this.ContextItem6_Click);
 			this.lblNotes.Name = "lblNotes";
 			this.lblNotes.AutoSize = true;
 			this.btnClose.Name = "btnClose";

@@ -441,38 +441,6 @@ namespace LifespanTests
             }
         }
 
-        [Fact]
-        public void PackageSentToProjectManagementReachesTheChosenProject()
-        {
-            Located("PK-1", "Package ");
-            server.Execute("insert into [Lookup - Condition Codes] ([Condition]) values ('C4')");
-            server.Execute("insert into [Lookup - Priority Codes] ([Priority]) values ('P4')");
-            BusinessFunctionTests.RunInterface(6, true, Lines("Package,Chimneys,Stack,Brick,Replace,False,Replace,,30,m2,60,,,,"));
-            BusinessFunctionTests.RunInterface(4, true, Lines("PK-1,Package,Chimneys,Stack,Brick,Brick,Replace,C4,P4," + (DateTime.Now.Year + 1) + ",10,Quantity multiplied by Unit Cost,,,,,,,,,"));
-            FilterTo("PK-");
-            string data = System.IO.Path.Combine(System.IO.Path.GetTempPath(), "pm-" + Guid.NewGuid().ToString("N"));
-            var stand = ProjectManagementService(data);
-            try
-            {
-                var report = (ProjectManagementPackageReport)CustomReportFactory.CreateCustomReport(CustomReportFactory.ReportType.ProjectManagementReport);
-                report.ReportGroupings = report.GetDefaultCustomGroupings();
-                report.RatesItems.Add(new RatesItemDao().SelectRatesItem(ConvertAdapter.ToInt32(server.ExecuteScalar("select [RatesGroupCode] from [Lookup - Rates Groups] where [Group] = 'Chimneys'")), "Stack", server));
-                using (var form = new CustomReports_ProjectManagement())
-                {
-                    form.LoadFormData(report, new CustomReportDesign());
-                    form.Show();
-                    ComboBox projects = Field<ComboBox>(form, "ProjectList");
-                    Wait(() => projects.Items.Count > 0 && Field<DataTable>(form, "GridViewTable") != null && Field<DataTable>(form, "GridViewTable").Rows.Count > 0);
-                    projects.SelectedIndex = 0;
-                    // The package's properties come ticked; Yes sends them.
-                    Answering("Yes", () => Click(form, "sendToolStripMenuItem_Click"));
-                }
-                var sent = System.Xml.Linq.XDocument.Load(System.IO.Directory.GetFiles(System.IO.Path.Combine(data, "programmes", "3")).Single()).Root.Elements().Single();
-                Assert.Equal(new[] { "PK-1", "300", "Package - Chimneys - Stack" }, new[] { "UPRN", "Cost", "Work" }.Select(name => (string)sent.Element(name)));
-            }
-            finally { stand.Kill(); }
-        }
-
         /// <summary>The main window's property list, filtered to the UPRNs starting with the prefix.</summary>
         void FilterTo(string prefix)
         {

@@ -61,6 +61,20 @@ namespace LifespanTests
             }
         }
 
+        [Fact]
+        public void RdSAP2009CommentsMenuInsertsTheStandardPhraseAtTheCaret()
+        {
+            using (var server = new SQLServer(database.ConnectionString))
+            using (var form = screens.RdSAP2009Form("E2-1T", server, out int code))
+            {
+                RdSAP2009.SAP2009sqlInterface.sqlSetConnectionString(null);
+                form.Comments.Text = "Survey notes.";
+                form.Comments.SelectionStart = 0;
+                ((ToolStripMenuItem)form.Comments.ContextMenuStrip.Items.Cast<ToolStripItem>().First(item => item.Text == "Unusual Glazing")).DropDownItems[1].PerformClick();
+                Assert.Equal("Very Large Conservatories." + Environment.NewLine + "  Survey notes.", form.Comments.Text);
+            }
+        }
+
         // Energy 1h: Calculate Actual counts the dwellings where a chosen measure recommended by their first survey is now installed, and saves the actual dataset.
         [Fact]
         public void CiHAActualAssessmentCountsTheMeasuresSinceInstalled()
