@@ -78,15 +78,6 @@ namespace LifespanTests
             }
         }
 
-        /// <summary>A property with a fire summary; returns its code.</summary>
-        static int WithFireSummary(string uprn, SQLServer server, out int summary)
-        {
-            int code = ShellJobTests.Property(server, uprn);
-            new FireDAO().CreateFireSummary(new FireSummary { PropertyCode = code, ResponsiblePerson = "J Warden" }, server);
-            summary = new FireDAO().SelectFireSummary(code, server).FireSummaryCode;
-            return code;
-        }
-
         // Modules job 9: WHQS > Summary (Excel), after the wrapper's licence line: a row per property, each sub-item class under its name.
         [Fact]
         public void WhqsSummaryWorkbookListsEachPropertysClasses()
@@ -122,7 +113,7 @@ namespace LifespanTests
         {
             using (var server = new SQLServer(database.ConnectionString))
             {
-                int first = WithFireSummary("FA-1", server, out _), second = WithFireSummary("FA-2", server, out _);
+                int first = ScreenMoreJobTests.WithFireSummary("FA-1", server, out _), second = ScreenMoreJobTests.WithFireSummary("FA-2", server, out _);
                 int closers = ConvertAdapter.ToInt32(server.ExecuteScalar("insert into [Lookup - Fire Descriptions] ([Description], [DescriptionGroup], [Type]) values ('Door closers', 'Doors', 'Risk Protection'); select @@IDENTITY"));
                 int assessment = new FireDAO().CreateFireAssessment(new FireAssessment { PropertyCode = first, FloorNumber = "1", RoomLocation = "Stairwell", SurveyorName = "F", ConsultantName = "" }, server);
                 string insert = "insert into [Surveys - Fire - Risk Protectors] ([PropertyCode], [FireAssessmentCode], [FireDescriptionCode], [Compliant], [Priority], [Action], [Cost], [Completed]) values (@p, @a, @d, @compliant, @priority, @action, 250, 0)";
@@ -195,7 +186,7 @@ order by
             using (var server = new SQLServer(database.ConnectionString))
             using (var screen = new UserControlFireAssesment2())
             {
-                int code = WithFireSummary("FE-18", server, out int summary);
+                int code = ScreenMoreJobTests.WithFireSummary("FE-18", server, out int summary);
                 File.WriteAllText(Path.Combine(folder, "plan.txt"), "Assemble at the gate");
                 server.Execute("insert into [Surveys - Documents] ([PropertyCode], [Description], [Filename], [FileType], [SpecialistCode]) values (@p, 'Evacuation plan', 'plan.txt', 'Fire', @s)",
                     new SqlParameter("@p", code), new SqlParameter("@s", summary));
@@ -218,7 +209,7 @@ order by
             using (var server = new SQLServer(database.ConnectionString))
             using (var screen = new UserControlFireAssesment2())
             {
-                int code = WithFireSummary("FV-18", server, out int summary);
+                int code = ScreenMoreJobTests.WithFireSummary("FV-18", server, out int summary);
                 using (var bitmap = new Bitmap(120, 80)) bitmap.Save(Path.Combine(folder, "hall.png"), System.Drawing.Imaging.ImageFormat.Png);
                 server.Execute("insert into [Surveys - Documents] ([PropertyCode], [Description], [Filename], [FileType], [SpecialistCode]) values (@p, 'Hall', 'hall.png', 'Fire', @s)",
                     new SqlParameter("@p", code), new SqlParameter("@s", summary));
@@ -252,7 +243,7 @@ order by
             using (var server = new SQLServer(database.ConnectionString))
             using (var screen = new UserControlFireAssesment2())
             {
-                int code = WithFireSummary("FE-19", server, out int summary);
+                int code = ScreenMoreJobTests.WithFireSummary("FE-19", server, out int summary);
                 var events = new FireDAO.FireSummaryEventDao();
                 events.CreateFireSummaryEvent(new FireSummaryEvent { PropertyCode = code, FireSummaryCode = summary, Comments = "Drill held", ConsultantName = "C", SurveyorName = "S", EventDate = DateTime.Today }, server);
                 Call(screen, "LoadFormData", code);

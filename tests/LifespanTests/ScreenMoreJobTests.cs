@@ -86,7 +86,7 @@ namespace LifespanTests
         }
 
         /// <summary>A property with a fire summary; returns its code.</summary>
-        static int WithFireSummary(string uprn, SQLServer server, out int summary)
+        internal static int WithFireSummary(string uprn, SQLServer server, out int summary)
         {
             int code = Property(uprn, server);
             new FireDAO().CreateFireSummary(new FireSummary { PropertyCode = code, ResponsiblePerson = "J Warden" }, server);
