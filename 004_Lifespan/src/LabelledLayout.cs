@@ -24,6 +24,18 @@ namespace Lifespan
             }
         }
 
+        /// <summary>Gives the owner's fields (labels, text boxes and check boxes named as their columns) the owner's menu, so a
+        /// menu item reads the field it was opened on.</summary>
+        public static void FieldsMenu(System.Windows.Forms.Control owner, System.Windows.Forms.ContextMenuStrip menu)
+        {
+            foreach (System.Reflection.FieldInfo fi in owner.GetType().GetFields(System.Reflection.BindingFlags.Instance | System.Reflection.BindingFlags.NonPublic))
+                if ((fi.GetValue(owner) is System.Windows.Forms.Label || fi.GetValue(owner) is System.Windows.Forms.TextBox || fi.GetValue(owner) is System.Windows.Forms.CheckBox) && char.IsUpper(fi.Name[0]))
+                {
+                    ((System.Windows.Forms.Control)fi.GetValue(owner)).ContextMenu = null;  // Mono's text boxes carry an edit menu of their own, which would show instead
+                    ((System.Windows.Forms.Control)fi.GetValue(owner)).ContextMenuStrip = menu;
+                }
+        }
+
         /// <summary>A row that keeps its labelled fields side by side.</summary>
         public static System.Windows.Forms.FlowLayoutPanel Row(params object[] items)
         {

@@ -1417,12 +1417,7 @@ namespace Lifespan
 			this.menuRdSAP2009.Items.AddRange(new ToolStripItem[] { this.ToolStripMenuItemCopy, this.ToolStripMenuItemDelete, this.ToolStripMenuItemEdit, this.ToolStripMenuItemNew, this.manuallyAssignRRNToolStripMenuItem, this.miOutputs, this.postAssessmentToCompanyAccountToolStripMenuItem, this.synchroniseToolStripMenuItem, this.viewLastLodgedEPCToolStripMenuItem, this.ToolStripMenuItemFilterBySelection, this.ToolStripMenuItemEPCReport, this.helpToolStripMenuItem, this.buttonSynchronies, this.buttonPostForLodgement, this.AddressMatchingToolStripMenuItem, this.visitLifespansapcomToolStripMenuItem, this.calculateOutstandingsurveysToolStripMenuItem });
 			this.ContextMenuStrip = this.menuRdSAP2009;
 			// The fields (named as their columns) get the menu too, so Filter By Selection reads the field it was opened on.
-			foreach (System.Reflection.FieldInfo fi in typeof(UserControlRdSAP2009).GetFields(System.Reflection.BindingFlags.Instance | System.Reflection.BindingFlags.NonPublic))
-				if ((fi.GetValue(this) is Label || fi.GetValue(this) is TextBox || fi.GetValue(this) is CheckBox) && char.IsUpper(fi.Name[0]))
-				{
-					((Control)fi.GetValue(this)).ContextMenu = null;  // Mono's text boxes carry an edit menu of their own, which would show instead
-					((Control)fi.GetValue(this)).ContextMenuStrip = this.menuRdSAP2009;
-				}
+			LabelledLayout.FieldsMenu(this, this.menuRdSAP2009);
 			this.panelRdSAP2009.Dock = DockStyle.Fill;
 			this.Controls.Add(this.panelRdSAP2009);
 			this.lvMain.Dock = DockStyle.Left;

@@ -1592,12 +1592,7 @@ namespace Lifespan
 			this.InitializeComponentPart4();
 			this.InitializeComponentPart5();
 			// The fields (named as their columns) get the menu too, so Filter By Selection reads the field it was opened on.
-			foreach (System.Reflection.FieldInfo fi in typeof(UserControlRdSAP2009_991).GetFields(System.Reflection.BindingFlags.Instance | System.Reflection.BindingFlags.NonPublic))
-				if ((fi.GetValue(this) is System.Windows.Forms.Label || fi.GetValue(this) is System.Windows.Forms.TextBox || fi.GetValue(this) is System.Windows.Forms.CheckBox) && char.IsUpper(fi.Name[0]))
-				{
-					((System.Windows.Forms.Control)fi.GetValue(this)).ContextMenu = null;  // Mono's text boxes carry an edit menu of their own, which would show instead
-					((System.Windows.Forms.Control)fi.GetValue(this)).ContextMenuStrip = this.menuRdSAP2009_991;
-				}
+			LabelledLayout.FieldsMenu(this, this.menuRdSAP2009_991);
 			this.PerformLayout();
 		}
 	}
