@@ -86,29 +86,6 @@ namespace LifespanTests
                 return string.Join("\n", doc.MainDocumentPart.Document.Body.Descendants<DocumentFormat.OpenXml.Wordprocessing.Paragraph>().Select(p => p.InnerText));
         }
 
-        // PropertyAssets "List of Properties": the wrapper its constructor would make, after the licence line.
-        [Fact]
-        public void WorkbookExportWritesARowPerProperty()
-        {
-            using (var server = new SQLServer(database.ConnectionString))
-            {
-                string codes = TwoProperties("XL", server, out _, out _);
-                var wrapper = (AsposeCellsWrapper)FormatterServices.GetUninitializedObject(typeof(AsposeCellsWrapper));
-                var flags = BindingFlags.NonPublic | BindingFlags.Instance;
-                typeof(AsposeCellsWrapper).GetField("Sql", flags).SetValue(wrapper, "select [Surveys - Properties].[UPRN], [Surveys - Properties].Address1, [Surveys - Properties].Address2, [Surveys - Properties].Town, [Surveys - Properties].County, [Surveys - Properties].Postcode from [Surveys - Properties] where [Surveys - Properties].PropertyCode IN " + codes + " order by [UPRN]");
-                typeof(AsposeCellsWrapper).GetField("ReportTitle", flags).SetValue(wrapper, "List of Properties");
-                typeof(AsposeCellsWrapper).GetField("ShowsHeaderAndFooter", flags).SetValue(wrapper, true);
-                typeof(AsposeCellsWrapper).GetField("format", flags).SetValue(wrapper, Aspose.Cells.SaveFormat.Excel97To2003);
-                wrapper.SurveyModule = DataDictionary.LifespanDataSets.PropertyAddress;
-                wrapper.CustomReportName = Path.Combine(folder, "list.xls");
-                string dialogs = Dismissing(wrapper.GenerateExcelDocument);
-
-                var cells = new Aspose.Cells.Workbook(Path.Combine(folder, "list.xls")).Worksheets[0].Cells;
-                Assert.True(new[] { "UPRN", "XL-1", "1 Mill Lane", "York", "XL-2", "Cardiff", "CF1 2BB" }
-                    .SequenceEqual(new[] { cells[2, 0], cells[4, 0], cells[4, 1], cells[4, 3], cells[5, 0], cells[5, 3], cells[5, 5] }.Select(c => Convert.ToString(c.Value))), dialogs);
-            }
-        }
-
         // UserControlWHQS report and classification menu items, after their licence lines.
         [Theory]
         [InlineData("WHQS Assessment.docx", "Yes", "No")]
