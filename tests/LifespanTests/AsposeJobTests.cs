@@ -286,7 +286,7 @@ namespace LifespanTests
             }
         }
 
-        // arcHouse rates export (levels.csv): ExportRates' rows, then ExportCsv's steps after its licence lines.
+        // arcHouse rates export (levels.csv): ExportRates, its ExportCsv begun after its licence lines.
         [Fact]
         public void ArchouseRatesExportWritesALevelPerGroupAndItem()
         {
@@ -298,28 +298,14 @@ namespace LifespanTests
                 int item = Convert.ToInt32(server.ExecuteScalar("insert into [Lookup - Rates Items] ([Item], [RatesGroupCode]) values ('Slate roof', @g); select @@IDENTITY", new SqlParameter("@g", group)));
                 SystemSettings.ArchouseRatesExportFolder = folder;
                 string Levelsfilepath = Path.Combine(SystemSettings.ArchouseRatesExportFolder, "levels.csv");
-                DataTable ReportTable = server.GetDataTable(@"select [Lookup - Rates Types].[Type] as 'SURVDESC', ('LS' + convert(varchar, [Lookup - Maintenance Groups].[MaintenanceGroupCode])) as 'EXTREF', [Lookup - Maintenance Groups].[MaintenanceGroup] as 'LEVELDSC', '' as 'PLEVEXTR', 'No' as 'LEAFLEV'
-from [Lookup - Maintenance Groups] inner join [Lookup - Rates Groups] on [Lookup - Rates Groups].[RatesGroupCode] = [Lookup - Maintenance Groups].[RatesGroupCode] inner join [Lookup - Rates Types] on [Lookup - Rates Types].[RatesTypeCode] = [Lookup - Rates Groups].[RatesTypeCode] order by [MenuOrder]");
-                DataTable Temp = server.GetDataTable(@"select [Lookup - Rates Types].[Type] as 'SURVDESC', ('LSLEAF' + convert(varchar, [Lookup - Rates Items].[RatesItemCode])) as 'EXTREF', [Lookup - Rates Items].[Item] as 'LEVELDSC', ('LS' + convert(varchar, [Lookup - Maintenance Groups].[MaintenanceGroupCode])) as 'PLEVEXTR', 'Yes' as 'LEAFLEV'
-from [Lookup - Rates Items] inner join [Lookup - Rates Groups] on [Lookup - Rates Groups].[RatesGroupCode] = [Lookup - Rates Items].[RatesGroupCode] inner join [Lookup - Maintenance Groups] on [Lookup - Maintenance Groups].[RatesGroupCode] = [Lookup - Rates Groups].[RatesGroupCode] inner join [Lookup - Rates Types] on [Lookup - Rates Types].[RatesTypeCode] = [Lookup - Rates Groups].[RatesTypeCode]");
-                foreach (DataRow row in Temp.Rows) ReportTable.Rows.Add(row.ItemArray);
-
-                Aspose.Cells.Workbook Workbook = new Aspose.Cells.Workbook();
-                Aspose.Cells.Worksheet Sheet = Workbook.Worksheets[0];
-                int RowIndex = 0;
-                foreach (DataRow Drow in ReportTable.Rows)
-                {
-                    for (int i = 0; i < ReportTable.Columns.Count; i++) Sheet.Cells[RowIndex, i].PutValue(Drow[i]);
-                    RowIndex++;
-                }
-                Workbook.Save(Levelsfilepath, Aspose.Cells.SaveFormat.CSV);
+                BehindTheLicence.Run(new Lifespan.arcHouseInterface.ArchouseLink().ExportRates, typeof(Lifespan.arcHouseInterface.ArchouseLink).GetMethod("ExportCsv", BindingFlags.NonPublic | BindingFlags.Instance));
 
                 Assert.Equal(new[] { "Stock condition,LS" + maintenance + ",Roofs,,No", "Stock condition,LSLEAF" + item + ",Slate roof,LS" + maintenance + ",Yes" },
                     File.ReadAllLines(Levelsfilepath).Where(l => l.StartsWith("Stock condition,")));
             }
         }
 
-        // arcHouse maintenance import (datain.csv): ReadMaintenanceImportFile's steps after its licence lines, then ImportPlannedMaintenance's for each row.
+        // arcHouse maintenance import (datain.csv): ImportPlannedMaintenance, its ReadMaintenanceImportFile begun after its licence lines.
         [Fact]
         public void ArchouseMaintenanceImportReschedulesEachPropertysRenewal()
         {
@@ -345,58 +331,7 @@ from [Lookup - Rates Items] inner join [Lookup - Rates Groups] on [Lookup - Rate
                 SystemSettings.ArchouseMaintenanceImportFolder = folder;
                 File.WriteAllLines(Path.Combine(folder, "datain.csv"), new[] { "MI-1,LSLEAF" + item + "RENEWAL,2035", "MI-2,LSLEAF" + item + "RENEWAL,2040" });
 
-                var RatesDao = new RatesDao();
-                var MaintenanceDao = new MaintenanceDao();
-                var CyclicalBusObj = new CyclicalBusObj();
-                var HistoryDao = new HistoryDao();
-                int FirstConditionCode = RatesDao.GetFirstConditionCode(server);
-                int DefaultConditionCode = RatesDao.GetDefaultConditionCode(server);
-                int FirstPriorityCode = RatesDao.GetFirstPriorityCode(server);
-                server.BeginTransaction();
-                string file = Path.Combine(SystemSettings.ArchouseMaintenanceImportFolder, "datain.csv");
-                DataTable ImportData = new DataTable();
-                ImportData.Columns.Add("UPRN"); ImportData.Columns.Add("Orchard Ref"); ImportData.Columns.Add("Renewal Year");
-                Aspose.Cells.Worksheet Sheet = new Aspose.Cells.Workbook(file, new Aspose.Cells.LoadOptions(Aspose.Cells.LoadFormat.CSV)).Worksheets[0];
-                for (int i = 0; ConvertAdapter.ToString(Sheet.Cells[i, 0].Value).Trim() != ""; i++)
-                    ImportData.Rows.Add(Enumerable.Range(0, 3).Select(j => (object)ConvertAdapter.ToString(Sheet.Cells[i, j].Value).Trim()).ToArray());
-                foreach (DataRow row in ImportData.Rows)
-                {
-                    Address Address = new AddressDao().SelectAddress(ConvertAdapter.ToString(row[0]), server);
-                    int RenewalYear = ConvertAdapter.ToInt32(row[2]);
-                    DataRow HeaderRow = server.GetDataRow("select top 1 [MaintenanceHeaderCode] from [Surveys - Maintenance - Header] where [PropertyCode] = " + Address.PropertyCode + " and [RatesItemCode] = " + int.Parse(ConvertAdapter.ToString(row[1]).Replace("LSLEAF", string.Empty).Replace("RENEWAL", string.Empty)));
-                    MaintenanceData NextAction = CyclicalBusObj.GetNextScheduledPlannedMaintenance(ConvertAdapter.ToInt32(HeaderRow[0]), server);
-                    MaintenanceHeader MaintenanceHeaderOld = MaintenanceDao.SelectMaintenanceHeader(NextAction.MaintenanceHeaderCode, server);
-                    MaintenanceHeader MaintenanceHeaderNew = (MaintenanceHeader)MaintenanceHeaderOld.Clone();
-                    MaintenanceHeaderNew.InstallationDate = DateTime.Now;
-                    MaintenanceDao.UpdateMaintenanceHeader(MaintenanceHeaderNew, server);
-                    History History = new History { TableName = "Surveys - Maintenance - Header", ProcedureName = "Archouse Import" + Environment.NewLine + "Edit Maintenance", Action = "Update" };
-                    History = HistoryDao.HistoryFindAddress(History, Address.PropertyCode, server);
-                    History.GetChangesMaintenance(MaintenanceHeaderOld, MaintenanceHeaderNew);
-                    HistoryDao.CreateHistory(History, server);
-                    NextAction.ActionYear = ConvertAdapter.ToInt16(DateTime.Now.Year);
-                    NextAction.Completed = true;
-                    MaintenanceDao.UpdateMaintenanceData(NextAction, server);
-                    server.Execute("delete from [Surveys - Maintenance - Data] where ([Completed] is null or [Completed] = 0) and [MaintenanceHeaderCode] = " + MaintenanceHeaderNew.MaintenanceHeaderCode);
-                    NextAction.Completed = false;
-                    NextAction.ConditionCode = FirstConditionCode;
-                    NextAction.PriorityCode = FirstPriorityCode;
-                    NextAction.ActionYear = ConvertAdapter.ToInt16(RenewalYear);
-                    MaintenanceDao.CreateMaintenanceData(NextAction, server);
-                    int CycleLife = RatesDao.SelectRatesData(NextAction.RatesDataCode, server).Life;
-                    NextAction.ConditionCode = DefaultConditionCode;
-                    for (int LastActionDate = RenewalYear + CycleLife; LastActionDate <= DateTime.Now.Year + 50 - 1; LastActionDate += CycleLife)
-                    {
-                        NextAction.ActionYear = ConvertAdapter.ToInt16(LastActionDate);
-                        MaintenanceDao.CreateMaintenanceData(NextAction, server);
-                    }
-                    var ModifiedPropertyCodes = new ArrayList { Address.PropertyCode };
-                    if (SystemSettings.DecentHomesVersion == SystemSettings.ApplicationMode.DH2)
-                        new DecentHomesBusObj().UpdateDH2Data(ModifiedPropertyCodes, NextAction.RatesDataCode, false, "0", false, server);
-                    else
-                        new WhqsBusObj().UpdateWHQSData(ModifiedPropertyCodes, NextAction.RatesDataCode, true, server);
-                    new EcohomesBusObj().UpdateFromMaintenanceLink(NextAction.RatesDataCode, ModifiedPropertyCodes, server);
-                }
-                server.CommitTransaction();
+                BehindTheLicence.Run(new Lifespan.arcHouseInterface.ArchouseLink().ImportPlannedMaintenance, typeof(Lifespan.arcHouseInterface.ArchouseLink).GetMethod("ReadMaintenanceImportFile", BindingFlags.NonPublic | BindingFlags.Instance));
 
                 string Schedule(int code) => string.Join(" ", server.GetDataTable("select [ActionYear], [Completed] from [Surveys - Maintenance - Data] where [PropertyCode] = " + code + " order by [ActionYear]").Rows.Cast<DataRow>().Select(r => r[0] + (Convert.ToBoolean(r[1]) ? "done" : "")));
                 int year = DateTime.Now.Year;
