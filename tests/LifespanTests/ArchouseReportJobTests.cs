@@ -42,12 +42,14 @@ namespace LifespanTests
             }
         }
 
-        // Business 48: arcHouse property import (properties.csv) adds each property with its mapped locations and attributes.
+        // Business 48: arcHouse property import (properties.csv) adds a new property and updates a known one (a blank field keeps
+        // its stored value), each with its mapped locations and attributes.
         [Fact]
         public void ArchousePropertyImportAddsEachPropertyWithItsLocationsAndAttributes()
         {
             foreach (Utilities.LocationDescription level in Enum.GetValues(typeof(Utilities.LocationDescription)).Cast<Utilities.LocationDescription>().Take(8))
                 new AddressDao().CreateLocationCategory(level, new LocationCategory { Name = "Undefined" }, server);
+            new AddressDao().CreateAddress(new Address { UPRN = "AP-2", Address1 = "Flat 4, Dock Street", Address2 = "Butetown", Town = "Cardiff", Postcode = "CF1 1AA" }, server);
             File.WriteAllLines(Path.Combine(folder, "properties.csv"), new[]
             {
                 "AP-1,12,12 Orchard Way,Heslington,York,YO10 5DD,Fishergate,House,,Semi-detached,1930,,,3,,,,,Hull Road,Rented,",
@@ -62,7 +64,7 @@ namespace LifespanTests
                 var attributes = new[] { "House Number", "Bedrooms", "Build Age" }.Select(a => new PropertyAttributeDao().SelectPropertyAttribute(address.PropertyCode, a, server).Value);
                 return string.Join("|", new[] { address.Address1, address.Address2, address.Town, address.Postcode, address.DistrictName, address.EstateName, address.BlockName }.Concat(attributes));
             }
-            Assert.Equal(new[] { "12 Orchard Way|Heslington|York|YO10 5DD|Fishergate|Hull Road|Undefined|12|3|1930", "4 Dock Street||Cardiff|CF10 1AA|Butetown|Atlantic Wharf|Dock Court|4|1|1975" },
+            Assert.Equal(new[] { "12 Orchard Way|Heslington|York|YO10 5DD|Fishergate|Hull Road|Undefined|12|3|1930", "4 Dock Street|Butetown|Cardiff|CF10 1AA|Butetown|Atlantic Wharf|Dock Court|4|1|1975" },
                 new[] { Imported("AP-1"), Imported("AP-2") });
         }
 

@@ -264,8 +264,7 @@ namespace Lifespan.arcHouseInterface
                         // below can detect changes. Empty import fields keep the stored values.
                         EditedAddress = (Address)Address.Clone();
 
-                        // These locals are refilled from the stored address but are not assigned
-                        // back to EditedAddress. The clone already holds the stored values.
+                        // These locals are refilled from the stored address, then given to EditedAddress.
                         if (string.IsNullOrEmpty(Address1))
                         {
                             Address1 = EditedAddress.Address1;
@@ -286,6 +285,11 @@ namespace Lifespan.arcHouseInterface
                         {
                             Postcode = EditedAddress.Postcode;
                         }
+                        EditedAddress.Address1 = Address1;
+                        EditedAddress.Address2 = Address2;
+                        EditedAddress.Town = Town;
+                        EditedAddress.County = County;
+                        EditedAddress.Postcode = Postcode;
                     }
 
                     // Location codes are always overwritten. A row with a blank estate, district
