@@ -112,8 +112,9 @@ namespace LifespanTests
                     Field<Button>(options, "buttonOK").PerformClick();
                 }).Single(), Licensed(typeof(AddressBusObj), "DoWork"));
 
-            var cells = new Aspose.Cells.Workbook(saved.Substring("Your file has been saved to ".Length)).Worksheets[0].Cells;
-            File.Delete(saved.Substring("Your file has been saved to ".Length));
+            string file = saved.Substring("Your file has been saved to ".Length);
+            var cells = new Aspose.Cells.Workbook(file).Worksheets[0].Cells;
+            File.Delete(file);
             Assert.Equal(new[] { "AS-1", "AS-1 Mill Lane", "Y", "", "", "AS-2", "YO1 1AA", "", "Y", "Y" },
                 new[] { cells[4, 0], cells[4, 1], cells[4, 10], cells[4, 17], cells[4, 19], cells[5, 0], cells[5, 5], cells[5, 10], cells[5, 17], cells[5, 19] }.Select(c => Convert.ToString(c.Value)));
         }
