@@ -33,21 +33,6 @@ namespace LifespanTests
 
         public void Dispose() { Directory.Delete(folder, true); }
 
-        /// <summary>The wrapper its constructor would make, after the licence line.</summary>
-        static AsposeCellsWrapper Wrapper(string sql, string title, bool humanNames, DataDictionary.LifespanDataSets module, string file)
-        {
-            var wrapper = (AsposeCellsWrapper)FormatterServices.GetUninitializedObject(typeof(AsposeCellsWrapper));
-            var flags = BindingFlags.NonPublic | BindingFlags.Instance;
-            typeof(AsposeCellsWrapper).GetField("Sql", flags).SetValue(wrapper, sql);
-            typeof(AsposeCellsWrapper).GetField("ReportTitle", flags).SetValue(wrapper, title);
-            typeof(AsposeCellsWrapper).GetField("ShowsHeaderAndFooter", flags).SetValue(wrapper, true);
-            typeof(AsposeCellsWrapper).GetField("format", flags).SetValue(wrapper, Aspose.Cells.SaveFormat.Excel97To2003);
-            wrapper.UseHumanFieldNames = humanNames;
-            wrapper.SurveyModule = module;
-            wrapper.CustomReportName = file;
-            return wrapper;
-        }
-
         /// <summary>The cells of the first sheet of a written workbook as text.</summary>
         static Func<int, int, string> Cells(string file)
         {
@@ -83,23 +68,14 @@ namespace LifespanTests
         public void WhqsSummaryWorkbookListsEachPropertysClasses()
         {
             using (var server = new SQLServer(database.ConnectionString))
+            using (var screen = new UserControlWHQS())
             {
                 int first = ShellJobTests.Property(server, "WS-1"), second = ShellJobTests.Property(server, "WS-2");
                 new WHQSDao().CreateWhqs(new Whqs { PropertyCode = first, SurveyDate = DateTime.Today, SurveyorName = "W", Comments = "", CompliantOverrideReason = "", Compliant = true, R1_1Class = "Acceptable Fail" }, server);
                 new WHQSDao().CreateWhqs(new Whqs { PropertyCode = second, SurveyDate = DateTime.Today, SurveyorName = "W", Comments = "", CompliantOverrideReason = "", R7_9Class = "Fail" }, server);
-                string query = "select [Surveys - Properties].[UPRN], [Surveys - Properties].[Address1], [Surveys - Properties].[Address2], [Surveys - Properties].[Town], [Surveys - Properties].[County], [Surveys - Properties].[Postcode], [Surveys - WHQS].Compliant, [Surveys - WHQS].CompliantOverride, ";
-                query += "[R1_1Class],[R1_2Class],[R1_3Class],[R1_4Class],[R1_5Class],[R1_6Class],[R1_7Class],[R1_8Class],[R1_9Class],[R1_10Class],";
-                query += "[R2_1Class],[R2_2Class],[R2_3Class],[R2_4Class],[R2_5Class],[R2_6Class],[R2_7Class],[R2_7aClass],[R2_8Class],[R2_9Class],[R2_10Class],[R2_11Class],[R2_12Class],[R2_13Class],[R2_14Class],[R2_15Class],[R2_16Class],[R2_17Class],";
-                query += "[R3_1Class],[R3_2Class],[R3_3Class],[R3_4Class],[R3_5Class],[R3_6Class],[R3_7Class],[R3_8Class],[R3_9Class],[R3_10Class],[R3_10aClass],";
-                query += "[R4_1Class],[R4_2Class],[R4_3Class],[R4_4Class],[R4_5Class],[R4_6Class],[R4_7Class],[R4_8Class],[R4_9Class],[R4_10Class],[R4_11Class],";
-                query += "[R5_1Class],";
-                query += "[R6_1Class],[R6_2Class],[R6_3Class],[R6_4Class],[R6_5Class],[R6_6Class],[R6_7Class],[R6_8Class],";
-                query += "[R7_1Class],[R7_2Class],[R7_3Class],[R7_4Class],[R7_5Class],[R7_6Class],[R7_7Class],[R7_8Class],[R7_9Class]";
-                query += " from [Surveys - WHQS] inner join [Surveys - Properties] on [Surveys - Properties].[PropertyCode] = [Surveys - WHQS].[PropertyCode] ";
-                query += " where [Surveys - Properties].[PropertyCode] IN (" + first + "," + second + ")";
-                query += " order by [UPRN]";
+                ShellJobTests.PropertyList(server, new[] { first, second }, first, second);
                 string file = Path.Combine(folder, "whqs summary.xls");
-                var dialogs = ModuleJobTests.Dialogs(Wrapper(query, "WHQS Summary", true, DataDictionary.LifespanDataSets.WHQS, file).GenerateExcelDocument);
+                var dialogs = ModuleJobTests.Dialogs(BehindTheLicence.Wrapper(() => Answering(() => Click(screen, "summaryCompliantClassificationToolStripMenuItem_Click"), new[] { "OK" }), file).GenerateExcelDocument);
 
                 var cell = Cells(file);
                 Assert.True(new[] { "Dwelling (Compliant)", "Structurally Stable", "Paved Access to the Drying Line and Any Garden Gate", "WS-1", "True", "Acceptable Fail", "WS-2", "False", "Fail" }
@@ -112,6 +88,7 @@ namespace LifespanTests
         public void FireActionPlanListsTheProtectorsToActOnByPriority()
         {
             using (var server = new SQLServer(database.ConnectionString))
+            using (var screen = new UserControlFireAssesment2())
             {
                 int first = ScreenMoreJobTests.WithFireSummary("FA-1", server, out _), second = ScreenMoreJobTests.WithFireSummary("FA-2", server, out _);
                 int closers = ConvertAdapter.ToInt32(server.ExecuteScalar("insert into [Lookup - Fire Descriptions] ([Description], [DescriptionGroup], [Type]) values ('Door closers', 'Doors', 'Risk Protection'); select @@IDENTITY"));
@@ -120,56 +97,9 @@ namespace LifespanTests
                 foreach (var row in new[] { Tuple.Create(first, (object)assessment, "No", "High", "Fit closer"), Tuple.Create(first, (object)assessment, "Yes", "Medium", "None"), Tuple.Create(second, (object)DBNull.Value, "Yes", "Low", "Check closer") })
                     server.Execute(insert, new SqlParameter("@p", row.Item1), new SqlParameter("@a", row.Item2), new SqlParameter("@d", closers), new SqlParameter("@compliant", row.Item3),
                         new SqlParameter("@priority", row.Item4), new SqlParameter("@action", row.Item5));
-                string query = @"
-select
-[Surveys - Properties].[UPRN],
-[Surveys - Properties].[Address1],
-[Surveys - Properties].[Address2],
-[Surveys - Properties].[Town],
-[Surveys - Properties].[County],
-[Surveys - Properties].[Postcode],
-(
-	select 
-	[Surveys - Fire - Assessments].[FloorNumber]
-	from [Surveys - Fire - Assessments]
-	where [Surveys - Fire - Assessments].[FireAssessmentCode] = [Surveys - Fire - Risk Protectors].[FireAssessmentCode]
-) as [FloorNumber],
-(
-	select 
-	[Surveys - Fire - Assessments].[RoomLocation]
-	from [Surveys - Fire - Assessments]
-	where [Surveys - Fire - Assessments].[FireAssessmentCode] = [Surveys - Fire - Risk Protectors].[FireAssessmentCode]
-) as [RoomLocation],
-(
-	select 
-	[Surveys - Fire - Assessments].[AssessmentDate]
-	from [Surveys - Fire - Assessments]
-	where [Surveys - Fire - Assessments].[FireAssessmentCode] = [Surveys - Fire - Risk Protectors].[FireAssessmentCode]
-) as [AssessmentDate],
-[Lookup - Fire Descriptions].[Description],
-[Surveys - Fire - Risk Protectors].[Quantity],
-[Surveys - Fire - Risk Protectors].[Priority],
-[Surveys - Fire - Risk Protectors].[Action],
-[Surveys - Fire - Risk Protectors].[Cost],
-CASE WHEN [Surveys - Fire - Risk Protectors].[Completed] = 1 THEN 'Yes' ELSE 'No' END as Completed,
-[Surveys - Fire - Risk Protectors].[CompletedDate]
-
-from
-[Surveys - Fire - Summary2] 
-inner join [Surveys - Properties] on ([Surveys - Properties].[PropertyCode] = [Surveys - Fire - Summary2].[PropertyCode]) 
-inner join [Surveys - Fire - Risk Protectors] on ([Surveys - Fire - Risk Protectors].[PropertyCode] = [Surveys - Fire - Summary2].[PropertyCode]) 
-inner join [Lookup - Fire Descriptions] on ([Lookup - Fire Descriptions].[FireDescriptionCode] = [Surveys - Fire - Risk Protectors].[FireDescriptionCode]) 
-
-where 
-([Surveys - Fire - Risk Protectors].[Compliant] = 'No' 
-or  ([Surveys - Fire - Risk Protectors].[FireAssessmentCode] = 0 or [Surveys - Fire - Risk Protectors].[FireAssessmentCode] is null)) 
-and [Surveys - Fire - Summary2].PropertyCode in (" + first + "," + second + @")
-
-order by
-[Surveys - Fire - Risk Protectors].[Priority]
-";
+                ShellJobTests.PropertyList(server, new[] { first, second }, first, second);
                 string file = Path.Combine(folder, "action plan.xls");
-                var dialogs = ModuleJobTests.Dialogs(Wrapper(query, "Action Plan", false, DataDictionary.LifespanDataSets.PropertyAddress, file).GenerateExcelDocument);
+                var dialogs = ModuleJobTests.Dialogs(BehindTheLicence.Wrapper(() => Answering(() => Click(screen, "actionPlanToolStripMenuItem_Click"), new[] { "OK" }), file).GenerateExcelDocument);
 
                 var cell = Cells(file);
                 Assert.True(new[] { "UPRN", "Priority", "FA-1", "Stairwell", "Door closers", "High", "Fit closer", "No", "FA-2", "", "Low", "Check closer", "" }
