@@ -26,7 +26,7 @@ namespace LifespanTests
         public BusinessMoreJobTests(ShippedDatabase database) { server = LogOn(database); }
 
         /// <summary>A property with open replacement works in a district, "year, cost" each; returns its code.</summary>
-        int Works(string uprn, string district, params string[] works)
+        internal int Works(string uprn, string district, params string[] works)
         {
             var addresses = new AddressDao();
             int code = ConvertAdapter.ToInt32(server.ExecuteScalar("select [DistrictCode] from [Surveys - Districts] where [DistrictName] = @name", new System.Data.SqlClient.SqlParameter("@name", district)));
@@ -49,18 +49,18 @@ namespace LifespanTests
             return property;
         }
 
-        static void Click(object form, string handler, object sender = null)
+        internal static void Click(object form, string handler, object sender = null)
         {
             form.GetType().GetMethod(handler, BindingFlags.NonPublic | BindingFlags.Instance).Invoke(form, new object[] { sender ?? form, EventArgs.Empty });
         }
 
-        static void Wait(Func<bool> done)
+        internal static void Wait(Func<bool> done)
         {
             for (int wait = 0; !done() && wait < 400; wait++) { Application.DoEvents(); System.Threading.Thread.Sleep(50); }
         }
 
         /// <summary>Runs a job of the cost-modelling window and waits for its standard and then enhanced runs (the enhanced grid gets its columns last).</summary>
-        static void RunModels(CostModelling form, Action job)
+        internal static void RunModels(CostModelling form, Action job)
         {
             bool loaded = false;
             Field<DataGridView>(form, "EnhancedGridView").ColumnAdded += (s, e) => loaded = true;
