@@ -46,17 +46,27 @@ namespace LifespanTests
             return "(" + first + "," + second + ")";
         }
 
-        /// <summary>The embedded template, found as Utilities.GetManifestResource finds it in the program's assembly.</summary>
-        static Stream Template(string name)
+        /// <summary>
+        /// Runs a report handler behind its licence line: its options dialog answered with the ticked properties, the format
+        /// at the given place in its list, the given file and no opening; waits for the document (its progress window closed);
+        /// returns the boxes it showed.
+        /// </summary>
+        static string Report(object owner, string handler, string file, int format = 0)
         {
-            Assembly program = typeof(Utilities).Assembly;
-            return program.GetManifestResourceStream(program.GetManifestResourceNames().Last(n => n.EndsWith(name)));
-        }
-
-        /// <summary>A merge handler nested privately in a module's control, made as the handler makes it.</summary>
-        static Aspose.Words.Reporting.IFieldMergingCallback Handler(Type control)
-        {
-            return (Aspose.Words.Reporting.IFieldMergingCallback)Activator.CreateInstance(control.GetNestedType("HandleMergeField", BindingFlags.NonPublic), true);
+            MethodInfo method = owner.GetType().GetMethod(handler, BindingFlags.NonPublic | BindingFlags.Instance);
+            List<string> shown = null;
+            BehindTheLicence.Run(() => shown = ShellJobTests.Answering("OK", () =>
+            {
+                method.Invoke(owner, new[] { owner, EventArgs.Empty });
+                for (int wait = 0; Application.OpenForms.OfType<PropertyAssetsProgressBar>().Any() && wait < 600; wait++) { Application.DoEvents(); System.Threading.Thread.Sleep(50); }
+            }, dialog =>
+            {
+                ShellJobTests.Field<TextBox>(dialog, "textFilePath").Text = file;
+                ShellJobTests.Field<ComboBox>(dialog, "comboFormat").SelectedIndex = format;
+                ShellJobTests.Field<CheckBox>(dialog, "checkLaunch").Checked = false;
+                ShellJobTests.Field<Button>(dialog, "buttonOK").PerformClick();
+            }), method);
+            return string.Join("\n", shown);
         }
 
         /// <summary>Runs a job that ends in a message box, closing each dialog it opens; returns the dialogs' texts.</summary>
@@ -109,27 +119,22 @@ namespace LifespanTests
             }
         }
 
-        // UserControlWHQS report and classification menu items, after their licence lines.
+        // UserControlWHQS report and classification menu items, behind their licence lines.
         [Theory]
-        [InlineData("WHQS Assessment.docx", "Yes", "No")]
-        [InlineData("WHQS Assessment Classification.docx", "Acceptable Fail", "Pass")]
-        public void WhqsDocumentMergesEachProperty(string template, string firstItem, string secondItem)
+        [InlineData("toolStripMenuItemReport_Click", "Yes", "No")]
+        [InlineData("toolStripMenuItem2_Click", "Acceptable Fail", "Pass")]
+        public void WhqsDocumentMergesEachProperty(string handler, string firstItem, string secondItem)
         {
             using (var server = new SQLServer(database.ConnectionString))
+            using (var whqs = new UserControlWHQS())
             {
-                string prefix = template.Contains("Classification") ? "WC" : "WA";
-                string codes = TwoProperties(prefix, server, out int first, out int second);
+                string prefix = handler == "toolStripMenuItem2_Click" ? "WC" : "WA";
+                TwoProperties(prefix, server, out int first, out int second);
                 string insert = "insert into [Surveys - WHQS] ([PropertyCode], [SurveyorName], [Compliant], [R1_1], [R1_1Class], [R1_1Cost], [R1Cost]) values (@code, 'A Surveyor', 0, @flag, @class, @cost, @cost)";
                 server.Execute(insert, new SqlParameter("@code", first), new SqlParameter("@flag", true), new SqlParameter("@class", "Acceptable Fail"), new SqlParameter("@cost", 1234.5));
                 server.Execute(insert, new SqlParameter("@code", second), new SqlParameter("@flag", false), new SqlParameter("@class", "Pass"), new SqlParameter("@cost", 80.0));
-                string query = "select [UPRN],dbo.fnFormatAddress(Address1, Address2, Town, County, Postcode) AS Address, [Surveys - WHQS].* from [Surveys - Properties] inner join [Surveys - WHQS] on [Surveys - Properties].[PropertyCode] = [Surveys - WHQS].[PropertyCode] ";
-                query += " where [Surveys - Properties].[PropertyCode] IN " + codes;
-                query += " order by [UPRN]";
-
-                var wrapper = new AsposeWordsWrapper(new Aspose.Words.Document(Template(template)), query, null, string.Empty, true,
-                    Handler(typeof(UserControlWHQS)), false, Aspose.Words.SaveFormat.Doc);
-                wrapper.CustomReportName = Path.Combine(folder, prefix + ".doc");
-                string dialogs = Dismissing(wrapper.GenerateWordDocument);
+                ShellJobTests.PropertyList(server, new[] { first, second }, first, second);
+                string dialogs = Report(whqs, handler, Path.Combine(folder, prefix + ".doc"));
 
                 string[] lines = WordText(Path.Combine(folder, prefix + ".doc")).Split('\n');
                 int one = Array.IndexOf(lines, prefix + "-1"), two = Array.IndexOf(lines, prefix + "-2");
@@ -142,13 +147,14 @@ namespace LifespanTests
             }
         }
 
-        // UserControlFireAssesment2 fire assessment report (all chosen properties), after its licence line.
+        // UserControlFireAssesment2 fire assessment report (all chosen properties), behind its licence line.
         [Fact]
         public void FireReportMergesAssessmentsAndTheirHazardRegions()
         {
             using (var server = new SQLServer(database.ConnectionString))
+            using (var fire = new UserControlFireAssesment2())
             {
-                string codes = TwoProperties("FR", server, out int first, out int second);
+                TwoProperties("FR", server, out int first, out int second);
                 int type = Convert.ToInt32(server.ExecuteScalar("insert into [Lookup - Fire - Types] ([Type]) values ('Communal area'); select @@IDENTITY"));
                 int ignition = Convert.ToInt32(server.ExecuteScalar("insert into [Lookup - Fire Descriptions] ([Description], [DescriptionGroup], [OrderAppearsOnForm]) values ('Portable heaters', 'Source of Ignition', 1); select @@IDENTITY"));
                 int fuel = Convert.ToInt32(server.ExecuteScalar("insert into [Lookup - Fire Descriptions] ([Description], [DescriptionGroup], [OrderAppearsOnForm]) values ('Stored rubbish', 'Source of Fuel', 1); select @@IDENTITY"));
@@ -161,21 +167,8 @@ namespace LifespanTests
                     server.Execute("insert into [Surveys - Fire - Hazards] ([FireAssessmentCode], [FireDescriptionCode], [IsPresent], [IsPATTested]) values (@a, @d, 1, 0)",
                         new SqlParameter("@a", assessment), new SqlParameter("@d", fuel));
                 }
-                string DataQuery = @"SELECT [Surveys - Fire - Assessments].FireAssessmentCode, [Surveys - Properties].PropertyCode, [Surveys - Properties].UPRN, dbo.fnFormatAddress(Address1, Address2, Town, County, Postcode) AS Address,(SELECT TOP 1 [Filename] FROM [Surveys - Photographs] WHERE [Surveys - Photographs].[PropertyCode]=[Surveys - Properties].[PropertyCode] and [MainPhotograph] = 1) as FileName,[Lookup - Fire - Types].Type, [Surveys - Fire - Assessments].FloorNumber, [Surveys - Fire - Assessments].RoomLocation,[Surveys - Fire - Assessments].AssessmentDate,[Surveys - Fire - Assessments].SurveyorName, [Surveys - Fire - Assessments].ConsultantName FROM [Surveys - Fire - Assessments] inner JOIN [Surveys - Properties] ON [Surveys - Fire - Assessments].PropertyCode = [Surveys - Properties].PropertyCode INNER JOIN [Lookup - Fire - Types] ON [Surveys - Fire - Assessments].AssessmentTypeCode = [Lookup - Fire - Types].AssessmentTypeCode "
-                    + "WHERE [Surveys - Properties].[PropertyCode] IN " + codes;
-                string Hazards = @"SELECT [Lookup - Fire Descriptions].Description, [Surveys - Fire - Hazards].FireAssessmentCode,[Surveys - Fire - Hazards].IsPresent, [Surveys - Fire - Hazards].IsPATTested, [Lookup - Fire Descriptions].OrderAppearsOnForm FROM [Lookup - Fire Descriptions] INNER JOIN [Surveys - Fire - Hazards] ON [Lookup - Fire Descriptions].FireDescriptionCode = [Surveys - Fire - Hazards].FireDescriptionCode "
-                    + "WHERE( [Surveys - Fire - Hazards].FireAssessmentCode in (select FireAssessmentCode from [Surveys - Fire - Assessments] where [Surveys - Fire - Assessments].PropertyCode IN " + codes + ") and [Lookup - Fire Descriptions].[DescriptionGroup] = '{0}') order by [Lookup - Fire Descriptions].OrderAppearsOnForm ";
-                var regions = new List<AsposeWordsWrapper.RegionQuery>
-                {
-                    new AsposeWordsWrapper.RegionQuery(server.GetDataTable(string.Format(Hazards, "Source of Ignition")), "FireAssessmentCode", "OrderAppearsOnForm", "Ignition"),
-                    new AsposeWordsWrapper.RegionQuery(server.GetDataTable(string.Format(Hazards, "Source of Fuel")), "FireAssessmentCode", "OrderAppearsOnForm", "Fuel"),
-                    new AsposeWordsWrapper.RegionQuery(server.GetDataTable(string.Format(Hazards, "Source of Oxygen")), "FireAssessmentCode", "OrderAppearsOnForm", "Oxygen"),
-                };
-
-                var wrapper = new AsposeWordsWrapper(new Aspose.Words.Document(Template("Fire Risk Assessment Report.docx")), DataQuery, regions, string.Empty, true,
-                    Handler(typeof(UserControlFireAssesment2)), false, Aspose.Words.SaveFormat.Doc);
-                wrapper.CustomReportName = Path.Combine(folder, "fire.doc");
-                string dialogs = Dismissing(wrapper.GenerateWordDocument);
+                ShellJobTests.PropertyList(server, new[] { first, second }, first, second);
+                string dialogs = Report(fire, "fireAssessmentToolStripMenuItem_Click", Path.Combine(folder, "fire.doc"));
 
                 string[] lines = WordText(Path.Combine(folder, "fire.doc")).Split('\n');
                 int one = Array.IndexOf(lines, "FR-1"), two = Array.IndexOf(lines, "FR-2");
@@ -187,22 +180,19 @@ namespace LifespanTests
             }
         }
 
-        // UserControlRdSAP2005 assessment report, after its licence line.
+        // UserControlRdSAP2005 assessment report, behind its licence line.
         [Fact]
         public void RdSAP2005AssessmentMergesEachSurvey()
         {
             using (var server = new SQLServer(database.ConnectionString))
+            using (var screen = new UserControlRdSAP2005())
             {
-                string codes = TwoProperties("RS", server, out int first, out int second);
+                TwoProperties("RS", server, out int first, out int second);
                 foreach (int code in new[] { first, second })
                     server.Execute("insert into [983 RdSAP2005-Surveys - Energy Survey - Data Reduced] ([PropertyCode], [SAPrating], [SAPband], [BasementPresent], [MainsGasAvailable], [CylinderStatPresent], [SolarHeatingPresent], [PVpresent], [ConservatoryPresent], [ConservatoryDoubleGlazed], [FanAssistedPresent]) values (@p, @rating, @band, 0, @gas, 1, 0, 0, 0, 0, 0)",
                         new SqlParameter("@p", code), new SqlParameter("@rating", code == first ? 62 : 38), new SqlParameter("@band", code == first ? "D" : "F"), new SqlParameter("@gas", code == first));
-                string sql = @"select [UPRN], Address1, Postcode, dbo.fnFormatAddress(Address1, Address2, Town, County, Postcode) AS Address, (SELECT TOP 1 [FileName] FROM [Surveys - Photographs] WHERE [Surveys - Photographs].[PropertyCode]=[Surveys - Properties].[PropertyCode] and [MainPhotograph] = 1) As PhotographFilename, [BasementPresent],[ConservatoryDoubleGlazed],[ConservatoryPresent],[CylinderStatPresent],[MainsGasAvailable],[SAPrating],[SAPband],[SolarHeatingPresent],[FanAssistedPresent],[PVpresent],Convert(varchar, [983 RdSAP2005-Surveys - Energy Survey - Data Reduced].[SurveyDate], 103) as SurveyDate from [Surveys - Properties] inner join [983 RdSAP2005-Surveys - Energy Survey - Data Reduced] on [Surveys - Properties].[PropertyCode] = [983 RdSAP2005-Surveys - Energy Survey - Data Reduced].[PropertyCode] where [Surveys - Properties].[PropertyCode] IN " + codes + @" order by [UPRN]";
-
-                var wrapper = new AsposeWordsWrapper(new Aspose.Words.Document(Template("RdSAP2005 Assessment.docx")), sql, null, "PhotographFilename", true,
-                    Handler(typeof(UserControlRdSAP2005)), false, Aspose.Words.SaveFormat.Doc);
-                wrapper.CustomReportName = Path.Combine(folder, "rdsap.doc");
-                string dialogs = Dismissing(wrapper.GenerateWordDocument);
+                ShellJobTests.PropertyList(server, new[] { first, second }, first, second);
+                string dialogs = Report(screen, "rdSAP2005AssessmentToolStripMenuItem_Click", Path.Combine(folder, "rdsap.doc"));
 
                 string[] lines = WordText(Path.Combine(folder, "rdsap.doc")).Split('\n');
                 int one = Array.IndexOf(lines, "RS-1"), two = Array.IndexOf(lines, "RS-2");
@@ -213,74 +203,48 @@ namespace LifespanTests
             }
         }
 
-        // PropertyAssets RdSAP 2005 / SAP 2001 relationship: the rows as the handler fills them, then its steps after the licence line.
+        // PropertyAssets RdSAP 2005 / SAP 2001 relationship, behind its licence line: the file goes to the Recent folder,
+        // which Mono gives as none (the working directory).
         [Fact]
         public void Sap2001RelationshipListsEachRatedProperty()
         {
             using (var server = new SQLServer(database.ConnectionString))
+            using (var window = (PropertyAssets)Activator.CreateInstance(typeof(PropertyAssets), true))
             {
                 TwoProperties("SR", server, out int first, out int second);
                 foreach (int code in new[] { first, second })
                     server.Execute("insert into [Surveys - Energy Survey - Improvements] ([PropertyCode], [SAPvalue], [PrimaryHeatingFuel]) values (@p, @sap, @fuel)",
                         new SqlParameter("@p", code), new SqlParameter("@sap", code == first ? 57.86 : 40.0), new SqlParameter("@fuel", code == first ? "Gas" : "Electricity (standard)"));
-                string strSql = "select [UPRN], dbo.fnFormatAddress(Address1, Address2, Town, County, Postcode) AS Address, ROUND([SAPvalue],2), [PrimaryHeatingFuel], '' As Sap2005Rating from [Surveys - Properties] inner join [Surveys - Energy Survey - Improvements] ON [Surveys - Energy Survey - Improvements].[PropertyCode] = [Surveys - Properties].[PropertyCode] where [SAPvalue]>0";
-                DataTable dt = server.GetDataTable(strSql);
-                SAP2001BusObj boSap2001 = new SAP2001BusObj();
-                for (int i = 0; i < dt.Rows.Count; i++)
-                {
-                    SAP2001BusObj.PrimaryHeatingFuel eFuel = boSap2001.HeatingFuel(dt.Rows[i][3].ToString());
-                    dt.Rows[i][3] = eFuel.ToString();
-                    dt.Rows[i][4] = boSap2001.SAP2001Relationships(eFuel, (int)ConvertAdapter.ToDouble(dt.Rows[i][2])).ToString();
-                }
+                string directory = Environment.CurrentDirectory, dialogs;
+                Environment.CurrentDirectory = folder;
+                try { dialogs = Report(window, "rdSAP2005RdSAP2001RelationshipToolStripMenuItem_Click", null); }
+                finally { Environment.CurrentDirectory = directory; }
 
-                var doc = new Aspose.Words.Document(Template("SAP2001Relationship.docx"));
-                doc.MailMerge.ExecuteWithRegions(dt);
-                string strPath = Path.Combine(folder, DateTime.Now.Ticks + ".doc");
-                doc.Save(strPath, Aspose.Words.SaveFormat.Doc);
-
-                string[] lines = WordText(strPath).Split('\n');
-                int one = Array.IndexOf(lines, "SR-1");
-                Assert.Equal(new[] { "SR-1", "1 Mill Lane, York, YO1 1AA", "57.86", "MainsGas", dt.Rows[0][4].ToString(), "SR-2", "2 Castle Street, Cardiff, CF1 2BB", "40", "Electricity", dt.Rows[1][4].ToString() },
-                    lines.Skip(one).Take(10));
+                string[] written = Directory.GetFiles(Path.Combine(folder, Environment.GetFolderPath(Environment.SpecialFolder.Recent)), "*.doc");
+                Assert.True(written.Length == 1, dialogs);
+                string[] lines = WordText(written[0]).Split('\n');
+                Assert.Equal(new[] { "SR-1", "1 Mill Lane, York, YO1 1AA", "57.86", "MainsGas", "55", "SR-2", "2 Castle Street, Cardiff, CF1 2BB", "40", "Electricity", "41" },
+                    lines.Skip(Array.IndexOf(lines, "SR-1")).Take(10));
             }
         }
 
-        // PropertyAssets Home Finder report, its steps after the licence line (no photographs).
+        // PropertyAssets Home Finder report as a web page, behind its licence line (no photographs).
         [Fact]
         public void HomeFinderPlacesEachReferencedProperty()
         {
             using (var server = new SQLServer(database.ConnectionString))
+            using (var window = (PropertyAssets)Activator.CreateInstance(typeof(PropertyAssets), true))
             {
-                string codes = TwoProperties("HF", server, out int first, out int second);
+                TwoProperties("HF", server, out int first, out int second);
                 foreach (int code in new[] { first, second })
                     foreach (var attribute in new[] { "HFReference", "HFDescription1", "HFAvailableDate" })
                         server.Execute("insert into [Surveys - Property Attributes] ([PropertyCode], [Attribute], [Value]) values (@p, @a, @v)",
                             new SqlParameter("@p", code), new SqlParameter("@a", attribute), new SqlParameter("@v", attribute == "HFReference" ? "REF" + code : attribute == "HFDescription1" ? (code == first ? "Two bedroom house" : "Ground floor flat") : "01/02/2027"));
-                string strSql = "select Address1, Town, (SELECT TOP 1 [FileName] FROM [Surveys - Photographs] WHERE [Surveys - Photographs].[PropertyCode]=[Surveys - Properties].[PropertyCode] and [MainPhotograph] = 1) As PhotographFilename, (SELECT TOP 1 [Value] FROM [Surveys - Property Attributes] WHERE [Surveys - Property Attributes].[PropertyCode]=[Surveys - Properties].[PropertyCode] and [Attribute] = 'HFDescription1') As HFDescription1, (SELECT TOP 1 [Value] FROM [Surveys - Property Attributes] WHERE [Surveys - Property Attributes].[PropertyCode]=[Surveys - Properties].[PropertyCode] and [Attribute] = 'HFDescription2') As HFDescription2, (SELECT TOP 1 [Value] FROM [Surveys - Property Attributes] WHERE [Surveys - Property Attributes].[PropertyCode]=[Surveys - Properties].[PropertyCode] and [Attribute] = 'HFAvailableDate') As HFAvailableDate, (SELECT TOP 1 [Value] FROM [Surveys - Property Attributes] WHERE [Surveys - Property Attributes].[PropertyCode]=[Surveys - Properties].[PropertyCode] and [Attribute] = 'HFReference') As HFReference from [Surveys - Properties] where PropertyCode IN " + codes;
+                ShellJobTests.PropertyList(server, new[] { first, second }, first, second);
+                string dialogs = Report(window, "homeFinderToolStripMenuItem_Click", Path.Combine(folder, "homefinder.html"), 3);
 
-                AsposeWordsWrapper oAW = new AsposeWordsWrapper();
-                var doc = new Aspose.Words.Document(Path.Combine(Utilities.GetApplicationDirectory(), "Home Finder Template.doc"));
-                var docOutput = doc.Clone();
-                docOutput.Sections.Clear();
-                DataTable dtHomeFinder = server.GetDataTable(strSql);
-                string innerHtml = new StreamReader(Template("Home Finder InnerHtml.html")).ReadToEnd();
-                var alHTML = new ArrayList();
-                for (int j = 0; j < dtHomeFinder.Rows.Count; j++)
-                {
-                    string html = innerHtml;
-                    foreach (string field in new[] { "Address1", "Town", "HFDescription1", "HFDescription2", "HFAvailableDate", "HFReference" })
-                        html = html.Replace("_" + field + "_", ConvertAdapter.ToString(dtHomeFinder.Rows[j][field]));
-                    alHTML.Add(html.Replace("_Photo_", "No Photo"));
-                }
-                var docA = doc.Clone();
-                var builder = new Aspose.Words.DocumentBuilder(docA);
-                builder.MoveToBookmark("InsertHtml");
-                builder.InsertHtml("<table cellpadding=5 style\"width:1000;\"><tr>" + string.Concat(alHTML.Cast<string>().Select(h => "<td align=center valign=top style\"width:250;height:250;\">" + h + "</td>")) + "</tr></table>");
-                oAW.AppendToDocument(docOutput, docA);
-                oAW.CustomReportName = Path.Combine(folder, "homefinder.html");
-                string strFileName = oAW.SaveDocument(docOutput, Aspose.Words.SaveFormat.Html);
-
-                string written = File.ReadAllText(strFileName);
+                Assert.True(File.Exists(Path.Combine(folder, "homefinder.html")), dialogs);
+                string written = File.ReadAllText(Path.Combine(folder, "homefinder.html"));
                 var at = new[] { "Home Finder", "1 Mill Lane, York", "Two bedroom house", "Reference: REF" + first, "2 Castle Street, Cardiff", "Ground floor flat", "Reference: REF" + second }.Select(s => written.IndexOf(s)).ToList();
                 Assert.True(at.All(i => i >= 0) && at.SequenceEqual(at.OrderBy(i => i)), written);
             }

@@ -67,12 +67,26 @@ namespace LifespanTests
             finally { harmony.UnpatchAll("LifespanTests.Run"); }
         }
 
+        /// <summary>
+        /// Utilities.GetManifestResource as the program's methods call it: it reads the calling assembly's resources,
+        /// and a begun method runs as a dynamic method outside the program's assembly.
+        /// </summary>
+        static System.IO.Stream Resource(string name)
+        {
+            Assembly program = typeof(Utilities).Assembly;
+            return program.GetManifestResourceStream(program.GetManifestResourceNames().Last(n => n.EndsWith(name)));
+        }
+
         static IEnumerable<CodeInstruction> AfterTheLicenceLine(IEnumerable<CodeInstruction> instructions)
         {
             foreach (CodeInstruction code in instructions)
             {
                 if (code.opcode == OpCodes.Newobj && code.operand is ConstructorInfo made && made.DeclaringType == typeof(AsposeCellsWrapper) && made.GetParameters().Length == 0)
                     yield return new CodeInstruction(OpCodes.Call, typeof(BehindTheLicence).GetMethod(nameof(Unlicensed), BindingFlags.NonPublic | BindingFlags.Static)).MoveLabelsFrom(code);
+                else if (code.opcode == OpCodes.Call && code.operand is MethodInfo read && read.Name == "get_AsposeLicense")
+                    yield return new CodeInstruction(OpCodes.Ldnull).MoveLabelsFrom(code);  // the licence the SetLicense line reads, left out with it
+                else if (code.opcode == OpCodes.Call && code.operand is MethodInfo found && found.Name == nameof(Utilities.GetManifestResource))
+                    yield return new CodeInstruction(OpCodes.Call, typeof(BehindTheLicence).GetMethod(nameof(Resource), BindingFlags.NonPublic | BindingFlags.Static)).MoveLabelsFrom(code);
                 else if ((code.opcode == OpCodes.Callvirt || code.opcode == OpCodes.Call) && code.operand is MethodInfo called && called.Name == "SetLicense")
                 {
                     var dropped = new CodeInstruction(OpCodes.Pop).MoveLabelsFrom(code);
