@@ -6,7 +6,6 @@ using System.Data.SqlClient;
 using System.IO;
 using System.Linq;
 using System.Reflection;
-using System.Runtime.Serialization;
 using System.Windows.Forms;
 using DocumentFormat.OpenXml.Packaging;
 using Lifespan;
@@ -67,26 +66,6 @@ namespace LifespanTests
                 ShellJobTests.Field<Button>(dialog, "buttonOK").PerformClick();
             }), method);
             return string.Join("\n", shown);
-        }
-
-        /// <summary>Runs a job that ends in a message box, closing each dialog it opens; returns the dialogs' texts.</summary>
-        static string Dismissing(Action job)
-        {
-            var seen = new List<string>();
-            using (var timer = new Timer { Interval = 100 })
-            {
-                timer.Tick += (s, e) =>
-                {
-                    foreach (Form f in Application.OpenForms.Cast<Form>().Where(f => f.Modal).ToList())
-                    {
-                        seen.Add(f.Text + ": " + string.Join(" ", f.Controls.Cast<Control>().Select(c => c.Text)));
-                        f.Close();
-                    }
-                };
-                timer.Start();
-                job();
-            }
-            return string.Join("\n", seen);
         }
 
         /// <summary>The text of a written Word file, one line per paragraph (table cells included).</summary>
