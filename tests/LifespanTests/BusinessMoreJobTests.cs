@@ -119,19 +119,25 @@ namespace LifespanTests
             }
         }
 
+        /// <summary>Shows the window and runs its standard model for one year, grouped by district.</summary>
+        internal static void RunByDistrict(CostModelling form, int year)
+        {
+            form.Show();
+            var model = Field<CostModel>(form, "CurrentModel");
+            model.StartYear = year;
+            model.EndYear = year;
+            var module = new DataDictionary.SurveyModuleItem(DataDictionary.LifespanDataSets.PropertyAddress);
+            model.ReportGroupings.Add(new ConventionalGrouping(module, module.GetFieldItem("DistrictCode")));
+            RunModels(form, () => Click(form, "MenuItemRefresh_Click"));
+        }
+
         [Fact]
         public void DrillDownOpensTheClickedDistrictInANewWindowGroupedByUprn()
         {
             PropertyList(server, new[] { Works("DD-1", "Upper", "2062, 100"), Works("DD-2", "Lower", "2062, 900") });
             using (var form = new CostModelling())
             {
-                form.Show();
-                var model = Field<CostModel>(form, "CurrentModel");
-                model.StartYear = 2062;
-                model.EndYear = 2062;
-                var module = new DataDictionary.SurveyModuleItem(DataDictionary.LifespanDataSets.PropertyAddress);
-                model.ReportGroupings.Add(new ConventionalGrouping(module, module.GetFieldItem("DistrictCode")));
-                RunModels(form, () => Click(form, "MenuItemRefresh_Click"));
+                RunByDistrict(form, 2062);
                 DataGridView grid = Field<DataGridView>(form, "StandardGridView");
                 grid.Rows.Cast<DataGridViewRow>().Single(r => Equals(r.Cells[0].Value, "Upper")).Cells["2062:Total"].Selected = true;
                 var menu = Field<ContextMenuStrip>(form, "GridContextMenu");

@@ -28,13 +28,7 @@ namespace LifespanTests
             string[] before = Directory.GetFiles(personal, "*.csv");
             using (var form = new CostModelling())
             {
-                form.Show();
-                var model = Field<CostModel>(form, "CurrentModel");
-                model.StartYear = 2065;
-                model.EndYear = 2065;
-                var module = new DataDictionary.SurveyModuleItem(DataDictionary.LifespanDataSets.PropertyAddress);
-                model.ReportGroupings.Add(new ConventionalGrouping(module, module.GetFieldItem("DistrictCode")));
-                RunModels(form, () => Click(form, "MenuItemRefresh_Click"));
+                RunByDistrict(form, 2065);
                 Answering("OK", () => Click(form, "StandardBreakdownToolStripMenuItem_Click"), dialog =>
                 {
                     Field<ComboBox>(dialog, "comboFormat").SelectedIndex = 2;
