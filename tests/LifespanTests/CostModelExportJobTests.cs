@@ -3,7 +3,6 @@ using System.IO;
 using System.Linq;
 using System.Windows.Forms;
 using Lifespan;
-using Lifespan.Business_Objects;
 using Lifespan.Common;
 using Xunit;
 using static LifespanTests.ShellJobTests;
