@@ -1,0 +1,64 @@
+using System;
+using System.Linq;
+using System.Windows.Forms;
+using Lifespan;
+using Lifespan.Business_Objects;
+using Lifespan.Common;
+using Lifespan.Core;
+using Lifespan.Data_Access_Objects;
+using Lifespan.Transfer_Objects;
+using Xunit;
+using static LifespanTests.ShellJobTests;
+
+namespace LifespanTests
+{
+    /// <summary>The jobs of windows that nothing in the program opens, each run as a caller would run it: the form built, its OK pressed.</summary>
+    public class UnopenedWindowJobTests : IClassFixture<ShippedDatabase>
+    {
+        readonly SQLServer server;
+
+        public UnopenedWindowJobTests(ShippedDatabase database) { server = LogOn(database); }
+
+        // Modules job 26: Ecohomes batch edit: a ticked credit gives the selected properties' assessments its available figure, with history.
+        [Fact]
+        public void EcohomesBatchEditSetsTheCreditOnTheSelectedProperties()
+        {
+            int first = Property(server, "EB-1"), second = Property(server, "EB-2");
+            foreach (int code in new[] { first, second })
+                new EcohomesDao().CreateEcohomes(new Ecohomes { PropertyCode = code, SiteReference = "", HouseType = "", AgeBand = "" }, server);
+            PropertyList(server, new[] { first, second }, first, second);
+            int updated = 0;
+            using (var form = new FormEcohomes_Edit())
+            {
+                var dialogs = Answering("OK", () =>
+                {
+                    form.LoadFormData(FormEcohomes_Edit.InputType.CheckBox, first, "Wat1a", "Toilet flush", false);
+                    form.UpdateParentControl += code => updated = code;
+                    form.Show();
+                    Field<CheckBox>(form, "checkBox1").Checked = true;
+                    Field<RadioButton>(form, "ApplyToSelected").Checked = true;
+                    Field<Button>(form, "buttonOk").PerformClick();
+                    // The worker thread saves each row, then closes the progress window and the form.
+                    for (int wait = 0; form.Visible && wait < 400; wait++) { Application.DoEvents(); System.Threading.Thread.Sleep(50); }
+                });
+                short credits = new EcohomesBusObj().GetAvailableCredits("Wat1a");
+                Assert.Equal(new object[] { "", first, credits, credits, 2 }, new object[] { string.Join("\n", dialogs), updated,
+                    new EcohomesDao().SelectEcohomes(first, server).Wat1a, new EcohomesDao().SelectEcohomes(second, server).Wat1a,
+                    server.ExecuteScalar("select count(*) from [History Data] where [ProcedureName] like '%Edit Ecohomes' and [UPRN] like 'EB-%'") });
+            }
+        }
+
+        // Shell: Export Report's OK records the format picked for the custom report's written file.
+        [Fact]
+        public void ExportFormattedOkRecordsThePickedFormat()
+        {
+            using (var form = new CustomReports_ExportFormatted())
+            {
+                form.Show();
+                Field<RadioButton>(form, "ExportAsRtf").Checked = true;
+                Field<Button>(form, "Ok").PerformClick();
+                Assert.Equal(new object[] { Aspose.Words.SaveFormat.Rtf, DialogResult.OK }, new object[] { form.SaveFormat, form.DialogResult });
+            }
+        }
+    }
+}
