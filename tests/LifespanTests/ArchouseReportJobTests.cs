@@ -105,7 +105,7 @@ namespace LifespanTests
                 {
                     typeof(PropertyAssets).GetMethod("listPropertiesWithAttachedSurveysToolStripMenuItem_Click", BindingFlags.NonPublic | BindingFlags.Instance).Invoke(window, new object[] { window, EventArgs.Empty });
                     // The worker thread saves the file, says where, then closes the progress window.
-                    for (int wait = 0; Application.OpenForms.OfType<PropertyAssetsProgressBar>().Any() && wait < 400; wait++) { Application.DoEvents(); System.Threading.Thread.Sleep(50); }
+                    BusinessMoreJobTests.Wait(() => !Application.OpenForms.OfType<PropertyAssetsProgressBar>().Any());
                 }, options =>
                 {
                     Field<CheckBox>(options, "checkLaunch").Checked = false;

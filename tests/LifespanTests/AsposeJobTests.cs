@@ -57,7 +57,7 @@ namespace LifespanTests
             BehindTheLicence.Run(() => shown = ShellJobTests.Answering("OK", () =>
             {
                 method.Invoke(owner, new[] { owner, EventArgs.Empty });
-                for (int wait = 0; Application.OpenForms.OfType<PropertyAssetsProgressBar>().Any() && wait < 600; wait++) { Application.DoEvents(); System.Threading.Thread.Sleep(50); }
+                ShellMoreJobTests.WaitFor(() => !Application.OpenForms.OfType<PropertyAssetsProgressBar>().Any());
             }, dialog =>
             {
                 ShellJobTests.Field<TextBox>(dialog, "textFilePath").Text = file;

@@ -33,17 +33,16 @@ namespace LifespanTests
             handed = null;
             try { handler(); }
             finally { harmony.UnpatchAll("LifespanTests.Wrapper"); }
-            return Made((string)handed[0], (string)handed[1], (bool)handed[2], false, (Aspose.Cells.SaveFormat)handed[4], (bool)handed[5], (DataDictionary.LifespanDataSets)handed[6], file);
+            return Made((string)handed[0], (string)handed[1], (bool)handed[2], (Aspose.Cells.SaveFormat)handed[4], (bool)handed[5], (DataDictionary.LifespanDataSets)handed[6], file);
         }
 
-        static AsposeCellsWrapper Made(string sql, string title, bool headerAndFooter, bool launch, Aspose.Cells.SaveFormat format, bool humanNames, DataDictionary.LifespanDataSets module, string file)
+        static AsposeCellsWrapper Made(string sql, string title, bool headerAndFooter, Aspose.Cells.SaveFormat format, bool humanNames, DataDictionary.LifespanDataSets module, string file)
         {
             var wrapper = (AsposeCellsWrapper)FormatterServices.GetUninitializedObject(typeof(AsposeCellsWrapper));
             var flags = BindingFlags.NonPublic | BindingFlags.Instance;
             typeof(AsposeCellsWrapper).GetField("Sql", flags).SetValue(wrapper, sql);
             typeof(AsposeCellsWrapper).GetField("ReportTitle", flags).SetValue(wrapper, title);
             typeof(AsposeCellsWrapper).GetField("ShowsHeaderAndFooter", flags).SetValue(wrapper, headerAndFooter);
-            typeof(AsposeCellsWrapper).GetField("LaunchAfterExport", flags).SetValue(wrapper, launch);
             typeof(AsposeCellsWrapper).GetField("format", flags).SetValue(wrapper, format);
             wrapper.UseHumanFieldNames = humanNames;
             wrapper.SurveyModule = module;

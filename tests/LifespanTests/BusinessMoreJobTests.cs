@@ -160,10 +160,7 @@ namespace LifespanTests
         {
             int year = DateTime.Now.Year;
             int low = Works("RK-1", "Ranked", year + ", 400"), high = Works("RK-2", "Ranked", year + ", 1000"), middle = Works("RK-3", "Ranked", year + ", 700");
-            ListViewItem[] list = null;
-            Utilities.PropertyFilter = new PropertyListFilter(server, ref list);
-            Utilities.PropertyFilter.CustomFilters.Add(new ConventionalFilter(new DataDictionary.SurveyModuleItem(DataDictionary.LifespanDataSets.PropertyAddress), "[Surveys - Properties].[UPRN] like 'RK-%'", "RK-"));
-            Utilities.PropertyFilter.GetProperties();
+            ModuleScreenJobTests.FilterTo("RK-", server);
             SystemSettings.UserSettings = new SystemUserSettings { PropertyAppraisalInvestmentRanking = true };
             var ranks = new System.Collections.Concurrent.ConcurrentDictionary<int, uint>();
             ListViewItem[] items = Utilities.PropertyFilter.AddressItemArray;
@@ -445,15 +442,6 @@ namespace LifespanTests
                 Assert.Equal("Later", Field<CostModel>(form, "CurrentModel").ModelName);
                 Assert.Contains("2070:Total", Field<DataGridView>(form, "StandardGridView").Columns.Cast<DataGridViewColumn>().Select(c => c.Name));
             }
-        }
-
-        /// <summary>The main window's property list, filtered to the UPRNs starting with the prefix.</summary>
-        void FilterTo(string prefix)
-        {
-            ListViewItem[] list = null;
-            Utilities.PropertyFilter = new PropertyListFilter(server, ref list);
-            Utilities.PropertyFilter.CustomFilters.Add(new ConventionalFilter(new DataDictionary.SurveyModuleItem(DataDictionary.LifespanDataSets.PropertyAddress), "[Surveys - Properties].[UPRN] like '" + prefix + "%'", prefix));
-            Utilities.PropertyFilter.GetProperties();
         }
 
         // Survey Types > Print Preview: the handler's steps after the wrapper's licence line.

@@ -73,16 +73,6 @@ namespace LifespanTests
             return ConvertAdapter.ToInt32(server.ExecuteScalar("select [Current_SAPrating] from [983 RdSAP2005-Surveys - Energy Survey - Improvement Measures] where [PropertyCode] = " + code));
         }
 
-        /// <summary>The main window's property list, filtered to the UPRNs starting with the prefix.</summary>
-        static void FilterTo(string prefix, SQLServer server)
-        {
-            ListViewItem[] list = null;
-            Utilities.PropertyFilter = new PropertyListFilter(server, ref list);
-            Utilities.PropertyFilter.CustomFilters.Add(new Lifespan.Business_Objects.ConventionalFilter(new Lifespan.Business_Objects.DataDictionary.SurveyModuleItem(
-                Lifespan.Business_Objects.DataDictionary.LifespanDataSets.PropertyAddress), "[Surveys - Properties].[UPRN] like '" + prefix + "%'", prefix));
-            Utilities.PropertyFilter.GetProperties();
-        }
-
         /// <summary>Runs a job, pressing the named button of each dialog it opens; other dialogs (but the download window) are closed.</summary>
         internal static void Answer(Action job, params string[] buttons)
         {
@@ -125,7 +115,7 @@ namespace LifespanTests
             {
                 int unrated = Surveyed("E-CO-1", server), rated = Surveyed("E-CO-2", server);
                 server.Execute("insert into [983 RdSAP2005-Surveys - Energy Survey - Improvement Measures] ([PropertyCode],[Current_SAPrating]) values (" + rated + ", 1)");
-                FilterTo("E-CO-", server);
+                ModuleScreenJobTests.FilterTo("E-CO-", server);
                 form.Show();
                 Click(form, "buttonOk_Click");
                 Assert.Equal(new object[] { true, 1, "Calculated 1, failed 0 of 1" }, new object[] { Rated(server, unrated) > 1, Rated(server, rated), FindAll(form).OfType<Label>().First(l => l.Text.StartsWith("Calculated")).Text });
@@ -140,7 +130,7 @@ namespace LifespanTests
             using (var form = new FormRdSAP2005PostToCompany())
             {
                 int code = Surveyed("E-PO-1", server);
-                FilterTo("E-PO-", server);
+                ModuleScreenJobTests.FilterTo("E-PO-", server);
                 SystemSettings.RdSap2005Username = "acme";
                 SystemSettings.RdSap2005Password = "pw";
                 form.LoadFormData(Utilities.paApply.paApplyAll);
@@ -195,7 +185,7 @@ namespace LifespanTests
                 Assert.True(FormRdSAP2005Calculate.CalculateSurvey(FormRdSAP2005Calculate.SelectSurvey(source)));
                 new AddressDao().CreateAddress(new Address { UPRN = "E-CP-2", Address1 = "3 Castle Street" }, server);
                 new AddressDao().CreateAddress(new Address { UPRN = "E-CP-3", Address1 = "4 Castle Street" }, server);
-                FilterTo("E-CP-", server);
+                ModuleScreenJobTests.FilterTo("E-CP-", server);
                 Utilities.PropertyFilter.AddressItemArray.First(item => item.Text == "E-CP-2").Checked = true;
                 screen.LoadFormData(source);
                 Answer(() => Click(screen, "copyToolStripMenuItem_Click"), "OK", "Ok", "Yes");

@@ -10,6 +10,7 @@ using Lifespan.Common;
 using Lifespan.Core;
 using Xunit;
 using static LifespanTests.ShellJobTests;
+using static LifespanTests.ShellMoreJobTests;
 
 namespace LifespanTests
 {
@@ -39,11 +40,6 @@ namespace LifespanTests
             var cells = new Aspose.Cells.Workbook(file).Worksheets[0].Cells;
             return Enumerable.Range(2, 12).Select(r => Enumerable.Range(0, 40).Select(c => Convert.ToString(cells[r, c].Value)).ToArray())
                 .Where(row => row.Any(v => v != "")).ToArray();
-        }
-
-        static void Run(object window, string handler)
-        {
-            window.GetType().GetMethod(handler, BindingFlags.NonPublic | BindingFlags.Instance).Invoke(window, new[] { window, EventArgs.Empty });
         }
 
         // Shell: Reports > List of Properties / with Notes / RdSAP 2005 / RdSAP 2009 ratings / Compliance, and the RdSAP 2005-2001 comparison:

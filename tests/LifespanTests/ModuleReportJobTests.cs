@@ -34,10 +34,23 @@ namespace LifespanTests
         public void Dispose() { Directory.Delete(folder, true); }
 
         /// <summary>The cells of the first sheet of a written workbook as text.</summary>
-        static Func<int, int, string> Cells(string file)
+        internal static Func<int, int, string> Cells(string file)
         {
             var cells = new Aspose.Cells.Workbook(file).Worksheets[0].Cells;
             return (row, column) => Convert.ToString(cells[row, column].Value);
+        }
+
+        /// <summary>Runs a job that saves a workbook in the documents folder under a name of its own; returns that workbook's cells (all empty if none was written), the file deleted.</summary>
+        internal static Func<int, int, string> NewWorkbook(Action job)
+        {
+            string personal = Environment.GetFolderPath(Environment.SpecialFolder.Personal);
+            var before = Directory.GetFiles(personal, "*.xls");
+            job();
+            string file = Directory.GetFiles(personal, "*.xls").Except(before).SingleOrDefault();
+            if (file == null) return (row, column) => null;
+            var cells = Cells(file);
+            File.Delete(file);
+            return cells;
         }
 
         /// <summary>Runs a handler; each dialog it opens takes the named boxes' values and has the first of the buttons pressed that it has.</summary>
@@ -242,14 +255,9 @@ namespace LifespanTests
                 int first = ShellJobTests.Property(server, prefix + "-1"), second = ShellJobTests.Property(server, prefix + "-2");
                 new EcohomesDao().CreateEcohomes(new Ecohomes { PropertyCode = first, SiteReference = "", HouseType = "", AgeBand = "" }, server);
                 new EcohomesDao().CreateEcohomes(new Ecohomes { PropertyCode = second, SiteReference = "", HouseType = "", AgeBand = "", Wat1a = new EcohomesBusObj().GetAvailableCredits("Wat1a") }, server);
-                ListViewItem[] list = null;
-                Utilities.PropertyFilter = new PropertyListFilter(server, ref list);
-                Utilities.PropertyFilter.CustomFilters.Add(new ConventionalFilter(new DataDictionary.SurveyModuleItem(DataDictionary.LifespanDataSets.PropertyAddress), "[Surveys - Properties].[UPRN] like '" + prefix + "-%'", prefix));
-                Utilities.PropertyFilter.GetProperties();
+                ModuleScreenJobTests.FilterTo(prefix + "-", server);
                 form.LoadFormData();
                 Field<CheckBox>(form, "Wat1aCompliant").Checked = true;
-                string personal = Environment.GetFolderPath(Environment.SpecialFolder.Personal);
-                var before = Directory.GetFiles(personal, "*.xls");
 
                 var eco = new EcohomesBusObj();
                 eco.SelectedImprovements = Field<System.Collections.ArrayList>(form, "SelectedImprovements");
@@ -257,12 +265,9 @@ namespace LifespanTests
                 eco.WhatIfEcohomesAssessments = Field<System.Data.DataTable>(form, "WhatIfEcohomesAssessments");
                 eco.TotalAwaitingImprovement = Field<Ecohomes>(form, "TotalAwaiting");
                 typeof(EcohomesBusObj).GetField("cellsWrapper", BindingFlags.NonPublic | BindingFlags.Instance).SetValue(eco, FormatterServices.GetUninitializedObject(typeof(AsposeCellsWrapper)));
-                dialogs = string.Join("\n", ModuleJobTests.Dialogs(() => report(eco)()));  // then opened with the desktop's program, which Mono refuses (see the README)
-
-                string file = Directory.GetFiles(personal, "*.xls").Except(before).SingleOrDefault();
-                if (file == null) return (row, column) => null;
-                var cells = Cells(file);
-                File.Delete(file);
+                string shown = null;
+                var cells = NewWorkbook(() => shown = string.Join("\n", ModuleJobTests.Dialogs(() => report(eco)())));  // then opened with the desktop's program, which Mono refuses (see the README)
+                dialogs = shown;
                 return cells;
             }
         }

@@ -33,7 +33,7 @@ namespace LifespanTests
         }
 
         /// <summary>The main window's property list, filtered to the UPRNs starting with the prefix.</summary>
-        static void FilterTo(string prefix, SQLServer server)
+        internal static void FilterTo(string prefix, SQLServer server)
         {
             ListViewItem[] list = null;
             Utilities.PropertyFilter = new PropertyListFilter(server, ref list);

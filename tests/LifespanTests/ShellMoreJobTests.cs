@@ -22,7 +22,7 @@ namespace LifespanTests
 
         public ShellMoreJobTests(ShippedDatabase database) { server = LogOn(database); }
 
-        static void Run(object window, string handler, object sender = null, EventArgs args = null)
+        internal static void Run(object window, string handler, object sender = null, EventArgs args = null)
         {
             window.GetType().GetMethod(handler, BindingFlags.NonPublic | BindingFlags.Instance).Invoke(window, new[] { sender ?? window, args ?? EventArgs.Empty });
         }
@@ -33,7 +33,7 @@ namespace LifespanTests
             return (PropertyAssets)Activator.CreateInstance(typeof(PropertyAssets), true);
         }
 
-        static void WaitFor(Func<bool> done)
+        internal static void WaitFor(Func<bool> done)
         {
             for (int wait = 0; !done() && wait < 600; wait++) { Application.DoEvents(); System.Threading.Thread.Sleep(50); }
         }

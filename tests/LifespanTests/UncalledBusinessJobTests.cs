@@ -37,13 +37,6 @@ namespace LifespanTests
 
         public void Dispose() { Thread.CurrentThread.CurrentCulture = culture; server.Dispose(); Directory.Delete(folder, true); }
 
-        /// <summary>The cells of the first sheet of a written workbook as text.</summary>
-        static Func<int, int, string> Cells(string file)
-        {
-            var cells = new Aspose.Cells.Workbook(file).Worksheets[0].Cells;
-            return (row, column) => Convert.ToString(cells[row, column].Value);
-        }
-
         /// <summary>The property-code list the reports take, as "(a, b)".</summary>
         static string InCriteria(params int[] codes) { return "(" + string.Join(", ", codes) + ")"; }
 
@@ -124,7 +117,7 @@ namespace LifespanTests
 
             var shown = Answering("OK", Appliances(InCriteria(codes), file).GenerateServicingReport);
 
-            var cell = Cells(file);
+            var cell = ModuleReportJobTests.Cells(file);
             Assert.Equal(new[] { "UPRN", "AS-2", "Boiler B", "01/02/2027", "AS-1", "Boiler A", "Your file has been saved to " + file },
                 new[] { cell(2, 0), cell(4, 0), cell(4, 6), cell(4, 10), cell(5, 0), cell(5, 6) }.Concat(shown));
         }
@@ -140,7 +133,7 @@ namespace LifespanTests
 
             Answering("OK", Appliances(InCriteria(codes), file).GeneratePerformanceReport);
 
-            var cell = Cells(file);
+            var cell = ModuleReportJobTests.Cells(file);
             Assert.Equal(new[] { "Difference in Days (2)", "AP-1", "2", "AP-2", "6", "Averages", "4" },
                 new[] { cell(2, 13), cell(4, 0), cell(4, 13), cell(5, 0), cell(5, 13), cell(7, 0), cell(7, 13) });
         }
@@ -154,7 +147,7 @@ namespace LifespanTests
 
             Answering("OK", Ecohomes(InCriteria(codes), file).GenerateSummaryReport);
 
-            var cell = Cells(file);
+            var cell = ModuleReportJobTests.Cells(file);
             Assert.Equal(new[] { "ES-1", "1", "4", "ES-2", "2", "6", "Averages", "1.5", "5" },
                 new[] { cell(4, 0), cell(4, 11), cell(4, 15), cell(5, 0), cell(5, 11), cell(5, 15), cell(7, 0), cell(7, 11), cell(7, 15) });
         }
@@ -181,7 +174,7 @@ namespace LifespanTests
 
             var shown = Answering("OK", Ecohomes(InCriteria(codes), file).GeneratePerformanceReport);  // then opened with the desktop's program, which Mono refuses (see the README)
 
-            var cell = Cells(file);
+            var cell = ModuleReportJobTests.Cells(file);
             Assert.True(new[] { "01/03/2024", "3", "01/03/2025", "5", "Current", "5" }
                 .SequenceEqual(new[] { cell(4, 0), cell(4, 5), cell(5, 0), cell(5, 5), cell(8, 0), cell(8, 5) }), string.Join("\n", shown));
         }

@@ -39,7 +39,7 @@ namespace LifespanTests
                     Field<RadioButton>(form, "ApplyToSelected").Checked = true;
                     Field<Button>(form, "buttonOk").PerformClick();
                     // The worker thread saves each row, then closes the progress window and the form.
-                    for (int wait = 0; form.Visible && wait < 400; wait++) { Application.DoEvents(); System.Threading.Thread.Sleep(50); }
+                    BusinessMoreJobTests.Wait(() => !form.Visible);
                 });
                 short credits = new EcohomesBusObj().GetAvailableCredits("Wat1a");
                 Assert.Equal(new object[] { "", first, credits, credits, 2 }, new object[] { string.Join("\n", dialogs), updated,

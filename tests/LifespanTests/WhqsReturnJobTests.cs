@@ -35,21 +35,13 @@ namespace LifespanTests
                 int first = ShellJobTests.Property(server, prefix + "-1"), second = ShellJobTests.Property(server, prefix + "-2");
                 new WHQSDao().CreateWhqs(new Whqs { PropertyCode = first, SurveyDate = DateTime.Today, SurveyorName = "W", Comments = "", CompliantOverrideReason = "", Compliant = true, R1_1Class = "AF - Cost" }, server);
                 new WHQSDao().CreateWhqs(new Whqs { PropertyCode = second, SurveyDate = DateTime.Today, SurveyorName = "W", Comments = "", CompliantOverrideReason = "", R2_14Class = "Fail" }, server);
-                ListViewItem[] list = null;
-                Utilities.PropertyFilter = new PropertyListFilter(server, ref list);
-                Utilities.PropertyFilter.CustomFilters.Add(new ConventionalFilter(new DataDictionary.SurveyModuleItem(DataDictionary.LifespanDataSets.PropertyAddress), "[Surveys - Properties].[UPRN] like '" + prefix + "-%'", prefix));
-                Utilities.PropertyFilter.GetProperties();
+                ModuleScreenJobTests.FilterTo(prefix + "-", server);
                 screen.LoadFormData(first);
-                string personal = Environment.GetFolderPath(Environment.SpecialFolder.Personal);
-                var before = Directory.GetFiles(personal, "*.xls");
-                boxes = string.Join("\n", ShellJobTests.Answering("OK", () => BehindTheLicence.Run(() => Click(screen, handler),
-                    typeof(UserControlWHQS).GetMethod(handler, BindingFlags.NonPublic | BindingFlags.Instance))));  // then opened with the desktop's program, which Mono refuses (see the README)
-
-                string file = Directory.GetFiles(personal, "*.xls").Except(before).SingleOrDefault();
-                if (file == null) return (row, column) => null;
-                var cells = new Aspose.Cells.Workbook(file).Worksheets[0].Cells;
-                File.Delete(file);
-                return (row, column) => Convert.ToString(cells[row, column].Value);
+                string shown = null;
+                var cells = ModuleReportJobTests.NewWorkbook(() => shown = string.Join("\n", ShellJobTests.Answering("OK", () => BehindTheLicence.Run(() => Click(screen, handler),
+                    typeof(UserControlWHQS).GetMethod(handler, BindingFlags.NonPublic | BindingFlags.Instance)))));  // then opened with the desktop's program, which Mono refuses (see the README)
+                boxes = shown;
+                return cells;
             }
         }
 
