@@ -1272,6 +1272,7 @@ namespace Lifespan
 			this.SurveyDate.Name = "SurveyDate";
 			this.Addenda.Name = "Addenda";
 			this.Addenda.View = System.Windows.Forms.View.Details;
+			this.Addenda.CheckBoxes = true;
 			this.Col1.Name = "Col1";
 			this.Addenda.Columns.Add(this.Col1);
 			this.lblRPD.Name = "lblRPD";

@@ -419,9 +419,10 @@ namespace Lifespan
             PropertyAssets PropAss = (PropertyAssets)this.ParentForm;
             PropAss.UpdateModules += new PropertyAssets.UpdateHandler(updateControl);
             PropAss.ClearModules += new PropertyAssets.ClearHandler(clearControl);
-            // Raising ReloadAddressList calls the parent's LoadPropertyAddressList. The event
-            // stays null until this line has run.
+            // Raising ReloadAddressList, or Finished after Filter By Selection, calls the parent's
+            // LoadPropertyAddressList. ReloadAddressList stays null until this line has run.
             ReloadAddressList += new ReloadAddressListDelegate(PropAss.LoadPropertyAddressList);
+            Finished += new MethodInvoker(PropAss.LoadPropertyAddressList);
             // The control starts hidden and is shown only once a record is loaded.
             this.Visible = false;
         }

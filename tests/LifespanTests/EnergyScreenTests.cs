@@ -49,28 +49,34 @@ namespace LifespanTests
             return r;
         }
 
+        /// <summary>The gas semi saved with its output documents through the RdSAP 2009 form, with ten light outlets and the entries made; its property code.</summary>
+        int SavedThroughTheForm(SQLServer server, string uprn, System.Action<FormRdSAP2009_Modify> entries)
+        {
+            SystemSettings.TempPath = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), "e2-" + System.Guid.NewGuid().ToString("N"))).FullName;
+            int code = NewProperty(server, uprn);
+            var sap = new RdSAP2009.RdSAP2009Calculations();
+            server.Execute("insert into [P_Data_RDSAP] (" + sap.FormatReducedEnergyFieldNames() + ") values (" + sap.FormatReducedEnergyFieldValues(GasSemi(code)) + ")");
+            using (var form = new FormRdSAP2009_Modify())
+            {
+                form.SetMode_Normal();
+                form.LoadData(code, false);
+                form.Show();
+                form.NoOfLights.Text = "10";
+                entries(form);
+                ((CheckBox)form.Controls.Find("SaveReports", true)[0]).Checked = true;
+                ((Button)form.Controls.Find("btnCalculate", true)[0]).PerformClick();
+                ((Button)form.Controls.Find("btnSave", true)[0]).PerformClick();
+            }
+            return code;
+        }
+
         // Saving an RdSAP 2009 survey with 2 of 10 low-energy outlets stores 20%, 001's version, and the certificate the Output Documents menu opens.
         [Fact]
         public void RdSAP2009SaveStoresTheLightingShareAndWritesTheCertificate()
         {
-            SystemSettings.TempPath = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), "e2-" + System.Guid.NewGuid().ToString("N"))).FullName;
             using (var server = new SQLServer(database.ConnectionString))
             {
-                int code = NewProperty(server, "E2-1");
-                var sap = new RdSAP2009.RdSAP2009Calculations();
-                var re = GasSemi(code);
-                server.Execute("insert into [P_Data_RDSAP] (" + sap.FormatReducedEnergyFieldNames() + ") values (" + sap.FormatReducedEnergyFieldValues(re) + ")");
-                using (var form = new FormRdSAP2009_Modify())
-                {
-                    form.SetMode_Normal();
-                    form.LoadData(code, false);
-                    form.Show();
-                    form.NoOfLights.Text = "10";
-                    form.NoOfLEL.Text = "2";
-                    ((CheckBox)form.Controls.Find("SaveReports", true)[0]).Checked = true;
-                    ((Button)form.Controls.Find("btnCalculate", true)[0]).PerformClick();
-                    ((Button)form.Controls.Find("btnSave", true)[0]).PerformClick();
-                }
+                int code = SavedThroughTheForm(server, "E2-1", form => form.NoOfLEL.Text = "2");
                 var row = server.GetDataRow("select [LELPercentage], [SAPversion] from [P_Data_RDSAP] where [PropertyCode] = " + code);
                 Assert.Equal(20, ConvertAdapter.ToInt32(row["LELPercentage"]));
                 Assert.Equal(RdSAP2009.SAP2009Calculations.SAP_VERSION, row["SAPversion"]);
@@ -78,24 +84,45 @@ namespace LifespanTests
             }
         }
 
-        // RdSAP 2005 > Filter By Selection on a survey's wall construction keeps the properties whose walls match.
+        // RdSAP 2009 form: two addenda ticked in the list are saved and print on the certificate.
         [Fact]
-        public void RdSAP2005FilterBySelectionKeepsThePropertiesWithTheClickedValue()
+        public void RdSAP2009TickedAddendaAreSavedAndPrinted()
         {
             using (var server = new SQLServer(database.ConnectionString))
             {
+                int code = SavedThroughTheForm(server, "E2-7", form =>
+                {
+                    // A click on the check boxes of the first and third addenda, as the window system sends it to the list's items.
+                    var items = (Control)typeof(ListView).GetField("item_control", System.Reflection.BindingFlags.Instance | System.Reflection.BindingFlags.NonPublic).GetValue(form.Addenda);
+                    foreach (int i in new[] { 0, 2 })
+                        foreach (int message in new[] { 0x0201, 0x0202 })
+                            typeof(Control).GetMethod("WndProc", System.Reflection.BindingFlags.Instance | System.Reflection.BindingFlags.NonPublic).Invoke(items, new object[] { Message.Create(items.Handle, message, new System.IntPtr(1), new System.IntPtr((form.Addenda.Items[i].Bounds.Top + 8 << 16) + 8)) });
+                });
+                var row = server.GetDataRow("select [Addenda1], [Addenda2] from [P_Data_RDSAP] where [PropertyCode] = " + code);
+                Assert.Equal(new[] { 1, 3 }, new[] { ConvertAdapter.ToInt32(row["Addenda1"]), ConvertAdapter.ToInt32(row["Addenda2"]) });
+                string text = EnergyReportJobTests.Text(Path.Combine(SystemSettings.TempPath, "RdSAP2009Outputs", "pID_" + code, "EPC.pdf"));
+                Assert.Contains("has stone walls", text);
+                Assert.Contains("walls of the dwelling are narrow", text);
+            }
+        }
+
+        // RdSAP 2005 > Filter By Selection on a survey's wall construction reloads the main window's list with the properties whose walls match.
+        [Fact]
+        public void RdSAP2005FilterBySelectionKeepsThePropertiesWithTheClickedValue()
+        {
+            using (SQLServer server = ShellJobTests.LogOn(database))
+            using (PropertyAssets window = ShellMoreJobTests.Shown())
+            {
                 int cavity = NewProperty(server, "E2-5C"), solid = NewProperty(server, "E2-5S");
                 server.Execute("insert into [983 RdSAP2005-Surveys - Energy Survey - Data Reduced] ([PropertyCode], [WallConstructionMain], [NoOfRooms]) values (" + cavity + ", 'Cavity', 5), (" + solid + ", 'Solid Brick', 4)");
-                ListViewItem[] list = null;
-                Utilities.PropertyFilter = new PropertyListFilter(server, ref list);
-                SystemSettings.CurrentUser = new UserAccount { ModulesEnergyEfficiency = 1 };
-                var tab = new UserControlRdSAP2005();
+                ShellMoreJobTests.Run(window, "toolStripEnergyEfficiency_Click");
+                var tab = (UserControlRdSAP2005)ShellJobTests.Field<SplitContainer>(window, "splitContainer1").Panel2.Controls[0];
                 tab.LoadFormData(cavity);
                 Control field = tab.Controls.Find("WallConstructionMain", true)[0];
                 // The right-click's message, as the window system sends it to the field.
                 typeof(Control).GetMethod("WndProc", System.Reflection.BindingFlags.Instance | System.Reflection.BindingFlags.NonPublic).Invoke(field, new object[] { Message.Create(field.Handle, 0x007B, field.Handle, new System.IntPtr(-1)) });
                 field.ContextMenuStrip.Items.Cast<ToolStripItem>().First(item => item.Text == "Filter By Selection").PerformClick();
-                Utilities.PropertyFilter.GetProperties();
+                ShellMoreJobTests.Loaded(window);
                 Assert.Equal(new[] { "E2-5C" }, Utilities.PropertyFilter.AddressItemArray.Select(item => item.SubItems[0].Text).Where(uprn => uprn.StartsWith("E2-5")));
             }
         }

@@ -47,13 +47,13 @@ namespace LifespanTests
         }
 
         /// <summary>Waits for the window's list load to end.</summary>
-        static void Loaded(PropertyAssets window)
+        internal static void Loaded(PropertyAssets window)
         {
             WaitFor(() => { var load = Field<System.Threading.Thread>(window, "PropertyAddressList"); return load == null || !load.IsAlive; });
         }
 
         /// <summary>The main window shown as after log on (its Load run, its first list loaded), without the review notification.</summary>
-        static PropertyAssets Shown()
+        internal static PropertyAssets Shown()
         {
             SystemSettings.ShowReviewNotificationsOnStartup = false;
             PropertyAssets window = MainWindow();
