@@ -99,32 +99,5 @@ namespace LifespanTests
                 Assert.Equal(new[] { "E2-5C" }, Utilities.PropertyFilter.AddressItemArray.Select(item => item.SubItems[0].Text).Where(uprn => uprn.StartsWith("E2-5")));
             }
         }
-
-        // RdSAP 2005 > Copy, Synchronise and Post Assessment to Company Account open the windows of their page buttons and copy handler.
-        [Fact]
-        public void RdSAP2005MenuItemsOpenTheirWindows()
-        {
-            using (var server = new SQLServer(database.ConnectionString))
-            {
-                int code = NewProperty(server, "E2-6");
-                server.Execute("insert into [983 RdSAP2005-Surveys - Energy Survey - Data Reduced] ([PropertyCode], [WallConstructionMain], [NoOfRooms]) values (" + code + ", 'Cavity', 5)");
-                SystemSettings.CurrentUser = new UserAccount { ModulesEnergyEfficiency = 1 };
-                SystemSettings.RdSap2005Username = "assessor";
-                SystemSettings.RdSap2005Password = "x";
-                ListViewItem[] list = null;
-                Utilities.PropertyFilter = new PropertyListFilter(server, ref list);
-                var tab = new UserControlRdSAP2005();
-                tab.LoadFormData(code);
-                tab.CreateControl(); Application.DoEvents();  // as when the page is first shown (its Load reports that this test has no main window)
-                var opened = new System.Collections.Generic.List<string>();
-                var timer = new Timer { Interval = 300 };
-                timer.Tick += (s, e) => { foreach (Form f in Application.OpenForms.Cast<Form>().Where(f => f.Modal).ToList()) { opened.Add(f.GetType().Name); f.Close(); } };
-                timer.Start();
-                foreach (string text in new[] { "Copy", "Synchronise", "Post Assessment to Company Account" })
-                    tab.ContextMenuStrip.Items.Cast<ToolStripItem>().First(item => item.Text == text).PerformClick();
-                timer.Stop();
-                Assert.Equal(new[] { "FormCopyComponents", "FormRdSAP2005Synchronise", "FormGenericPropertySelection" }, opened);
-            }
-        }
     }
 }

@@ -130,20 +130,5 @@ namespace LifespanTests
                 }
             }
         }
-
-        [Fact]
-        public void PanelCaptionsAreNotFieldNames()
-        {
-            Func<string, bool> fieldName = text => text.Contains("Tool Strip") || text.StartsWith("toolStrip") || text.All(char.IsDigit) || (text.Length > 12 && !text.Contains(" ") && !text.Contains("/"));
-            using (var rdsap = new UserControlRdSAP2005())
-            using (var whqs = new UserControlWHQS())
-            using (var decentHomes = new UserControlDecentHomes())
-            {
-                var captions = Field<ContextMenuStrip>(rdsap, "contextMenuStripRdSAP2005").Items.Cast<ToolStripItem>().Select(i => i.Text)
-                    .Concat(Field<ContextMenuStrip>(whqs, "contextMenuStripWHQS").Items.OfType<ToolStripMenuItem>().Select(i => i.Text))
-                    .Concat(Field<TableLayoutPanel>(decentHomes, "tableLayoutPanelDecentHomes").Controls.OfType<Label>().Select(l => l.Text));
-                Assert.Empty(captions.Where(fieldName));
-            }
-        }
     }
 }

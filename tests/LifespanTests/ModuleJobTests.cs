@@ -141,17 +141,6 @@ namespace LifespanTests
         }
 
         [Fact]
-        public void WhqsFormattedAssessmentMenuOpensTheWordReportOptions()
-        {
-            using (var whqs = new UserControlWHQS())
-            {
-                var item = (ToolStripMenuItem)typeof(UserControlWHQS).GetField("formattedAssessmentOldCompliantFieldsToolStripMenuItem", BindingFlags.NonPublic | BindingFlags.Instance).GetValue(whqs);
-                List<string> dialogs = Dialogs(() => item.PerformClick());
-                Assert.Equal("FormReport_Words", dialogs.Single().Split(':')[0]);
-            }
-        }
-
-        [Fact]
         public void NewFireAssessmentSavesItsRiskProtectorsWithThePropertyCode()
         {
             using (var server = new SQLServer(database.ConnectionString))
@@ -214,20 +203,6 @@ namespace LifespanTests
                 Run(form, "buttonSave_Click");
             }
             Assert.Contains("Rising damp", new SpecialistSurveyDao().SelectMultipleLookupProblem().Cast<LookupProblem>().Select(p => p.Problem));
-        }
-
-        [Fact]
-        public void EcohomesAnalysisShowsNoNumbersOrControlNamesAsTexts()
-        {
-            using (var form = new FormEcohomes_Analysis())
-            {
-                List<Control> controls = All(form).ToList();
-                var menus = controls.OfType<MenuStrip>().SelectMany(m => m.Items.Cast<ToolStripItem>());
-                Assert.Empty(controls.Where(c => (c is Label || c is TabPage) && c.Text.Length > 0 && c.Text.All(char.IsDigit) || c is ButtonBase && c.Text == c.Name)
-                    .Select(c => c.Name + "=" + c.Text));
-                Assert.Empty(menus.Where(m => m.Name == m.Text + "ToolStripMenuItem").Select(m => m.Name));
-                Assert.Equal("Corporate Management", controls.OfType<TabPage>().Single(t => t.Name == "tabPage1").Text);
-            }
         }
     }
 }

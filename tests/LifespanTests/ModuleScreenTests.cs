@@ -150,16 +150,6 @@ namespace LifespanTests
             }
         }
 
-        /// <summary>Adds a description to the first group of a settings list as a user does (New, type, Save); returns the list's lines.</summary>
-        static string[] AddToLookupList(FormLookupList form, string text)
-        {
-            form.Show();
-            Click(form, "buttonNew_Click");
-            Field<TextBox>(form, "textName").Text = text;
-            Click(form, "buttonSave_Click");
-            return Field<ListBox>(form, "listItems").Items.Cast<string>().ToArray();
-        }
-
         // Job 33: a water measure description is added to its group.
         [Fact]
         public void WaterDescriptionIsAddedToItsGroup()
@@ -167,7 +157,7 @@ namespace LifespanTests
             using (var server = new SQLServer(database.ConnectionString))
             using (var form = new FormSettingsWaterDescription())
             {
-                Assert.Contains("Flush little-used outlets weekly", AddToLookupList(form, "Flush little-used outlets weekly"));
+                Assert.Contains("Flush little-used outlets weekly", ShellJobTests.ListAdd(form, -1, "Flush little-used outlets weekly"));
                 Assert.Equal(Field<ComboBox>(form, "comboGroup").Text, ConvertAdapter.ToString(server.ExecuteScalar("select [GroupDescription] from [Lookup - Water Measures] where [Description] = 'Flush little-used outlets weekly'")));
             }
         }
@@ -178,7 +168,7 @@ namespace LifespanTests
         {
             using (var form = new FormSettingsConditions())
             {
-                Assert.Contains("Fair - monitor", AddToLookupList(form, "Fair - monitor"));
+                Assert.Contains("Fair - monitor", ShellJobTests.ListAdd(form, -1, "Fair - monitor"));
                 Assert.Contains(new LookupConditionDao().SelectMultipleLookupCondition().Cast<LookupCondition>(), c => c.Condition == "Fair - monitor");
             }
         }
@@ -189,7 +179,7 @@ namespace LifespanTests
         {
             using (var form = new FormSettingsPropertyAttributes())
             {
-                Assert.Contains("Tenure", AddToLookupList(form, "Tenure"));
+                Assert.Contains("Tenure", ShellJobTests.ListAdd(form, -1, "Tenure"));
                 Assert.Contains(new LookupPropertyAttributeDao().SelectMultipleLookupPropertyAttribute().Cast<LookupPropertyAttribute>(), a => a.Attribute == "Tenure" && a.MenuOrder > 0);
             }
         }

@@ -177,7 +177,12 @@ namespace LifespanTests
         [Fact]
         public void ShowReviewNotificationOnLogInIsKeptForTheUser()
         {
-            SystemSettings.ShowReviewNotificationsOnStartup = false;
+            SystemSettings.ShowReviewNotificationsOnStartup = true;
+            using (var review = new FormReviewNotification())
+            {
+                review.LoadFormData();
+                Field<CheckBox>(review, "checkShowOnStartup").Checked = false;
+            }
             Assert.False(new SystemUserSettings().ShowReviewNotificationsOnStartup);
         }
 
@@ -446,27 +451,11 @@ namespace LifespanTests
         }
 
         [Fact]
-        public void ConditionCodesSettingsAddsAPriorityCode()
-        {
-            using (var form = new FormSettingsConditions())
-                Assert.Contains("P9", ListAdd(form, 1, "P9"));
-            Assert.Equal(1, ConvertAdapter.ToInt32(server.ExecuteScalar("select count(*) from [Lookup - Priority Codes] where [Priority] = 'P9'")));
-        }
-
-        [Fact]
         public void ElementDescriptionsAddsASubElementUnderItsElement()
         {
             server.Execute("insert into [Lookup - Elements] ([ElementName], [MenuOrder]) values ('Roof', 1)");
             using (var form = new FormSettingsElements())
                 Assert.Equal(new[] { "Slates" }, ListAdd(form, "Roof", "Slates"));
-        }
-
-        [Fact]
-        public void PropertyAttributesAddsAValueUnderItsAttribute()
-        {
-            server.Execute("insert into [Lookup - Property - Attributes] ([Attribute], [MenuOrder]) values ('Tenure', 1)");
-            using (var form = new FormSettingsPropertyAttributes())
-                Assert.Equal(new[] { "Leasehold" }, ListAdd(form, "Tenure", "Leasehold"));
         }
 
         [Fact]

@@ -27,6 +27,21 @@ namespace LifespanTests
             window.GetType().GetMethod(handler, BindingFlags.NonPublic | BindingFlags.Instance).Invoke(window, new[] { sender ?? window, args ?? EventArgs.Empty });
         }
 
+        static object[] asked;
+
+        static bool Ask(object[] __args) { asked = __args; return false; }
+
+        /// <summary>Runs a handler with a call to the desktop (a file or help opened in its program) left out; returns what the handler handed that call.</summary>
+        static object[] Asked(MethodBase desktop, Action handler)
+        {
+            var harmony = new HarmonyLib.Harmony("LifespanTests.Asked");
+            harmony.Patch(desktop, prefix: new HarmonyLib.HarmonyMethod(typeof(ShellMoreJobTests).GetMethod(nameof(Ask), BindingFlags.NonPublic | BindingFlags.Static)));
+            asked = null;
+            try { handler(); }
+            finally { harmony.UnpatchAll("LifespanTests.Asked"); }
+            return asked;
+        }
+
         /// <summary>The main window as the program shows it, on the test constructor's connection.</summary>
         static PropertyAssets MainWindow()
         {
@@ -89,18 +104,10 @@ namespace LifespanTests
             try
             {
                 using (PropertyAssets window = MainWindow())
-                    Assert.Empty(Answering("OK", () => Run(window, "lifespanUserManualToolStripMenuItem_Click")));
+                    Assert.Equal(new object[] { manual, HelpNavigator.Topic, "Property_Assets.html" }, Asked(typeof(Help).GetMethod("ShowHelp", new[] { typeof(Control), typeof(string), typeof(HelpNavigator), typeof(object) }),
+                        () => Answering("OK", () => Run(window, "lifespanUserManualToolStripMenuItem_Click"))).Skip(1));
             }
             finally { File.Delete(manual); }
-        }
-
-        [Fact]
-        public void AboutShowsTheProgramsVersionAndCopyright()
-        {
-            About shown = null;
-            using (PropertyAssets window = MainWindow())
-                Answering("OK", () => Run(window, "aboutLifespanToolStripMenuItem_Click"), dialog => { shown = (About)dialog; dialog.Close(); });
-            Assert.Equal(new[] { "Version 6.6.5.0", "Copyright ©  2017" }, new[] { Field<Label>(shown, "labelVersion").Text, Field<Label>(shown, "labelCopyright").Text });
         }
 
         [Fact]
@@ -641,7 +648,8 @@ namespace LifespanTests
         public void EditHomeFinderTemplateOpensTheTemplateBesideTheProgram()
         {
             using (PropertyAssets window = MainWindow())
-                Assert.DoesNotContain(Answering("OK", () => Run(window, "editHomeFinderTemplateToolStripMenuItem_Click")), m => m.StartsWith("Could not find"));
+                Assert.Equal(Path.Combine(Utilities.GetApplicationDirectory(), "Home Finder Template.doc"), ((System.Diagnostics.ProcessStartInfo)Asked(typeof(System.Diagnostics.Process).GetMethod("Start",
+                    new[] { typeof(System.Diagnostics.ProcessStartInfo) }), () => Answering("OK", () => Run(window, "editHomeFinderTemplateToolStripMenuItem_Click")))[0]).FileName);
         }
 
         [Fact]

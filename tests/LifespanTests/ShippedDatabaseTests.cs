@@ -81,40 +81,35 @@ namespace LifespanTests
             }
         }
 
+        // Attributes and Notes > Edit Notes: the notes typed in the window are saved and the panel shows them again.
         [Fact]
-        public void AddressIsCreatedReadChangedAndDeletedThroughItsDao()
+        public void EditedNotesAreSavedAndShownOnThePanel()
         {
+            database.LogOn();
             using (var server = new SQLServer(database.ConnectionString))
             {
-                var dao = new AddressDao();
-                dao.CreateAddress(new Address { UPRN = "T-1", Address1 = "1 O'Neill Street", Town = "Cardiff", Postcode = "CF1 1AA" }, server);
-                Address stored = dao.SelectAddress("T-1", server);
-                Assert.Equal("1 O'Neill Street", stored.Address1);
-                stored.Town = "Newport";
-                dao.UpdateAddress(stored, server);
-                Assert.Equal("Newport", dao.SelectAddress(stored.PropertyCode, server).Town);
-                dao.DeleteAddress(stored.PropertyCode, server);
-                Assert.Equal(0, ConvertAdapter.ToInt32(server.ExecuteScalar("select count(*) from [Surveys - Properties] where UPRN = 'T-1'")));
+                var panel = new Lifespan.UserControlAttributesAndNotes();  // not disposed: on Mono that would end the next dialog at once
+                new AddressDao().CreateAddress(new Address { UPRN = "T-2", Address1 = "2 High Street" }, server);
+                panel.LoadFormData(new AddressDao().SelectAddress("T-2", server).PropertyCode);
+                panel.CreateControl(); System.Windows.Forms.Application.DoEvents();  // as when the panel is first shown
+                ModuleScreenTests.Answering(() => ModuleScreenTests.Click(panel, "editNotesToolStripMenuItem_Click"), "PropertyNotes", "Key with neighbour", "Comments", "Loft not 'accessible'");
+                Assert.Equal(new[] { "Key with neighbour", "Loft not 'accessible'" }, new[] { ModuleScreenTests.Field<System.Windows.Forms.Control>(panel, "PropertyNotes").Text, ModuleScreenTests.Field<System.Windows.Forms.Control>(panel, "Comments").Text });
             }
         }
 
+        // Generic Interface, schedule of rates import: a new rate takes the DETR component marked as the default.
         [Fact]
-        public void NotesAreSavedAndReadBackAndNewRatesTakeTheDefaultDetrComponent()
+        public void ImportedRateTakesTheDefaultDetrComponent()
         {
+            database.LogOn();
             using (var server = new SQLServer(database.ConnectionString))
             {
-                var addresses = new AddressDao();
-                addresses.CreateAddress(new Address { UPRN = "T-2", Address1 = "2 High Street" }, server);
-                int code = addresses.SelectAddress("T-2", server).PropertyCode;
-                var notes = new NotesDao();
-                notes.UpdateNotes(code, "Key with neighbour", "Loft not 'accessible'", server);
-                Assert.Equal("Key with neighbour", notes.SelectPropertyNotes(code, server));
-                Assert.Equal("Loft not 'accessible'", notes.SelectSurveyorsNotes(code, server));
-
-                Assert.Equal(0, new RatesDao().GetDefaultDetrComponentCode(server));
                 server.Execute("insert into [Lookup - DETR Components] ([Component],[Default],[Order]) values ('Roof', 0, 1)");
                 int marked = ConvertAdapter.ToInt32(server.ExecuteScalar("insert into [Lookup - DETR Components] ([Component],[Default],[Order]) values ('Windows', 1, 2); select @@IDENTITY"));
-                Assert.Equal(marked, new RatesDao().GetDefaultDetrComponentCode(server));
+                string file = System.IO.Path.GetTempFileName();
+                System.IO.File.WriteAllText(file, "Detr,Windows,Casement,Timber,Replace,False,Replace,,300,nr,30,,,,");
+                BusinessFunctionTests.RunInterface(6, true, file);
+                Assert.Equal(marked, ConvertAdapter.ToInt32(server.ExecuteScalar("select d.[DetrComponentCode] from [Lookup - Rates Data] d inner join [Lookup - Rates Header] h on h.[RatesHeaderCode] = d.[RatesHeaderCode] inner join [Lookup - Rates Items] i on i.[RatesItemCode] = h.[RatesItemCode] where i.[Item] = 'Casement'")));
             }
         }
 

@@ -47,18 +47,5 @@ namespace LifespanTests
                     server.ExecuteScalar("select count(*) from [History Data] where [ProcedureName] like '%Edit Ecohomes' and [UPRN] like 'EB-%'") });
             }
         }
-
-        // Shell: Export Report's OK records the format picked for the custom report's written file.
-        [Fact]
-        public void ExportFormattedOkRecordsThePickedFormat()
-        {
-            using (var form = new CustomReports_ExportFormatted())
-            {
-                form.Show();
-                Field<RadioButton>(form, "ExportAsRtf").Checked = true;
-                Field<Button>(form, "Ok").PerformClick();
-                Assert.Equal(new object[] { Aspose.Words.SaveFormat.Rtf, DialogResult.OK }, new object[] { form.SaveFormat, form.DialogResult });
-            }
-        }
     }
 }

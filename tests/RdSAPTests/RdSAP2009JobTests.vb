@@ -68,7 +68,7 @@ Public Class RdSAP2009JobTests
 
     ' Job 7: the SAP worksheet report of the rated house.
     <Fact>
-    Public Sub WorksheetReportIsWrittenAsPdf()
+    Public Sub WorksheetReportShowsTheHousesRating()
         Dim calc As New RdSAP2009Calculations
         Dim re As RdSAP2009Data = Nothing, fe As SAP2009Calculations.SAP2009Data = Nothing, c As SAP2009Calculations.a = Nothing
         Assert.True(Rated(calc, re, fe, c), calc.ErrorMessage)
@@ -76,10 +76,19 @@ Public Class RdSAP2009JobTests
         project.Address1 = "1 Mill Lane" : project.PostCode = "YO1 1AA"
         Dim strFile As String = IO.Path.Combine(IO.Path.GetTempPath(), "sap-" & Guid.NewGuid().ToString("N") & ".pdf")
         Call New SAP2009Outputs().Save(strFile, SAP2009Outputs.sapOutputType.sapOutputType_SAP, project, fe, c)
-        Dim doc = PdfSharpCore.Pdf.IO.PdfReader.Open(strFile, PdfSharpCore.Pdf.IO.PdfDocumentOpenMode.Import)
+        Dim strText As String = Text(strFile)
         IO.File.Delete(strFile)
-        Assert.Equal(5, doc.PageCount)
+        ' The address, and the rating and band of section 11a worked out for the house.
+        Assert.Contains("Property Address: 1 Mill Lane, YO1 1AA", strText)
+        Assert.Contains(vbLf & re.SAPrating & vbLf & "E" & vbLf, strText.Substring(strText.IndexOf("11a. SAP Rating")))
     End Sub
+
+    ' The text that pdftotext reads from a written report.
+    Friend Shared Function Text(ByVal strFile As String) As String
+        Using p As Process = Process.Start(New ProcessStartInfo("pdftotext", """" & strFile & """ -") With {.UseShellExecute = False, .RedirectStandardOutput = True})
+            Return p.StandardOutput.ReadToEnd()
+        End Using
+    End Function
 
     ' Job 10: default costs from the shipped Product_IndicativeCosts, per light for E and per
     ' habitable room for L.

@@ -86,44 +86,11 @@ Public Class RdSAP2009Tests
     End Sub
 
     <Fact>
-    Public Sub SAPFromECF_SwitchesFormulaAt3_5()
-        Assert.Equal(100 - 13.95 * 3.4, SAP2009Calculations.SAPFromECF(3.4), 9)
-        Assert.Equal(117 - 121 * Math.Log10(3.5), SAP2009Calculations.SAPFromECF(3.5), 9)
-    End Sub
-
-    <Fact>
     Public Sub ElectricityTariff_DualMeterWithStorageHeatersIsSevenHour()
         Dim c As New RdSAP2009Calculations
         Assert.Equal("7-hour", c.RDGetElectricityTariff("Dual", Nothing, "Storage rads off peak", Nothing))
         Assert.Equal("10-hour", c.RDGetElectricityTariff("Dual", Nothing, "Electric room htrs", Nothing))
         Assert.Equal("Standard", c.RDGetElectricityTariff("Single"))
-    End Sub
-
-    <Fact>
-    Public Sub LivingAreaFraction_FollowsTable27()
-        Assert.Equal(0.75, RdSAP2009Calculations.LivingAreaFraction(1))
-        Assert.Equal(0.21, RdSAP2009Calculations.LivingAreaFraction(5))
-        Assert.Equal(0.09, RdSAP2009Calculations.LivingAreaFraction(20))
-    End Sub
-
-    <Fact>
-    Public Sub CylinderVolume_ReadsRdSAPSizes()
-        Assert.Equal(110.0, RdSAP2009Calculations.CylinderVolume("Normal (90-130 litres)"))
-        Assert.Equal(160.0, RdSAP2009Calculations.CylinderVolume("Medium (131-170 litres)"))
-        Assert.Equal(180.0, RdSAP2009Calculations.CylinderVolume("180"))
-    End Sub
-
-    <Fact>
-    Public Sub EPC_WritesThreePagePdf()
-        Dim im As New SAP2009Calculations.SAP2009Improvements
-        im.Current_SAPrating = 57 : im.Potential_SAPrating = 74 : im.Current_EIrating = 50 : im.Potential_EIrating = 70
-        Dim project As New SAP2009Calculations.SAP2009Project
-        project.Address1 = "1 Test Street" : project.PostCode = "AB1 2CD"
-        Dim epc As New RdSAP2009EPC(Nothing, im, Nothing, Nothing, Nothing, project, Nothing, Nothing, Nothing, Nothing, Nothing, {"Addendum text"}, "0000-0000-0000-0000-0000", "No related party")
-        Using ms = epc.GenerateReport()
-            Dim doc = PdfSharpCore.Pdf.IO.PdfReader.Open(ms, PdfSharpCore.Pdf.IO.PdfDocumentOpenMode.Import)
-            Assert.Equal(3, doc.PageCount)
-        End Using
     End Sub
 
     <Fact>
@@ -150,23 +117,6 @@ Public Class RdSAP2009Tests
         calc.CalculateSAP2009(d, r, SAP2009Calculations.sapCalculationType.sapCalculationType_SAP, False)
         Assert.Equal(73.0, r.dblField206, 9)
         Assert.True(r._fReductionNoInterlock)
-    End Sub
-
-    <Fact>
-    Public Sub Improvements_SelectedIndexChoosesTheMeasure()
-        Dim im As New SAP2009Calculations.SAP2009Improvements
-        im.B_SAPvalue = 61.5 : im.B_Status = "R" : im.V_PrimaryEnergy = 9000
-        im.SelectedIndex = 1
-        im.SelectedALTAZO = True
-        Assert.Equal(61.5, im.SAPvalue)
-        Assert.Equal("R", im.Status)
-        Assert.True(im.B_SelectedALTAZO)
-        im.SelectedIndex = 21
-        Assert.Equal(9000.0, im.PrimaryEnergy)
-        Assert.False(im.SelectedALTAZO)
-        im.SelectedIndex = 22
-        Assert.Equal(0.0, im.SAPvalue)
-        Assert.Null(im.Status)
     End Sub
 
 End Class

@@ -10,7 +10,7 @@ Public Class RdSAP2009AltazoJobTests
 
     ' 001 job 8: the summary report of a potential assessment with loft insulation chosen.
     <Fact>
-    Public Sub CarbonInHomesSummaryIsWrittenAsPdf()
+    Public Sub CarbonInHomesSummaryShowsTheChosenMeasures()
         Dim def As New SAP2009Outputs.sCarbonInHomes_Def
         def.ProjectCode = 9073 : def.AssessmentName = "Estate P" : def.AssessmentDate = #3/1/2026# : def.AssessmentType = "Potential Assessment"
         def.SubsetType = "All Properties" : def.SubsetName = ""
@@ -22,9 +22,11 @@ Public Class RdSAP2009AltazoJobTests
         results.Init(False)
         Dim strFile As String = IO.Path.Combine(IO.Path.GetTempPath(), "ciha-" & Guid.NewGuid().ToString("N") & ".pdf")
         Call New SAP2009Outputs().SaveALTAZO(strFile, SAP2009Outputs.sapOutputType.altazoOutputType_Summary, "Assessment Name : Estate P", def, results)
-        Dim doc = PdfSharpCore.Pdf.IO.PdfReader.Open(strFile, PdfSharpCore.Pdf.IO.PdfDocumentOpenMode.Import)
+        Dim strText As String = RdSAP2009JobTests.Text(strFile)
         IO.File.Delete(strFile)
-        Assert.Equal(1, doc.PageCount)
+        ' The assessment named, loft insulation marked chosen and the other measures not.
+        Assert.Contains("Assessment Name : Estate P", strText)
+        Assert.Contains("(Y) A. Loft insulation" & vbLf & "(N) B. Measure B", strText)
     End Sub
 End Class
 

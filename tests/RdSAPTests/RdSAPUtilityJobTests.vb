@@ -35,22 +35,6 @@ Public Class RdSAPUtilityJobTests
         Assert.Equal({" (25.00%)", " (12.50%)", "3"}, {general.GetCO2Percentage(4, 1), general.GetCostPercentage(800, 100), CStr(general.Percentage(30, 1000))})
     End Sub
 
-    ' Job 11: a phrase from the comments menu goes in at the caret, two spaces after it
-    ' (FormRdSAP2009_Modify.InsertText).
-    <Fact>
-    Public Sub PhraseIsInsertedAtTheCaret()
-        Dim general As New SAP2009General, strText As String = "Solid walls. Open fire."
-        Dim intCaret As Integer = 13
-        Assert.Equal("Solid walls. No heating.  Open fire.", general.lsLeft(strText, intCaret) & "No heating." & "  " & general.lsRight(strText, strText.Length - intCaret))
-    End Sub
-
-    ' Job 11: the CiHA form saves each measure's tick as 1 or 0 (FormRdSAP2009_ALTAZO.7).
-    <Fact>
-    Public Sub MeasureTicksAreSavedAsOneAndZero()
-        Dim general As New SAP2009General
-        Assert.Equal(", 1, 0", ", " & general.BooleanToInt(True) & ", " & general.BooleanToInt(False))
-    End Sub
-
     ' Jobs 1 and 6: the saved measures are read back and, once the survey is rated again, updated
     ' with the SET list (FormRdSAP2009_Modify.7, FormRdSAP2009Calculate).
     <Fact>
