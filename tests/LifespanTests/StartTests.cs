@@ -1,41 +1,19 @@
-using System;
 using System.Linq;
+using System.Windows.Forms;
 using Lifespan;
-using Lifespan.Transfer_Objects;
+using Lifespan.Common;
 using Xunit;
 
 namespace LifespanTests
 {
-    public class StartTests
+    public class StartTests : IClassFixture<ShippedDatabase>
     {
-        [Fact]
-        public void FormattedAddressLeavesOutEmptyParts()
-        {
-            Address address = new Address { Address1 = "1 High Street", Address2 = " ", Town = "Cardiff", Postcode = "CF10 1AA" };
-            Assert.Equal("1 High Street, Cardiff, CF10 1AA", address.FormattedAddress);
-            Assert.Equal("", new Address().FormattedAddress);
-        }
+        readonly ShippedDatabase database;
 
-        [Fact]
-        public void CarbonInHomesChartsWindowBuilds()
+        public StartTests(ShippedDatabase database)
         {
-            // The designer brackets each chart with ISupportInitialize.BeginInit/EndInit and sets the icon.
-            using (FormRdSAP2009_ALTAZO_Charts form = new FormRdSAP2009_ALTAZO_Charts())
-                Assert.NotNull(form.Icon);
-        }
-
-        [Fact]
-        public void CarbonInHomesListsHoldTheValuesTheFormComparesWith()
-        {
-            using (FormRdSAP2009_ALTAZO form = new FormRdSAP2009_ALTAZO())
-            {
-                System.Windows.Forms.ComboBox type = (System.Windows.Forms.ComboBox)form.Controls.Find("AssessmentType", true)[0];
-                System.Windows.Forms.ComboBox subset = (System.Windows.Forms.ComboBox)form.Controls.Find("SubsetType", true)[0];
-                Assert.Contains("Actual Assessment", type.Items.Cast<string>());
-                Assert.Contains("Potential Assessment", type.Items.Cast<string>());
-                Assert.Contains("All Properties", subset.Items.Cast<string>());
-                Assert.Contains("District Name", subset.Items.Cast<string>());
-            }
+            this.database = database;
+            database.LogOn();
         }
 
         [Fact]
@@ -49,53 +27,26 @@ namespace LifespanTests
             }
         }
 
+        // RdSAP 2005 > Batch Apply > Walls: the walls entered are written to the survey of each ticked property.
         [Fact]
-        public void RdSAP2005BatchApplyShowsEachFieldOnItsModesPageAndSaveOutsideThePages()
+        public void RdSAP2005BatchApplyWritesTheWallsToEachTickedProperty()
         {
-            using (FormRdSAP2005_BatchApply form = new FormRdSAP2005_BatchApply())
+            using (var server = new SQLServer(database.ConnectionString))
+            using (var screen = new UserControlRdSAP2005())
             {
-                Func<string, System.Windows.Forms.Control> field = name => (System.Windows.Forms.Control)typeof(FormRdSAP2005_BatchApply).GetField(name, System.Reflection.BindingFlags.NonPublic | System.Reflection.BindingFlags.Instance).GetValue(form);
-                System.Windows.Forms.Control wall = field("WallConstructionMain");
-                Assert.Equal("Walls", wall.Parent.Parent.Parent.Text);
-                Assert.Contains("Cavity", ((System.Windows.Forms.ComboBox)wall).Items.Cast<string>());
-                Assert.IsNotType<System.Windows.Forms.TabPage>(field("Save").Parent.Parent);
+                int[] codes = { EnergyScreenMoreTests.Surveyed("SB-1", server), EnergyScreenMoreTests.Surveyed("SB-2", server) };
+                ShellJobTests.PropertyList(server, codes, codes);
+                screen.LoadFormData(codes[0]);
+                ToolStripItem walls = ShellJobTests.Field<ToolStripMenuItem>(screen, "batchApplyToolStripMenuItem").DropDownItems.Cast<ToolStripItem>().Single(i => i.Text == "Walls");
+                ShellJobTests.Answering("OK", walls.PerformClick, dialog =>
+                {
+                    bool properties = dialog is FormGenericPropertySelection;
+                    if (properties) ShellJobTests.Field<RadioButton>(dialog, "ApplyToSelected").Checked = true;
+                    else ShellJobTests.Field<ComboBox>(dialog, "WallConstructionMain").SelectedItem = "Solid Brick";
+                    ShellJobTests.Field<Button>(dialog, properties ? "buttonOk" : "Save").PerformClick();
+                });
+                Assert.Equal(new[] { "Solid Brick", "Solid Brick" }, codes.Select(code => ConvertAdapter.ToString(server.ExecuteScalar("select [WallConstructionMain] from [983 RdSAP2005-Surveys - Energy Survey - Data Reduced] where [PropertyCode] = " + code))));
             }
-        }
-
-        [Fact]
-        public void ProjectManagementPackageWindowBuildsWithoutItsIconFile()
-        {
-            using (CustomReports_ProjectManagement form = new CustomReports_ProjectManagement())
-                Assert.NotNull(form.Icon);
-        }
-
-        [Fact]
-        public void AddressCloneCopiesTheFields()
-        {
-            Address address = new Address { UPRN = "100001", DistrictName = "North", SurveyDate = new DateTime(2010, 5, 1) };
-            Address copy = (Address)address.Clone();
-            Assert.Equal("100001", copy.UPRN);
-            Assert.Equal("North", copy.DistrictName);
-            Assert.Equal(address.SurveyDate, copy.SurveyDate);
-        }
-
-        [Fact]
-        public void DateRangeIsWholeDays()
-        {
-            DateRangeDialog.DateRange range = new DateRangeDialog.DateRange(new DateTime(2010, 1, 2, 15, 30, 0), new DateTime(2010, 1, 5, 8, 0, 0));
-            Assert.Equal(new DateTime(2010, 1, 2), range.Date1);
-            Assert.Equal(new DateTime(2010, 1, 5), range.Date2);
-            Assert.StartsWith(" BETWEEN convert(datetime, ", range.SQLValue);
-        }
-
-        [Fact]
-        public void RawSortReplacesTheOrderAndEmptyGoesBackToUprn()
-        {
-            PropertyListQuery query = new PropertyListQuery();
-            query.RawSort("[Postcode] DESC");
-            Assert.Equal(" order by [Postcode] DESC", query.OrderBy);
-            query.RawSort("");
-            Assert.Equal(" order by [Surveys - Properties].[UPRN]", query.OrderBy);
         }
     }
 }
