@@ -4,8 +4,10 @@ Option Explicit On
 ''' <summary>
 ''' RdSAP 2009 improvement measures (SAP 2009 Appendix T): each applicable measure is applied on
 ''' top of those already kept, the dwelling is rated again and the measure is kept when the SAP
-''' rating rises by at least one point. Lighting, solar water heating, PV and wind (E, N, U, V)
-''' follow in SAP2009Outputs.CalculateImprovementMeasures.
+''' rating rises by at least one point. The measures are tried in letter order, as the CiHA sums
+''' take each step from the letter before: lighting (E) and solar water heating (N) in their places
+''' here, PV and wind (U, V) after T in SAP2009Outputs.CalculateImprovementMeasures. The potential
+''' dwelling is the one after M (the lower and higher cost measures), the enhanced one after V.
 ''' </summary>
 Partial Public Class RdSAP2009Calculations
     Inherits SAP2009Outputs
@@ -60,6 +62,14 @@ Partial Public Class RdSAP2009Calculations
             Function(ByRef RE As RdSAP2009Data, ByVal En As SAP2009Data)
                 If RE._PercentDraughtStripped >= 100 Then Return False
                 RE._PercentDraughtStripped = 100
+                Return True
+            End Function)
+        ' E: low energy lights in all fixed outlets, where fewer than three in four have them.
+        If RE_Enhanced.LELPercentage >= 75 Then SetMeasure(IM, "E", "Status", "AI")
+        TryMeasure("E", 35, RE_Enhanced, Energy_Enhanced, Calculations_Enhanced, Energy_Normal, IM, intCalculationType,
+            Function(ByRef RE As RdSAP2009Data, ByVal En As SAP2009Data)
+                If RE.LELPercentage >= 75 Then Return False
+                RE.LELPercentage = 100
                 Return True
             End Function)
         ' F: cylinder thermostat.
@@ -125,6 +135,16 @@ Partial Public Class RdSAP2009Calculations
                 RE.HeatingCodePrimary = 502
                 Return True
             End Function)
+        ' The potential dwelling: every kept lower and higher cost measure (A to M).
+        Dim RE_Potential As RdSAP2009Data = RE_Enhanced
+        ' N: solar water heating for a house or bungalow.
+        If RE_Enhanced.SolarHeatingPresent Then SetMeasure(IM, "N", "Status", "AI")
+        TryMeasure("N", 19, RE_Enhanced, Energy_Enhanced, Calculations_Enhanced, Energy_Normal, IM, intCalculationType,
+            Function(ByRef RE As RdSAP2009Data, ByVal En As SAP2009Data)
+                If RE.SolarHeatingPresent Or (RE.DwellingType1 <> "House" And RE.DwellingType1 <> "Bungalow") Then Return False
+                RE.SolarHeatingPresent = True
+                Return True
+            End Function)
         ' O: double glazing of the single-glazed windows.
         TryMeasure("O", 8, RE_Enhanced, Energy_Enhanced, Calculations_Enhanced, Energy_Normal, IM, intCalculationType,
             Function(ByRef RE As RdSAP2009Data, ByVal En As SAP2009Data)
@@ -167,9 +187,13 @@ Partial Public Class RdSAP2009Calculations
                 Return InstallGasCondensingBoiler(RE, En, True, True, False, True)
             End Function)
 
-        ' E, N, U, V and the current/potential totals, on the SAP data.
-        Dim Calculations_Enhanced2 As a = Nothing
+        ' U, V and the current energy use, on the SAP data; the potential energy use is that of the
+        ' dwelling after M, at the latest fuel prices as there.
+        Dim Calculations_Enhanced2 As a = Nothing, Energy_Potential As SAP2009Data = Nothing, Calc_Potential As a = Nothing
         Dim fOK As Boolean = CalculateImprovementMeasures(Energy_Normal, Energy_Enhanced, Calculations_Enhanced, IM, EnergyUse, Calculations_Enhanced2)
+        UseLatestFuelPrices = True
+        If CalculateRDSAP2009(RE_Potential, Energy_Potential, Calc_Potential, intCalculationType, False) Then CalculateEnergyUse(Energy_Potential, Calc_Potential, EnergyUse.Potential_EnergyUse, EnergyUse.Potential_CO2Emissions, EnergyUse.Potential_LightingCost, EnergyUse.Potential_HeatingCost, EnergyUse.Potential_HWCost)
+        UseLatestFuelPrices = False
         ' The measures are rated with the short statuses; the forms and outputs read the full ones.
         For Each strLetter As String In "ABCDEFGHIJKLMNOPQRSTUV".Select(Function(c) CStr(c))
             Select Case CStr(GetType(SAP2009Improvements).GetField(strLetter & "_Status").GetValue(IM))
@@ -187,25 +211,17 @@ Partial Public Class RdSAP2009Calculations
         IM.Current_EIband = Energy_Normal.EIBand
         IM.Current_CO2emissions = Energy_Normal.CO2Emissions
         IM.Current_EnergyCost = Energy_Normal.EnergyCost
-        IM.Potential_CO2emissions = Energy_Enhanced.CO2Emissions
-        IM.Potential_EnergyCost = Energy_Enhanced.EnergyCost
         IM.Current_PrimaryEnergy = Energy_Normal.PrimaryEnergy
         IM.Current_CO2emissionsKG = Energy_Normal.CO2Emissions * 1000
-        IM.Potential_PrimaryEnergy = Energy_Enhanced.PrimaryEnergy
-        IM.Potential_CO2emissionsKG = Energy_Enhanced.CO2Emissions * 1000
-        IM.Enhanced_PrimaryEnergy = Energy_Enhanced.PrimaryEnergy
-        IM.Enhanced_CO2emissionsKG = Energy_Enhanced.CO2Emissions * 1000
-        IM.Enhanced_CO2emissions = Energy_Enhanced.CO2Emissions
-        IM.Enhanced_EnergyCost = Energy_Enhanced.EnergyCost
         ' The CiHA sums take each measure's step from the measure before it in letter order, so a
-        ' measure not kept leaves the dwelling as the one before it (the current figures before A).
+        ' measure not kept leaves the dwelling as the one before it (the current figures before A);
+        ' the potential figures are those after M, the enhanced ones those after V.
         Dim strPrevious As String = "Current"
         For Each strLetter As String In "ABCDEFGHIJKLMNOPQRSTUV".Select(Function(c) CStr(c))
-            If CStr(GetType(SAP2009Improvements).GetField(strLetter & "_Status").GetValue(IM)) <> s_R Then
-                For Each strName As String In {"SAPvalue", "SAPrating", "SAPband", "EIvalue", "EIrating", "EIband", "CO2emissions", "CO2emissionsKG", "PrimaryEnergy", "EnergyCost"}
-                    SetMeasure(IM, strLetter, strName, GetType(SAP2009Improvements).GetField(strPrevious & "_" & strName).GetValue(IM))
-                Next
-            End If
+            For Each strName As String In {"SAPvalue", "SAPrating", "SAPband", "EIvalue", "EIrating", "EIband", "CO2emissions", "CO2emissionsKG", "PrimaryEnergy", "EnergyCost"}
+                If CStr(GetType(SAP2009Improvements).GetField(strLetter & "_Status").GetValue(IM)) <> s_R Then SetMeasure(IM, strLetter, strName, GetType(SAP2009Improvements).GetField(strPrevious & "_" & strName).GetValue(IM))
+                If strLetter = "M" Or strLetter = "V" Then SetMeasure(IM, If(strLetter = "M", "Potential", "Enhanced"), strName, GetType(SAP2009Improvements).GetField(strLetter & "_" & strName).GetValue(IM))
+            Next
             strPrevious = strLetter
         Next
         fCalculateImprovements = False
@@ -246,7 +262,7 @@ Partial Public Class RdSAP2009Calculations
         SetMeasure(IM, strLetter, "PrimaryEnergy", Energy_Try.PrimaryEnergy)
         SetMeasure(IM, strLetter, "EnergyCost", Energy_Try.EnergyCost)
         SetMeasure(IM, strLetter, "CostSaving", Energy_Enhanced.EnergyCost - Energy_Try.EnergyCost)
-        SetMeasure(IM, strLetter, "IndicativeCost", GetIndicativeCost(strLetter, 0, 0, RE_Try.NoOfRooms))
+        SetMeasure(IM, strLetter, "IndicativeCost", GetIndicativeCost(strLetter, RE_Enhanced.NoOfLights, RE_Enhanced.NoOfLEL, RE_Try.NoOfRooms))
         RE_Enhanced = RE_Try
         Energy_Enhanced = Energy_Try
         Calculations_Enhanced = Calc_Try

@@ -21,6 +21,8 @@ Partial Public Class SAP2009Outputs
     ''' whether a measure is kept. Energy_Normal2 is run with it True and gives cost savings and
     ''' energy use. Returns the result of the last calculation run inside a measure, or True if no
     ''' measure was tried.
+    ''' Lighting and solar water heating are tried only when they come in unrated: the RdSAP driver
+    ''' rates them in their letter places and hands in the dwelling with them.
     ''' </summary>
     Public Function CalculateImprovementMeasures(ByRef Energy_Normal As SAP2009Data, ByRef Energy_Enhanced As SAP2009Data, ByRef Calculations_Enhanced As a, ByRef IM As SAP2009Improvements, ByRef EnergyUse As SAP2009EnergyUse, ByRef Calculations_Enhanced2 As a) As Boolean
 
@@ -46,6 +48,7 @@ Partial Public Class SAP2009Outputs
         dblVol_Heded = 0
         dblDefVol_Heded = 0
         blnResult = True
+        Dim fENRated As Boolean = IM.E_Status <> vbNullString
 
         strCalculationType = "SAPi"
 
@@ -61,8 +64,8 @@ Partial Public Class SAP2009Outputs
         UseLatestFuelPrices = True
 
         'In models case the iterations of the calculation has caused the results to change even with no
-        'improvement measures so ensure that the base calculation is retained.
-        Energy_Normal2 = Energy_Normal
+        'improvement measures so ensure that the base calculation is retained: the dwelling handed in.
+        Energy_Normal2 = Energy_Enhanced
         CalculateSAP2009(Energy_Normal2, Calculations_Enhanced2, sapCalculationType.sapCalculationType_SAP, False)
 
         ' UseLatestFuelPrices is True here, so the Current energy figures below are at the latest
@@ -103,7 +106,7 @@ Partial Public Class SAP2009Outputs
         'Calculate the enhanced energy use with no improvements.
         CalculateEnergyUse(Energy_Current, Calculations_Current, EnergyUse.Enhanced_EnergyUse, EnergyUse.Enhanced_CO2Emissions, EnergyUse.Enhanced_LightingCost, EnergyUse.Enhanced_HeatingCost, EnergyUse.Enhanced_HWCost)
         'v8 v9.3
-        If Energy_Normal.PercentLowEnergyLights < intColWidthALTAZO Then
+        If Not fENRated And Energy_Normal.PercentLowEnergyLights < intColWidthALTAZO Then
 
             ' Keeps the state before this upgrade so it can be put back if the gain is too small.
             Energy_Type1_Before = Energy_Enhanced
@@ -138,11 +141,11 @@ Partial Public Class SAP2009Outputs
                 Calculations_Enhanced2 = Calculations_Type2
             End If
 
-        ElseIf Energy_Normal.PercentLowEnergyLights >= intColWidthALTAZO Then
+        ElseIf Not fENRated And Energy_Normal.PercentLowEnergyLights >= intColWidthALTAZO Then
             IM.E_Status = "AI"
         End If
 
-        If IM.E_Status = "R" Then
+        If Not fENRated And IM.E_Status = "R" Then
             IM.E_RecNumber = 35
             IM.E_SAPvalue = Energy_Enhanced.SAPValue
             IM.E_EIvalue = Energy_Enhanced.EIValue
@@ -182,7 +185,7 @@ Partial Public Class SAP2009Outputs
 
             'Calculate the energy use of the improvement measures.
             CalculateEnergyUse(Energy_Normal2, Calculations_Enhanced2, EnergyUse.Potential_EnergyUse, EnergyUse.Potential_CO2Emissions, EnergyUse.Potential_LightingCost, EnergyUse.Potential_HeatingCost, EnergyUse.Potential_HWCost)
-        Else
+        ElseIf Not fENRated Then
 
             ' Clears the E_ results when the measure is not kept, so no figures from an earlier
             ' call remain.
@@ -202,7 +205,7 @@ Partial Public Class SAP2009Outputs
         End If
 
         ' report A500, Solar Hot Water system.
-        If (Energy_Normal.DwellingType1 = "House" Or Energy_Normal.DwellingType1 = "Bungalow") _
+        If Not fENRated And (Energy_Normal.DwellingType1 = "House" Or Energy_Normal.DwellingType1 = "Bungalow") _
             And Energy_Normal.SolarHeatingPresent = False Then
 
             sqlOpenConnection()
@@ -355,14 +358,14 @@ Partial Public Class SAP2009Outputs
                 Calculations_Enhanced2 = Calculations_Type2
             End If
 
-        ElseIf (Energy_Normal.DwellingType1 = "House" Or Energy_Normal.DwellingType1 = "Bungalow") _
+        ElseIf Not fENRated And (Energy_Normal.DwellingType1 = "House" Or Energy_Normal.DwellingType1 = "Bungalow") _
         And Energy_Normal.SolarHeatingPresent = True Then
             IM.N_Status = "AI"
-        ElseIf Energy_Normal.DwellingType1 <> "House" And Energy_Normal.DwellingType1 <> "Bungalow" Then
+        ElseIf Not fENRated And Energy_Normal.DwellingType1 <> "House" And Energy_Normal.DwellingType1 <> "Bungalow" Then
             IM.N_Status = "NA"
         End If
 
-        If IM.N_Status = "R" Then
+        If Not fENRated And IM.N_Status = "R" Then
             IM.N_RecNumber = 19
             IM.N_SAPvalue = Energy_Enhanced.SAPValue
             IM.N_EIvalue = Energy_Enhanced.EIValue
@@ -393,7 +396,7 @@ Partial Public Class SAP2009Outputs
 
             'Calculate the energy use of the improvement measures.
             CalculateEnergyUse(Energy_Normal2, Calculations_Enhanced2, EnergyUse.Enhanced_EnergyUse, EnergyUse.Enhanced_CO2Emissions, EnergyUse.Enhanced_LightingCost, EnergyUse.Enhanced_HeatingCost, EnergyUse.Enhanced_HWCost)
-        Else
+        ElseIf Not fENRated Then
             ' Clears the N_ results when the measure is not kept or is not applicable.
             IM.N_RecNumber = 0
             IM.N_SAPvalue = 0

@@ -19,6 +19,8 @@ Public Class SAP2009sqlInterface
     Private Shared ConnectionString As String
 
     Public Shared Sub sqlSetConnectionString(ByVal strConnectionString As String)
+        ' A connection left open on the former database is not used for the new one.
+        sqlCloseConnection() : sqlCloseConnection2()
         ConnectionString = strConnectionString
     End Sub
 

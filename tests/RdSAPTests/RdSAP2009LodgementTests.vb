@@ -55,6 +55,17 @@ Public Class RdSAP2009LodgementTests
         Assert.Equal("SAP Improvement Too Small", im.A_Status)
     End Sub
 
+    ' EPC.pdf's potential costs and CO2 are those of the dwelling with its kept measures (A to M): the
+    ' gas semi's cavity fill, draught-proofing, lighting and boiler bring its heating and hot water down.
+    <Fact>
+    Public Sub PotentialCostsAreThoseWithTheKeptMeasures()
+        Dim re = RdSAP2009DatabaseTests.Dwelling(True), fe As SAP2009Calculations.SAP2009Data = Nothing, c As SAP2009Calculations.a = Nothing
+        Dim im As SAP2009Calculations.SAP2009Improvements = Nothing, eu As SAP2009Calculations.SAP2009EnergyUse = Nothing
+        Rate(re, fe, c, im, eu)
+        Assert.True(eu.Potential_HeatingCost < eu.Current_HeatingCost And eu.Potential_HWCost < eu.Current_HWCost, eu.Potential_HeatingCost & " " & eu.Potential_HWCost)
+        Assert.Equal(Math.Round(im.Potential_CO2emissions, 1), eu.Potential_CO2Emissions)
+    End Sub
+
     ' The lodgement XML carries the disclosure code the edit form stores (ED_RPD.Code).
     <Fact>
     Public Sub LodgementXmlCarriesTheStoredRelatedPartyCode()

@@ -7,6 +7,8 @@ Public Class RdSAP2009MeasureTests
     ' The CiHA sums take each measure's step from the measure before it: a pre-1919 stone house with
     ' an old floor-standing gas boiler gets some measures and not others, and each measure not kept
     ' shows the figures the dwelling has after the measure before it, while E's figures are its own.
+    ' The measures are tried in letter order, so each kept one steps up from the letter before it and
+    ' the steps lead to the potential figures (after M) and the enhanced ones (after V).
     <Fact>
     Public Sub MeasureNotKeptCarriesTheFiguresBeforeIt()
         Dim r As New RdSAP2009Data
@@ -37,13 +39,14 @@ Public Class RdSAP2009MeasureTests
         Assert.True(im.E_EnergyCost > 0 And im.E_CO2reduction > 0)
         Dim strPrevious As String = "Current"
         For Each strLetter As String In "ABCDEFGHIJKLMNOPQRSTUV".Select(Function(x) CStr(x))
-            If im.GetType().GetField(strLetter & "_Status").GetValue(im).ToString() <> SAP2009Calculations.s_R Then
-                For Each strName As String In {"SAPvalue", "EIvalue", "CO2emissions", "EnergyCost", "PrimaryEnergy"}
-                    Assert.Equal(f(strPrevious, strName), f(strLetter, strName))
-                Next
-            End If
+            Dim fKept As Boolean = im.GetType().GetField(strLetter & "_Status").GetValue(im).ToString() = SAP2009Calculations.s_R
+            For Each strName As String In {"SAPvalue", "EIvalue", "CO2emissions", "EnergyCost", "PrimaryEnergy"}
+                If Not fKept Then Assert.Equal(f(strPrevious, strName), f(strLetter, strName))
+                If fKept Then Assert.True((f(strLetter, strName) - f(strPrevious, strName)) * If(strName.EndsWith("value"), 1, -1) >= 0, strLetter & " " & strName)
+            Next
             strPrevious = strLetter
         Next
+        Assert.Equal({f("M", "SAPvalue"), f("M", "CO2emissions"), f("V", "SAPvalue"), f("V", "EnergyCost")}, {im.Potential_SAPvalue, im.Potential_CO2emissions, im.Enhanced_SAPvalue, im.Enhanced_EnergyCost})
     End Sub
 
 End Class
