@@ -208,6 +208,12 @@ Partial Public Class RdSAP2009Calculations
             End If
             strPrevious = strLetter
         Next
+        ' A Scottish dwelling's EPCData and Improvements reports and lodgement XML print the potential from the S_Potential_ fields.
+        If RE_Normal.Region = "Scotland" Then
+            For Each strName As String In {"SAPvalue", "SAPrating", "SAPband", "EIvalue", "EIrating", "EIband", "CO2emissions", "EnergyCost"}
+                SetMeasure(IM, "S_Potential", strName, GetType(SAP2009Improvements).GetField("Potential_" & strName).GetValue(IM))
+            Next
+        End If
         fCalculateImprovements = False
         Return fOK
     End Function

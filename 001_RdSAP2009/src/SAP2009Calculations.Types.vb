@@ -93,7 +93,7 @@ Partial Public Class SAP2009Calculations
         Public ACFuel As String
         Public ACSEERValue As Double
         Public ACSystemType As String
-        Public ApprovedInsulationScheme As String
+        Public ApprovedInsulationScheme As Boolean
         Public BoilerCode As Long
         Public BoilerCode2 As Long
         Public BoilerDHWOnly2 As String

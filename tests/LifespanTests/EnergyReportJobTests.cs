@@ -37,7 +37,7 @@ namespace LifespanTests
         }
 
         /// <summary>The text that pdftotext reads from the file.</summary>
-        static string Text(string pdf)
+        internal static string Text(string pdf)
         {
             using (var process = System.Diagnostics.Process.Start(new System.Diagnostics.ProcessStartInfo("pdftotext", "\"" + pdf + "\" -") { UseShellExecute = false, RedirectStandardOutput = true }))
                 return process.StandardOutput.ReadToEnd();

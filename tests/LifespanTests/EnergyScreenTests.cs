@@ -45,9 +45,35 @@ namespace LifespanTests
             r.HeatingCodePrimary = 102; r.PrimaryHeatingGroup = 1; r.BoilerSelect = "SAP 2009 Table 4b"; r.PrimaryHeatingControlType = "Programmer, room thermostat and TRVs";
             r.PrimaryHeatingEmitterType = "Radiators"; r.PrimaryHeatingType1_2 = "None"; r.SecondaryHeatingType1 = "None"; r.MeterType = "Single"; r.MainsGasAvailable = true;
             r.WaterHeatingType = "From main heating system"; r.WaterHeatingFuel = "Gas"; r.CylinderSize = "Normal (90-130 litres)"; r.CylinderStatPresent = true;
-            r.CylinderInsulationType = "Foam"; r.CylinderInsulationThickness = "25mm";
+            r.CylinderInsulationType = "Foam"; r.CylinderInsulationThickness = "25mm"; r.NoOfLights = 8; r.NoOfLEL = 4;
             return r;
         }
+
+        // The gas semi saved on a new property, as Edit on the RdSAP 2009 panel finds it.
+        static int Surveyed(SQLServer server, string uprn)
+        {
+            int code = NewProperty(server, uprn);
+            var sap = new RdSAP2009.RdSAP2009Calculations();
+            server.Execute("insert into [P_Data_RDSAP] (" + sap.FormatReducedEnergyFieldNames() + ") values (" + sap.FormatReducedEnergyFieldValues(GasSemi(code)) + ")");
+            return code;
+        }
+
+        // Edit on the panel: the form opens the survey, the user changes it, ticks Save Reports, presses Calculate and Save.
+        static void CalculateAndSave(int code, System.Action<FormRdSAP2009_Modify> change)
+        {
+            using (var form = new FormRdSAP2009_Modify())
+            {
+                form.SetMode_Normal();
+                form.LoadData(code, false);
+                form.Show();
+                change(form);
+                ((CheckBox)form.Controls.Find("SaveReports", true)[0]).Checked = true;
+                ((Button)form.Controls.Find("btnCalculate", true)[0]).PerformClick();
+                ((Button)form.Controls.Find("btnSave", true)[0]).PerformClick();
+            }
+        }
+
+        static string Outputs(int code) { return Path.Combine(SystemSettings.TempPath, "RdSAP2009Outputs", "pID_" + code); }
 
         // Saving an RdSAP 2009 survey with 2 of 10 low-energy outlets stores 20%, 001's version, and the certificate the Output Documents menu opens.
         [Fact]
@@ -56,25 +82,40 @@ namespace LifespanTests
             SystemSettings.TempPath = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), "e2-" + System.Guid.NewGuid().ToString("N"))).FullName;
             using (var server = new SQLServer(database.ConnectionString))
             {
-                int code = NewProperty(server, "E2-1");
-                var sap = new RdSAP2009.RdSAP2009Calculations();
-                var re = GasSemi(code);
-                server.Execute("insert into [P_Data_RDSAP] (" + sap.FormatReducedEnergyFieldNames() + ") values (" + sap.FormatReducedEnergyFieldValues(re) + ")");
-                using (var form = new FormRdSAP2009_Modify())
-                {
-                    form.SetMode_Normal();
-                    form.LoadData(code, false);
-                    form.Show();
-                    form.NoOfLights.Text = "10";
-                    form.NoOfLEL.Text = "2";
-                    ((CheckBox)form.Controls.Find("SaveReports", true)[0]).Checked = true;
-                    ((Button)form.Controls.Find("btnCalculate", true)[0]).PerformClick();
-                    ((Button)form.Controls.Find("btnSave", true)[0]).PerformClick();
-                }
+                int code = Surveyed(server, "E2-1");
+                CalculateAndSave(code, form => { form.NoOfLights.Text = "10"; form.NoOfLEL.Text = "2"; });
                 var row = server.GetDataRow("select [LELPercentage], [SAPversion] from [P_Data_RDSAP] where [PropertyCode] = " + code);
                 Assert.Equal(20, ConvertAdapter.ToInt32(row["LELPercentage"]));
                 Assert.Equal(RdSAP2009.SAP2009Calculations.SAP_VERSION, row["SAPversion"]);
-                Assert.True(File.Exists(Path.Combine(SystemSettings.TempPath, "RdSAP2009Outputs", "pID_" + code, "EPC.pdf")));
+                Assert.True(File.Exists(Path.Combine(Outputs(code), "EPC.pdf")));
+            }
+        }
+
+        // With Welsh EPC ticked the certificate is written, its related party disclosure in Welsh.
+        [Fact]
+        public void RdSAP2009SaveWritesTheWelshCertificate()
+        {
+            SystemSettings.TempPath = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), "e2-" + System.Guid.NewGuid().ToString("N"))).FullName;
+            using (var server = new SQLServer(database.ConnectionString))
+            {
+                int code = Surveyed(server, "E2-W");
+                CalculateAndSave(code, form => ((CheckBox)form.Controls.Find("WelshEPC", true)[0]).Checked = true);
+                Assert.Contains("Dim parti cysylltiedig", EnergyReportJobTests.Text(Path.Combine(Outputs(code), "EPC.pdf")));
+            }
+        }
+
+        // A dwelling with mechanical extract ventilation is saved with its ten output documents, and saved again as the same one survey.
+        [Fact]
+        public void RdSAP2009SaveWithMechanicalExtractWritesTheTenDocuments()
+        {
+            SystemSettings.TempPath = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), "e2-" + System.Guid.NewGuid().ToString("N"))).FullName;
+            using (var server = new SQLServer(database.ConnectionString))
+            {
+                int code = Surveyed(server, "E2-M");
+                for (int i = 0; i < 2; i++)
+                    CalculateAndSave(code, form => form.Controls.Find("VentilationType", true)[0].Text = "Mechanical extract (centralised)");
+                Assert.Equal(10, Directory.GetFiles(Outputs(code), "*.pdf").Length);
+                Assert.Equal(1, ConvertAdapter.ToInt32(server.ExecuteScalar("select count(*) from [P_Data_RDSAP] where [PropertyCode] = @code", new System.Data.SqlClient.SqlParameter("@code", code))));
             }
         }
 

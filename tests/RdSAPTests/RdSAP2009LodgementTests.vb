@@ -55,12 +55,8 @@ Public Class RdSAP2009LodgementTests
         Assert.Equal("SAP Improvement Too Small", im.A_Status)
     End Sub
 
-    ' The lodgement XML carries the disclosure code the edit form stores (ED_RPD.Code).
-    <Fact>
-    Public Sub LodgementXmlCarriesTheStoredRelatedPartyCode()
-        Dim re = SavedDwelling(), fe As SAP2009Calculations.SAP2009Data = Nothing, c As SAP2009Calculations.a = Nothing
-        Dim im As SAP2009Calculations.SAP2009Improvements = Nothing, eu As SAP2009Calculations.SAP2009EnergyUse = Nothing
-        Dim calc = Rate(re, fe, c, im, eu)
+    ' The lodgement XML of the rated dwelling with disclosure code 3, as the program writes it.
+    Private Shared Function LodgementXml(calc As RdSAP2009Calculations, ByRef re As RdSAP2009Data, ByRef fe As SAP2009Calculations.SAP2009Data, ByRef c As SAP2009Calculations.a, ByRef im As SAP2009Calculations.SAP2009Improvements, ByRef eu As SAP2009Calculations.SAP2009EnergyUse) As String
         Dim eb As New SAP2009Calculations.SAP2009EnergyBanding
         calc.RDCalculateEnergyBanding(re, fe, c, eb)
         re.RPD = 3 : fe.RPD = re.RPD : fe.SurveyDate = "01/03/2010"
@@ -70,9 +66,28 @@ Public Class RdSAP2009LodgementTests
         Dim strFile As String = IO.Path.GetTempFileName()
         Call New SAP2009Outputs().SaveXMLRDSAP(strFile, project, fe, c, eb, eu, im, New SAP2009Calculations.SAP2009HeatDemand, re, New SAP2009Outputs.SAP2009Recommendations(im, re),
                                                general.GetSchemeDetails(ud.CertificateNumber), ud, RdSAP2009EPCHelper.LoadRelatedPartyDisclosure(re), RdSAP2009EPCHelper.LoadAddendaItemText(re))
-        Dim strXml As String = IO.File.ReadAllText(strFile)
+        LodgementXml = IO.File.ReadAllText(strFile)
         IO.File.Delete(strFile)
+    End Function
+
+    ' The lodgement XML carries the disclosure code the edit form stores (ED_RPD.Code).
+    <Fact>
+    Public Sub LodgementXmlCarriesTheStoredRelatedPartyCode()
+        Dim re = SavedDwelling(), fe As SAP2009Calculations.SAP2009Data = Nothing, c As SAP2009Calculations.a = Nothing
+        Dim im As SAP2009Calculations.SAP2009Improvements = Nothing, eu As SAP2009Calculations.SAP2009EnergyUse = Nothing
+        Dim strXml As String = LodgementXml(Rate(re, fe, c, im, eu), re, fe, c, im, eu)
         Assert.Equal("3", Text.RegularExpressions.Regex.Match(strXml, "Related-Party-Disclosure-Number>(\d+)<").Groups(1).Value)
+    End Sub
+
+    ' A Scottish dwelling lodges the potential ratings its certificate shows.
+    <Fact>
+    Public Sub ScottishLodgementCarriesThePotentialRatings()
+        Dim re = SavedDwelling(), fe As SAP2009Calculations.SAP2009Data = Nothing, c As SAP2009Calculations.a = Nothing
+        Dim im As SAP2009Calculations.SAP2009Improvements = Nothing, eu As SAP2009Calculations.SAP2009EnergyUse = Nothing
+        re.Region = "Scotland"
+        Dim strXml As String = LodgementXml(Rate(re, fe, c, im, eu), re, fe, c, im, eu)
+        Assert.True(im.Potential_SAPrating > im.Current_SAPrating)
+        Assert.Equal({im.Potential_SAPrating.ToString(), im.Potential_EIrating.ToString()}, {"Energy-Rating-Potential", "Environmental-Impact-Potential"}.Select(Function(n) Text.RegularExpressions.Regex.Match(strXml, n & ">(\d+)<").Groups(1).Value).ToArray())
     End Sub
 
     ' The certificate's addenda come from ED_Addenda in the certificate's language.
