@@ -45,30 +45,36 @@ namespace LifespanTests
             r.HeatingCodePrimary = 102; r.PrimaryHeatingGroup = 1; r.BoilerSelect = "SAP 2009 Table 4b"; r.PrimaryHeatingControlType = "Programmer, room thermostat and TRVs";
             r.PrimaryHeatingEmitterType = "Radiators"; r.PrimaryHeatingType1_2 = "None"; r.SecondaryHeatingType1 = "None"; r.MeterType = "Single"; r.MainsGasAvailable = true;
             r.WaterHeatingType = "From main heating system"; r.WaterHeatingFuel = "Gas"; r.CylinderSize = "Normal (90-130 litres)"; r.CylinderStatPresent = true;
-            r.CylinderInsulationType = "Foam"; r.CylinderInsulationThickness = "25mm";
+            r.CylinderInsulationType = "Foam"; r.CylinderInsulationThickness = "25mm"; r.NoOfLights = 8; r.NoOfLEL = 4;
             return r;
         }
 
-        /// <summary>The gas semi saved with its output documents through the RdSAP 2009 form, with ten light outlets and the entries made; its property code.</summary>
-        int SavedThroughTheForm(SQLServer server, string uprn, System.Action<FormRdSAP2009_Modify> entries)
+        // The gas semi saved on a new property, as Edit on the RdSAP 2009 panel finds it.
+        static int Surveyed(SQLServer server, string uprn)
         {
             SystemSettings.TempPath = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), "e2-" + System.Guid.NewGuid().ToString("N"))).FullName;
             int code = NewProperty(server, uprn);
             var sap = new RdSAP2009.RdSAP2009Calculations();
             server.Execute("insert into [P_Data_RDSAP] (" + sap.FormatReducedEnergyFieldNames() + ") values (" + sap.FormatReducedEnergyFieldValues(GasSemi(code)) + ")");
+            return code;
+        }
+
+        // Edit on the panel: the form opens the survey, the user changes it, ticks Save Reports, presses Calculate and Save.
+        static void CalculateAndSave(int code, System.Action<FormRdSAP2009_Modify> change)
+        {
             using (var form = new FormRdSAP2009_Modify())
             {
                 form.SetMode_Normal();
                 form.LoadData(code, false);
                 form.Show();
-                form.NoOfLights.Text = "10";
-                entries(form);
+                change(form);
                 ((CheckBox)form.Controls.Find("SaveReports", true)[0]).Checked = true;
                 ((Button)form.Controls.Find("btnCalculate", true)[0]).PerformClick();
                 ((Button)form.Controls.Find("btnSave", true)[0]).PerformClick();
             }
-            return code;
         }
+
+        static string Outputs(int code) { return Path.Combine(SystemSettings.TempPath, "RdSAP2009Outputs", "pID_" + code); }
 
         // Saving an RdSAP 2009 survey with 2 of 10 low-energy outlets stores 20%, 001's version, and the certificate the Output Documents menu opens.
         [Fact]
@@ -76,11 +82,38 @@ namespace LifespanTests
         {
             using (var server = new SQLServer(database.ConnectionString))
             {
-                int code = SavedThroughTheForm(server, "E2-1", form => form.NoOfLEL.Text = "2");
+                int code = Surveyed(server, "E2-1");
+                CalculateAndSave(code, form => { form.NoOfLights.Text = "10"; form.NoOfLEL.Text = "2"; });
                 var row = server.GetDataRow("select [LELPercentage], [SAPversion] from [P_Data_RDSAP] where [PropertyCode] = " + code);
                 Assert.Equal(20, ConvertAdapter.ToInt32(row["LELPercentage"]));
                 Assert.Equal(RdSAP2009.SAP2009Calculations.SAP_VERSION, row["SAPversion"]);
-                Assert.True(File.Exists(Path.Combine(SystemSettings.TempPath, "RdSAP2009Outputs", "pID_" + code, "EPC.pdf")));
+                Assert.True(File.Exists(Path.Combine(Outputs(code), "EPC.pdf")));
+            }
+        }
+
+        // With Welsh EPC ticked the certificate is written, its related party disclosure in Welsh.
+        [Fact]
+        public void RdSAP2009SaveWritesTheWelshCertificate()
+        {
+            using (var server = new SQLServer(database.ConnectionString))
+            {
+                int code = Surveyed(server, "E2-W");
+                CalculateAndSave(code, form => ((CheckBox)form.Controls.Find("WelshEPC", true)[0]).Checked = true);
+                Assert.Contains("Dim parti cysylltiedig", EnergyReportJobTests.Text(Path.Combine(Outputs(code), "EPC.pdf")));
+            }
+        }
+
+        // A dwelling with mechanical extract ventilation is saved with its ten output documents, and saved again as the same one survey.
+        [Fact]
+        public void RdSAP2009SaveWithMechanicalExtractWritesTheTenDocuments()
+        {
+            using (var server = new SQLServer(database.ConnectionString))
+            {
+                int code = Surveyed(server, "E2-M");
+                for (int i = 0; i < 2; i++)
+                    CalculateAndSave(code, form => form.Controls.Find("VentilationType", true)[0].Text = "Mechanical extract (centralised)");
+                Assert.Equal(10, Directory.GetFiles(Outputs(code), "*.pdf").Length);
+                Assert.Equal(1, ConvertAdapter.ToInt32(server.ExecuteScalar("select count(*) from [P_Data_RDSAP] where [PropertyCode] = @code", new System.Data.SqlClient.SqlParameter("@code", code))));
             }
         }
 
@@ -90,7 +123,8 @@ namespace LifespanTests
         {
             using (var server = new SQLServer(database.ConnectionString))
             {
-                int code = SavedThroughTheForm(server, "E2-7", form =>
+                int code = Surveyed(server, "E2-7");
+                CalculateAndSave(code, form =>
                 {
                     // A click on the check boxes of the first and third addenda, as the window system sends it to the list's items.
                     var items = (Control)typeof(ListView).GetField("item_control", System.Reflection.BindingFlags.Instance | System.Reflection.BindingFlags.NonPublic).GetValue(form.Addenda);
@@ -100,7 +134,7 @@ namespace LifespanTests
                 });
                 var row = server.GetDataRow("select [Addenda1], [Addenda2] from [P_Data_RDSAP] where [PropertyCode] = " + code);
                 Assert.Equal(new[] { 1, 3 }, new[] { ConvertAdapter.ToInt32(row["Addenda1"]), ConvertAdapter.ToInt32(row["Addenda2"]) });
-                string text = EnergyReportJobTests.Text(Path.Combine(SystemSettings.TempPath, "RdSAP2009Outputs", "pID_" + code, "EPC.pdf"));
+                string text = EnergyReportJobTests.Text(Path.Combine(Outputs(code), "EPC.pdf"));
                 Assert.Contains("has stone walls", text);
                 Assert.Contains("walls of the dwelling are narrow", text);
             }
