@@ -105,10 +105,7 @@ namespace Lifespan
                 ReportGridView.Rows[0].DefaultCellStyle.BackColor = Color.FromKnownColor(KnownColor.Info);
                 ReportGridView.Rows[0].Frozen = true;
             }
-            List<string> leftOut = CurrentReport.PropertiesLeftOutByGroupings(Utilities.CreateSqlServer());
-            if (leftOut.Count > 0)
-                MessageBox.Show("These properties are left out of the report: its groupings need a district, estate, block, archetype or division they lack. Give each its locations in the Address panel:" +
-                    Environment.NewLine + Environment.NewLine + string.Join(Environment.NewLine, leftOut), Text, MessageBoxButtons.OK, MessageBoxIcon.Warning);
+            CurrentReport.WarnOfPropertiesLeftOut(Text);
         }
 
         /// <summary>Raised on every ending of a run, finished or not.</summary>

@@ -293,6 +293,7 @@ namespace Lifespan
                 // cells are read from GridViewTable through CellValueNeeded.
                 ReportGridView.VirtualMode = true;
                 this.ReportGridView.RowCount = GridViewTable.Rows.Count;
+                CurrentReport.WarnOfPropertiesLeftOut(this.Text);
                 // An empty result stops here, before row 0 is styled. Row 0 is the frozen
                 // select-all row handled in CellContentClick.
                 if (ReportGridView.Rows.Count == 0) { return; }

@@ -468,8 +468,9 @@ namespace Lifespan
             this.tabControlMaintenance.Dock = DockStyle.Fill;
 
             this.flowLayoutPanelApply.Dock = DockStyle.Bottom;
-            this.flowLayoutPanelApply.Height = 35;
+            this.flowLayoutPanelApply.Height = 70;
             this.flowLayoutPanelApply.Controls.AddRange(new Control[] { this.radioSelectedOnly, this.radioButtonCurrentFilter, this.radioButtonALLCurrentFilter, this.Ok, this.Cancel });
+            this.flowLayoutPanelApply.SetFlowBreak(this.radioButtonALLCurrentFilter, true);
 
             this.Type.SelectedIndexChanged += new EventHandler(this.Type_SelectedIndexChanged);
             this.Group.SelectedIndexChanged += new EventHandler(this.Group_SelectedIndexChanged);

@@ -2,6 +2,7 @@ using System;
 using System.Collections.Generic;
 using System.Reflection;
 using System.Windows.Forms;
+using Lifespan.Business_Objects;
 using Lifespan.Custom_Controls;
 
 namespace Lifespan
@@ -39,8 +40,14 @@ namespace Lifespan
 		{
 			this.Text = title;
 			this.item = itemIn;
+			// Captions are the data dictionary's for the item's data set, the first whose name starts with the item's type name
+			// (Hhsrs is HHSRS, Appliance ApplianceServicing); a field it does not caption keeps its name, spaced.
+			DataDictionary.LifespanDataSets? dataSet = null;
+			foreach (DataDictionary.LifespanDataSets set in Enum.GetValues(typeof(DataDictionary.LifespanDataSets)))
+				if (dataSet == null && set.ToString().StartsWith(itemIn.GetType().Name, StringComparison.OrdinalIgnoreCase)) dataSet = set;
 			foreach (string name in fieldNames)
 			{
+				string caption = dataSet == null ? name : new DataDictionary().GetHumanDescription(dataSet.Value, name);
 				FieldInfo field = itemIn.GetType().GetField(name);
 				object value = field.GetValue(itemIn);
 				Control editor;
@@ -59,7 +66,7 @@ namespace Lifespan
 					editor = new TextBox { Text = Convert.ToString(value) };
 				editor.Name = name;
 				editor.Width = 350;
-				this.tableLayoutPanelFields.Controls.Add(new Label { Text = System.Text.RegularExpressions.Regex.Replace(name, "(?<=[a-z])(?=[A-Z])", " "), AutoSize = true });
+				this.tableLayoutPanelFields.Controls.Add(new Label { Text = caption != name ? caption : System.Text.RegularExpressions.Regex.Replace(name, "(?<=[a-z])(?=[A-Z])", " "), AutoSize = true });
 				this.tableLayoutPanelFields.Controls.Add(editor);
 				fields.Add(field);
 			}

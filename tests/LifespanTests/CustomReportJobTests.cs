@@ -42,6 +42,32 @@ namespace LifespanTests
                 Assert.Equal(new[] { "CR-2" }, report.PropertiesLeftOutByGroupings(server));
             }
         }
+
+        [Fact]
+        public void MaintenanceComponentReportNamesThePropertiesWithWorksItsGroupingsLeaveOut()
+        {
+            database.LogOn();
+            using (var server = new SQLServer(database.ConnectionString))
+            using (var form = new CustomReports())
+            {
+                server.Execute("insert into [Lookup - Rates Types] ([MenuOrder],[Type]) values (1, 'External')");
+                server.Execute("insert into [Lookup - Rates Groups] ([Group],[RatesTypeCode]) select 'Rainwater', max(RatesTypeCode) from [Lookup - Rates Types]");
+                int item = ConvertAdapter.ToInt32(server.ExecuteScalar("insert into [Lookup - Rates Items] ([Item],[RatesGroupCode]) select 'Gutters', max(RatesGroupCode) from [Lookup - Rates Groups]; select @@IDENTITY"));
+                foreach (string uprn in new[] { "MC-1", "MC-2" })
+                {
+                    new AddressDao().CreateAddress(new Address { UPRN = uprn, Address1 = uprn + " Mill Lane" }, server);
+                    var code = new SqlParameter("@code", new AddressDao().GetPropertyCode(uprn, server));
+                    server.Execute("insert into [Surveys - Maintenance - Header] ([PropertyCode]) values (@code)", code);
+                    server.Execute("insert into [Surveys - Maintenance - Data] ([MaintenanceHeaderCode],[PropertyCode],[RatesItemCode],[ActionYear],[Completed],[Cost],[ScaffoldCost]) " +
+                        "select max([MaintenanceHeaderCode]), @code, @item, 2031, 0, 100, 0 from [Surveys - Maintenance - Header]", new SqlParameter("@code", code.Value), new SqlParameter("@item", item));
+                }
+                var report = new MaintenanceComponentReport { StartYear = 2031, EndYear = 2031, RatesItems = new List<RatesItem> { new RatesItem { RatesItemCode = item } } };
+                report.ReportGroupings = report.GetDefaultCustomGroupings();
+                form.LoadFormData(report, new CustomReportDesign());
+                string warning = ShellJobTests.Answering("OK", () => { form.Show(); BusinessMoreJobTests.Wait(() => ShellJobTests.Field<System.Data.DataTable>(form, "GridViewTable") != null); }).Single();
+                Assert.EndsWith("MC-1" + Environment.NewLine + "MC-2", warning);
+            }
+        }
     }
 
     /// <summary>The Decent Homes compliance breakdown on its own copy of the shipped database.</summary>

@@ -248,6 +248,25 @@ namespace LifespanTests
             }
         }
 
+        // Job 11: the HHSRS survey form captions each hazard with the data dictionary's name of it.
+        [Fact]
+        public void HhsrsSurveyFormCaptionsTheHazardsByName()
+        {
+            using (var server = new SQLServer(database.ConnectionString))
+            using (var screen = new UserControlHHSRS())
+            {
+                Call(screen, "LoadFormData", Property("M-11C", server));
+                string caption = null;
+                ShellJobTests.Answering("OK", () => Click(screen, "toolStripMenuItemNew_Click"), form =>
+                {
+                    Control risk = form.Controls.Find("R1_1Risk", true)[0];
+                    caption = risk.Parent.Controls[risk.Parent.Controls.IndexOf(risk) - 1].Text;
+                    form.Close();
+                });
+                Assert.Equal("Damp and Mould Growth", caption);
+            }
+        }
+
         // Job 32: a water risk assessment and a sample taken under it are saved and listed.
         [Fact]
         public void WaterAssessmentAndItsSampleAreSavedAndListed()

@@ -495,6 +495,24 @@ namespace LifespanTests
                 Assert.Equal(new object[] { DateTime.Today.Year + 40, 600.0, "Pitched roof", "Slate" }, new object[] { ConvertAdapter.ToInt32(saved["ActionYear"]), ConvertAdapter.ToDouble(saved["Cost"]), listed.Text, listed.SubItems[1].Text });
             }
         }
+        // Planned maintenance: the form New opens shows its Cancel button, which closes it.
+        [Fact]
+        public void PlannedMaintenanceFormShowsTheCancelThatClosesIt()
+        {
+            using (var server = new SQLServer(database.ConnectionString))
+            using (var screen = new UserControlPlannedMaintenance())
+            {
+                Call(screen, "LoadFormData", Property("S-28C", server));
+                bool shown = false;
+                ShellJobTests.Answering("OK", () => Click(screen, "toolStripMenuItemNew_Click"), form =>
+                {
+                    Button cancel = FindAll(form).OfType<Button>().Single(b => b.Text == "Cancel");
+                    shown = form.ClientRectangle.Contains(form.RectangleToClient(cancel.RectangleToScreen(cancel.ClientRectangle)));
+                    cancel.PerformClick();
+                });
+                Assert.True(shown);
+            }
+        }
         // Energy 1b: Save on an RdSAP 2005 survey without its number of rooms stops at the check, on the dwelling's page, and sends nothing to be rated.
         [Fact]
         public void RdSAP2005CheckStopsTheSaveAtTheMissingNumberOfRooms()

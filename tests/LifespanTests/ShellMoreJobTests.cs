@@ -796,6 +796,25 @@ namespace LifespanTests
         }
 
         [Fact]
+        public void PackageNamesThePropertyWithWorksItsEstateJoinLeavesOut()
+        {
+            int visit;
+            var report = Package("PL-1", 2034, out visit);
+            report.ReportFilters.Clear();
+            var code = new System.Data.SqlClient.SqlParameter("@code", Property(server, "PL-2"));  // no district, estate or block
+            server.Execute("insert into [Surveys - Maintenance - Header] ([PropertyCode], [RatesItemCode], [MaintenanceGroupCode]) select @code, [RatesItemCode], 0 from [Surveys - Maintenance - Header] " +
+                "where [MaintenanceHeaderCode] = (select [MaintenanceHeaderCode] from [Surveys - Maintenance - Cyclical Data] where [CyclicalDataCode] = @visit)", code, new System.Data.SqlClient.SqlParameter("@visit", visit));
+            server.Execute("insert into [Surveys - Maintenance - Cyclical Data] ([MaintenanceHeaderCode], [PropertyCode], [Cost], [ScheduledDate], [IsCompleted], [ContractorID]) " +
+                "select max([MaintenanceHeaderCode]), @code, 80, '2034-03-10', 0, 0 from [Surveys - Maintenance - Header]", new System.Data.SqlClient.SqlParameter("@code", code.Value));
+            using (var form = new CustomReports_ProjectManagement())
+            {
+                form.LoadFormData(report, new Lifespan.Transfer_Objects.CustomReportDesign());
+                string warning = Answering("OK", () => { form.Show(); WaitFor(() => Field<DataGridView>(form, "ReportGridView").RowCount > 1); }).Single(m => m.Contains("left out"));
+                Assert.EndsWith(Environment.NewLine + Environment.NewLine + "PL-2", warning);
+            }
+        }
+
+        [Fact]
         public void PastedUprnsAreTickedForTheUser()
         {
             int[] codes = { Property(server, "PU-1"), Property(server, "PU-2"), Property(server, "PU-3") };

@@ -71,11 +71,14 @@ namespace Lifespan.Business_Objects
 
         /// <summary>
         /// UPRNs of the properties that pass the filters and exclusions but that the groupings' inner joins leave out, as a
-        /// location code they group by (district, estate, block, archetype or division) has no row; the report window names them.
+        /// location code they group by (district, estate, block, archetype or division) has no row, or as a count query that
+        /// holds the groupings' joins (a property attribute, a works category) drops them; the report windows name them.
         /// </summary>
         public List<string> PropertiesLeftOutByGroupings(SQLServer server)
         {
-            List<string> conditions = new List<string>();
+            AbstractReport ungrouped = Clone();
+            ungrouped.ReportGroupings = new CustomGroupingCollection();
+            List<string> conditions = new List<string> { "[PropertyCode] not in (" + BuildPropertyCountQuery() + ")" };
             foreach (CustomGrouping grouping in ReportGroupings)
                 if (grouping.GroupingField.IsForeignKey && grouping.GroupingDataset.DatabaseTableName == "Surveys - Properties")
                 {
@@ -83,11 +86,21 @@ namespace Lifespan.Business_Objects
                     conditions.Add("not exists (select * from [" + table + "] where [" + table + "].[" + field + "] = [Surveys - Properties].[" + field + "])");
                 }
             List<string> uprns = new List<string>();
-            if (conditions.Count > 0)
-                foreach (DataRow row in server.GetDataTable("select [UPRN] from [Surveys - Properties] where [PropertyCode] in (" + BuildPropertyCountQuery() + ") and (" +
-                    string.Join(" or ", conditions) + ") order by [UPRN]").Rows)
-                    uprns.Add(ConvertAdapter.ToString(row[0]));
+            foreach (DataRow row in server.GetDataTable("select [UPRN] from [Surveys - Properties] where [PropertyCode] in (" + ungrouped.BuildPropertyCountQuery() + ") and (" +
+                string.Join(" or ", conditions) + ") order by [UPRN]").Rows)
+                uprns.Add(ConvertAdapter.ToString(row[0]));
             return uprns;
+        }
+
+        /// <summary>Names in a warning the properties PropertiesLeftOutByGroupings finds; the report windows call it once a run ends.</summary>
+        public void WarnOfPropertiesLeftOut(string caption)
+        {
+            List<string> leftOut;
+            using (SQLServer server = Utilities.CreateSqlServer())
+                leftOut = PropertiesLeftOutByGroupings(server);
+            if (leftOut.Count > 0)
+                MessageBox.Show("These properties are left out of the report: its groupings need a district, estate, block, archetype, division, property attribute or works detail they lack. Give each its locations in the Address panel, its attributes or its works' details:" +
+                    Environment.NewLine + Environment.NewLine + string.Join(Environment.NewLine, leftOut), caption, MessageBoxButtons.OK, MessageBoxIcon.Warning);
         }
 
         /// <summary>The filters in brackets followed by "and", or nothing when there are none.</summary>

@@ -382,6 +382,14 @@ namespace Lifespan.Business_Objects
             }
         }
                 
+        /// <summary>The properties with works in the package: the report query from its FROM to its ORDER BY.</summary>
+        public override string BuildPropertyCountQuery()
+        {
+            string query = BuildReportQuery();
+            int from = query.IndexOf("FROM [Surveys - Properties]");
+            return "SELECT [Surveys - Properties].[PropertyCode] " + query.Substring(from, query.LastIndexOf("ORDER BY") - from);
+        }
+
         /// <summary>
         /// Builds DataGrid Column Headers
         /// </summary>
@@ -716,6 +724,9 @@ inner join [Lookup - Rates Items] on [Lookup - Rates Items].[RatesGroupCode] = [
         private CustomGroupingCollection GetCustomGroupingsWithExtra()
         {
             CustomGroupingCollection gs = this.ReportGroupings.Clone();
+            // The copy PropertiesLeftOutByGroupings makes without groupings joins no extra either
+            if (gs.Count == 0)
+                return gs;
 
             DataDictionary.SurveyModuleItem spmi = new DataDictionary.SurveyModuleItem(DataDictionary.LifespanDataSets.PropertyAddress);
             // important not to break compatibility with pre 6.6.5 so MUST add these as the last items to the end of the collection
