@@ -1274,6 +1274,8 @@ namespace Lifespan
 			this.Addenda.View = System.Windows.Forms.View.Details;
 			this.Addenda.CheckBoxes = true;
 			this.Col1.Name = "Col1";
+			this.Col1.Width = 200;
+			this.Addenda.Width = 225;
 			this.Addenda.Columns.Add(this.Col1);
 			this.lblRPD.Name = "lblRPD";
 			this.RPD.Name = "RPD";
