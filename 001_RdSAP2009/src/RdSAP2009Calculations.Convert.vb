@@ -333,8 +333,8 @@ Partial Public Class RdSAP2009Calculations
         objData.CylinderStatPresent = r.CylinderStatPresent
         objData.SolarHeatingPresent = r.SolarHeatingPresent
         ' A solar water heater is the one measure N fits (SAP2009Outputs.CalculateImprovementMeasures):
-        ' 3 m² of evacuated tubes, facing south at 30 degrees and modestly shaded, with a 75 litre store.
-        If r.SolarHeatingPresent Then objData.SolarHeatingArea = 3 : objData.SolarHeatingCollectorType = "Evacuated tube" : objData.SolarHeatingZLCEfficiencyKnown = True : objData.SolarHeatingZLCEfficiency = 0.7 : objData.SolarHeatingCollectorHeatLossKnown = True : objData.SolarHeatingCollectorHeatLoss = 1.8 : objData.SolarHeatingShading = "Modest"
+        ' 3 m² of evacuated tubes, facing south at 30 degrees (the worksheet's defaults) and modestly shaded.
+        If r.SolarHeatingPresent Then objData.SolarHeatingArea = 3 : objData.SolarHeatingCollectorType = "Evacuated tube" : objData.SolarHeatingZLCEfficiencyKnown = True : objData.SolarHeatingZLCEfficiency = 0.7 : objData.SolarHeatingCollectorHeatLossKnown = True : objData.SolarHeatingCollectorHeatLoss = SAP_MINIMUM_FLOOR_HEIGHT : objData.SolarHeatingShading = "Modest"
         objData.PipeInsulationPresent = Contains("HIJKL", Left(r.AgeBandMain, 1))
 
         '--- Photovoltaics: 0.12 kWp per m² of the stated share of the roof area

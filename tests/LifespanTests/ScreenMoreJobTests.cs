@@ -495,6 +495,7 @@ namespace LifespanTests
                 Assert.Equal(new object[] { DateTime.Today.Year + 40, 600.0, "Pitched roof", "Slate" }, new object[] { ConvertAdapter.ToInt32(saved["ActionYear"]), ConvertAdapter.ToDouble(saved["Cost"]), listed.Text, listed.SubItems[1].Text });
             }
         }
+
         // Planned maintenance: the form New opens shows its Cancel button, which closes it.
         [Fact]
         public void PlannedMaintenanceFormShowsTheCancelThatClosesIt()
