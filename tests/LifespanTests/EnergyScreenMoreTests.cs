@@ -151,8 +151,9 @@ namespace LifespanTests
                 Assert.True(FormRdSAP2005Calculate.CalculateSurvey(FormRdSAP2005Calculate.SelectSurvey(code)));
                 screen.LoadFormData(code);
                 Answer(() => Click(screen, "ToolStripMenuItemEPCReport_Click"), "OK");
-                byte[] pdf = File.ReadAllBytes(Path.Combine(SystemSettings.TempPath, "E-EPC_estimate.pdf"));
-                Assert.Equal("%PDF", System.Text.Encoding.ASCII.GetString(pdf, 0, 4));
+                string text = EnergyReportJobTests.Text(Path.Combine(SystemSettings.TempPath, "E-EPC_estimate.pdf"));
+                Assert.Contains("UPRN: E-EPC", text);
+                Assert.Contains("\n" + Rated(server, code) + " ", text);
             }
         }
 
@@ -169,8 +170,7 @@ namespace LifespanTests
                 Call(screen, "contextMenuStripRdSAP2005_Opening", null, new CancelEventArgs());
                 // The program then opens the file with the desktop's program, which Mono refuses (see the README).
                 Record.Exception(() => Answer(() => Click(screen, "viewLastLodgedEPCToolStripMenuItem_Click"), "OK"));
-                byte[] pdf = File.ReadAllBytes(Path.Combine(SystemSettings.TempPath, "0920-0040-0000-0000-0002.pdf"));
-                Assert.Equal("%PDF", System.Text.Encoding.ASCII.GetString(pdf, 0, 4));
+                Assert.Contains("UPRN: E-LL", EnergyReportJobTests.Text(Path.Combine(SystemSettings.TempPath, "0920-0040-0000-0000-0002.pdf")));
             }
         }
 

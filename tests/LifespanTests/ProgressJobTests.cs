@@ -143,8 +143,7 @@ namespace LifespanTests
             }
             var main = (PropertyAssets)FormatterServices.GetUninitializedObject(typeof(PropertyAssets));
             typeof(PropertyAssets).GetMethod("downloadLodgedEPCsToolStripMenuItem_Click", BindingFlags.NonPublic | BindingFlags.Instance).Invoke(main, new object[] { null, EventArgs.Empty });
-            byte[] pdf = File.ReadAllBytes(Path.Combine(SystemSettings.TempPath, "0910-0040-0000-0000-0001.pdf"));
-            Assert.Equal("%PDF", System.Text.Encoding.ASCII.GetString(pdf, 0, 4));
+            Assert.Contains("UPRN: EPC1", EnergyReportJobTests.Text(Path.Combine(SystemSettings.TempPath, "0910-0040-0000-0000-0001.pdf")));
         }
     }
 }
