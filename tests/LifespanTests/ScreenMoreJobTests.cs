@@ -213,8 +213,7 @@ namespace LifespanTests
                 Call(screen, "contextMenuStripRdSAP2005_Opening", null, new System.ComponentModel.CancelEventArgs());
                 // The program then opens the file with the desktop's program, which Mono refuses (see the README).
                 Record.Exception(() => EnergyScreenMoreTests.Answer(() => Click(screen, "viewLastLodgedEPCToolStripMenuItem_Click"), "OK"));
-                byte[] pdf = File.ReadAllBytes(Path.Combine(SystemSettings.TempPath, "0920-0040-0000-0000-2009.pdf"));
-                Assert.Equal("%PDF", System.Text.Encoding.ASCII.GetString(pdf, 0, 4));
+                Assert.Contains("UPRN: S-1D", EnergyReportJobTests.Text(Path.Combine(SystemSettings.TempPath, "0920-0040-0000-0000-2009.pdf")));
             }
         }
 
@@ -446,7 +445,7 @@ namespace LifespanTests
                 Record.Exception(() => Click(form, "ViewBoilerDetails_Click"));
                 RdSAP2009.SAP2009sqlInterface.sqlSetConnectionString(null);
                 string report = Directory.GetFiles(Path.Combine(SystemSettings.TempPath, "RdSAP2009Outputs"), "BoilerDetails1.pdf", SearchOption.AllDirectories).Single();
-                Assert.True(new FileInfo(report).Length > 1000);
+                Assert.Contains("009001", EnergyReportJobTests.Text(report));
             }
         }
         // Modules job 22: Up on the risk protectors moves the chosen protector before the one above it.

@@ -44,6 +44,6 @@ Public Class RdSAP2009ProductTablesTests
         Assert.Equal("01/12/2026", strDate)
         Assert.True(fBoiler)
         Assert.True(fManufacturer991)
-        Assert.True(New IO.FileInfo(strFile).Length > 1000)
+        Assert.Contains("009001", RdSAP2009JobTests.Text(strFile))
     End Sub
 End Class
