@@ -478,39 +478,42 @@ namespace LifespanTests
             using (var screen = new UserControlPlannedMaintenance())
             {
                 int code = Property("S-28", server);
-                // A rate of the schedule: type, collection, location, component, material and its replacement figures.
-                int type = ConvertAdapter.ToInt32(server.ExecuteScalar("insert into [Lookup - Rates Types] ([MenuOrder],[Type]) values (90, 'S-28 Planned'); select @@IDENTITY"));
-                int group = ConvertAdapter.ToInt32(server.ExecuteScalar("insert into [Lookup - Rates Groups] ([RatesGroup],[RatesTypeCode]) values ('Roofs', @type); select @@IDENTITY", new SqlParameter("@type", type)));
-                server.Execute("insert into [Lookup - Maintenance Groups] ([MaintenanceGroup],[RatesGroupCode]) values ('S-28 Roof', @group)", new SqlParameter("@group", group));
-                int item = ConvertAdapter.ToInt32(server.ExecuteScalar("insert into [Lookup - Rates Items] ([Item],[RatesGroupCode]) values ('Pitched roof', @group); select @@IDENTITY", new SqlParameter("@group", group)));
-                int header = ConvertAdapter.ToInt32(server.ExecuteScalar("insert into [Lookup - Rates Header] ([Material],[RatesItemCode],[ElementCode],[SubelementCode]) values ('Slate', @item, 0, 0); select @@IDENTITY", new SqlParameter("@item", item)));
-                server.Execute("insert into [Lookup - Rates Data] ([RatesHeaderCode],[ActionType],[Cost],[Life],[UOM],[Category1Code],[Category2Code],[Category3Code],[Category4Code]) values (@header, 'Replace', 60, 40, 'm2', 0, 0, 0, 0)", new SqlParameter("@header", header));
-                server.Execute("insert into [Lookup - Priority Codes] ([Priority],[MenuOrder]) values ('P1', 1)");  // the organisation's priority codes (none ship)
                 Call(screen, "LoadFormData", code);
-                Answering(() => Click(screen, "toolStripMenuItemNew_Click"), "Type", "S-28 Planned", "Group", "S-28 Roof", "Item", "Pitched roof", "MaterialList", "Slate",
-                    "ActionType", "Replace Only", "ReplaceYear", (DateTime.Today.Year + 40).ToString(), "ReplaceQuantity", "10");  // due when the material's life of 40 years ends
+                Answering(() => Click(screen, "toolStripMenuItemNew_Click"), PlannedRate("S-28", server));
                 System.Data.DataRow saved = server.GetDataTable("select [ActionYear], [Cost] from [Surveys - Maintenance - Data] where [PropertyCode] = @code", new SqlParameter("@code", code)).Rows[0];
                 ListViewItem listed = Field<ListView>(screen, "listViewMaintenance").Items[0];
                 Assert.Equal(new object[] { DateTime.Today.Year + 40, 600.0, "Pitched roof", "Slate" }, new object[] { ConvertAdapter.ToInt32(saved["ActionYear"]), ConvertAdapter.ToDouble(saved["Cost"]), listed.Text, listed.SubItems[1].Text });
             }
         }
 
-        // Planned maintenance: the form New opens shows its Cancel button, which closes it.
+        /// <summary>
+        /// A rate of the schedule (type "NAME Planned", its collection, location "NAME Roof", a slate pitched roof replaced at 60 a m2 every 40 years) and a priority code;
+        /// returns the planned maintenance form's boxes filled in for 10 m2 of it, due when the material's life ends.
+        /// </summary>
+        static string[] PlannedRate(string name, SQLServer server)
+        {
+            int type = ConvertAdapter.ToInt32(server.ExecuteScalar("insert into [Lookup - Rates Types] ([MenuOrder],[Type]) values (90, @name); select @@IDENTITY", new SqlParameter("@name", name + " Planned")));
+            int group = ConvertAdapter.ToInt32(server.ExecuteScalar("insert into [Lookup - Rates Groups] ([RatesGroup],[RatesTypeCode]) values ('Roofs', @type); select @@IDENTITY", new SqlParameter("@type", type)));
+            server.Execute("insert into [Lookup - Maintenance Groups] ([MaintenanceGroup],[RatesGroupCode]) values (@name, @group)", new SqlParameter("@name", name + " Roof"), new SqlParameter("@group", group));
+            int item = ConvertAdapter.ToInt32(server.ExecuteScalar("insert into [Lookup - Rates Items] ([Item],[RatesGroupCode]) values ('Pitched roof', @group); select @@IDENTITY", new SqlParameter("@group", group)));
+            int header = ConvertAdapter.ToInt32(server.ExecuteScalar("insert into [Lookup - Rates Header] ([Material],[RatesItemCode],[ElementCode],[SubelementCode]) values ('Slate', @item, 0, 0); select @@IDENTITY", new SqlParameter("@item", item)));
+            server.Execute("insert into [Lookup - Rates Data] ([RatesHeaderCode],[ActionType],[Cost],[Life],[UOM],[Category1Code],[Category2Code],[Category3Code],[Category4Code]) values (@header, 'Replace', 60, 40, 'm2', 0, 0, 0, 0)", new SqlParameter("@header", header));
+            server.Execute("insert into [Lookup - Priority Codes] ([Priority],[MenuOrder]) values ('P1', 1)");  // the organisation's priority codes (none ship)
+            return new[] { "Type", name + " Planned", "Group", name + " Roof", "Item", "Pitched roof", "MaterialList", "Slate", "ActionType", "Replace Only",
+                "ReplaceYear", (DateTime.Today.Year + 40).ToString(), "ReplaceQuantity", "10" };
+        }
+
+        // Planned maintenance: Cancel on the form New opens, filled in, closes it and saves nothing.
         [Fact]
-        public void PlannedMaintenanceFormShowsTheCancelThatClosesIt()
+        public void PlannedMaintenanceFormsCancelSavesNothing()
         {
             using (var server = new SQLServer(database.ConnectionString))
             using (var screen = new UserControlPlannedMaintenance())
             {
-                Call(screen, "LoadFormData", Property("S-28C", server));
-                bool shown = false;
-                ShellJobTests.Answering("OK", () => Click(screen, "toolStripMenuItemNew_Click"), form =>
-                {
-                    Button cancel = FindAll(form).OfType<Button>().Single(b => b.Text == "Cancel");
-                    shown = form.ClientRectangle.Contains(form.RectangleToClient(cancel.RectangleToScreen(cancel.ClientRectangle)));
-                    cancel.PerformClick();
-                });
-                Assert.True(shown);
+                int code = Property("S-28C", server);
+                Call(screen, "LoadFormData", code);
+                Pressing("Cancel", () => Click(screen, "toolStripMenuItemNew_Click"), PlannedRate("S-28C", server));
+                Assert.Equal(0, ConvertAdapter.ToInt32(server.ExecuteScalar("select count(*) from [Surveys - Maintenance - Data] where [PropertyCode] = @code", new SqlParameter("@code", code))));
             }
         }
         // Energy 1b: Save on an RdSAP 2005 survey without its number of rooms stops at the check, on the dwelling's page, and sends nothing to be rated.
