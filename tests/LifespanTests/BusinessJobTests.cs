@@ -49,18 +49,32 @@ namespace LifespanTests
             }
         }
 
+        // The exported picture draws the model: the budget's line (100) a quarter as high above the zero line as the annualised sum's (400, the one year's works).
         [Fact]
-        public void CostModelStandardChartIsExportedAsAnImage()
+        public void CostModelStandardChartImageDrawsTheModel()
         {
+            using (var server = new SQLServer(database.ConnectionString)) ShellJobTests.PropertyList(server, new[] { new BusinessMoreJobTests(database).Works("CH-1", "North", "2063, 400") });
             using (var modelling = new CostModelling())
             {
+                modelling.Show();
+                var model = (CostModel)Field(modelling, "CurrentModel");
+                model.StartYear = model.EndYear = 2063;
+                model.AnnualBudget = 100;
+                BusinessMoreJobTests.RunModels(modelling, () => Run(modelling, "MenuItemRefresh_Click"));
                 var timer = new Timer { Interval = 300 };
                 timer.Tick += (s, e) => { foreach (Form dialog in Application.OpenForms.Cast<Form>().Where(f => f.Modal && f.Visible).ToList()) dialog.Close(); };
                 timer.Start();
                 Run(modelling, "StandardChartToolStripMenuItem_Click");
                 timer.Stop();
                 var chart = (dotnetCHARTING.WinForms.Chart)Field(modelling, "StandardChart");
-                Assert.True(File.Exists(Path.Combine(chart.TempDirectory, chart.FileManager.FileName + ".png")));
+                using (var image = new System.Drawing.Bitmap(Path.Combine(chart.TempDirectory, chart.FileManager.FileName + ".png")))
+                {
+                    // The rows that a line of the colour crosses the picture on: the plot's grey frame, the black budget line, the red annualised sum line.
+                    Func<Func<System.Drawing.Color, bool>, int[]> rows = colour => Enumerable.Range(0, image.Height).Where(y => Enumerable.Range(0, image.Width).Count(x => colour(image.GetPixel(x, y))) > image.Width / 2).ToArray();
+                    double zero = rows(c => Math.Abs(c.R - 128) < 25 && Math.Abs(c.G - 128) < 25 && Math.Abs(c.B - 128) < 25).Max();
+                    double budget = rows(c => c.R + c.G + c.B < 150).Average(), sum = rows(c => c.R > 200 && c.G < 60 && c.B < 60).Average();
+                    Assert.InRange((zero - budget) / (zero - sum), 0.24, 0.26);
+                }
             }
         }
 
