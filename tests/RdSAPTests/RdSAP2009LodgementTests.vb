@@ -115,4 +115,17 @@ Public Class RdSAP2009LodgementTests
         Assert.StartsWith("Mae gan yr annedd waliau cerrig", welsh(0))
     End Sub
 
+    ' A Welsh certificate's summary rows are in Welsh: the gas semi's full double glazing, gas boiler,
+    ' controls and hot water from its main system.
+    <Fact>
+    Public Sub WelshCertificateSummaryRowsAreInWelsh()
+        Dim re = SavedDwelling(), fe As SAP2009Calculations.SAP2009Data = Nothing, c As SAP2009Calculations.a = Nothing
+        Dim im As SAP2009Calculations.SAP2009Improvements = Nothing, eu As SAP2009Calculations.SAP2009EnergyUse = Nothing
+        Dim eb As New SAP2009Calculations.SAP2009EnergyBanding
+        re.WelshEPC = True
+        Rate(re, fe, c, im, eu).RDCalculateEnergyBanding(re, fe, c, eb)
+        Assert.Equal({"Gwydr dwbl llawn", "Boeler a rheiddiaduron, nwy prif gyflenwad", "Rhaglennydd, thermostat ystafell a TRVs", "O'r brif system"},
+                     {eb.WindowsDescription, eb.MHDescription, eb.MHControlsDescription, eb.HWDescription})
+    End Sub
+
 End Class
