@@ -325,7 +325,7 @@ Partial Public Class RdSAP2009Calculations
         '--- Water heating
         objData.HotWaterHeatingType = r.WaterHeatingType
         objData.WaterHeatingFuel = If(strWaterHeatingFuel <> vbNullString, strWaterHeatingFuel, r.WaterHeatingFuel)
-        objData.CylinderPresent = r.CylinderSize <> vbNullString And Not Contains(r.CylinderSize, "No ")
+        objData.CylinderPresent = r.CylinderSize <> vbNullString And r.CylinderSize <> "None" And Not Contains(r.CylinderSize, "No ")
         objData.HotWaterVolume = TB_SOURCE_OTHER
         objData.OtherHotWaterVolume = If(dblSolarVolume > 0, dblSolarVolume, CylinderVolume(r.CylinderSize))
         objData.HotWaterInsulationType = If(Contains(r.CylinderInsulationType, "Jacket"), "Loose jacket", "Factory fitted")

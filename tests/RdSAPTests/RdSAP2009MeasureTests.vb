@@ -4,13 +4,8 @@ Public Class RdSAP2009MeasureTests
     Public Sub New(db As ShippedDatabase)
     End Sub
 
-    ' The CiHA sums take each measure's step from the measure before it: a pre-1919 stone house with
-    ' an old floor-standing gas boiler gets some measures and not others, and each measure not kept
-    ' shows the figures the dwelling has after the measure before it, while E's figures are its own.
-    ' The measures are tried in letter order, so each kept one steps up from the letter before it and
-    ' the steps lead to the potential figures (after M) and the enhanced ones (after V).
-    <Fact>
-    Public Sub MeasureNotKeptCarriesTheFiguresBeforeIt()
+    ''' <summary>Rates a pre-1919 stone house with an old floor-standing gas boiler and the given cylinder and tries the measures on it.</summary>
+    Private Shared Function Measures(strCylinderSize As String, strCylinderInsulation As String) As SAP2009Calculations.SAP2009Improvements
         Dim r As New RdSAP2009Data
         r.Region = "England and Wales" : r.WindowAreaMain = "Typical" : r.DoubleGlazingPercentageMain = 0
         r.DwellingType1 = "House" : r.DwellingType2 = "End-Terrace" : r.AgeBandMain = "A" : r.WallConstructionMain = "Stone"
@@ -21,8 +16,8 @@ Public Class RdSAP2009MeasureTests
         r.PrimaryHeatingType1 = "Individual heating system" : r.BoilerSelect = BOILER_SOURCE_LIST : r.PrimaryHeatingType2 = "Gas"
         r.PrimaryHeatingType3 = "Gas boilers pre 1998" : r.PrimaryHeatingType4 = "Floor mounted, pre 1979" : r.HeatingCodePrimary = 108 : r.PrimaryHeatingGroup = 1
         r.PrimaryHeatingControlType = "Programmer, no room thermostat"
-        r.WaterHeatingType = "From main heating system" : r.WaterHeatingFuel = "Gas" : r.CylinderSize = "Normal (90-130 litres)"
-        r.CylinderInsulationType = "Jacket" : r.CylinderInsulationThickness = "25mm"
+        r.WaterHeatingType = "From main heating system" : r.WaterHeatingFuel = "Gas" : r.CylinderSize = strCylinderSize
+        r.CylinderInsulationType = strCylinderInsulation : r.CylinderInsulationThickness = "25mm"
         Dim calc As New RdSAP2009Calculations, reI As RdSAP2009Data = Nothing
         Dim fe As SAP2009Calculations.SAP2009Data = Nothing, feI As SAP2009Calculations.SAP2009Data = Nothing
         Dim c As SAP2009Calculations.a = Nothing, cI As SAP2009Calculations.a = Nothing
@@ -30,7 +25,17 @@ Public Class RdSAP2009MeasureTests
         calc.CalculateRDSAP2009_Initialise2()
         Assert.True(calc.CalculateRDSAP2009(r, fe, c, SAP2009Calculations.sapCalculationType.sapCalculationType_SAP, False), calc.ErrorMessage)
         Assert.True(calc.RDCalculateImprovementMeasures(r, c, reI, feI, cI, im, eu, SAP2009Calculations.sapCalculationType.sapCalculationType_SAP, False), calc.ErrorMessage)
+        Return im
+    End Function
 
+    ' The CiHA sums take each measure's step from the measure before it: a pre-1919 stone house with
+    ' an old floor-standing gas boiler gets some measures and not others, and each measure not kept
+    ' shows the figures the dwelling has after the measure before it, while E's figures are its own.
+    ' The measures are tried in letter order, so each kept one steps up from the letter before it and
+    ' the steps lead to the potential figures (after M) and the enhanced ones (after V).
+    <Fact>
+    Public Sub MeasureNotKeptCarriesTheFiguresBeforeIt()
+        Dim im As SAP2009Calculations.SAP2009Improvements = Measures("Normal (90-130 litres)", "Jacket")
         Dim f = Function(strLetter As String, strName As String) CDbl(GetType(SAP2009Calculations.SAP2009Improvements).GetField(strLetter & "_" & strName).GetValue(im))
         Assert.Equal(SAP2009Calculations.s_R, im.A_Status)
         Assert.Equal(SAP2009Calculations.s_NA, im.B_Status)
@@ -47,6 +52,14 @@ Public Class RdSAP2009MeasureTests
             strPrevious = strLetter
         Next
         Assert.Equal({f("M", "SAPvalue"), f("M", "CO2emissions"), f("V", "SAPvalue"), f("V", "EnergyCost")}, {im.Potential_SAPvalue, im.Potential_CO2emissions, im.Enhanced_SAPvalue, im.Enhanced_EnergyCost})
+    End Sub
+
+    ' A dwelling whose cylinder size is "None" (a value of the form's list) has no cylinder, so neither
+    ' cylinder measure, insulation (C) nor a thermostat (F), is offered to it.
+    <Fact>
+    Public Sub NoCylinderIsOfferedNoCylinderMeasure()
+        Dim im As SAP2009Calculations.SAP2009Improvements = Measures("None", "None")
+        Assert.Equal({SAP2009Calculations.s_NA, SAP2009Calculations.s_NA}, {im.C_Status, im.F_Status})
     End Sub
 
 End Class
