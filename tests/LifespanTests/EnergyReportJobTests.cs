@@ -185,6 +185,36 @@ namespace LifespanTests
             Assert.Equal(new object[] { "Short (less than 3 years)", Color.LimeGreen, Color.LimeGreen }, seen);
         }
 
+        // Energy 1i: the SAP and EI pies each show the assessment's current, potential and enhanced figures, a slice each, sized by its share of the three.
+        [Fact]
+        public void CiHAPiesShowCurrentPotentialAndEnhanced()
+        {
+            double[] seen = null;
+            OnCharts("E2-1IP", charts =>
+            {
+                int[] colours = { Field<Color>(charts, "objRed").ToArgb(), Field<Color>(charts, "objOrange").ToArgb(), Field<Color>(charts, "objGreen").ToArgb() };
+                seen = new[] { "chartSAPValue", "chartEIValue" }.SelectMany(name =>
+                {
+                    using (Bitmap picture = Field<dotnetCHARTING.WinForms.Chart>(charts, name).GetChartBitmap())
+                    {
+                        var pixels = Enumerable.Range(0, picture.Width * picture.Height).Select(i => picture.GetPixel(i % picture.Width, i / picture.Width).ToArgb()).ToList();
+                        double[] counts = colours.Select(c => (double)pixels.Count(p => p == c)).ToArray();
+                        return counts.Select(n => n / counts.Sum()).ToArray();
+                    }
+                }).ToArray();
+            });
+            using (var server = new SQLServer(database.ConnectionString))
+            {
+                System.Data.DataRow saved = server.GetDataRow("select r.* from [P_CarbonInHomes_Def] d inner join [P_CarbonInHomes_Results] r on r.[ProjectCode] = d.[ProjectCode] where d.[AssessmentName] = 'E2-1IP Estate'");
+                double[] expected = new[] { "SAPvalue", "EIvalue" }.SelectMany(figure =>
+                {
+                    double[] values = { Convert.ToDouble(saved["Current_" + figure]), Convert.ToDouble(saved["Potential_" + figure]), Convert.ToDouble(saved["Enhanced_" + figure]) };
+                    return values.Select(v => v / values.Sum()).ToArray();
+                }).ToArray();
+                Assert.True(expected.Zip(seen, (e, s) => Math.Abs(e - s)).Max() < 0.02, string.Join(" ", expected) + " / " + string.Join(" ", seen));
+            }
+        }
+
         // Energy 1k: the RdSAP 9.91 custom report lists the rated properties' current and potential ratings by group, their averages first.
         [Fact]
         public void RdSAP991CustomReportAveragesTheRatings()
