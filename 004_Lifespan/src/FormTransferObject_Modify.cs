@@ -89,7 +89,7 @@ namespace Lifespan
 				}
 				catch (FormatException)
 				{
-					MessageBox.Show(editor.Name + " must be a number.", "Invalid value", MessageBoxButtons.OK, MessageBoxIcon.Warning);
+					MessageBox.Show(this.tableLayoutPanelFields.Controls[this.tableLayoutPanelFields.Controls.IndexOf(editor) - 1].Text + " must be a number.", "Invalid value", MessageBoxButtons.OK, MessageBoxIcon.Warning);
 					editor.Focus();
 					return;
 				}

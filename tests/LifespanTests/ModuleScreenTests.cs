@@ -257,6 +257,24 @@ namespace LifespanTests
             }
         }
 
+        // Job 11: a cost that is not a number keeps the HHSRS survey form open, its message naming the field by the caption beside it.
+        [Fact]
+        public void HhsrsCostNotANumberIsNamedByItsCaption()
+        {
+            using (var server = new SQLServer(database.ConnectionString))
+            using (var screen = new UserControlHHSRS())
+            {
+                Call(screen, "LoadFormData", Property("M-11N", server));
+                List<string> shown = ShellJobTests.Answering("OK", () => Click(screen, "toolStripMenuItemNew_Click"), form =>
+                {
+                    form.Controls.Find("R1_1Cost", true)[0].Text = "ten";
+                    FindAll(form).OfType<Button>().First(b => b.Text == "OK").PerformClick();
+                    form.Close();
+                });
+                Assert.Equal(new[] { "Damp and Mould Growth (Cost) must be a number." }, shown);
+            }
+        }
+
         // Job 32: a water risk assessment and a sample taken under it are saved and listed.
         [Fact]
         public void WaterAssessmentAndItsSampleAreSavedAndListed()
