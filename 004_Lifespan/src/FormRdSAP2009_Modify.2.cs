@@ -39,8 +39,10 @@ namespace Lifespan
 			// filled.
 			fInvoke_SelectImprovement = false;
 			// Starts from an empty improvements object, so a survey without saved improvements
-			// never shows the previous property's measures.
-			imOld = new RdSAP2009.SAP2009Calculations.SAP2009Improvements();
+			// never shows the previous property's measures. Its measures are not applicable, so a
+			// second Calculate finds none of them cancelled.
+			imOld = new RdSAP2009.SAP2009Calculations.SAP2009Improvements { A_Status = "Not Applicable", B_Status = "Not Applicable", C_Status = "Not Applicable", D_Status = "Not Applicable", E_Status = "Not Applicable", F_Status = "Not Applicable", G_Status = "Not Applicable", H_Status = "Not Applicable", I_Status = "Not Applicable", J_Status = "Not Applicable", K_Status = "Not Applicable",
+				L_Status = "Not Applicable", M_Status = "Not Applicable", N_Status = "Not Applicable", O_Status = "Not Applicable", P_Status = "Not Applicable", Q_Status = "Not Applicable", R_Status = "Not Applicable", S_Status = "Not Applicable", T_Status = "Not Applicable", U_Status = "Not Applicable", V_Status = "Not Applicable" };
 
 			// Force all the Energy Ratings to be recalculated
 			fEnergyRatingsCalculated = false;
