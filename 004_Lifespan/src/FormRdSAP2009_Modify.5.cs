@@ -653,8 +653,9 @@ namespace Lifespan
                 {
                     reNormal.NoOfLights = Convert.ToInt16(this.NoOfLights.Text);
                     reNormal.NoOfLEL = Convert.ToInt16(this.NoOfLEL.Text);
-                    // The lamp counts are parsed as 16-bit integers; the percentage is derived from them.
+                    // The lamp counts are parsed as 16-bit integers; the percentage is derived from them and shown.
                     reNormal.LELPercentage = reNormal.NoOfLights > 0 ? 100 * reNormal.NoOfLEL / reNormal.NoOfLights : 0;
+                    this.LELPercentage.Text = reNormal.LELPercentage.ToString();
                 }
 
                 if (fModeNormal || intBatchApplyMode == Lifespan.Business_Objects.RdSAP2005BusObj.BatchApplyMode.ImprovementMeasureU)
