@@ -160,5 +160,43 @@ namespace LifespanTests
                 Assert.Equal(new[] { "E2-5C" }, Utilities.PropertyFilter.AddressItemArray.Select(item => item.SubItems[0].Text).Where(uprn => uprn.StartsWith("E2-5")));
             }
         }
+
+        // Calculate, the lighting changed, Calculate again and Save on a survey with no saved measures, as a new one has none, save the second rating and its certificate (issue 31 item 1).
+        [Fact]
+        public void RdSAP2009SecondCalculateIsSavedWithTheCertificate()
+        {
+            using (var server = new SQLServer(database.ConnectionString))
+            {
+                int code = Surveyed(server, "E2-2C");
+                string first = null;
+                CalculateAndSave(code, form =>
+                {
+                    form.NoOfLights.Text = "10"; form.NoOfLEL.Text = "0";
+                    ((Button)form.Controls.Find("btnCalculate", true)[0]).PerformClick();
+                    first = form.SAPrating.Text;
+                    form.NoOfLEL.Text = "7";
+                });
+                var row = server.GetDataRow("select [SAPband], [SAPrating] from [P_Data_RDSAP] where [PropertyCode] = " + code);
+                string text = EnergyReportJobTests.Text(Path.Combine(Outputs(code), "EPC.pdf"));
+                Assert.NotEqual(first, row["SAPband"] + ConvertAdapter.ToString(row["SAPrating"]));
+                Assert.Contains("Low energy lighting in 70% of fixed outlets", text);
+            }
+        }
+
+        // After Calculate the LEL percentage box shows the share of low-energy outlets the rating used (issue 31 item 6).
+        [Fact]
+        public void RdSAP2009CalculateShowsTheLightingShare()
+        {
+            using (var server = new SQLServer(database.ConnectionString))
+            using (var form = new FormRdSAP2009_Modify())
+            {
+                form.SetMode_Normal();
+                form.LoadData(Surveyed(server, "E2-6"), false);
+                form.Show();
+                form.NoOfLights.Text = "10"; form.NoOfLEL.Text = "4";
+                ((Button)form.Controls.Find("btnCalculate", true)[0]).PerformClick();
+                Assert.Equal("40", form.LELPercentage.Text);
+            }
+        }
     }
 }
