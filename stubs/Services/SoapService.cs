@@ -57,7 +57,7 @@ namespace LifespanServices
                     Type type = parameters[i].ParameterType;
                     XmlElement element = call[parameters[i].Name, ns];
                     values[i] = element == null ? (type.IsValueType ? Activator.CreateInstance(type) : null)
-                        : Serializer(type, parameters[i].Name).Deserialize(new XmlNodeReader(element));
+                        : Serializer(type, parameters[i].Name).Deserialize(element.CreateNavigator().ReadSubtree());
                 }
 
                 object result;

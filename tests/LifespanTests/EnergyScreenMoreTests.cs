@@ -153,6 +153,7 @@ namespace LifespanTests
                 Answer(() => Click(screen, "ToolStripMenuItemEPCReport_Click"), "OK");
                 string text = EnergyReportJobTests.Text(Path.Combine(SystemSettings.TempPath, "E-EPC_estimate.pdf"));
                 Assert.Contains("UPRN: E-EPC", text);
+                Assert.Contains("Survey date: 01/01/2009", text);
                 Assert.Contains("\n" + Rated(server, code) + " ", text);
             }
         }
