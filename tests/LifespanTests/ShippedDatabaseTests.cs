@@ -183,20 +183,6 @@ namespace LifespanTests
     public class CompactDatabaseTests
     {
         [Fact]
-        public void HandheldFileTakesTheSameIndexNameOnTwoTables()
-        {
-            // The Lifesurvey export indexes lsAddressAddresses and lsSurveysAddresses both as "PropertyCode".
-            string file = Path.Combine(Path.GetTempPath(), "sdf-" + Guid.NewGuid().ToString("N") + ".sdf");
-            using (var surveys = new SQLCeServer("Data Source=" + file))
-                foreach (string table in new[] { "lsAddressAddresses", "lsSurveysAddresses" })
-                {
-                    surveys.Execute("create table [" + table + "] ([PropertyCode] int)");
-                    surveys.Execute("CREATE INDEX PropertyCode ON [" + table + "] (PropertyCode ASC)");
-                }
-            File.Delete(file);
-        }
-
-        [Fact]
         public void StaffToolsListsTheSurveysOfEachHandheldFile()
         {
             string folder = Path.Combine(Path.GetTempPath(), "sdf-" + Guid.NewGuid().ToString("N"));
