@@ -89,12 +89,15 @@ namespace LifespanTests
             Assert.Equal("Gas combi", server.ExecuteScalar("select [Value] from [Surveys - Property Attributes] where [PropertyCode] = " + property));
         }
 
+        // Schedule of rates import: a new rate takes its cost and life, and the DETR component marked as the default.
         [Fact]
         public void ScheduleOfRatesImportBuildsTypeCollectionComponentAndRate()
         {
+            server.Execute("insert into [Lookup - DETR Components] ([Component],[Default],[Order]) values ('Roof', 0, 1)");
+            int marked = ConvertAdapter.ToInt32(server.ExecuteScalar("insert into [Lookup - DETR Components] ([Component],[Default],[Order]) values ('Windows', 1, 2); select @@IDENTITY"));
             RunInterface(6, true, File("Imported,Roofs,Pitched roof,Slate,Replace,False,Replace,,45.5,m2,60,,,,"));
-            var rate = server.GetDataRow("select d.[Cost], d.[Life] from [Lookup - Rates Data] d inner join [Lookup - Rates Header] h on h.[RatesHeaderCode] = d.[RatesHeaderCode] inner join [Lookup - Rates Items] i on i.[RatesItemCode] = h.[RatesItemCode] inner join [Lookup - Rates Groups] g on g.[RatesGroupCode] = i.[RatesGroupCode] inner join [Lookup - Rates Types] t on t.[RatesTypeCode] = g.[RatesTypeCode] where t.[Type] = 'Imported' and g.[Group] = 'Roofs' and i.[Item] = 'Pitched roof'");
-            Assert.Equal(new[] { 45.5, 60 }, new[] { ConvertAdapter.ToDouble(rate["Cost"]), ConvertAdapter.ToDouble(rate["Life"]) });
+            var rate = server.GetDataRow("select d.[Cost], d.[Life], d.[DetrComponentCode] from [Lookup - Rates Data] d inner join [Lookup - Rates Header] h on h.[RatesHeaderCode] = d.[RatesHeaderCode] inner join [Lookup - Rates Items] i on i.[RatesItemCode] = h.[RatesItemCode] inner join [Lookup - Rates Groups] g on g.[RatesGroupCode] = i.[RatesGroupCode] inner join [Lookup - Rates Types] t on t.[RatesTypeCode] = g.[RatesTypeCode] where t.[Type] = 'Imported' and g.[Group] = 'Roofs' and i.[Item] = 'Pitched roof'");
+            Assert.Equal(new[] { 45.5, 60, marked }, new[] { ConvertAdapter.ToDouble(rate["Cost"]), ConvertAdapter.ToDouble(rate["Life"]), ConvertAdapter.ToDouble(rate["DetrComponentCode"]) });
         }
 
 

@@ -97,22 +97,6 @@ namespace LifespanTests
             }
         }
 
-        // Generic Interface, schedule of rates import: a new rate takes the DETR component marked as the default.
-        [Fact]
-        public void ImportedRateTakesTheDefaultDetrComponent()
-        {
-            database.LogOn();
-            using (var server = new SQLServer(database.ConnectionString))
-            {
-                server.Execute("insert into [Lookup - DETR Components] ([Component],[Default],[Order]) values ('Roof', 0, 1)");
-                int marked = ConvertAdapter.ToInt32(server.ExecuteScalar("insert into [Lookup - DETR Components] ([Component],[Default],[Order]) values ('Windows', 1, 2); select @@IDENTITY"));
-                string file = System.IO.Path.GetTempFileName();
-                System.IO.File.WriteAllText(file, "Detr,Windows,Casement,Timber,Replace,False,Replace,,300,nr,30,,,,");
-                BusinessFunctionTests.RunInterface(6, true, file);
-                Assert.Equal(marked, ConvertAdapter.ToInt32(server.ExecuteScalar("select d.[DetrComponentCode] from [Lookup - Rates Data] d inner join [Lookup - Rates Header] h on h.[RatesHeaderCode] = d.[RatesHeaderCode] inner join [Lookup - Rates Items] i on i.[RatesItemCode] = h.[RatesItemCode] where i.[Item] = 'Casement'")));
-            }
-        }
-
         [Fact]
         public void AsbestosSampleOnTheShippedLookupsIsScoredValidAndStaysActiveWhenLabelled()
         {
