@@ -1,4 +1,5 @@
 using System;
+using System.Collections.Generic;
 using System.Data.SqlClient;
 using System.Drawing;
 using System.Globalization;
@@ -30,12 +31,6 @@ namespace LifespanTests
         {
             database.LogOn();
             return new SQLServer(database.ConnectionString);
-        }
-
-        /// <summary>The main window as its test constructor makes it (no log on).</summary>
-        static PropertyAssets MainWindow()
-        {
-            return (PropertyAssets)Activator.CreateInstance(typeof(PropertyAssets), true);
         }
 
         [Fact]
@@ -76,50 +71,64 @@ namespace LifespanTests
             }
         }
 
+        // The summary window beside the property list: its last group totals the planned works of the listed properties.
         [Fact]
-        public void SummaryPanelScrollsToItsLastGroup()
+        public void SummaryWindowTotalsThePlannedWorksOfTheListedProperties()
         {
-            using (PointSettings())
-            using (PropertyAssets window = MainWindow())
+            using (SQLServer server = ShellJobTests.LogOn(database))
             {
-                // The window's summary panel shown at the height the splitter gives it.
-                Panel stats = Field<Panel>(window, "panelStatsWindow");
-                TableLayoutPanel summary = Field<TableLayoutPanel>(window, "SummaryPanel");
-                GroupBox last = Field<GroupBox>(window, "groupBox4");
-                using (var host = new Form { ClientSize = new Size(520, 220) })
+                foreach (object[] work in new[] { new object[] { "SW-1", "Repair", 150 }, new object[] { "SW-2", "Replace", 2500 } })
                 {
-                    stats.Parent = host;
-                    host.Show();
-                    summary.Visible = true;
-                    stats.AutoScrollPosition = new Point(0, summary.Height);
-                    Application.DoEvents();
-                    Assert.InRange(summary.Top + last.Bottom, 0, stats.ClientSize.Height);
+                    int code = ShellJobTests.Property(server, (string)work[0]);
+                    server.Execute("insert into [Surveys - Maintenance - Header] ([PropertyCode]) values (@code)", new SqlParameter("@code", code));
+                    server.Execute("insert into [Surveys - Maintenance - Data] ([MaintenanceHeaderCode],[PropertyCode],[ActionYear],[ActionType],[Completed],[Cost],[ScaffoldCost]) " +
+                        "select max([MaintenanceHeaderCode]), @code, @year, @type, 0, @cost, 0 from [Surveys - Maintenance - Header]",
+                        new SqlParameter("@code", code), new SqlParameter("@year", DateTime.Now.Year), new SqlParameter("@type", work[1]), new SqlParameter("@cost", work[2]));
+                }
+                SystemSettings.SummaryWindowHidden = false;
+                using (PropertyAssets window = ShellMoreJobTests.Shown())
+                {
+                    ShellMoreJobTests.WaitFor(() => Field<TableLayoutPanel>(window, "SummaryPanel").Visible);
+                    Assert.Equal(new[] { "£150", "£2,500", "£2,650" }, new[] { "PMRepairCost2", "PMReplaceCost2", "PMTotalCost2" }.Select(name => Field<TextBox>(window, name).Text));
                 }
             }
         }
 
+        // Paste UPRNs (property list menu): the UPRNs pasted a line each are ticked, and the one no property has is named.
         [Fact]
-        public void PasteUprnsTakesReturnAsTheNextLine()
+        public void PasteUprnsTicksThePastedPropertiesAndNamesTheUnknownOne()
         {
-            using (var form = new PropertyAssets_PasteUprns())
+            using (SQLServer server = ShellJobTests.LogOn(database))
             {
-                TextBox uprns = Field<TextBox>(form, "uprns");
-                MethodInfo isInputKey = typeof(TextBox).GetMethod("IsInputKey", BindingFlags.NonPublic | BindingFlags.Instance);
-                Assert.True((bool)isInputKey.Invoke(uprns, new object[] { Keys.Return }));
+                ShellJobTests.Property(server, "PU-1");
+                ShellJobTests.Property(server, "PU-2");
+                using (PropertyAssets window = ShellMoreJobTests.Shown())
+                {
+                    List<string> said = ShellJobTests.Answering("OK", () => Field<ToolStripMenuItem>(window, "PasteUprnsToolStripMenuItem").PerformClick(), dialog =>
+                    {
+                        Field<TextBox>(dialog, "uprns").Text = "PU-1\r\nPU-2\r\nPU-9";  // as pasted, a line each
+                        ShellJobTests.Field<Button>(dialog, "buttonOk").PerformClick();
+                    });
+                    ShellMoreJobTests.Loaded(window);
+                    Assert.Equal(new[] { "PU-1", "PU-2" }, Utilities.PropertyFilter.AddressItemArray.Where(i => i.Checked && i.Text.StartsWith("PU-")).Select(i => i.Text).OrderBy(t => t));
+                    Assert.Equal("2 properties ticked.\n\nNo property has these UPRNs:\nPU-9" + Environment.NewLine, said.Single());
+                }
             }
         }
 
+        // The property list's subset box, Reference typed and Enter pressed: Smart Search offers each search again, once, newest first.
         [Fact]
         public void SubsetReferenceSearchIsOfferedAgainNewestFirst()
         {
-            using (SQLServer server = PointSettings())
-            using (PropertyAssets window = MainWindow())
+            using (ShellJobTests.LogOn(database))
+            using (PropertyAssets window = ShellMoreJobTests.Shown())
             {
-                typeof(PropertyAssets).GetField("server", BindingFlags.NonPublic | BindingFlags.Instance).SetValue(window, server);
-                MethodInfo record = typeof(PropertyAssets).GetMethod("RecordSubsetSearch", BindingFlags.NonPublic | BindingFlags.Instance);
+                Field<ComboBox>(window, "SubsetType").SelectedIndex = 5;
                 foreach (string search in new[] { "Mill", "High", "Mill" })
                 {
-                    record.Invoke(window, new object[] { search });
+                    Field<ComboBox>(window, "SubsetList").Text = search;
+                    ShellMoreJobTests.Run(window, "SubsetList_KeyUp", window, new KeyEventArgs(Keys.Enter));
+                    ShellMoreJobTests.Loaded(window);
                     Thread.Sleep(1100);
                 }
                 using (var smart = new SmartSearch())
