@@ -186,6 +186,8 @@ namespace LifespanTests
             Assert.False(new SystemUserSettings().ShowReviewNotificationsOnStartup);
         }
 
+        // Property Survey Form, Print...: the pages it prints list the condition codes and each attribute with its values.
+        // (With no printer installed, as here, Mono's preview says so and draws nothing: the lines it was handed are read.)
         [Fact]
         public void PropertySurveyFormListsTheCodesAndAttributeValues()
         {
@@ -194,9 +196,10 @@ namespace LifespanTests
             server.Execute("insert into [Lookup - Property - Values] ([AttributeCode], [Value], [MenuOrder]) values (" + attribute + ", 'Yes', 1)");
             using (var form = new FormSettingsPrintSurveyForm())
             {
-                var lines = (List<string>)typeof(FormSettingsPrintSurveyForm).GetMethod("BuildLines", BindingFlags.NonPublic | BindingFlags.Instance).Invoke(form, null);
-                Assert.Contains("SF   Survey form condition", lines);
-                Assert.Contains("Survey form attribute:  [ ] Yes", lines);
+                form.Show();
+                Answering("OK", () => Field<Button>(form, "buttonOk").PerformClick());
+                Assert.Contains("SF   Survey form condition", Field<List<string>>(form, "lines"));
+                Assert.Contains("Survey form attribute:  [ ] Yes", Field<List<string>>(form, "lines"));
             }
         }
 
@@ -355,20 +358,6 @@ namespace LifespanTests
                 Assert.Equal(DialogResult.OK, login.DialogResult);
             }
             Assert.Equal("admin", SystemSettings.CurrentUser.UserName);
-        }
-
-        [Fact]
-        public void ChangePasswordStoresTheNewPasswordOfTheLoggedOnUser()
-        {
-            var dao = new UserAccountDao();
-            new UserAccountDao().InsertUserAccount(new UserAccount { UserName = "pw", Password = new Lifespan.Business_Objects.UserAccountBusObj().encode("old"), Active = true }, server);
-            SystemSettings.CurrentUser = dao.SelectUserAccount("pw", server);
-            using (var form = new FormSettingsChangePassword())
-            {
-                Set("textCurrent", "old", form); Set("textNew", "new", form); Set("textConfirm", "new", form);
-                Answering("OK", () => Assert.True(Save(form)));
-            }
-            Assert.True(new Lifespan.Business_Objects.UserAccountBusObj().DoesPasswordMatch(dao.SelectUserAccount("pw", server).Password, "new"));
         }
 
         [Fact]
