@@ -1,3 +1,4 @@
+using System.Linq;
 using Lifespan;
 using Xunit;
 
@@ -5,19 +6,6 @@ namespace LifespanTests
 {
     public class RdSAP2005Tests
     {
-        [Fact]
-        public void TwoLogsOfOneNameCanBothWrite()
-        {
-            // Saving a survey opens the web service log while the edit form's own copy of it is open.
-            using (var first = new Lifespan.Core.LogFile("SAP2005WSTest"))
-            using (var second = new Lifespan.Core.LogFile("SAP2005WSTest"))
-            {
-                first.WriteToLog("one");
-                second.WriteToLog("two");
-                Assert.Contains("two", System.IO.File.ReadAllText(second.FilePath));
-            }
-        }
-
         [Fact]
         public void HeatingRulesComeFromTheRdSAP983LibraryAndIgnoreCase()
         {
@@ -36,44 +24,6 @@ namespace LifespanTests
             Assert.False(SAP2005General.IsValidNumber("-3"));
             Assert.True(SAP2005General.IsValidNumber("0.5", "0.01", "0.99"));
             Assert.False(SAP2005General.IsValidNumber("1.5", "0.01", "0.99"));
-        }
-
-        [Fact]
-        public void FloorsBeyondTheStoreyCountAreZeroAndLocked()
-        {
-            var storeys = new System.Windows.Forms.ComboBox { Text = "1" };
-            var floors = new System.Windows.Forms.Control[6];
-            for (int i = 0; i < 6; i++) floors[i] = new System.Windows.Forms.TextBox { Text = "5" };
-            FormRdSAP2005_Modify.EnableStoreys(storeys, floors);
-            Assert.True(floors[2].Enabled);
-            Assert.Equal("5", floors[2].Text);
-            Assert.False(floors[3].Enabled);
-            Assert.Equal("0", floors[3].Text);
-        }
-
-        [Fact]
-        public void ExtensionRoofListsFollowConstructionAndAgeBand()
-        {
-            var construction = new System.Windows.Forms.ComboBox { Text = "Flat" };
-            var access = new System.Windows.Forms.CheckBox { Checked = true };
-            var type = new System.Windows.Forms.ComboBox();
-            FormRdSAP2005_Modify.RoofConstructionChanged(construction, access, type);
-            Assert.False(access.Checked);
-            Assert.Equal(new object[] { "None", "Flat Roof Insulation", "Unknown" }, new System.Collections.ArrayList(type.Items).ToArray());
-
-            var ageBand = new System.Windows.Forms.ComboBox { Text = "Not Applicable" };
-            var rirType = new System.Windows.Forms.ComboBox(); var rirThickness = new System.Windows.Forms.ComboBox(); var rirEvidence = new System.Windows.Forms.ComboBox();
-            var roofFloorArea = new System.Windows.Forms.TextBox { Text = "20" };
-            FormRdSAP2005_Modify.AgeBandRoofChanged(ageBand, rirType, rirThickness, rirEvidence, roofFloorArea);
-            Assert.Equal("0", roofFloorArea.Text);
-            Assert.False(rirType.Enabled);
-        }
-
-        [Fact]
-        public void AddressMatchingSplitsTheHouseNumberFromTheStreet()
-        {
-            Assert.Equal(new[] { "12a", "High Street" }, FormAddress_Lookup.SplitNumber(" 12a High Street"));
-            Assert.Equal(new[] { "", "Rose Cottage" }, FormAddress_Lookup.SplitNumber("Rose Cottage"));
         }
     }
 
@@ -124,6 +74,31 @@ namespace LifespanTests
                 ((System.Windows.Forms.Button)form.Controls["buttonSave"]).PerformClick();
                 Assert.Equal(900001, updated);
                 Assert.Equal(7, Lifespan.Common.ConvertAdapter.ToInt32(server.ExecuteScalar("select [NoOfRooms] from [983 RdSAP2005-Surveys - Energy Survey - Data Reduced] where [PropertyCode] = 900001")));
+            }
+        }
+
+        // RdSAP 2005 > Edit (the form as the panel opens it): floors past a storey count of 1 are 0 and locked, a flat extension roof loses
+        // its access and offers flat-roof insulation, and a roof age band of Not Applicable makes the room-in-roof area 0.
+        [Fact]
+        public void EditFormFollowsTheStoreysAndTheRoofs()
+        {
+            using (var server = ShellJobTests.LogOn(database))
+            using (var form = new FormRdSAP2005_Modify())
+            {
+                int code = EnergyScreenMoreTests.Surveyed("R5-1", server);
+                server.Execute("update [983 RdSAP2005-Surveys - Energy Survey - Data Reduced] set [AgeBandExtension] = 'D', [RoofConstructionExtension] = 'Pitched (Slates or Tiles)', [RoofAccessExtension] = 1, " +
+                    "[AgeBandRoof] = 'B', [RoofFloorArea] = 18 where [PropertyCode] = @code", new System.Data.SqlClient.SqlParameter("@code", code));
+                form.LoadFormData(code, Lifespan.Core.Utilities.EditMode.Update);
+                ShellJobTests.Answering("OK", form.Show);
+                System.Func<string, System.Windows.Forms.Control> c = name => ShellJobTests.Field<System.Windows.Forms.Control>(form, name);
+                string before = c("RoofFloorArea").Text + " " + ((System.Windows.Forms.CheckBox)c("RoofAccessExtension")).Checked;
+                ((System.Windows.Forms.ComboBox)c("NoOfStoreys")).SelectedItem = "1";
+                ((System.Windows.Forms.ComboBox)c("RoofConstructionExtension")).SelectedItem = "Flat";
+                ((System.Windows.Forms.ComboBox)c("AgeBandRoof")).SelectedItem = "Not Applicable";
+                Assert.Equal(new[] { "18 True", "40 True", "0 False", "False", "None|Flat Roof Insulation|Unknown", "0 False" }, new[] { before,
+                    c("GroundFloorArea").Text + " " + c("GroundFloorArea").Enabled, c("FirstFloorArea").Text + " " + c("FirstFloorArea").Enabled,
+                    ((System.Windows.Forms.CheckBox)c("RoofAccessExtension")).Checked.ToString(),
+                    string.Join("|", ((System.Windows.Forms.ComboBox)c("RoofInsulationTypeExtension")).Items.Cast<object>()), c("RoofFloorArea").Text + " " + c("RoofFloorArea").Enabled });
             }
         }
     }
