@@ -24,6 +24,7 @@ namespace LifespanTests
         {
             database.LogOn();
             using (var server = new SQLServer(database.ConnectionString))
+            using (var form = new CustomReports())
             {
                 var addresses = new AddressDao();
                 foreach (Utilities.LocationDescription location in new[] { Utilities.LocationDescription.District, Utilities.LocationDescription.Estate,
@@ -34,12 +35,14 @@ namespace LifespanTests
 
                 AbstractReport report = CustomReportFactory.CreateCustomReport(CustomReportFactory.ReportType.PropertyCount);
                 report.ReportGroupings = report.GetDefaultCustomGroupings();
-                report.RunReportQuery();
+                form.LoadFormData(report, new CustomReportDesign());
+                string warning = ShellJobTests.Answering("OK", () => { form.Show(); BusinessMoreJobTests.Wait(() => ShellJobTests.Field<System.Data.DataTable>(form, "GridViewTable") != null); }).Single();
 
                 // The totals row and one grouped row, of the one property with its locations.
-                Assert.Equal(2, report.ReportTable.Rows.Count);
-                Assert.Equal(1.0, ConvertAdapter.ToDouble(report.ReportTable.Rows[0]["Properties"]));
-                Assert.Equal(new[] { "CR-2" }, report.PropertiesLeftOutByGroupings(server));
+                System.Data.DataTable shown = ShellJobTests.Field<System.Data.DataTable>(form, "GridViewTable");
+                Assert.Equal(2, shown.Rows.Count);
+                Assert.Equal(1.0, ConvertAdapter.ToDouble(shown.Rows[0]["Properties"]));
+                Assert.EndsWith(Environment.NewLine + "CR-2", warning);
             }
         }
 

@@ -16,14 +16,20 @@ namespace LifespanTests
             database.LogOn();
         }
 
+        // CiHA > Indicative Costs, OK: a cost box left blank is saved as 0 beside the cost typed, numbers the portfolio form reads.
         [Fact]
         public void BlankIndicativeCostIsSavedAsTheNumberThePortfolioFormReads()
         {
+            RdSAP2009.SAP2009sqlInterface.sqlSetConnectionString(database.ConnectionString);
+            using (var server = new SQLServer(database.ConnectionString))
             using (FormRdSAP2009_ALTAZO_IndicativeCosts form = new FormRdSAP2009_ALTAZO_IndicativeCosts())
             {
-                System.Reflection.MethodInfo sqlNumber = typeof(FormRdSAP2009_ALTAZO_IndicativeCosts).GetMethod("SqlNumber", System.Reflection.BindingFlags.NonPublic | System.Reflection.BindingFlags.Instance);
-                Assert.Equal("0", sqlNumber.Invoke(form, new object[] { "" }));
-                Assert.Equal("250", sqlNumber.Invoke(form, new object[] { "250" }));
+                form.Show();
+                form.Controls.Find("A_IndicativeCost", true)[0].Text = "";
+                form.Controls.Find("B_IndicativeCost", true)[0].Text = "250";
+                form.btnOK.PerformClick();
+                System.Data.DataRow row = server.GetDataRow("select [A_IndicativeCost], [B_IndicativeCost] from [ALTAZO_IndicativeCosts]");
+                Assert.Equal(new object[] { 0.0, 250.0 }, new[] { row[0], row[1] });
             }
         }
 
