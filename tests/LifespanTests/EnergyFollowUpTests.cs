@@ -1,5 +1,6 @@
 using System.ComponentModel;
 using System.Data.SqlClient;
+using System.Linq;
 using System.Windows.Forms;
 using Lifespan;
 using Lifespan.Common;
@@ -44,6 +45,25 @@ namespace LifespanTests
                 ModuleScreenTests.Call(tab, "menuRdSAP2009_991_Opening", null, new CancelEventArgs());
                 Assert.Equal(new[] { true, false }, new[] { ModuleScreenTests.Field<ToolStripMenuItem>(tab, "ToolStripMenuItemEdit").Enabled,
                     ModuleScreenTests.Field<ToolStripMenuItem>(tab, "ToolStripMenuItemNew").Enabled });
+            }
+        }
+
+        // RdSAP 2009 form, new survey: Electricity and modern off-peak storage heaters offer the Dual
+        // meter but not Single, and the storage heaters' charge controls.
+        [Fact]
+        public void RdSAP2009StorageHeatersOfferTheDualMeterAndChargeControls()
+        {
+            using (var server = new SQLServer(database.ConnectionString))
+            using (var form = new FormRdSAP2009_Modify())
+            {
+                new AddressDao().CreateAddress(new Address { UPRN = "E-SH", Address1 = "5 Heol Fawr", Town = "Aberystwyth", Postcode = "SY23 1AA" }, server);
+                form.SetMode_Normal();
+                form.LoadData(new AddressDao().SelectAddress("E-SH", server).PropertyCode, true);
+                form.Show();
+                foreach (var choice in new[] { "PrimaryHeatingType1=Individual heating system", "PrimaryHeatingType2=Electricity", "BoilerSelect=SAP 2009 Table 4b", "PrimaryHeatingType3=Storage rads off peak", "PrimaryHeatingType4=Modern storage htrs" })
+                    form.Controls.Find(choice.Split('=')[0], true)[0].Text = choice.Split('=')[1];
+                Assert.Equal(new[] { "Unknown", "Dual" }, form.MeterType.Items.Cast<object>().Select(i => i.ToString()));
+                Assert.Contains("Celect-type controls", form.PrimaryHeatingControlType.Items.Cast<object>().Select(i => i.ToString()));
             }
         }
     }

@@ -7119,9 +7119,6 @@ CREATE TABLE [dbo].[SAP_HeatingSystemControls] (
   [Shading] nvarchar(255) NULL,
   [ShadingCode] int NULL,
   [StorageCombi] bit NULL,
-  [Tariff10] bit NULL,
-  [Tariff7] bit NULL,
-  [TariffStandard] bit NULL,
   [pipes] nvarchar(255) NULL
 )
 GO
@@ -7167,7 +7164,10 @@ CREATE TABLE [dbo].[SAP_HeatingSystems] (
   [SolidFuelBoiler] bit NOT NULL DEFAULT ((0)),
   [GasOilBoiler] bit NOT NULL DEFAULT ((0)),
   [EmitterType] bit NOT NULL DEFAULT ((0)),
-  [HETASEfficiency] float NOT NULL DEFAULT ((0))
+  [HETASEfficiency] float NOT NULL DEFAULT ((0)),
+  [TariffStandard] bit NOT NULL DEFAULT ((0)),
+  [Tariff7] bit NOT NULL DEFAULT ((0)),
+  [Tariff10] bit NOT NULL DEFAULT ((0))
 )
 GO
 
@@ -14965,6 +14965,9 @@ UPDATE [dbo].[SAP_HeatingSystems] SET [SolidFuelBoiler] = 1 WHERE [HeatingCode] 
 UPDATE [dbo].[SAP_HeatingSystems] SET [ElectricBoiler] = 1 WHERE [Group] = 1 AND [PrimaryHeatingFuel] = N'Electricity'
 UPDATE [dbo].[SAP_HeatingSystems] SET [GasOilBoiler] = 1 WHERE [Group] = 1 AND [SolidFuelBoiler] = 0 AND [ElectricBoiler] = 0
 UPDATE [dbo].[SAP_HeatingSystems] SET [EmitterType] = 1 WHERE [Group] IN (1, 2)
+-- SAP_HeatingSystems: the electricity tariffs an electric system runs on (the RdSAP 2009 form offers a Single meter for the standard tariff, Dual for 7- or 10-hour), as the RdSAP 2005 systems above; 24-hour storage heaters take none of the three
+UPDATE [dbo].[SAP_HeatingSystems] SET [Tariff7] = 1, [Tariff10] = 1 WHERE [PrimaryHeatingFuel] = N'Electricity' AND [BoilerType] <> N'Storage htrs 24 hour'
+UPDATE [dbo].[SAP_HeatingSystems] SET [TariffStandard] = 1 WHERE [PrimaryHeatingFuel] = N'Electricity' AND [HeatingCode] IN (191, 201, 203, 204, 424, 425, 521, 523, 524, 691, 692, 693, 694, 701)
 GO
 
 -- SAP_HeatingSystemControls: SAP 2009 Table 4e codes, energy rating 1-5
