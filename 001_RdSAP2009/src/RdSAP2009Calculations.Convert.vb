@@ -317,9 +317,12 @@ Partial Public Class RdSAP2009Calculations
 
         '--- Secondary heating
         If r.SecondaryHeatingType1 <> vbNullString And r.SecondaryHeatingType1 <> "None" Then
-            objData.SecondaryHeatingType = r.SecondaryHeatingType2
+            objData.SecondaryHeatingType = r.SecondaryHeatingType1
+            objData.SecondaryHeatingSubType = r.SecondaryHeatingType2
             objData.SecondaryHeatingFuel = r.SecondaryHeatingType1
             objData.GasFireEfficiency = If(IsMH_Fuel_Electric(r.SecondaryHeatingType1), 100, 63)
+        Else
+            objData.SecondaryHeatingType = "None"
         End If
 
         '--- Water heating

@@ -128,4 +128,20 @@ Public Class RdSAP2009LodgementTests
                      {eb.WindowsDescription, eb.MHDescription, eb.MHControlsDescription, eb.HWDescription})
     End Sub
 
+    ' The certificate's secondary heating row names the kind and fuel the form records (SecondaryHeatingType1
+    ' the fuel, 2 the kind), and "None" for a dwelling without secondary heating.
+    <Fact>
+    Public Sub SecondaryHeatingRowNamesTheRecordedHeaterAndFuel()
+        Dim rows As New List(Of String)
+        For Each pair As String() In {({"None", ""}), ({"Electricity", "Portable electric htrs"}), ({"Gas", "Panel, conv or radiant emitters"})}
+            Dim re = SavedDwelling(), fe As SAP2009Calculations.SAP2009Data = Nothing, c As SAP2009Calculations.a = Nothing
+            Dim im As SAP2009Calculations.SAP2009Improvements = Nothing, eu As SAP2009Calculations.SAP2009EnergyUse = Nothing
+            Dim eb As New SAP2009Calculations.SAP2009EnergyBanding
+            re.NoOfHeatedRooms = re.NoOfRooms : re.SecondaryHeatingType1 = pair(0) : re.SecondaryHeatingType2 = pair(1)
+            Rate(re, fe, c, im, eu).RDCalculateEnergyBanding(re, fe, c, eb)
+            rows.Add(eb.SHDescription)
+        Next
+        Assert.Equal({"None", "Portable electric heaters", "Room heaters, mains gas"}, rows)
+    End Sub
+
 End Class
