@@ -378,6 +378,7 @@ Partial Public Class SAP2009Calculations
         Dim fInstant As Boolean = IsWH_Instantaneous(strHW)
         Dim fStorage As Boolean = Not fCombi And Not fInstant
         objCalc._fStoragePresent = fStorage
+        objCalc._fCylinderStatPossible = fStorage And Not IsWH_ElectricImmersion(strHW)
         Dim dblCylVolume As Double = 0, dblStorageLossDay As Double = 0
         If fStorage Then
             dblCylVolume = If(objData.HotWaterVolume = TB_SOURCE_OTHER, objData.OtherHotWaterVolume, Val(objData.HotWaterVolume))

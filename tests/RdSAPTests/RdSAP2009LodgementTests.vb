@@ -144,4 +144,23 @@ Public Class RdSAP2009LodgementTests
         Assert.Equal({"None", "Portable electric heaters", "Room heaters, mains gas"}, rows)
     End Sub
 
+    ' The certificate's hot water row: the gas semi's cylinder without a thermostat carries the note, and the
+    ' gas multi-point heater the edit form lists (SAP_WaterHeatingSystems) is named as one.
+    <Fact>
+    Public Sub HotWaterRowNotesNoCylinderThermostatAndNamesTheListedMultiPoint()
+        Dim strMultiPoint As Object = Nothing
+        Assert.True(SAP2009sqlInterface.sqlFindField("SAP_WaterHeatingSystems", "WaterHeatingType", strMultiPoint, "Fuel = 'Gas' AND WaterHeatingType LIKE '%multi point%' AND ExcludeRDSAP = 0"))
+        Dim rows As New List(Of String)
+        For Each strType As String In {"From main heating system", strMultiPoint}
+            Dim re = SavedDwelling(), fe As SAP2009Calculations.SAP2009Data = Nothing, c As SAP2009Calculations.a = Nothing
+            Dim im As SAP2009Calculations.SAP2009Improvements = Nothing, eu As SAP2009Calculations.SAP2009EnergyUse = Nothing
+            Dim eb As New SAP2009Calculations.SAP2009EnergyBanding
+            re.WaterHeatingType = strType : re.CylinderStatPresent = False
+            If strType <> "From main heating system" Then re.CylinderSize = "None"
+            Rate(re, fe, c, im, eu).RDCalculateEnergyBanding(re, fe, c, eb)
+            rows.Add(eb.HWDescription)
+        Next
+        Assert.Equal({"From main system, no cylinder thermostat", "Gas multipoint"}, rows)
+    End Sub
+
 End Class
