@@ -128,4 +128,39 @@ Public Class RdSAP2009LodgementTests
                      {eb.WindowsDescription, eb.MHDescription, eb.MHControlsDescription, eb.HWDescription})
     End Sub
 
+    ' The certificate's secondary heating row names the kind and fuel the form records (SecondaryHeatingType1
+    ' the fuel, 2 the kind), and "None" for a dwelling without secondary heating.
+    <Fact>
+    Public Sub SecondaryHeatingRowNamesTheRecordedHeaterAndFuel()
+        Dim rows As New List(Of String)
+        For Each pair As String() In {({"None", ""}), ({"Electricity", "Portable electric htrs"}), ({"Gas", "Panel, conv or radiant emitters"})}
+            Dim re = SavedDwelling(), fe As SAP2009Calculations.SAP2009Data = Nothing, c As SAP2009Calculations.a = Nothing
+            Dim im As SAP2009Calculations.SAP2009Improvements = Nothing, eu As SAP2009Calculations.SAP2009EnergyUse = Nothing
+            Dim eb As New SAP2009Calculations.SAP2009EnergyBanding
+            re.NoOfHeatedRooms = re.NoOfRooms : re.SecondaryHeatingType1 = pair(0) : re.SecondaryHeatingType2 = pair(1)
+            Rate(re, fe, c, im, eu).RDCalculateEnergyBanding(re, fe, c, eb)
+            rows.Add(eb.SHDescription)
+        Next
+        Assert.Equal({"None", "Portable electric heaters", "Room heaters, mains gas"}, rows)
+    End Sub
+
+    ' The certificate's hot water row: the gas semi's cylinder without a thermostat carries the note, and the
+    ' gas multi-point heater the edit form lists (SAP_WaterHeatingSystems) is named as one.
+    <Fact>
+    Public Sub HotWaterRowNotesNoCylinderThermostatAndNamesTheListedMultiPoint()
+        Dim strMultiPoint As Object = Nothing
+        Assert.True(SAP2009sqlInterface.sqlFindField("SAP_WaterHeatingSystems", "WaterHeatingType", strMultiPoint, "Fuel = 'Gas' AND WaterHeatingType LIKE '%multi point%' AND ExcludeRDSAP = 0"))
+        Dim rows As New List(Of String)
+        For Each strType As String In {"From main heating system", strMultiPoint}
+            Dim re = SavedDwelling(), fe As SAP2009Calculations.SAP2009Data = Nothing, c As SAP2009Calculations.a = Nothing
+            Dim im As SAP2009Calculations.SAP2009Improvements = Nothing, eu As SAP2009Calculations.SAP2009EnergyUse = Nothing
+            Dim eb As New SAP2009Calculations.SAP2009EnergyBanding
+            re.WaterHeatingType = strType : re.CylinderStatPresent = False
+            If strType <> "From main heating system" Then re.CylinderSize = "None"
+            Rate(re, fe, c, im, eu).RDCalculateEnergyBanding(re, fe, c, eb)
+            rows.Add(eb.HWDescription)
+        Next
+        Assert.Equal({"From main system, no cylinder thermostat", "Gas multipoint"}, rows)
+    End Sub
+
 End Class
