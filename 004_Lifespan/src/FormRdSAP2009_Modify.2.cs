@@ -1313,7 +1313,7 @@ namespace Lifespan
                 SAP2005General.MakeListNA(ref MainsDistributionType, ref lblMainsDistributionType);
 
 				SecondaryHeatingType1.Text = System.String.Empty;
-				SAP2005General.ClearList(ref SecondaryHeatingType2, ref lblSecondaryHeatingType2);
+				SecondaryHeatingType2.Text = System.String.Empty;
 
 				WaterHeatingType.Text = System.String.Empty;
 				WaterHeatingFuel.Text = System.String.Empty;

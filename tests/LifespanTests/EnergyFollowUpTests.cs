@@ -49,7 +49,7 @@ namespace LifespanTests
         }
 
         // RdSAP 2009 form, new survey: Electricity and modern off-peak storage heaters offer the Dual
-        // meter but not Single, and the storage heaters' charge controls.
+        // meter but not Single, and the storage heaters' charge controls; the secondary heater kinds stay offered.
         [Fact]
         public void RdSAP2009StorageHeatersOfferTheDualMeterAndChargeControls()
         {
@@ -60,6 +60,7 @@ namespace LifespanTests
                 form.SetMode_Normal();
                 form.LoadData(new AddressDao().SelectAddress("E-SH", server).PropertyCode, true);
                 form.Show();
+                Assert.Equal(new[] { "Portable electric htrs", "Panel, conv or radiant emitters" }, form.SecondaryHeatingType2.Items.Cast<object>().Select(i => i.ToString()));
                 foreach (var choice in new[] { "PrimaryHeatingType1=Individual heating system", "PrimaryHeatingType2=Electricity", "BoilerSelect=SAP 2009 Table 4b", "PrimaryHeatingType3=Storage rads off peak", "PrimaryHeatingType4=Modern storage htrs" })
                     form.Controls.Find(choice.Split('=')[0], true)[0].Text = choice.Split('=')[1];
                 Assert.Equal(new[] { "Unknown", "Dual" }, form.MeterType.Items.Cast<object>().Select(i => i.ToString()));
