@@ -628,7 +628,7 @@ namespace Lifespan {
         }
 
 		/// <summary>
-		/// Writes the nine report PDFs and the certificate into a folder named by the project label under the temp
+		/// Writes the nine report PDFs, the certificate and the lodgement XML into a folder named by the project label under the temp
 		/// output directory. Each report gets its own output object.
 		/// </summary>
 		private void SaveOutputDocuments() {
@@ -690,6 +690,12 @@ namespace Lifespan {
 			using (System.IO.MemoryStream objEPC = objOutput.SaveEPC(HeatDemandRHI, im, EnergyUse, eb, new SAP2009Outputs.SAP2009Recommendations(im, reNormal), Project, objUD, objGeneral.GetSchemeDetails(objUD.CertificateNumber),
 				reNormal, calcNormal, feNormal, RdSAP2009EPCHelper.LoadAddendaItemText(reNormal), strRRN, RdSAP2009EPCHelper.LoadRelatedPartyDisclosure(reNormal)))
 				System.IO.File.WriteAllBytes(strFileName, objEPC.ToArray());
+
+			// The lodgement XML beside it, where the panel's XML item opens it.
+			strFileName = strPath + @"\LodgeData.xml";
+			objOutput = new SAP2009Outputs();
+			objOutput.SaveXMLRDSAP(strFileName, Project, feNormal, calcNormal, eb, EnergyUse, im, HeatDemandRHI, reNormal, new SAP2009Outputs.SAP2009Recommendations(im, reNormal), objGeneral.GetSchemeDetails(objUD.CertificateNumber),
+				objUD, RdSAP2009EPCHelper.LoadRelatedPartyDisclosure(reNormal), RdSAP2009EPCHelper.LoadAddendaItemText(reNormal));
 		}
 
 		/// <summary>
@@ -731,6 +737,9 @@ namespace Lifespan {
 			objGeneral.DeleteFile(strFileName);
 
 			strFileName = strPath + @"\EPC.pdf";
+			objGeneral.DeleteFile(strFileName);
+
+			strFileName = strPath + @"\LodgeData.xml";
 			objGeneral.DeleteFile(strFileName);
 
             objGeneral.DeleteFolder(strPath);

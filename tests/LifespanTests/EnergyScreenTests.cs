@@ -160,5 +160,33 @@ namespace LifespanTests
                 Assert.Equal(new[] { "E2-5C" }, Utilities.PropertyFilter.AddressItemArray.Select(item => item.SubItems[0].Text).Where(uprn => uprn.StartsWith("E2-5")));
             }
         }
+
+        // RdSAP 2009 Save writes the lodgement XML, which the panel offers, with the Scottish dwelling's potential ratings the form saved; a Save without reports removes it and its folder.
+        [Fact]
+        public void RdSAP2009SaveWritesTheLodgementXmlThatASaveWithoutReportsRemoves()
+        {
+            using (var server = new SQLServer(database.ConnectionString))
+            {
+                int code = Surveyed(server, "E2-X");
+                CalculateAndSave(code, form => form.Controls.Find("RegionTextBox", true)[0].Text = "Scotland");
+                using (var panel = new UserControlRdSAP2009())
+                {
+                    panel.LoadFormData(code);
+                    Assert.True(ModuleScreenTests.Field<ToolStripMenuItem>(panel, "miXML").Enabled);
+                }
+                string xml = File.ReadAllText(Path.Combine(Outputs(code), "LodgeData.xml"));
+                Assert.Equal(new[] { "S_Potential_SAPrating", "S_Potential_EIrating" }.Select(c => ConvertAdapter.ToString(server.ExecuteScalar("select [" + c + "] from [P_Improvements_RDSAP] where [PropertyCode] = @code", new System.Data.SqlClient.SqlParameter("@code", code)))),
+                    new[] { "Energy-Rating-Potential", "Environmental-Impact-Potential" }.Select(n => System.Text.RegularExpressions.Regex.Match(xml, n + @">(\d+)<").Groups[1].Value));
+                using (var form = new FormRdSAP2009_Modify())
+                {
+                    form.SetMode_Normal();
+                    form.LoadData(code, false);
+                    form.Show();
+                    ((CheckBox)form.Controls.Find("SaveReports", true)[0]).Checked = false;
+                    ((Button)form.Controls.Find("btnSave", true)[0]).PerformClick();
+                }
+                Assert.False(Directory.Exists(Outputs(code)));
+            }
+        }
     }
 }

@@ -1,30 +1,12 @@
 Imports System.Data.SqlClient
 
-' 001's small helpers as the RdSAP 2009 screens join them (FormRdSAP2009_Modify, UserControlRdSAP2009,
-' the CiHA form and charts), and the saved measures as the edit form and the batch re-read and update
-' them, on the shipped schema (ShippedDatabase).
+' 001's small helpers as the RdSAP 2009 screens join them (FormRdSAP2009_Modify, the CiHA form and
+' charts), and the saved measures as the edit form and the batch re-read and update them, on the
+' shipped schema (ShippedDatabase).
 Public Class RdSAPUtilityJobTests
     Implements IClassFixture(Of ShippedDatabase)
 
     Public Sub New(db As ShippedDatabase)
-    End Sub
-
-    ' Job 11: the property's output folder is made, its report found (the panel's menu) and, on a
-    ' save without reports, the report and the folder removed (DeleteOutputDocuments).
-    <Fact>
-    Public Sub OutputDocumentIsFoundThenRemovedWithItsFolder()
-        Dim general As New SAP2009General
-        general.SetPropertyCode(2009311)
-        Dim strPath As String = IO.Path.Combine(IO.Path.GetTempPath(), "out-" & Guid.NewGuid().ToString("N"))
-        general.CreateFolder(strPath)
-        strPath = IO.Path.Combine(strPath, general.GetProjectLabel())
-        general.CreateFolder(strPath)
-        IO.File.WriteAllText(IO.Path.Combine(strPath, "EPC.pdf"), "%PDF")
-        Dim fFound As Boolean = general.IsFile(IO.Path.Combine(strPath, "EPC.pdf"))
-        general.DeleteFile(IO.Path.Combine(strPath, "EPC.pdf"))
-        general.DeleteFolder(strPath)
-        Assert.Equal({"pID_2009311", "True", "False", "False"}, {IO.Path.GetFileName(strPath), CStr(fFound), CStr(general.IsFile(IO.Path.Combine(strPath, "EPC.pdf"))), CStr(IO.Directory.Exists(strPath))})
-        IO.Directory.Delete(IO.Path.GetDirectoryName(strPath))
     End Sub
 
     ' Job 11: the CiHA charts label a saving with its share of the current figure, and colour a
