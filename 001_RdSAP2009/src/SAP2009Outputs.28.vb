@@ -288,11 +288,11 @@ Partial Public Class SAP2009Outputs
     ''' </summary>
     Private Function VentilationTypeCode(ByVal value As String) As Integer
         Select Case value
-            Case "Natural"
+            Case "Natural", "Positive input (from loft space)"
                 Return 0
-            Case "Mechanical with Heat Recovery", "Mechanical with heat recovery"
+            Case "Mechanical with Heat Recovery", "Mechanical with heat recovery", "Balanced mechanical (heat recovery)"
                 Return 1
-            Case "Mechanical"
+            Case "Mechanical", "Mechanical extract (centralised)", "Mechanical extract (decentralised)", "Balanced mechanical (no heat recovery)", "Positive input (from outside)"
                 Return 2
             Case Else
                 Throw New Exception("Invalid VentilationTypeCode provided """ & value & """")
