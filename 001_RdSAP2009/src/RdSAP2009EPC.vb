@@ -25,7 +25,7 @@ Public Class RdSAP2009EPC
     Private ReadOnly strRRN As String
     Private ReadOnly strRPDText As String
 
-    Private Const strFont As String = "Arial"
+    Private Const strFont As String = "DejaVu Sans"
     Private objGfx As XGraphics
     Private dblY As Double
 
@@ -75,17 +75,17 @@ Public Class RdSAP2009EPC
         NewPage(objDoc)
         Text("Summary of this home's energy performance related features", 40, 12, XFontStyle.Bold)
         dblY += 20
-        Text("Element", 40, 9, XFontStyle.Bold) : Text("Description", 130, 9, XFontStyle.Bold) : Text("Energy Efficiency", 400, 9, XFontStyle.Bold) : Text("Environmental", 490, 9, XFontStyle.Bold)
+        Text("Element", 40, 9, XFontStyle.Bold) : Text("Description", 160, 9, XFontStyle.Bold) : Text("Energy Efficiency", 412, 9, XFontStyle.Bold) : Text("Environmental", 502, 9, XFontStyle.Bold)
         dblY += 14
-        Feature("Walls", objBanding.WallsDescription, objBanding.WallsCostRating, objBanding.WallsCO2Rating)
-        Feature("Roof", objBanding.RoofDescription, objBanding.RoofCostRating, objBanding.RoofCO2Rating)
-        Feature("Floor", objBanding.FloorDescription, objBanding.FloorCostRating, objBanding.FloorCO2Rating)
-        Feature("Windows", objBanding.WindowsDescription, objBanding.WindowsCostRating, objBanding.WindowsCO2Rating)
-        Feature("Main heating", objBanding.MHDescription, objBanding.MHCostRating, objBanding.MHCO2Rating)
-        Feature("Main heating controls", objBanding.MHControlsDescription, objBanding.MHControlsCostRating, objBanding.MHControlsCO2Rating)
-        Feature("Secondary heating", objBanding.SHDescription, objBanding.SHCostRating, objBanding.SHCO2Rating)
-        Feature("Hot water", objBanding.HWDescription, objBanding.HWCostRating, objBanding.HWCO2Rating)
-        Feature("Lighting", objBanding.LightingDescription, objBanding.LightingCostRating, objBanding.LightingCO2Rating)
+        Feature(objBanding.WallsElement, objBanding.WallsDescription, objBanding.WallsCostRating, objBanding.WallsCO2Rating)
+        Feature(objBanding.RoofElement, objBanding.RoofDescription, objBanding.RoofCostRating, objBanding.RoofCO2Rating)
+        Feature(objBanding.FloorElement, objBanding.FloorDescription, objBanding.FloorCostRating, objBanding.FloorCO2Rating)
+        Feature(objBanding.WindowsElement, objBanding.WindowsDescription, objBanding.WindowsCostRating, objBanding.WindowsCO2Rating)
+        Feature(objBanding.MHElement, objBanding.MHDescription, objBanding.MHCostRating, objBanding.MHCO2Rating)
+        Feature(objBanding.MHControlsElement, objBanding.MHControlsDescription, objBanding.MHControlsCostRating, objBanding.MHControlsCO2Rating)
+        Feature(objBanding.SHElement, objBanding.SHDescription, objBanding.SHCostRating, objBanding.SHCO2Rating)
+        Feature(objBanding.HWElement, objBanding.HWDescription, objBanding.HWCostRating, objBanding.HWCO2Rating)
+        Feature(objBanding.LightingElement, objBanding.LightingDescription, objBanding.LightingCostRating, objBanding.LightingCO2Rating)
         dblY += 6
         Text("Current primary energy use per square metre of floor area: " & objEnergyUse.Current_EnergyUse & " kWh/m² per year", 40, 9)
         dblY += 24
@@ -167,9 +167,9 @@ Public Class RdSAP2009EPC
     Private Sub Feature(ByVal strElement As String, ByVal strDescription As String, ByVal intCost As Integer, ByVal intCO2 As Integer)
         If strDescription = vbNullString Then Return
         Text(strElement, 40, 9)
-        Text(strDescription, 130, 9)
-        Text(RdSAP2009EPCHelper.StarRatings(intCost), 400, 9)
-        Text(RdSAP2009EPCHelper.StarRatings(intCO2), 490, 9)
+        Text(strDescription, 160, 9)
+        Text(RdSAP2009EPCHelper.StarRatings(intCost), 412, 9)
+        Text(RdSAP2009EPCHelper.StarRatings(intCO2), 502, 9)
         dblY += 13
     End Sub
 

@@ -91,7 +91,7 @@ namespace LifespanTests
             }
         }
 
-        // With Welsh EPC ticked the certificate is written, its related party disclosure in Welsh.
+        // With Welsh EPC ticked the certificate is written, its related party disclosure and its summary rows' elements in Welsh.
         [Fact]
         public void RdSAP2009SaveWritesTheWelshCertificate()
         {
@@ -99,7 +99,9 @@ namespace LifespanTests
             {
                 int code = Surveyed(server, "E2-W");
                 CalculateAndSave(code, form => ((CheckBox)form.Controls.Find("WelshEPC", true)[0]).Checked = true);
-                Assert.Contains("Dim parti cysylltiedig", EnergyReportJobTests.Text(Path.Combine(Outputs(code), "EPC.pdf")));
+                string text = EnergyReportJobTests.Text(Path.Combine(Outputs(code), "EPC.pdf"));
+                Assert.Contains("Dim parti cysylltiedig", text);
+                Assert.Contains("Prif ddull o wresogi", text);
             }
         }
 
