@@ -115,15 +115,22 @@ Public Class RdSAP2009LodgementTests
         Assert.StartsWith("Mae gan yr annedd waliau cerrig", welsh(0))
     End Sub
 
+    ' The dwelling rated and its certificate's summary rows worked out.
+    Private Shared Function Banding(ByVal re As RdSAP2009Data) As SAP2009Calculations.SAP2009EnergyBanding
+        Dim fe As SAP2009Calculations.SAP2009Data = Nothing, c As SAP2009Calculations.a = Nothing
+        Dim im As SAP2009Calculations.SAP2009Improvements = Nothing, eu As SAP2009Calculations.SAP2009EnergyUse = Nothing
+        Dim eb As New SAP2009Calculations.SAP2009EnergyBanding
+        Rate(re, fe, c, im, eu).RDCalculateEnergyBanding(re, fe, c, eb)
+        Return eb
+    End Function
+
     ' A Welsh certificate's summary rows are in Welsh: the gas semi's full double glazing, gas boiler,
     ' controls and hot water from its main system.
     <Fact>
     Public Sub WelshCertificateSummaryRowsAreInWelsh()
-        Dim re = SavedDwelling(), fe As SAP2009Calculations.SAP2009Data = Nothing, c As SAP2009Calculations.a = Nothing
-        Dim im As SAP2009Calculations.SAP2009Improvements = Nothing, eu As SAP2009Calculations.SAP2009EnergyUse = Nothing
-        Dim eb As New SAP2009Calculations.SAP2009EnergyBanding
+        Dim re = SavedDwelling()
         re.WelshEPC = True
-        Rate(re, fe, c, im, eu).RDCalculateEnergyBanding(re, fe, c, eb)
+        Dim eb = Banding(re)
         Assert.Equal({"Gwydr dwbl llawn", "Boeler a rheiddiaduron, nwy prif gyflenwad", "Rhaglennydd, thermostat ystafell a TRVs", "O'r brif system"},
                      {eb.WindowsDescription, eb.MHDescription, eb.MHControlsDescription, eb.HWDescription})
     End Sub
@@ -134,12 +141,9 @@ Public Class RdSAP2009LodgementTests
     Public Sub SecondaryHeatingRowNamesTheRecordedHeaterAndFuel()
         Dim rows As New List(Of String)
         For Each pair As String() In {({"None", ""}), ({"Electricity", "Portable electric htrs"}), ({"Gas", "Panel, conv or radiant emitters"})}
-            Dim re = SavedDwelling(), fe As SAP2009Calculations.SAP2009Data = Nothing, c As SAP2009Calculations.a = Nothing
-            Dim im As SAP2009Calculations.SAP2009Improvements = Nothing, eu As SAP2009Calculations.SAP2009EnergyUse = Nothing
-            Dim eb As New SAP2009Calculations.SAP2009EnergyBanding
+            Dim re = SavedDwelling()
             re.NoOfHeatedRooms = re.NoOfRooms : re.SecondaryHeatingType1 = pair(0) : re.SecondaryHeatingType2 = pair(1)
-            Rate(re, fe, c, im, eu).RDCalculateEnergyBanding(re, fe, c, eb)
-            rows.Add(eb.SHDescription)
+            rows.Add(Banding(re).SHDescription)
         Next
         Assert.Equal({"None", "Portable electric heaters", "Room heaters, mains gas"}, rows)
     End Sub
@@ -152,13 +156,10 @@ Public Class RdSAP2009LodgementTests
         Assert.True(SAP2009sqlInterface.sqlFindField("SAP_WaterHeatingSystems", "WaterHeatingType", strMultiPoint, "Fuel = 'Gas' AND WaterHeatingType LIKE '%multi point%' AND ExcludeRDSAP = 0"))
         Dim rows As New List(Of String)
         For Each strType As String In {"From main heating system", strMultiPoint}
-            Dim re = SavedDwelling(), fe As SAP2009Calculations.SAP2009Data = Nothing, c As SAP2009Calculations.a = Nothing
-            Dim im As SAP2009Calculations.SAP2009Improvements = Nothing, eu As SAP2009Calculations.SAP2009EnergyUse = Nothing
-            Dim eb As New SAP2009Calculations.SAP2009EnergyBanding
+            Dim re = SavedDwelling()
             re.WaterHeatingType = strType : re.CylinderStatPresent = False
             If strType <> "From main heating system" Then re.CylinderSize = "None"
-            Rate(re, fe, c, im, eu).RDCalculateEnergyBanding(re, fe, c, eb)
-            rows.Add(eb.HWDescription)
+            rows.Add(Banding(re).HWDescription)
         Next
         Assert.Equal({"From main system, no cylinder thermostat", "Gas multipoint"}, rows)
     End Sub
