@@ -687,15 +687,18 @@ namespace Lifespan {
 			objOutput = new SAP2009Outputs();
 			SAP2009General.UserDetails objUD = objGeneral.GetUserDetails();
 			string strRRN = RdSAP2009EPCHelper.ConstructRRN.Generate(Project.UPRN, Convert.ToDateTime(reNormal.SurveyDate), RdSAP2009EPCHelper.ConstructRRN.ReportTypes.EnergyPerformanceCertificate);
-			using (System.IO.MemoryStream objEPC = objOutput.SaveEPC(HeatDemandRHI, im, EnergyUse, eb, new SAP2009Outputs.SAP2009Recommendations(im, reNormal), Project, objUD, objGeneral.GetSchemeDetails(objUD.CertificateNumber),
-				reNormal, calcNormal, feNormal, RdSAP2009EPCHelper.LoadAddendaItemText(reNormal), strRRN, RdSAP2009EPCHelper.LoadRelatedPartyDisclosure(reNormal)))
+			// The certificate and the lodgement XML share the recommendations, scheme, addenda and disclosure read here.
+			SAP2009Outputs.SAP2009Recommendations objRec = new SAP2009Outputs.SAP2009Recommendations(im, reNormal);
+			SAP2009General.SchemeDetails objSD = objGeneral.GetSchemeDetails(objUD.CertificateNumber);
+			string[] aAddenda = RdSAP2009EPCHelper.LoadAddendaItemText(reNormal);
+			string strRPD = RdSAP2009EPCHelper.LoadRelatedPartyDisclosure(reNormal);
+			using (System.IO.MemoryStream objEPC = objOutput.SaveEPC(HeatDemandRHI, im, EnergyUse, eb, objRec, Project, objUD, objSD, reNormal, calcNormal, feNormal, aAddenda, strRRN, strRPD))
 				System.IO.File.WriteAllBytes(strFileName, objEPC.ToArray());
 
 			// The lodgement XML beside it, where the panel's XML item opens it.
 			strFileName = strPath + @"\LodgeData.xml";
 			objOutput = new SAP2009Outputs();
-			objOutput.SaveXMLRDSAP(strFileName, Project, feNormal, calcNormal, eb, EnergyUse, im, HeatDemandRHI, reNormal, new SAP2009Outputs.SAP2009Recommendations(im, reNormal), objGeneral.GetSchemeDetails(objUD.CertificateNumber),
-				objUD, RdSAP2009EPCHelper.LoadRelatedPartyDisclosure(reNormal), RdSAP2009EPCHelper.LoadAddendaItemText(reNormal));
+			objOutput.SaveXMLRDSAP(strFileName, Project, feNormal, calcNormal, eb, EnergyUse, im, HeatDemandRHI, reNormal, objRec, objSD, objUD, strRPD, aAddenda);
 		}
 
 		/// <summary>
