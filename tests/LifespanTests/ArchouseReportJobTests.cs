@@ -100,12 +100,13 @@ namespace LifespanTests
             server.Execute("insert into [Surveys - Documents] ([PropertyCode], [Filename]) values (@p, 'lease.pdf')", new SqlParameter("@p", second));
             PropertyList(server, new[] { first, second }, first, second);
             string saved = null;
+            var open = Application.OpenForms.OfType<PropertyAssetsProgressBar>().ToList();  // not one an earlier test left open
             using (var window = (PropertyAssets)Activator.CreateInstance(typeof(PropertyAssets), true))
                 BehindTheLicence.Run(() => saved = Answering("OK", () =>
                 {
                     typeof(PropertyAssets).GetMethod("listPropertiesWithAttachedSurveysToolStripMenuItem_Click", BindingFlags.NonPublic | BindingFlags.Instance).Invoke(window, new object[] { window, EventArgs.Empty });
                     // The worker thread saves the file, says where, then closes the progress window.
-                    BusinessMoreJobTests.Wait(() => !Application.OpenForms.OfType<PropertyAssetsProgressBar>().Any());
+                    BusinessMoreJobTests.Wait(() => !Application.OpenForms.OfType<PropertyAssetsProgressBar>().Except(open).Any());
                 }, options =>
                 {
                     Field<CheckBox>(options, "checkLaunch").Checked = false;

@@ -54,10 +54,11 @@ namespace LifespanTests
         {
             MethodInfo method = owner.GetType().GetMethod(handler, BindingFlags.NonPublic | BindingFlags.Instance);
             List<string> shown = null;
+            var open = Application.OpenForms.OfType<PropertyAssetsProgressBar>().ToList();  // not one an earlier test left open
             BehindTheLicence.Run(() => shown = ShellJobTests.Answering("OK", () =>
             {
                 method.Invoke(owner, new[] { owner, EventArgs.Empty });
-                ShellMoreJobTests.WaitFor(() => !Application.OpenForms.OfType<PropertyAssetsProgressBar>().Any());
+                ShellMoreJobTests.WaitFor(() => !Application.OpenForms.OfType<PropertyAssetsProgressBar>().Except(open).Any());
             }, dialog =>
             {
                 ShellJobTests.Field<TextBox>(dialog, "textFilePath").Text = file;

@@ -62,7 +62,7 @@ namespace LifespanTests
                 model.AnnualBudget = 100;
                 BusinessMoreJobTests.RunModels(modelling, () => Run(modelling, "MenuItemRefresh_Click"));
                 var timer = new Timer { Interval = 300 };
-                timer.Tick += (s, e) => { foreach (Form dialog in Application.OpenForms.Cast<Form>().Where(f => f.Modal && f.Visible).ToList()) dialog.Close(); };
+                timer.Tick += (s, e) => { foreach (Form dialog in Application.OpenForms.Cast<Form>().Where(f => f.Modal && f.Visible).ToList()) dialog.DialogResult = DialogResult.Cancel; };
                 timer.Start();
                 Run(modelling, "StandardChartToolStripMenuItem_Click");
                 timer.Stop();

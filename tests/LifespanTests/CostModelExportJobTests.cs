@@ -28,6 +28,7 @@ namespace LifespanTests
             using (var form = new CostModelling())
             {
                 RunByDistrict(form, 2065);
+                var open = Application.OpenForms.OfType<PropertyAssetsProgressBar>().ToList();  // not one an earlier test left open
                 Answering("OK", () => Click(form, "StandardBreakdownToolStripMenuItem_Click"), dialog =>
                 {
                     Field<ComboBox>(dialog, "comboFormat").SelectedIndex = 2;
@@ -40,7 +41,7 @@ namespace LifespanTests
                 for (int wait = 0; shown() == null && wait < 400; wait++) System.Threading.Thread.Sleep(50);
                 shown().Invoke((Action)shown().Close);
                 for (int wait = 0; shown() != null && wait < 400; wait++) System.Threading.Thread.Sleep(50);
-                Wait(() => !Application.OpenForms.OfType<PropertyAssetsProgressBar>().Any());
+                Wait(() => !Application.OpenForms.OfType<PropertyAssetsProgressBar>().Except(open).Any());
                 string file = Directory.GetFiles(personal, "*.csv").Except(before).Single();
                 Assert.Equal(new[] { "District,2065:Investment,2065:Compliance,2065:Future,2065:Total", "Total Costs,420,0,0,420", "East,120,0,0,120", "West,300,0,0,300" }, File.ReadAllLines(file));
             }

@@ -103,7 +103,7 @@ namespace LifespanTests
                     {
                         var text = dialog.GetType().GetField("msgbox_text", System.Reflection.BindingFlags.NonPublic | System.Reflection.BindingFlags.Instance);
                         shown.Add(text == null ? dialog.Text : (string)text.GetValue(dialog));
-                        dialog.Close();
+                        dialog.DialogResult = DialogResult.Cancel;
                     }
                 };
                 closer.Start();

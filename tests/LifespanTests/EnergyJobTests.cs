@@ -91,7 +91,7 @@ namespace LifespanTests
             using (var close = new System.Windows.Forms.Timer { Interval = 200 })
             {
                 tab.LoadFormData(code);
-                close.Tick += (s, e) => { foreach (Form f in Application.OpenForms.OfType<FormRdSAPBrowser>().ToList()) f.Close(); };
+                close.Tick += (s, e) => { foreach (Form f in Application.OpenForms.OfType<FormRdSAPBrowser>().ToList()) f.DialogResult = DialogResult.Cancel; };
                 close.Start();
                 Call(tab, "ToolStripMenuItemNew_Click", tab, EventArgs.Empty);
                 close.Stop();

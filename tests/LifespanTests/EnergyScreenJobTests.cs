@@ -170,7 +170,7 @@ namespace LifespanTests
                 var seen = new System.Collections.Generic.List<string>();
                 using (var timer = new System.Windows.Forms.Timer { Interval = 200 })
                 {
-                    timer.Tick += (s2, e2) => { foreach (var f in System.Windows.Forms.Application.OpenForms.Cast<System.Windows.Forms.Form>().Where(f => f.Modal).ToList()) { seen.Add(f.Text + ":" + string.Join("|", ModuleScreenTests.FindAll(f).Select(c => c.Text))); f.Close(); } };
+                    timer.Tick += (s2, e2) => { foreach (var f in System.Windows.Forms.Application.OpenForms.Cast<System.Windows.Forms.Form>().Where(f => f.Modal).ToList()) { seen.Add(f.Text + ":" + string.Join("|", ModuleScreenTests.FindAll(f).Select(c => c.Text))); f.DialogResult = System.Windows.Forms.DialogResult.Cancel; } };
                     timer.Start();
                     ModuleScreenTests.Call(form, "BatchCalculateRdSAP");
                 }

@@ -84,7 +84,7 @@ namespace LifespanTests
                     Form dialog = Application.OpenForms.Cast<Form>().LastOrDefault(f => f.Modal && f.Visible && !(f is FormFileTransfer));
                     if (dialog == null || !pressed.Add(dialog)) return;
                     Button button = FindAll(dialog).OfType<Button>().FirstOrDefault(b => buttons.Contains(b.Text.Replace("&", "")));
-                    dialog.BeginInvoke(button == null ? (Action)dialog.Close : button.PerformClick);
+                    dialog.BeginInvoke(button == null ? () => dialog.DialogResult = DialogResult.Cancel : (Action)button.PerformClick);
                 };
                 timer.Start();
                 job();

@@ -56,7 +56,7 @@ namespace LifespanTests
                 foreach (Form dialog in Application.OpenForms.Cast<Form>().Where(f => f.Modal && f.Visible && f != keep).ToList())
                 {
                     seen.Add(dialog.GetType().Name + ": " + dialog.Text + " " + string.Join(" / ", All(dialog).Select(c => c.Text)));
-                    dialog.Close();
+                    dialog.DialogResult = DialogResult.Cancel;
                 }
             };
             timer.Start();

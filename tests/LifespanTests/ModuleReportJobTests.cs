@@ -68,7 +68,7 @@ namespace LifespanTests
                         for (int i = 0; i < namesAndValues.Length; i += 2)
                             foreach (Control box in dialog.Controls.Find(namesAndValues[i], true)) box.Text = namesAndValues[i + 1];
                         Button button = FindAll(dialog).OfType<Button>().FirstOrDefault(b => buttons.Contains(b.Text.Replace("&", "")));
-                        if (button == null) dialog.Close(); else button.PerformClick();
+                        if (button == null) dialog.DialogResult = DialogResult.Cancel; else button.PerformClick();
                     }));
                 };
                 timer.Start();

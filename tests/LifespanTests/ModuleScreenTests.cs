@@ -68,7 +68,7 @@ namespace LifespanTests
                     {
                         FieldInfo field = Member(dialog.GetType(), t => t.GetField(namesAndValues[i], BindingFlags.NonPublic | BindingFlags.Instance | BindingFlags.DeclaredOnly));
                         Control box = dialog.Controls.Find(namesAndValues[i], true).FirstOrDefault() ?? (field == null ? null : field.GetValue(dialog) as Control);
-                        if (box == null) { missing = dialog.Text + " has no " + namesAndValues[i]; dialog.Close(); return; }
+                        if (box == null) { missing = dialog.Text + " has no " + namesAndValues[i]; dialog.DialogResult = DialogResult.Cancel; return; }
                         if (box is CheckBox) ((CheckBox)box).Checked = bool.Parse(namesAndValues[i + 1]);
                         else box.Text = namesAndValues[i + 1];
                     }
@@ -251,7 +251,7 @@ namespace LifespanTests
                 {
                     Control risk = form.Controls.Find("R1_1Risk", true)[0];
                     caption = risk.Parent.Controls[risk.Parent.Controls.IndexOf(risk) - 1].Text;
-                    form.Close();
+                    form.DialogResult = DialogResult.Cancel;
                 });
                 Assert.Equal("Damp and Mould Growth", caption);
             }
@@ -269,7 +269,7 @@ namespace LifespanTests
                 {
                     form.Controls.Find("R1_1Cost", true)[0].Text = "ten";
                     FindAll(form).OfType<Button>().First(b => b.Text == "OK").PerformClick();
-                    form.Close();
+                    form.DialogResult = DialogResult.Cancel;
                 });
                 Assert.Equal(new[] { "Damp and Mould Growth (Cost) must be a number." }, shown);
             }

@@ -67,11 +67,11 @@ namespace LifespanTests
                 {
                     foreach (Form dialog in Application.OpenForms.Cast<Form>().Where(f => f.Modal && f.Visible && handled.Add(f)).ToList())
                     {
-                        if (dialog is Lifespan.Forms.FormErrorReporting) { shown.Add(Field<TextBox>(dialog, "textDetails").Text); dialog.BeginInvoke((Action)dialog.Close); continue; }
+                        if (dialog is Lifespan.Forms.FormErrorReporting) { shown.Add(Field<TextBox>(dialog, "textDetails").Text); dialog.BeginInvoke((Action)(() => dialog.DialogResult = DialogResult.Cancel)); continue; }
                         if (fill != null && dialog.GetType().Assembly != typeof(Form).Assembly) { dialog.BeginInvoke(fill, dialog); continue; }
                         shown.Add(dialog.GetType().GetField("msgbox_text", BindingFlags.NonPublic | BindingFlags.Instance)?.GetValue(dialog) as string ?? dialog.Text);
                         Button press = dialog.Controls.OfType<Button>().FirstOrDefault(b => b.Text.Replace("&", "") == button);
-                        dialog.BeginInvoke((Action)(() => { if (press != null) press.PerformClick(); else dialog.Close(); }));
+                        dialog.BeginInvoke((Action)(() => { if (press != null) press.PerformClick(); else dialog.DialogResult = DialogResult.Cancel; }));
                     }
                 };
                 timer.Start();

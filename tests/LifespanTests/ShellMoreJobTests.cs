@@ -142,7 +142,7 @@ namespace LifespanTests
                 {
                     Field<TextBox>(dialog, "textFind").Text = "fp-2";
                     Field<Button>(dialog, "buttonFindNext").PerformClick();
-                    dialog.Close();
+                    dialog.DialogResult = DialogResult.Cancel;
                 });
                 ListView list = Field<ListView>(window, "dynamicPropertyList");
                 Assert.Equal(code, (int)list.Items[list.SelectedIndices[0]].Tag);
