@@ -109,6 +109,7 @@ Partial Public Class RdSAP2009Calculations
 
         objData.SAPSystem = SAP_SYSTEM_EXISTING
         objData.Region = r.Region
+        objData.ITRegion = r.Region2
         objData.DwellingType1 = r.DwellingType1
         objData.DwellingType2 = r.DwellingType2
         objData.SurveyDate = r.SurveyDate
@@ -281,6 +282,8 @@ Partial Public Class RdSAP2009Calculations
         objData.NoOfHabitableRooms = r.NoOfRooms
         objData.PercentLowEnergyLights = r.LELPercentage
         objData.NoOfLights = 0
+        ' With no outlets counted the worksheet rates the percentage; the lodgement counts the low energy ones.
+        objData.NoOfLowEnergyLights = r.NoOfLEL
 
         '--- Main heating
         objData.PrimaryHeatingType = r.PrimaryHeatingType1
@@ -327,6 +330,7 @@ Partial Public Class RdSAP2009Calculations
 
         '--- Water heating
         objData.HotWaterHeatingType = r.WaterHeatingType
+        objData.ElectricImmersionOffPeak = r.ElectricImmersionOffPeak
         objData.WaterHeatingFuel = If(strWaterHeatingFuel <> vbNullString, strWaterHeatingFuel, r.WaterHeatingFuel)
         objData.CylinderPresent = r.CylinderSize <> vbNullString And r.CylinderSize <> "None" And Not Contains(r.CylinderSize, "No ")
         objData.HotWaterVolume = TB_SOURCE_OTHER

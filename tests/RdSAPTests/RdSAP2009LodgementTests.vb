@@ -81,24 +81,26 @@ Public Class RdSAP2009LodgementTests
         IO.File.Delete(strFile)
     End Function
 
-    ' The lodgement XML carries the disclosure code the edit form stores (ED_RPD.Code).
+    ' The lodgement XML carries the disclosure code the edit form stores (ED_RPD.Code), the code of the
+    ' postcode's region (SAP_MET) and the survey's count of low energy outlets (3 of 6).
     <Fact>
     Public Sub LodgementXmlCarriesTheStoredRelatedPartyCode()
         Dim re = SavedDwelling(), fe As SAP2009Calculations.SAP2009Data = Nothing, c As SAP2009Calculations.a = Nothing
         Dim im As SAP2009Calculations.SAP2009Improvements = Nothing, eu As SAP2009Calculations.SAP2009EnergyUse = Nothing
+        re.Region2 = "Midlands (England)" : re.NoOfLights = 6 : re.NoOfLEL = 3 : re.LELPercentage = 50
         Dim strXml As String = LodgementXml(Rate(re, fe, c, im, eu), re, fe, c, im, eu)
-        Assert.Equal("3", Text.RegularExpressions.Regex.Match(strXml, "Related-Party-Disclosure-Number>(\d+)<").Groups(1).Value)
+        Assert.Equal({"3", "6", "3"}, {"Related-Party-Disclosure-Number", "Region-Code", "Low-Energy-Fixed-Lighting-Outlets-Count"}.Select(Function(n) Text.RegularExpressions.Regex.Match(strXml, n & ">(\d+)<").Groups(1).Value).ToArray())
     End Sub
 
-    ' A Scottish dwelling lodges the potential ratings its certificate shows.
+    ' A Scottish dwelling lodges the potential ratings its certificate shows, and its region's code.
     <Fact>
     Public Sub ScottishLodgementCarriesThePotentialRatings()
         Dim re = SavedDwelling(), fe As SAP2009Calculations.SAP2009Data = Nothing, c As SAP2009Calculations.a = Nothing
         Dim im As SAP2009Calculations.SAP2009Improvements = Nothing, eu As SAP2009Calculations.SAP2009EnergyUse = Nothing
-        re.Region = "Scotland"
+        re.Region = "Scotland" : re.Region2 = "East (Scotland)"
         Dim strXml As String = LodgementXml(Rate(re, fe, c, im, eu), re, fe, c, im, eu)
         Assert.True(im.Potential_SAPrating > im.Current_SAPrating)
-        Assert.Equal({im.Potential_SAPrating.ToString(), im.Potential_EIrating.ToString()}, {"Energy-Rating-Potential", "Environmental-Impact-Potential"}.Select(Function(n) Text.RegularExpressions.Regex.Match(strXml, n & ">(\d+)<").Groups(1).Value).ToArray())
+        Assert.Equal({im.Potential_SAPrating.ToString(), im.Potential_EIrating.ToString(), "15"}, {"Energy-Rating-Potential", "Environmental-Impact-Potential", "Region-Code"}.Select(Function(n) Text.RegularExpressions.Regex.Match(strXml, n & ">(\d+)<").Groups(1).Value).ToArray())
     End Sub
 
     ' The certificate's addenda come from ED_Addenda in the certificate's language.
@@ -148,8 +150,9 @@ Public Class RdSAP2009LodgementTests
         Assert.Equal({"None", "Portable electric heaters", "Room heaters, mains gas"}, rows)
     End Sub
 
-    ' The certificate's hot water row: the gas semi's cylinder without a thermostat carries the note, and the
-    ' gas multi-point heater the edit form lists (SAP_WaterHeatingSystems) is named as one.
+    ' The certificate's hot water row: the gas semi's cylinder without a thermostat carries the note, the
+    ' gas multi-point heater the edit form lists (SAP_WaterHeatingSystems) is named as one, and the storage
+    ' heated bungalow's immersion ticked off peak is described so.
     <Fact>
     Public Sub HotWaterRowNotesNoCylinderThermostatAndNamesTheListedMultiPoint()
         Dim strMultiPoint As Object = Nothing
@@ -161,7 +164,10 @@ Public Class RdSAP2009LodgementTests
             If strType <> "From main heating system" Then re.CylinderSize = "None"
             rows.Add(Banding(re).HWDescription)
         Next
-        Assert.Equal({"From main system, no cylinder thermostat", "Gas multipoint"}, rows)
+        Dim storage = RdSAP2009DatabaseTests.Dwelling(False)
+        storage.ElectricImmersionOffPeak = True
+        rows.Add(Banding(storage).HWDescription)
+        Assert.Equal({"From main system, no cylinder thermostat", "Gas multipoint", "Electric immersion, off-peak"}, rows)
     End Sub
 
 End Class

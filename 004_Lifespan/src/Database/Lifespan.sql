@@ -15269,6 +15269,30 @@ INSERT INTO [dbo].[Product_Postcodes] ([Postcode],[Country],[Region],[RegionCode
 (N'ZE',N'Scotland',N'Shetland Islands (Scotland)',21)
 GO
 
+-- SAP_MET: each climate region of Product_Postcodes (the survey's Region2) with its code there, the Region-Code of the RdSAP 2009 lodgement XML
+INSERT INTO [dbo].[SAP_MET] ([Region],[RdRegionCode]) VALUES
+(N'Thames Valley (England)',1),
+(N'Severn Valley (England)',2),
+(N'South (England)',3),
+(N'South East (England)',4),
+(N'South West (England)',5),
+(N'Midlands (England)',6),
+(N'East Anglia (England)',7),
+(N'East Pennines (England)',8),
+(N'West Pennines (England)',9),
+(N'North West (England)',10),
+(N'North East (England)',11),
+(N'Borders (Scotland)',12),
+(N'Wales',13),
+(N'Northern Ireland',14),
+(N'East (Scotland)',15),
+(N'West (Scotland)',16),
+(N'North East (Scotland)',17),
+(N'Highlands (Scotland)',18),
+(N'Western Isles (Scotland)',19),
+(N'Shetland Islands (Scotland)',21)
+GO
+
 -- ALTAZO_IndicativeCosts: the one row of portfolio indicative costs the ALTAZO costs form reads and updates; each unit "per dwelling", the unit the form shows for measures it offers no choice for
 INSERT INTO [dbo].[ALTAZO_IndicativeCosts] ([DateUpdated],[A_IndicativeCost],[B_IndicativeCost],[C_IndicativeCost],[D_IndicativeCost],[E_IndicativeCost],[F_IndicativeCost],[G_IndicativeCost],[H_IndicativeCost],[I_IndicativeCost],[J_IndicativeCost],[K_IndicativeCost],[L_IndicativeCost],[M_IndicativeCost],[N_IndicativeCost],[O_IndicativeCost],[P_IndicativeCost],[Q_IndicativeCost],[R_IndicativeCost],[S_IndicativeCost],[T_IndicativeCost],[U_IndicativeCost],[V_IndicativeCost],[A_UOM],[B_UOM],[C_UOM],[D_UOM],[E_UOM],[F_UOM],[G_UOM],[H_UOM],[I_UOM],[J_UOM],[K_UOM],[L_UOM],[M_UOM],[N_UOM],[O_UOM],[P_UOM],[Q_UOM],[R_UOM],[S_UOM],[T_UOM],[U_UOM],[V_UOM]) VALUES (NULL,0,0,0,0,0,0,0,0,0,0,0,0,0,0,0,0,0,0,0,0,0,0,N'per dwelling',N'per dwelling',N'per dwelling',N'per dwelling',N'per dwelling',N'per dwelling',N'per dwelling',N'per dwelling',N'per dwelling',N'per dwelling',N'per dwelling',N'per dwelling',N'per dwelling',N'per dwelling',N'per dwelling',N'per dwelling',N'per dwelling',N'per dwelling',N'per dwelling',N'per dwelling',N'per dwelling',N'per dwelling')
 GO
