@@ -685,6 +685,10 @@ Partial Public Class SAP2009Calculations
             .dblFuelPriceMH = f1.Price : .dblFuelPriceMH2 = f2.Price : .dblFuelPriceSH = fs.Price : .dblFuelPriceDHW = fW.Price
             .dblFuelPricePumpsAndFans = fElec.Price : .dblFuelPriceOnPeak = fElec.Price : .dblFuelPriceOffPeak = fWLow.Price
             .dblEmissionsElectricity = fStd.CO2 : .dblPrimaryEnergyElectricity = fStd.Primary
+            .dblField261Factor = f1.CO2 : .dblField262Factor = f2.CO2 : .dblField263Factor = fs.CO2
+            .dblField264Factor = dblHighRate * fW.CO2 + (1 - dblHighRate) * fWLow.CO2
+            ' Community hot water only is rated as the water fuel at the water heater's efficiency, with no distribution loss.
+            .dblFuelPriceDHW_CHP = fW.Price : .dblFuelPriceDHW_C2 = fW.Price : .dblField365Factor_DHW = .dblField264Factor : .dblField368Factor_DHW = .dblField264Factor : ._MainsDistributionLossFactorHWO = 1
 
             '--- 10a Fuel costs
             .dblField240 = .dblField211 * f1.Price / 100
@@ -732,7 +736,7 @@ Partial Public Class SAP2009Calculations
             .dblField261 = .dblField211 * f1.CO2
             .dblField262 = .dblField213 * f2.CO2
             .dblField263 = .dblField215 * fs.CO2
-            .dblField264 = .dblField219 * (dblHighRate * fW.CO2 + (1 - dblHighRate) * fWLow.CO2)
+            .dblField264 = .dblField219 * .dblField264Factor
             .dblField265 = .dblField261 + .dblField262 + .dblField263 + .dblField264
             .dblField267 = .dblField231 * fStd.CO2
             .dblField268 = .dblField232 * fStd.CO2
@@ -771,32 +775,41 @@ Partial Public Class SAP2009Calculations
             .dblField302 = 1
             .dblField305 = 1.0
             .dblField306 = dblDLF
+            ._MainsDistributionLossFactorHWO = dblDLF : .dblField311 = 100 : .dblField364Factor = 0.529
             .dblField307a = .dblField98 * .dblField305 * dblDLF
             .dblField310a = .dblField64 * dblDLF
             .dblField313 = 0.01 * (.dblField307a + .dblField310a)
             Dim dblCO2 As Double = 0, dblPE As Double = 0
-            Dim aFuelField() As Double = {0, 0, 0, 0, 0}
+            Dim aFuelField() As Double = {0, 0, 0, 0, 0}, aCO2Factor() As Double = {0, 0, 0, 0, 0}
             For i As Integer = 0 To 4
                 If aFrac(i) <= 0 Then Continue For
                 Dim dblShare As Double = aFrac(i) / dblFracTotal
-                Dim dblEff As Double = If(aEff(i) > 0, aEff(i), If(aSources(i) = HeatSource_HeatPump, dblEfficiencyCommunityHeatPump, dblEfficiencyCommunityBoilers))
+                aEff(i) = If(aEff(i) > 0, aEff(i), If(aSources(i) = HeatSource_HeatPump, dblEfficiencyCommunityHeatPump, dblEfficiencyCommunityBoilers))
                 Dim strF As String = If(aFuels(i) = vbNullString, "Gas", aFuels(i))
                 Dim f As FuelFactors = GetFuelFactors(strF)
-                aFuelField(i) = (.dblField307a + .dblField310a) * dblShare * 100 / dblEff
+                aCO2Factor(i) = f.CO2
+                aFuelField(i) = (.dblField307a + .dblField310a) * dblShare * 100 / aEff(i)
                 dblCO2 += aFuelField(i) * f.CO2
                 dblPE += aFuelField(i) * f.Primary
                 ' CHP electricity displaces grid electricity (SAP 2009 section 12b, factor 0.529).
                 If aSources(i) = HeatSource_CHP And i = 0 And objData.CHPElectricalEfficiency1 > 0 Then
                     Dim dblGenerated As Double = aFuelField(i) * objData.CHPElectricalEfficiency1 / 100
-                    dblCO2 -= dblGenerated * 0.529
+                    dblCO2 -= dblGenerated * .dblField364Factor
                     dblPE -= dblGenerated * fStd.Primary
                 End If
             Next
             .dblField367a = aFuelField(0) : .dblField367b = aFuelField(1) : .dblField367c = aFuelField(2) : .dblField367d = aFuelField(3) : .dblField367e = aFuelField(4)
+            If aSources(0) = HeatSource_CHP Then .dblField363Factor = aCO2Factor(0) Else .dblField366Factor = aCO2Factor(0)
+            .dblField368Factor = aCO2Factor(1) : .dblField369Factor = aCO2Factor(2) : .dblField370Factor = aCO2Factor(3) : .dblField371Factor = aCO2Factor(4)
+            .dblField365Factor_DHW = aCO2Factor(0) : .dblField368Factor_DHW = aCO2Factor(0)
+            ' The banding reads the efficiencies and loss factor the worksheet used.
+            objData.CommunityHeatingEfficiency1 = aEff(0) : objData.CommunityHeatingEfficiency2 = aEff(1) : objData.CommunityHeatingEfficiency3 = aEff(2) : objData.CommunityHeatingEfficiency4 = aEff(3) : objData.CommunityHeatingEfficiency5 = aEff(4)
+            objData.MainsDistributionLossFactor = dblDLF
             .dblField313 = (.dblField307a + .dblField310a) * 0.01
             .dblField331 = .dblField231
             .dblField332 = .dblField232
-            .dblFuelPriceMH = fHeat.Price
+            .dblFuelPriceMH = fHeat.Price : .dblFuelPriceMH_CHP = fHeat.Price : .dblFuelPriceMH_C2 = fHeat.Price : .dblFuelPriceMH_C3 = fHeat.Price : .dblFuelPriceMH_C4 = fHeat.Price : .dblFuelPriceMH_C5 = fHeat.Price
+            .dblFuelPriceHWO_CHP = fHeat.Price : .dblFuelPriceHWO_C2 = fHeat.Price
             .dblFuelPricePumpsAndFans = fStd.Price
             .dblEmissionsElectricity = fStd.CO2
             .dblPrimaryEnergyElectricity = fStd.Primary

@@ -697,8 +697,7 @@ Optional ByVal fElectricImmersionSeparateCylinder As Boolean = False)
                 Else
                     'CHP or CT
                     fEnergyDHWBanding = True
-                    ' This reuses the factors summed in the community branch of main heating. They
-                    ' start at 0.0, and a 0.0 factor bands to 5 for both cost and CO2.
+                    ' This reuses the factors summed in the community branch of main heating.
                     dblHWPriceFactor = dblSystemPriceFactor
                     dblHWEmissionFactor = dblSystemEmissionFactor
                 End If

@@ -5,9 +5,9 @@ Public Class RdSAP2009LodgementTests
     Public Sub New(db As ShippedDatabase)
     End Sub
 
-    ' The gas semi as the edit form saves it: every list it leaves unused reads "Not Applicable".
-    Private Shared Function SavedDwelling() As RdSAP2009Data
-        Dim boxed As ValueType = RdSAP2009DatabaseTests.Dwelling(True)
+    ' The gas semi (or the storage heated bungalow) as the edit form saves it: every list it leaves unused reads "Not Applicable".
+    Private Shared Function SavedDwelling(Optional fGasSemi As Boolean = True) As RdSAP2009Data
+        Dim boxed As ValueType = RdSAP2009DatabaseTests.Dwelling(fGasSemi)
         For Each fi In GetType(RdSAP2009Data).GetFields()
             If fi.FieldType Is GetType(String) AndAlso fi.GetValue(boxed) Is Nothing Then fi.SetValue(boxed, SAP2009Calculations.s_NA)
         Next
@@ -162,6 +162,18 @@ Public Class RdSAP2009LodgementTests
             rows.Add(Banding(re).HWDescription)
         Next
         Assert.Equal({"From main system, no cylinder thermostat", "Gas multipoint"}, rows)
+    End Sub
+
+    ' The environmental stars of main heating and hot water follow their fuels' CO2 factors (Table 12):
+    ' mains gas (0.198 kg/kWh) at the boiler's 70%, 0.28, gives 4; electricity (0.517) at 100% gives 1;
+    ' a community boiler scheme's gas through its network (loss factor 1.5) at 80%, 0.37, gives 3, for its hot water too.
+    <Fact>
+    Public Sub HeatingAndHotWaterStarsFollowTheirFuels()
+        Dim community = SavedDwelling()
+        community.PrimaryHeatingType1 = "Community scheme - boilers" : community.PrimaryHeatingType3 = community.PrimaryHeatingType1 : community.PrimaryHeatingType4 = "Community htg boilers"
+        community.HeatingCodePrimary = 301 : community.PrimaryHeatingGroup = 3 : community.BoilerEfficiency = 80 : community.WaterHeatingType = "From community scheme"
+        Dim eb = {SavedDwelling(), SavedDwelling(False), community}.Select(Function(re) Banding(re)).ToArray()
+        Assert.Equal({4, 4, 1, 1, 3, 3}, {eb(0).MHCO2Rating, eb(0).HWCO2Rating, eb(1).MHCO2Rating, eb(1).HWCO2Rating, eb(2).MHCO2Rating, eb(2).HWCO2Rating})
     End Sub
 
 End Class
