@@ -185,7 +185,8 @@ namespace LifespanTests
             Assert.Equal(new object[] { "Short (less than 3 years)", Color.LimeGreen, Color.LimeGreen }, seen);
         }
 
-        // Energy 1i: the SAP and EI pies each show the assessment's current, potential and enhanced figures, a slice each, sized by its share of the three.
+        // Energy 1i: the SAP and EI pies each show the assessment's current, potential and enhanced figures, a slice each, sized by its share of the three,
+        // and each slice's label whole: the first crosses the pie's top edge, where the last slice ends (1 if a dark pixel lies just left of that edge above the centre).
         [Fact]
         public void CiHAPiesShowCurrentPotentialAndEnhanced()
         {
@@ -199,7 +200,8 @@ namespace LifespanTests
                     {
                         var pixels = Enumerable.Range(0, picture.Width * picture.Height).Select(i => picture.GetPixel(i % picture.Width, i / picture.Width).ToArgb()).ToList();
                         double[] counts = colours.Select(c => (double)pixels.Count(p => p == c)).ToArray();
-                        return counts.Select(n => n / counts.Sum()).ToArray();
+                        double whole = Enumerable.Range(0, picture.Height / 2).Any(y => Enumerable.Range(picture.Width / 2 - 3, 3).Any(x => picture.GetPixel(x, y).GetBrightness() < 0.2)) ? 1 : 0;
+                        return counts.Select(n => n / counts.Sum()).Concat(new[] { whole }).ToArray();
                     }
                 }).ToArray();
             });
@@ -209,7 +211,7 @@ namespace LifespanTests
                 double[] expected = new[] { "SAPvalue", "EIvalue" }.SelectMany(figure =>
                 {
                     double[] values = { Convert.ToDouble(saved["Current_" + figure]), Convert.ToDouble(saved["Potential_" + figure]), Convert.ToDouble(saved["Enhanced_" + figure]) };
-                    return values.Select(v => v / values.Sum()).ToArray();
+                    return values.Select(v => v / values.Sum()).Concat(new[] { 1.0 }).ToArray();
                 }).ToArray();
                 Assert.True(expected.Zip(seen, (e, s) => Math.Abs(e - s)).Max() < 0.02, string.Join(" ", expected) + " / " + string.Join(" ", seen));
             }
