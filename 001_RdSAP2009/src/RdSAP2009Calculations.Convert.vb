@@ -313,7 +313,7 @@ Partial Public Class RdSAP2009Calculations
             Else
                 objData.CommunityHeatingSource1 = HeatSource_Boilers
             End If
-            objData.CommunityHeatingFuel1 = If(r.CHPFuel <> vbNullString, r.CHPFuel, r.PrimaryHeatingType2)
+            objData.CommunityHeatingFuel1 = If(r.CHPFuel <> vbNullString And r.CHPFuel <> s_NA, r.CHPFuel, r.PrimaryHeatingType2)
             objData.CommunityHeatingFraction1 = 1
             objData.CommunityHeatingSource2 = HeatSource_None : objData.CommunityHeatingSource3 = HeatSource_None : objData.CommunityHeatingSource4 = HeatSource_None : objData.CommunityHeatingSource5 = HeatSource_None
             objData.MainsDistributionType = r.MainsDistributionType

@@ -172,14 +172,14 @@ Public Class RdSAP2009LodgementTests
 
     ' The environmental stars of main heating and hot water follow their fuels' CO2 factors (Table 12):
     ' mains gas (0.198 kg/kWh) at the boiler's 70%, 0.28, gives 4; electricity (0.517) at 100% gives 1;
-    ' a community boiler scheme's gas through its network (loss factor 1.5) at 80%, 0.37, gives 3, for its hot water too.
+    ' a community boiler scheme burning LPG (0.245), through its network (loss factor 1.5) at 80%, 0.46, gives 2, for its hot water too.
     <Fact>
     Public Sub HeatingAndHotWaterStarsFollowTheirFuels()
         Dim community = SavedDwelling()
         community.PrimaryHeatingType1 = "Community scheme - boilers" : community.PrimaryHeatingType3 = community.PrimaryHeatingType1 : community.PrimaryHeatingType4 = "Community htg boilers"
-        community.HeatingCodePrimary = 301 : community.PrimaryHeatingGroup = 3 : community.BoilerEfficiency = 80 : community.WaterHeatingType = "From community scheme"
+        community.PrimaryHeatingType2 = "LPG" : community.HeatingCodePrimary = 301 : community.PrimaryHeatingGroup = 3 : community.BoilerEfficiency = 80 : community.WaterHeatingType = "From community scheme"
         Dim eb = {SavedDwelling(), SavedDwelling(False), community}.Select(Function(re) Banding(re)).ToArray()
-        Assert.Equal({4, 4, 1, 1, 3, 3}, {eb(0).MHCO2Rating, eb(0).HWCO2Rating, eb(1).MHCO2Rating, eb(1).HWCO2Rating, eb(2).MHCO2Rating, eb(2).HWCO2Rating})
+        Assert.Equal({4, 4, 1, 1, 2, 2}, {eb(0).MHCO2Rating, eb(0).HWCO2Rating, eb(1).MHCO2Rating, eb(1).HWCO2Rating, eb(2).MHCO2Rating, eb(2).HWCO2Rating})
     End Sub
 
 End Class
