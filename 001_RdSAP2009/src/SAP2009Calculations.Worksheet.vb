@@ -810,7 +810,7 @@ Partial Public Class SAP2009Calculations
             .dblField332 = .dblField232
             .dblFuelPriceMH = fHeat.Price : .dblFuelPriceMH_CHP = fHeat.Price : .dblFuelPriceMH_C2 = fHeat.Price : .dblFuelPriceMH_C3 = fHeat.Price : .dblFuelPriceMH_C4 = fHeat.Price : .dblFuelPriceMH_C5 = fHeat.Price
             .dblFuelPriceHWO_CHP = fHeat.Price : .dblFuelPriceHWO_C2 = fHeat.Price
-            .dblFuelPricePumpsAndFans = fStd.Price
+            .dblFuelPricePumpsAndFans = fStd.Price : .dblFuelPriceDHW = fStd.Price
             .dblEmissionsElectricity = fStd.CO2
             .dblPrimaryEnergyElectricity = fStd.Primary
             '--- 10b costs: heat is charged at the community heat price

@@ -84,7 +84,7 @@ Public Class RdSAP2009LodgementTests
     ' The lodgement XML carries the disclosure code the edit form stores (ED_RPD.Code), the code of the
     ' postcode's region (SAP_MET) and the survey's count of low energy outlets (3 of 6).
     <Fact>
-    Public Sub LodgementXmlCarriesTheStoredRelatedPartyCode()
+    Public Sub LodgementXmlCarriesTheStoredRelatedPartyCodeTheRegionCodeAndTheLowEnergyOutlets()
         Dim re = SavedDwelling(), fe As SAP2009Calculations.SAP2009Data = Nothing, c As SAP2009Calculations.a = Nothing
         Dim im As SAP2009Calculations.SAP2009Improvements = Nothing, eu As SAP2009Calculations.SAP2009EnergyUse = Nothing
         re.Region2 = "Midlands (England)" : re.NoOfLights = 6 : re.NoOfLEL = 3 : re.LELPercentage = 50
@@ -172,14 +172,16 @@ Public Class RdSAP2009LodgementTests
 
     ' The environmental stars of main heating and hot water follow their fuels' CO2 factors (Table 12):
     ' mains gas (0.198 kg/kWh) at the boiler's 70%, 0.28, gives 4; electricity (0.517) at 100% gives 1;
-    ' a community boiler scheme burning LPG (0.245), through its network (loss factor 1.5) at 80%, 0.46, gives 2, for its hot water too.
+    ' a community boiler scheme burning LPG (0.245), through its network (loss factor 1.5) at 80%, 0.46, gives 2, for its hot water too;
+    ' an electric immersion on that scheme is rated as electricity, for cost too.
     <Fact>
     Public Sub HeatingAndHotWaterStarsFollowTheirFuels()
         Dim community = SavedDwelling()
         community.PrimaryHeatingType1 = "Community scheme - boilers" : community.PrimaryHeatingType3 = community.PrimaryHeatingType1 : community.PrimaryHeatingType4 = "Community htg boilers"
         community.PrimaryHeatingType2 = "LPG" : community.HeatingCodePrimary = 301 : community.PrimaryHeatingGroup = 3 : community.BoilerEfficiency = 80 : community.WaterHeatingType = "From community scheme"
-        Dim eb = {SavedDwelling(), SavedDwelling(False), community}.Select(Function(re) Banding(re)).ToArray()
-        Assert.Equal({4, 4, 1, 1, 2, 2}, {eb(0).MHCO2Rating, eb(0).HWCO2Rating, eb(1).MHCO2Rating, eb(1).HWCO2Rating, eb(2).MHCO2Rating, eb(2).HWCO2Rating})
+        Dim immersion = community : immersion.WaterHeatingType = "Electric immersion"
+        Dim eb = {SavedDwelling(), SavedDwelling(False), community, immersion}.Select(Function(re) Banding(re)).ToArray()
+        Assert.Equal({4, 4, 1, 1, 2, 2, 1, 1}, {eb(0).MHCO2Rating, eb(0).HWCO2Rating, eb(1).MHCO2Rating, eb(1).HWCO2Rating, eb(2).MHCO2Rating, eb(2).HWCO2Rating, eb(3).HWCO2Rating, eb(3).HWCostRating})
     End Sub
 
 End Class
