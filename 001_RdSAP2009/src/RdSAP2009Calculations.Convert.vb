@@ -316,6 +316,11 @@ Partial Public Class RdSAP2009Calculations
             objData.CommunityHeatingFuel1 = If(r.CHPFuel <> vbNullString And r.CHPFuel <> s_NA, r.CHPFuel, r.PrimaryHeatingType2)
             objData.CommunityHeatingFraction1 = 1
             objData.CommunityHeatingSource2 = HeatSource_None : objData.CommunityHeatingSource3 = HeatSource_None : objData.CommunityHeatingSource4 = HeatSource_None : objData.CommunityHeatingSource5 = HeatSource_None
+            ' A CHP scheme gives the form's share of the heat at its efficiencies; boilers on the main fuel give the rest.
+            If objData.CommunityHeatingSource1 = HeatSource_CHP And r.CHPfraction > 0 Then
+                objData.CommunityHeatingFraction1 = r.CHPfraction : objData.CommunityHeatingEfficiency1 = r.CHPHeatEfficiency : objData.CHPElectricalEfficiency1 = r.CHPElectricalEfficiency
+                objData.CommunityHeatingSource2 = If(r.CHPfraction < 1, HeatSource_Boilers, HeatSource_None) : objData.CommunityHeatingFuel2 = r.PrimaryHeatingType2 : objData.CommunityHeatingFraction2 = 1 - r.CHPfraction
+            End If
             objData.MainsDistributionType = r.MainsDistributionType
         End If
 

@@ -173,15 +173,17 @@ Public Class RdSAP2009LodgementTests
     ' The environmental stars of main heating and hot water follow their fuels' CO2 factors (Table 12):
     ' mains gas (0.198 kg/kWh) at the boiler's 70%, 0.28, gives 4; electricity (0.517) at 100% gives 1;
     ' a community boiler scheme burning LPG (0.245), through its network (loss factor 1.5) at 80%, 0.46, gives 2, for its hot water too;
-    ' an electric immersion on that scheme is rated as electricity, for cost too.
+    ' an electric immersion on that scheme is rated as electricity, for cost too; a CHP scheme as the form gives it (35% of the heat
+    ' from gas CHP at 50% heat and 25% electrical efficiency, the rest from the LPG boilers), 0.35, gives 3.
     <Fact>
     Public Sub HeatingAndHotWaterStarsFollowTheirFuels()
         Dim community = SavedDwelling()
         community.PrimaryHeatingType1 = "Community scheme - boilers" : community.PrimaryHeatingType3 = community.PrimaryHeatingType1 : community.PrimaryHeatingType4 = "Community htg boilers"
         community.PrimaryHeatingType2 = "LPG" : community.HeatingCodePrimary = 301 : community.PrimaryHeatingGroup = 3 : community.BoilerEfficiency = 80 : community.WaterHeatingType = "From community scheme"
         Dim immersion = community : immersion.WaterHeatingType = "Electric immersion"
-        Dim eb = {SavedDwelling(), SavedDwelling(False), community, immersion}.Select(Function(re) Banding(re)).ToArray()
-        Assert.Equal({4, 4, 1, 1, 2, 2, 1, 1}, {eb(0).MHCO2Rating, eb(0).HWCO2Rating, eb(1).MHCO2Rating, eb(1).HWCO2Rating, eb(2).MHCO2Rating, eb(2).HWCO2Rating, eb(3).HWCO2Rating, eb(3).HWCostRating})
+        Dim chp = community : chp.PrimaryHeatingType1 = "Community scheme - CHP" : chp.CHPFuel = "Gas" : chp.CHPfraction = 0.35 : chp.CHPElectricalEfficiency = 25 : chp.CHPHeatEfficiency = 50
+        Dim eb = {SavedDwelling(), SavedDwelling(False), community, immersion, chp}.Select(Function(re) Banding(re)).ToArray()
+        Assert.Equal({4, 4, 1, 1, 2, 2, 1, 1, 3}, {eb(0).MHCO2Rating, eb(0).HWCO2Rating, eb(1).MHCO2Rating, eb(1).HWCO2Rating, eb(2).MHCO2Rating, eb(2).HWCO2Rating, eb(3).HWCO2Rating, eb(3).HWCostRating, eb(4).MHCO2Rating})
     End Sub
 
 End Class
