@@ -322,6 +322,7 @@ Partial Public Class RdSAP2009Calculations
                 objData.CommunityHeatingSource2 = If(r.CHPfraction < 1, HeatSource_Boilers, HeatSource_None) : objData.CommunityHeatingFuel2 = r.PrimaryHeatingType2 : objData.CommunityHeatingFraction2 = 1 - r.CHPfraction
             End If
             objData.MainsDistributionType = r.MainsDistributionType
+            objData.CommunityHeatingControlType = r.PrimaryHeatingControlType
         End If
 
         '--- Secondary heating

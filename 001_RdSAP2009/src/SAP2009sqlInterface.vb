@@ -92,7 +92,7 @@ Public Class SAP2009sqlInterface
             cmd2.CommandText = strSQL
             dr = cmd2.ExecuteReader()
         End If
-        If dr.IsClosed OrElse Not dr.HasRows Then Return False
+        If dr.IsClosed OrElse Not dr.HasRows Then sqlCloseDR(dr) : Return False
         dr.Read()
         Return True
     End Function

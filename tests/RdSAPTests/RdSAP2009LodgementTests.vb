@@ -18,6 +18,15 @@ Public Class RdSAP2009LodgementTests
         Return r
     End Function
 
+    ' The gas semi on a community boiler scheme burning LPG, as the edit form sets one (heating code 301, which has no SAP_HeatingSystems row).
+    Private Shared Function CommunityDwelling() As RdSAP2009Data
+        Dim community = SavedDwelling()
+        community.PrimaryHeatingType1 = "Community scheme - boilers" : community.PrimaryHeatingType3 = community.PrimaryHeatingType1 : community.PrimaryHeatingType4 = "Community htg boilers"
+        community.PrimaryHeatingType2 = "LPG" : community.HeatingCodePrimary = 301 : community.PrimaryHeatingGroup = 3 : community.BoilerEfficiency = 80 : community.WaterHeatingType = "From community scheme"
+        community.PrimaryHeatingControlType = "Flat rate charging, programmer and TRVs"
+        Return community
+    End Function
+
     Private Shared Function Rate(ByRef re As RdSAP2009Data, ByRef fe As SAP2009Calculations.SAP2009Data, ByRef c As SAP2009Calculations.a, ByRef im As SAP2009Calculations.SAP2009Improvements, ByRef eu As SAP2009Calculations.SAP2009EnergyUse) As RdSAP2009Calculations
         Dim calc As New RdSAP2009Calculations, reI As RdSAP2009Data = Nothing, feI As SAP2009Calculations.SAP2009Data = Nothing, cI As SAP2009Calculations.a = Nothing
         im = New SAP2009Calculations.SAP2009Improvements : eu = New SAP2009Calculations.SAP2009EnergyUse
@@ -81,11 +90,11 @@ Public Class RdSAP2009LodgementTests
         IO.File.Delete(strFile)
     End Function
 
-    ' The lodgement XML carries the disclosure code the edit form stores (ED_RPD.Code), the code of the
+    ' The community dwelling's lodgement XML carries the disclosure code the edit form stores (ED_RPD.Code), the code of the
     ' postcode's region (SAP_MET) and the survey's count of low energy outlets (3 of 6).
     <Fact>
     Public Sub LodgementXmlCarriesTheStoredRelatedPartyCodeTheRegionCodeAndTheLowEnergyOutlets()
-        Dim re = SavedDwelling(), fe As SAP2009Calculations.SAP2009Data = Nothing, c As SAP2009Calculations.a = Nothing
+        Dim re = CommunityDwelling(), fe As SAP2009Calculations.SAP2009Data = Nothing, c As SAP2009Calculations.a = Nothing
         Dim im As SAP2009Calculations.SAP2009Improvements = Nothing, eu As SAP2009Calculations.SAP2009EnergyUse = Nothing
         re.Region2 = "Midlands (England)" : re.NoOfLights = 6 : re.NoOfLEL = 3 : re.LELPercentage = 50
         Dim strXml As String = LodgementXml(Rate(re, fe, c, im, eu), re, fe, c, im, eu)
@@ -175,15 +184,14 @@ Public Class RdSAP2009LodgementTests
     ' a community boiler scheme burning LPG (0.245), through its network (loss factor 1.5) at 80%, 0.46, gives 2, for its hot water too;
     ' an electric immersion on that scheme is rated as electricity, for cost too; a CHP scheme as the form gives it (35% of the heat
     ' from gas CHP at 50% heat and 25% electrical efficiency, the rest from the LPG boilers), 0.35, gives 3.
+    ' The community scheme's controls are rated as the form's group 3 list rates them.
     <Fact>
     Public Sub HeatingAndHotWaterStarsFollowTheirFuels()
-        Dim community = SavedDwelling()
-        community.PrimaryHeatingType1 = "Community scheme - boilers" : community.PrimaryHeatingType3 = community.PrimaryHeatingType1 : community.PrimaryHeatingType4 = "Community htg boilers"
-        community.PrimaryHeatingType2 = "LPG" : community.HeatingCodePrimary = 301 : community.PrimaryHeatingGroup = 3 : community.BoilerEfficiency = 80 : community.WaterHeatingType = "From community scheme"
+        Dim community = CommunityDwelling()
         Dim immersion = community : immersion.WaterHeatingType = "Electric immersion"
         Dim chp = community : chp.PrimaryHeatingType1 = "Community scheme - CHP" : chp.CHPFuel = "Gas" : chp.CHPfraction = 0.35 : chp.CHPElectricalEfficiency = 25 : chp.CHPHeatEfficiency = 50
         Dim eb = {SavedDwelling(), SavedDwelling(False), community, immersion, chp}.Select(Function(re) Banding(re)).ToArray()
-        Assert.Equal({4, 4, 1, 1, 2, 2, 1, 1, 3}, {eb(0).MHCO2Rating, eb(0).HWCO2Rating, eb(1).MHCO2Rating, eb(1).HWCO2Rating, eb(2).MHCO2Rating, eb(2).HWCO2Rating, eb(3).HWCO2Rating, eb(3).HWCostRating, eb(4).MHCO2Rating})
+        Assert.Equal({4, 4, 1, 1, 2, 2, 1, 1, 3, 3}, {eb(0).MHCO2Rating, eb(0).HWCO2Rating, eb(1).MHCO2Rating, eb(1).HWCO2Rating, eb(2).MHCO2Rating, eb(2).HWCO2Rating, eb(3).HWCO2Rating, eb(3).HWCostRating, eb(4).MHCO2Rating, eb(2).MHControlsCostRating})
     End Sub
 
 End Class
