@@ -337,6 +337,7 @@ Partial Public Class RdSAP2009Calculations
 
         '--- Water heating
         objData.HotWaterHeatingType = r.WaterHeatingType
+        objData.HeatingCodeWater = r.HeatingCodeWater
         objData.ElectricImmersionOffPeak = r.ElectricImmersionOffPeak
         objData.WaterHeatingFuel = If(strWaterHeatingFuel <> vbNullString, strWaterHeatingFuel, r.WaterHeatingFuel)
         objData.CylinderPresent = r.CylinderSize <> vbNullString And r.CylinderSize <> "None" And Not Contains(r.CylinderSize, "No ")

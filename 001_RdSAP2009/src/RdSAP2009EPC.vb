@@ -91,8 +91,12 @@ Public Class RdSAP2009EPC
         dblY += 24
         Text("Recommendations", 40, 12, XFontStyle.Bold)
         dblY += 18
-        Text("Recommended measure", 40, 9, XFontStyle.Bold) : Text("Indicative cost", 330, 9, XFontStyle.Bold) : Text("Typical saving per year", 420, 9, XFontStyle.Bold) : Text("Rating after", 530, 9, XFontStyle.Bold)
-        dblY += 14
+        Text("Recommended measure", 40, 9, XFontStyle.Bold) : Text("Indicative cost", 330, 9, XFontStyle.Bold)
+        Dim dblHeadingTop As Double = dblY
+        Paragraph("Typical saving per year", 420, 100, XFontStyle.Bold)
+        Dim dblHeadingBottom As Double = dblY
+        dblY = dblHeadingTop : Paragraph("Rating after", 530, 25, XFontStyle.Bold)
+        dblY = Math.Max(dblY, dblHeadingBottom) + 2
         If objRec IsNot Nothing AndAlso objRec.Recommendations IsNot Nothing Then
             For Each r As SAP2009Outputs.CalcRecommendations In objRec.Recommendations
                 If r.RecNumber <= 0 Then Continue For
@@ -167,25 +171,25 @@ Public Class RdSAP2009EPC
     Private Sub Feature(ByVal strElement As String, ByVal strDescription As String, ByVal intCost As Integer, ByVal intCO2 As Integer)
         If strDescription = vbNullString Then Return
         Text(strElement, 40, 9)
-        Text(strDescription, 160, 9)
         Text(RdSAP2009EPCHelper.StarRatings(intCost), 412, 9)
         Text(RdSAP2009EPCHelper.StarRatings(intCO2), 502, 9)
-        dblY += 13
+        Paragraph(strDescription, 160, 245)
+        dblY += 1
     End Sub
 
-    ''' <summary>Wraps a text to the page width.</summary>
-    Private Sub Paragraph(ByVal strText As String)
-        Dim objFont As New XFont(strFont, 9, XFontStyle.Regular)
+    ''' <summary>Wraps a text to a column, by default the page width.</summary>
+    Private Sub Paragraph(ByVal strText As String, Optional ByVal dblX As Double = 40, Optional ByVal dblWidth As Double = 515, Optional ByVal intStyle As XFontStyle = XFontStyle.Regular)
+        Dim objFont As New XFont(strFont, 9, intStyle)
         Dim strLine As String = ""
         For Each strWord As String In strText.Split(" "c)
             Dim strTry As String = If(strLine = "", strWord, strLine & " " & strWord)
-            If objGfx.MeasureString(strTry, objFont).Width > 515 And strLine <> "" Then
-                Text(strLine, 40, 9) : dblY += 12
+            If objGfx.MeasureString(strTry, objFont).Width > dblWidth And strLine <> "" Then
+                Text(strLine, dblX, 9, intStyle) : dblY += 12
                 strTry = strWord
             End If
             strLine = strTry
         Next
-        If strLine <> "" Then Text(strLine, 40, 9) : dblY += 12
+        If strLine <> "" Then Text(strLine, dblX, 9, intStyle) : dblY += 12
     End Sub
 
     ''' <summary>A band chart: one bar per band, growing in width, with the current and potential ratings as arrows.</summary>

@@ -22,7 +22,7 @@ Public Class RdSAP2009LodgementTests
     Private Shared Function CommunityDwelling() As RdSAP2009Data
         Dim community = SavedDwelling()
         community.PrimaryHeatingType1 = "Community scheme - boilers" : community.PrimaryHeatingType3 = community.PrimaryHeatingType1 : community.PrimaryHeatingType4 = "Community htg boilers"
-        community.PrimaryHeatingType2 = "LPG" : community.HeatingCodePrimary = 301 : community.PrimaryHeatingGroup = 3 : community.BoilerEfficiency = 80 : community.WaterHeatingType = "From community scheme"
+        community.PrimaryHeatingType2 = "LPG" : community.HeatingCodePrimary = 301 : community.PrimaryHeatingGroup = 3 : community.BoilerEfficiency = 80 : community.WaterHeatingType = "From community scheme" : community.HeatingCodeWater = 901
         community.PrimaryHeatingControlType = "Flat rate charging, programmer and TRVs"
         Return community
     End Function
@@ -91,14 +91,14 @@ Public Class RdSAP2009LodgementTests
     End Function
 
     ' The community dwelling's lodgement XML carries the disclosure code the edit form stores (ED_RPD.Code), the code of the
-    ' postcode's region (SAP_MET) and the survey's count of low energy outlets (3 of 6).
+    ' postcode's region (SAP_MET), the survey's count of low energy outlets (3 of 6) and its water heating code (901, from the scheme).
     <Fact>
-    Public Sub LodgementXmlCarriesTheStoredRelatedPartyCodeTheRegionCodeAndTheLowEnergyOutlets()
+    Public Sub LodgementXmlCarriesTheStoredRelatedPartyCodeTheRegionCodeTheLowEnergyOutletsAndTheWaterHeatingCode()
         Dim re = CommunityDwelling(), fe As SAP2009Calculations.SAP2009Data = Nothing, c As SAP2009Calculations.a = Nothing
         Dim im As SAP2009Calculations.SAP2009Improvements = Nothing, eu As SAP2009Calculations.SAP2009EnergyUse = Nothing
         re.Region2 = "Midlands (England)" : re.NoOfLights = 6 : re.NoOfLEL = 3 : re.LELPercentage = 50
         Dim strXml As String = LodgementXml(Rate(re, fe, c, im, eu), re, fe, c, im, eu)
-        Assert.Equal({"3", "6", "3"}, {"Related-Party-Disclosure-Number", "Region-Code", "Low-Energy-Fixed-Lighting-Outlets-Count"}.Select(Function(n) Text.RegularExpressions.Regex.Match(strXml, n & ">(\d+)<").Groups(1).Value).ToArray())
+        Assert.Equal({"3", "6", "3", "901"}, {"Related-Party-Disclosure-Number", "Region-Code", "Low-Energy-Fixed-Lighting-Outlets-Count", "Water-Heating-Code"}.Select(Function(n) Text.RegularExpressions.Regex.Match(strXml, n & ">(\d+)<").Groups(1).Value).ToArray())
     End Sub
 
     ' A Scottish dwelling lodges the potential ratings its certificate shows, and its region's code.
