@@ -38,7 +38,7 @@ namespace LifespanTests
 
         static AsposeCellsWrapper Made(string sql, string title, bool headerAndFooter, Aspose.Cells.SaveFormat format, bool humanNames, DataDictionary.LifespanDataSets module, string file)
         {
-            var wrapper = (AsposeCellsWrapper)FormatterServices.GetUninitializedObject(typeof(AsposeCellsWrapper));
+            var wrapper = Unlicensed();
             var flags = BindingFlags.NonPublic | BindingFlags.Instance;
             typeof(AsposeCellsWrapper).GetField("Sql", flags).SetValue(wrapper, sql);
             typeof(AsposeCellsWrapper).GetField("ReportTitle", flags).SetValue(wrapper, title);
@@ -50,7 +50,13 @@ namespace LifespanTests
             return wrapper;
         }
 
-        static AsposeCellsWrapper Unlicensed() { return (AsposeCellsWrapper)FormatterServices.GetUninitializedObject(typeof(AsposeCellsWrapper)); }
+        /// <summary>A wrapper made without its constructor, its field initializer's thread (the one that shows its message) set as the constructor would.</summary>
+        static AsposeCellsWrapper Unlicensed()
+        {
+            var wrapper = (AsposeCellsWrapper)FormatterServices.GetUninitializedObject(typeof(AsposeCellsWrapper));
+            typeof(AsposeCellsWrapper).GetField("Creator", BindingFlags.NonPublic | BindingFlags.Instance).SetValue(wrapper, System.Threading.SynchronizationContext.Current);
+            return wrapper;
+        }
 
         /// <summary>
         /// Runs a job whose methods make their wrapper and set the licence part-way: in those methods

@@ -26,6 +26,9 @@ namespace Lifespan.Core {
         public bool UseHumanFieldNames;
 
         public Workbook ExcelDocument;
+        // The thread that made the wrapper (a window's) shows the saved-file message: under Mono a dialog on the
+        // worker thread pumps the window's X connection beside it, which hangs or crashes the program.
+        readonly System.Threading.SynchronizationContext Creator = System.Threading.SynchronizationContext.Current;
 
 
         public AsposeCellsWrapper() {
@@ -140,7 +143,8 @@ namespace Lifespan.Core {
                     Utilities.OpenInProgram(FilePath);
                 } else{
                     // So they know what's happened
-                    MessageBox.Show("Your file has been saved to " + FilePath, "Information", MessageBoxButtons.OK, MessageBoxIcon.Information);
+                    System.Threading.SendOrPostCallback saved = state => MessageBox.Show("Your file has been saved to " + FilePath, "Information", MessageBoxButtons.OK, MessageBoxIcon.Information);
+                    if (Creator != null) Creator.Send(saved, null); else saved(null);
                 }                
             } catch (System.Exception ex) {
                 Utilities.HandleException("Unable to Generate Document at this time.", ex);

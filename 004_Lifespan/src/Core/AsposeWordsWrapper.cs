@@ -32,6 +32,9 @@ namespace Lifespan.Core
 		private bool LaunchAfterExport;
 		private SaveFormat format;
 		public string CustomReportName;
+		// The thread that made the wrapper (a window's) shows the saved-file message: under Mono a dialog on the
+		// worker thread pumps the window's X connection beside it, which hangs or crashes the program.
+		private readonly System.Threading.SynchronizationContext Creator = System.Threading.SynchronizationContext.Current;
 		
 		/// <summary>
 		/// One sub-table merged into a named region for each main record, read either from SQL per
@@ -221,7 +224,8 @@ namespace Lifespan.Core
 				if(LaunchAfterExport){
 					Utilities.OpenInProgram(Output);
 				}else{
-					System.Windows.Forms.MessageBox.Show("Your file has been saved to " + Output,"Information",System.Windows.Forms.MessageBoxButtons.OK,System.Windows.Forms.MessageBoxIcon.Information);
+					System.Threading.SendOrPostCallback saved = state => System.Windows.Forms.MessageBox.Show("Your file has been saved to " + Output,"Information",System.Windows.Forms.MessageBoxButtons.OK,System.Windows.Forms.MessageBoxIcon.Information);
+					if(Creator!=null) Creator.Send(saved,null); else saved(null);
 				}
 			}catch(Exception ex)
 			{
