@@ -37,9 +37,9 @@ namespace Lifespan.Common
         {
             get
             {
-                // Throws a NullReferenceException when InnerException was not set, as it is not
-                // with the first two constructors.
-                return "Inner Exception: \"" + InnerException.Message + "\"\r\nSQL Print:" + System.Environment.NewLine + "\"" + Sql + "\"";
+                // InnerException is not set by the first two constructors, so its message may be
+                // empty here.
+                return "Inner Exception: \"" + (InnerException == null ? "" : InnerException.Message) + "\"\r\nSQL Print:" + System.Environment.NewLine + "\"" + Sql + "\"";
             }
         }
 
