@@ -51,7 +51,7 @@ namespace Lifespan.Common.Forms
                 case InputType.PositiveInteger:
                     return Regex.IsMatch(value, "^(\\d+)?$");
                 case InputType.Numeric:
-                    return Regex.IsMatch(value, @"^-?(\d+)(\.\d*)?$");
+                    return Regex.IsMatch(value, @"^-?(\d+(\.\d*)?)?$");
                 case InputType.Date:
                     return DateTime.TryParse(value, out d);
                 case InputType.Boolean:
@@ -95,9 +95,9 @@ namespace Lifespan.Common.Forms
 
         private void ControlToValidate_KeyPress(object sender, KeyPressEventArgs e)
         {
-            // Email addresses are only valid once complete, so they cannot be checked keystroke by
-            // keystroke.
-            if (this.InputType == InputType.EmailAddress)
+            // Email addresses, dates and true/false values are only valid once complete, so they
+            // cannot be checked keystroke by keystroke.
+            if (this.InputType == InputType.EmailAddress || this.InputType == InputType.Date || this.InputType == InputType.Boolean)
             {
                 return;
             }
