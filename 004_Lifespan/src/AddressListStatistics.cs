@@ -20,6 +20,10 @@ namespace Lifespan
             {
                 stats_sql = @"[PropertyCode] in ( select [Surveys - Properties].[PropertyCode] from [Surveys - Properties] " + criteria + ") ";
             }
+            else
+            {
+                stats_sql = @"[PropertyCode] in ( select [Surveys - Properties].[PropertyCode] from [Surveys - Properties]) ";
+            }
         }
 
         public struct CurrentViewStats
