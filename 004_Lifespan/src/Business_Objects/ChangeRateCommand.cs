@@ -80,7 +80,15 @@ namespace Lifespan.Business_Objects
 
         public override int GetHashCode()
         {
-            return base.GetHashCode();
+            unchecked
+            {
+                int hash = RatesDataCode;
+                hash = hash * 31 + OriginalCost.GetHashCode();
+                hash = hash * 31 + NewCost.GetHashCode();
+                hash = hash * 31 + OriginalLife.GetHashCode();
+                hash = hash * 31 + NewLife.GetHashCode();
+                return hash;
+            }
         }
 
         #endregion
