@@ -797,7 +797,7 @@ namespace Lifespan.Business_Objects
                     }
 
                     // Skip sections whose property is not part of the model
-                    if (header_index < dt.Rows.Count && !ModellingPropertyCodeList.Contains(Convert.ToInt32(dt.Rows[header_index - 1]["PropertyCode"])))
+                    if (!ModellingPropertyCodeList.Contains(Convert.ToInt32(dt.Rows[header_index - 1]["PropertyCode"])))
                     {
                         i = header_index - 1; // Add onto end of the loop and move onto next MaintenanceHeaderCode
 
@@ -900,9 +900,9 @@ namespace Lifespan.Business_Objects
             catch (Exception f)
             {
                 _dao.RollbackTransaction();
-                // throw f resets the stack trace. The exception is raised on the worker thread,
-                // with nothing above it to catch it.
-                throw f;
+                // The failure is reported here, as the worker thread has nothing above it to
+                // catch it.
+                Utilities.HandleException("Unable to apply the enhanced model at this time.", f);
             }
             finally
             {
