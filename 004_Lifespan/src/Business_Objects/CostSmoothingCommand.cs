@@ -290,7 +290,13 @@ namespace Lifespan.Business_Objects
 
         public override int GetHashCode()
         {
-            return base.GetHashCode();
+            unchecked
+            {
+                int hash = SmoothingStartYear;
+                hash = hash * 31 + SmoothingEndYear;
+                hash = hash * 31 + (EssentialWorks == null ? 0 : EssentialWorks.GetHashCode());
+                return hash;
+            }
         }
 
         #endregion
