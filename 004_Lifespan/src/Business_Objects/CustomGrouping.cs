@@ -212,7 +212,7 @@ namespace Lifespan.Business_Objects
         /// <returns></returns>
         public override int GetHashCode()
         {
-            return base.GetHashCode();
+            return (this.GroupingDataset.DatabaseTableName + "_" + this.GroupingField.GroupingFieldName).GetHashCode();
         }
     }
     #endregion
