@@ -51,7 +51,7 @@ namespace Lifespan.Business_Objects
 
             public override int GetHashCode()
             {
-                return base.GetHashCode();
+                return this.SurveyModule.GetHashCode();
             }
 
         }                   // Represents a Database table (SurveyModule)
