@@ -512,8 +512,14 @@ namespace Lifespan.Business_Objects
                                     {
 
                                         // HHSRS SEVERE RISKS ATTRIBUTE
+                                        MappedColumnNameCollection colDecentHomesAttributes000 = new MappedColumnNameCollection();
+                                        colDecentHomesAttributes000.Add(new MappedColumnName("TotalCostFieldName", "DH1TotalCost"));
+                                        colDecentHomesAttributes000.Add(new MappedColumnName("MinimumCostFieldName", "DH1MinimumCost"));
+                                        colDecentHomesAttributes000.Add(new MappedColumnName("CompliantFieldName", "DH1Compliant"));
+                                        objFieldValues.Add(new FieldValue("HHSRS Severe Risks", @"HHSRS Severe Risks", colDecentHomesAttributes000));
+
+                                        // STATE OF REPAIR ATTRIBUTE
                                         MappedColumnNameCollection colDecentHomesAttributes001 = new MappedColumnNameCollection();
-                                        objFieldValues.Add(new FieldValue("HHSRS Severe Risks", @"HHSRS Severe Risks", colDecentHomesAttributes001));
                                         colDecentHomesAttributes001.Add(new MappedColumnName("TotalCostFieldName", "DH2TotalCost"));
                                         colDecentHomesAttributes001.Add(new MappedColumnName("MinimumCostFieldName", "DH2MinimumCost"));
                                         colDecentHomesAttributes001.Add(new MappedColumnName("CompliantFieldName", "DH2Compliant"));
