@@ -287,7 +287,7 @@ namespace LifespanTests
         {
             var cell = EcohomesReport("EL", eco => eco.GenerateWhatIfLinkedWorksReport, out string dialogs);
             Assert.True(new[] { "Not Linked", "Linked Rates (Collection; Component; Material)", "EL-1", "EL-2", "Properties Awaiting Improvement", "1" }
-                .SequenceEqual(new[] { cell(2, 0), cell(3, 0), cell(4, 0), cell(5, 0), cell(8, 5), cell(8, 6) }), dialogs);
+                .SequenceEqual(new[] { cell(2, 6), cell(3, 0), cell(4, 0), cell(5, 0), cell(8, 5), cell(8, 6) }), dialogs);
         }
     }
 }

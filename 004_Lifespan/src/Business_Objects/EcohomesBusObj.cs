@@ -2857,7 +2857,7 @@ namespace Lifespan.Business_Objects
 
 						if (rates.Count == 0)
 						{
-							sheet.Cells[rowCount, j].PutValue("Not Linked");
+							sheet.Cells[rowCount, BW1].PutValue("Not Linked");
 						}
 						else
 						{
@@ -2871,6 +2871,7 @@ namespace Lifespan.Business_Objects
 								LinkedWorks = LinkedWorks + ratesItem.Item + "; ";
 								LinkedWorks = LinkedWorks + ratesHeader.Material + "\r\n";
 							}
+							sheet.Cells[rowCount + 1, BW1].PutValue(LinkedWorks);
 						}
 
 						HeaderRates.Add(rates);
