@@ -604,7 +604,7 @@ namespace Lifespan.Business_Objects
                     fullyQualifedDescription = GetFullyQualifiedDescription(j.RatesItemCode);
 
                     // When no drill-down columns are chosen, every rates item is charted.
-                    if (this.DrillDownColumnsShown.Contains(j.Item) || this.DrillDownColumnsShown.Count == 0)
+                    if (this.DrillDownColumnsShown.Contains(fullyQualifedDescription) || this.DrillDownColumnsShown.Count == 0)
                     {
                         dotnetCHARTING.WinForms.Element e = new dotnetCHARTING.WinForms.Element();
                         e.YValue = ConvertAdapter.ToDouble(this.ReportTable.Rows[i][fullyQualifedDescription]);
