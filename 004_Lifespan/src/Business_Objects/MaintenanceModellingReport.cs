@@ -367,7 +367,7 @@ order by " + this.ReportGroupings.BuildDatabaseQueryFieldList() + @"
                 }
 
                 // When the query returns no rows, the report table has no data rows and no totals
-                // row. The chart code reads row 0 and so expects at least one row.
+                // row, and the totals chart is left empty.
                 if (this.table.Rows.Count > 0)
                 {
                     //Add Last Rows
@@ -632,7 +632,7 @@ group by
 			totalSeries.Name = "Totals";
 
 			
-			for (int i = StartYear; i < EndYear + 1; i++)
+			for (int i = StartYear; i < EndYear + 1 && this.ReportTable.Rows.Count > 0; i++)
 			{
 				// An empty DrillDownColumnsShown list means every column is shown. Otherwise only
 				// the listed columns are charted.
