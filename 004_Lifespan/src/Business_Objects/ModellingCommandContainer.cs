@@ -448,8 +448,8 @@ namespace Lifespan.Business_Objects
                 return false;
             } 
             
-            // The smoothing command is compared only when this instance has one.
-            if ((SmoothingCommand != null) && (!SmoothingCommand.Equals(test.SmoothingCommand)))
+            // A missing smoothing command matches only another missing one.
+            if ((SmoothingCommand == null) ? (test.SmoothingCommand != null) : (!SmoothingCommand.Equals(test.SmoothingCommand)))
             {
                 return false;
             }
