@@ -535,14 +535,14 @@ inner join [Lookup - Rates Items] on [Lookup - Rates Items].[RatesGroupCode] = [
         }
        
         /// <summary>
-        /// No break, so with duplicate codes the last match wins; a code not found gives null.
+        /// No break, so with duplicate codes the last match wins; a code not found gives the code as text.
         /// </summary>
         private String GetFullyQualifiedDescription(Int32 ratesItemCode)
         {
             if (this.itemLookup.Count == 0)
                 LoadItemDescriptionLookup();
 
-            String desc = null;
+            String desc = ratesItemCode.ToString();
             foreach (RatesItemLookup r in itemLookup)
             {
                 if (r.RatesItem.RatesItemCode == ratesItemCode)
@@ -561,7 +561,7 @@ inner join [Lookup - Rates Items] on [Lookup - Rates Items].[RatesGroupCode] = [
                 LoadItemDescriptionLookup();
 
             rItem = null;
-            String desc = null;
+            String desc = ratesItemCode.ToString();
             foreach (RatesItemLookup r in itemLookup)
             {
                 if (r.RatesItem.RatesItemCode == ratesItemCode)
@@ -654,7 +654,7 @@ inner join [Lookup - Rates Items] on [Lookup - Rates Items].[RatesGroupCode] = [
 
             Dictionary<String, String> gFields = new Dictionary<string, string>();
             foreach (CustomGrouping g in this.GetCustomGroupingsWithExtra())
-                gFields.Add(g.GroupingField.DatabaseFieldName, g.FullyQualifiedName);
+                gFields[g.GroupingField.DatabaseFieldName] = g.FullyQualifiedName;
 
             String uprn = this.ReportGroupings[0].FullyQualifiedName;
             String address = this.ReportGroupings[1].FullyQualifiedName;
