@@ -811,7 +811,7 @@ namespace Lifespan.Business_Objects
                 {
                     data.RdSAPLowest = (float)tempPropertyAppraisal.RdSAPDifference;
                 }
-                data.RdSAPAverage += tempPropertyAppraisal.RdSAPAverage;
+                data.RdSAPAverage += (float)tempPropertyAppraisal.RdSAPDifference;
             }
         }
 
@@ -848,7 +848,7 @@ namespace Lifespan.Business_Objects
                 {
                     data.DecentHomesLowest = tempPropertyAppraisal.DecentHomesLowest;
                 }
-                data.DecentHomesAverage += tempPropertyAppraisal.DecentHomesAverage;
+                data.DecentHomesAverage += (float)tempPropertyAppraisal.DecentHomesExpenditure;
             }
         }
     }
