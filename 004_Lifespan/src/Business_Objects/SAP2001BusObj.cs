@@ -92,15 +92,15 @@ namespace Lifespan.Business_Objects
             double dblLowerIndex;
             double dblLowerValue;
 
-            // The line runs between the positions either side of this one, held to the table's
-            // ends. E.g. Mains Gas at 55: position 4 (40 gives 40) to position 6 (60 gives 58)
-            // yields 53.5.
+            // The line runs between this position and the next, held to the table's end.
+            // E.g. Mains Gas at 55: position 5 (50 gives 50) to position 6 (60 gives 58)
+            // yields 54.
             if (SAP2001RatingRounded <= 0) {
                 dblLowerValue = SAPArray[0];
                 dblLowerIndex = NewSAPArray[0];
             } else {
-                dblLowerValue = SAPArray[SAP2001RatingRounded - 1];
-                dblLowerIndex = NewSAPArray[SAP2001RatingRounded - 1];
+                dblLowerValue = SAPArray[SAP2001RatingRounded];
+                dblLowerIndex = NewSAPArray[SAP2001RatingRounded];
             }
 
             double dblUpperIndex;
