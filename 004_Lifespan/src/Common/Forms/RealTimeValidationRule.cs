@@ -52,7 +52,7 @@ namespace Lifespan.Common.Forms
 
                 case InputType.Numeric:
                     // "12." passes so the decimal point can be typed before the digits after it.
-                    return System.Text.RegularExpressions.Regex.IsMatch(value, @"^-?(\d+)(\.\d*)?$");
+                    return System.Text.RegularExpressions.Regex.IsMatch(value, @"^-?(\d+(\.\d*)?)?$");
 
                 case InputType.Date:
                     // Parsed with the current culture's date rules.
@@ -110,9 +110,9 @@ namespace Lifespan.Common.Forms
         /// Runs before the character reaches the control; setting e.Handled discards it.
         /// </summary>
         private void ControlToValidate_KeyPress(System.Object sender, System.Windows.Forms.KeyPressEventArgs e) {
-            // A partly typed address cannot match the pattern, so checking each key would block
-            // typing any address.
-            if(this.InputType == InputType.EmailAddress) return;
+            // A partly typed address, date or true/false value cannot pass, so checking each key
+            // would block typing any such value.
+            if(this.InputType == InputType.EmailAddress || this.InputType == InputType.Date || this.InputType == InputType.Boolean) return;
 
             // Any other control type has every key discarded.
             if (this.ValidationTypeSupported() == true) {
