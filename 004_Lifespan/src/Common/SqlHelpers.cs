@@ -1,6 +1,7 @@
 #region
 
 using System;
+using System.Globalization;
 
 #endregion
 
@@ -73,9 +74,8 @@ namespace Lifespan.Common
 
 		public static string ConvertDateSqlString(DateTime dateIn)
 		{
-			// Style 103 reads dd/mm/yyyy, so this relies on the current culture's ToString putting
-			// the day before the month.
-			return "convert(datetime, '" + SafeSqlLiteral(dateIn.ToString()) + "', 103)";
+			// Style 103 reads dd/mm/yyyy, so the date is always written with the day before the month.
+			return "convert(datetime, '" + SafeSqlLiteral(dateIn.ToString("dd/MM/yyyy HH:mm:ss", CultureInfo.InvariantCulture)) + "', 103)";
 		}
 
 		public static string ConvertDateSqlString(DateTime? dateIn)
