@@ -143,7 +143,7 @@ namespace Lifespan.Core
             }
           }
         }
-        catch (Exception){}//ignore the failure
+        catch (Exception ex){ response.Exception = ex.Message; }//record the failure on the response
       }
 
       return response;
@@ -248,6 +248,7 @@ namespace Lifespan.Core
           HttpWebResponse httpResponse = ex.Response as HttpWebResponse;
           response.StatusCode = httpResponse.StatusCode;
           response.Content = null;
+          httpResponse.Close();
            if (logfile != null)
         {
             logfile.WriteExceptionToLog("Error occure while Issue web response,when response !=null and ex.Response is HttpWebResponse "+ex);
