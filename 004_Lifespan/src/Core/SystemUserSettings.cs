@@ -1905,6 +1905,9 @@ namespace Lifespan.Core
             this._PlannedMaintenanceColumn3 = Lifespan.Common.ConvertAdapter.ToInt32(this.GetUserSettingValue("PlannedMaintenanceColumn3"));
             this._PlannedMaintenanceColumn4 = Lifespan.Common.ConvertAdapter.ToInt32(this.GetUserSettingValue("PlannedMaintenanceColumn4"));
             this._PlannedMaintenanceColumn5 = Lifespan.Common.ConvertAdapter.ToInt32(this.GetUserSettingValue("PlannedMaintenanceColumn5"));
+            this._PlannedMaintenanceColumn6 = Lifespan.Common.ConvertAdapter.ToInt32(this.GetUserSettingValue("PlannedMaintenanceColumn6"));
+            this._PlannedMaintenanceColumn7 = Lifespan.Common.ConvertAdapter.ToInt32(this.GetUserSettingValue("PlannedMaintenanceColumn7"));
+            this._PlannedMaintenanceColumn8 = Lifespan.Common.ConvertAdapter.ToInt32(this.GetUserSettingValue("PlannedMaintenanceColumn8"));
             this._PlannedMaintenanceDataColumn1 = Lifespan.Common.ConvertAdapter.ToInt32(this.GetUserSettingValue("PlannedMaintenanceDataColumn1"));
             this._PlannedMaintenanceDataColumn2 = Lifespan.Common.ConvertAdapter.ToInt32(this.GetUserSettingValue("PlannedMaintenanceDataColumn2"));
             this._PlannedMaintenanceDataColumn3 = Lifespan.Common.ConvertAdapter.ToInt32(this.GetUserSettingValue("PlannedMaintenanceDataColumn3"));
