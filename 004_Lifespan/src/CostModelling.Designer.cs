@@ -430,7 +430,7 @@ namespace Lifespan
             this.StandardChart.Size = new System.Drawing.Size(566, 295);
             this.StandardChart.StartDateOfYear = new System.DateTime(((long)(0)));
             this.StandardChart.TabIndex = 4;
-            this.StandardChart.TempDirectory = "C:\\Users\\jsmith.QUARETO\\AppData\\Local\\Temp\\";
+            this.StandardChart.TempDirectory = System.IO.Path.GetTempPath();
             this.StandardChart.Click += new System.EventHandler(this.StandardChart_Click);
             // 
             // StandardGridView
@@ -555,7 +555,7 @@ namespace Lifespan
             this.EnhancedChart.Size = new System.Drawing.Size(565, 295);
             this.EnhancedChart.StartDateOfYear = new System.DateTime(((long)(0)));
             this.EnhancedChart.TabIndex = 4;
-            this.EnhancedChart.TempDirectory = "C:\\Users\\jsmith.QUARETO\\AppData\\Local\\Temp\\";
+            this.EnhancedChart.TempDirectory = System.IO.Path.GetTempPath();
             this.EnhancedChart.Click += new System.EventHandler(this.EnhancedChart_Click);
             // 
             // EnhancedGridView
