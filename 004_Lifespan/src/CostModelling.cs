@@ -695,9 +695,12 @@ namespace Lifespan
         {
             Lifespan.Core.Utilities.PropertyFilter.CustomFilters = this.CurrentModel.ReportFilters.Clone();
             Lifespan.Core.Utilities.PropertyFilter.CurrentAssetFilter = (FilterAssetTypes)this.CurrentModel.Exclusions.Clone();
-            // Raising SearchNow requires a subscriber; with none, the call throws
-            // NullReferenceException.
-            this.SearchNow();
+            // SearchNow is raised only when it has a subscriber; with none, the filter is sent
+            // without notifying anyone.
+            if (this.SearchNow != null)
+            {
+                this.SearchNow();
+            }
         }
 
         private void MenuItemImportDesignFile_Click(object sender, EventArgs e)
@@ -1179,7 +1182,7 @@ namespace Lifespan
                 }
                 if (existingindex > -1)
                 {
-                    this.CurrentModel.ReportFilters.RemoveAt(this.CurrentModel.ReportFilters.IndexOf(this.CurrentModel.ReportGroupings[cell.ColumnIndex]));
+                    this.CurrentModel.ReportFilters.RemoveAt(existingindex);
                 }
                 this.CurrentModel.ReportFilters.Add(new ConventionalFilter(DataDictionary.And, this.CurrentModel.ReportGroupings[cell.ColumnIndex].GroupingDataset, this.CurrentModel.ReportGroupings[cell.ColumnIndex].GroupingField, this.CurrentModel.ReportGroupings[cell.ColumnIndex].GroupingField.ComparisonOptions[0], this.CurrentModel.ReportGroupings[cell.ColumnIndex].GroupingField.GetFieldValue(ConvertAdapter.ToString(cell.Value))));
             }
@@ -1452,7 +1455,7 @@ namespace Lifespan
                         }
                         if (existingindex > -1)
                         {
-                            DrillDownFilters.RemoveAt(DrillDownFilters.IndexOf(this.CurrentModel.ReportGroupings[i]));
+                            DrillDownFilters.RemoveAt(existingindex);
                         }
                     }
                 }
