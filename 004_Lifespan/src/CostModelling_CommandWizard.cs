@@ -915,10 +915,10 @@ namespace Lifespan
             {
                 DataRow row = CurrentModel.EnhancedReport.ReportTable.Rows[resultsCounter];
 
-                // Exactly two groupings are expected here: RatesHeaderCode at 0 and RatesDataCode
-                // at 1. The Change a Rate tab offers no property grouping.
-                int ratesDataCode = ConvertAdapter.ToInt32(row[CurrentModel.EnhancedReport.ReportGroupings[1].FullyQualifiedName]);
-                ListViewItem lvi = new ListViewItem(row[CurrentModel.EnhancedReport.ReportGroupings[0].FullyQualifiedName].ToString());
+                // RatesDataCode is always the last grouping and RatesHeaderCode the one before it;
+                // a property grouping chosen on another tab may still sit in front of them.
+                int ratesDataCode = ConvertAdapter.ToInt32(row[CurrentModel.EnhancedReport.ReportGroupings[CurrentModel.EnhancedReport.ReportGroupings.Count - 1].FullyQualifiedName]);
+                ListViewItem lvi = new ListViewItem(row[CurrentModel.EnhancedReport.ReportGroupings[CurrentModel.EnhancedReport.ReportGroupings.Count - 2].FullyQualifiedName].ToString());
                 
 				double total = 0;
                 for (int counter = CurrentModel.EnhancedReport.StartYear;
