@@ -332,6 +332,8 @@ namespace Lifespan
                     // The new key is kept on the design, so the copy passed to PropertyFilter
                     // below carries it.
                     CurrentCustomFilterDesign.CustomFilterCode = new Lifespan.Data_Access_Objects.CustomFilterDesignDao().CreateCustomFilterDesign(CurrentCustomFilterDesign, sqlServer);
+                    // The design now has a database record, so later saves from this form update it.
+                    this.editmode = Utilities.EditMode.Update;
                 }
                 else
                 {
