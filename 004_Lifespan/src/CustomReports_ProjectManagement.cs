@@ -147,6 +147,7 @@ namespace Lifespan
             }
             else
             {
+                ProjectList.DataSource = null;
                 ProjectList.Items.Clear();
                 // The combo now holds a string rather than a Project. SelectedItem as Project then
                 // yields null, so submit and import both refuse to run.
@@ -370,7 +371,7 @@ namespace Lifespan
 
         private void ReportGridView_CellContentClick(object sender, DataGridViewCellEventArgs e)
         {
-            if (e.ColumnIndex == 0)
+            if (e.ColumnIndex == 0 && e.RowIndex >= 0)
             {
                 // Checkbox clicked
                 bool isSelected = false;
