@@ -88,7 +88,7 @@ namespace Lifespan.Custom_Controls
 			this.SuspendLayout();
 			
 			int newTabSel = 0;
-			int oldTabSel = this.SelectedIndex;
+			TabPage oldTabSel = this.SelectedTab;
 			int oldNumTabs = this.TabPages.Count;
 			
 			// Clearing and re-adding in stored order keeps positions stable; the SuspendLayout
@@ -101,7 +101,7 @@ namespace Lifespan.Custom_Controls
 				}
 			
 				if(item.Visible){
-					if(oldTabSel == x){
+					if(oldTabSel == item.store){
 						// Count before the Add is the index this page receives, e.g. 2 when two
 						// visible pages precede it.
 						newTabSel = this.TabPages.Count; // New index of the selected Tab
@@ -114,7 +114,7 @@ namespace Lifespan.Custom_Controls
 				if(oldNumTabs > this.TabPages.Count ){
 					this.SelectedIndex = newTabSel;
 				}else{
-					this.SelectedIndex =(newTabSel + 1);
+					this.SelectedIndex = newTabSel;
 				}
 			}
 
