@@ -39,6 +39,7 @@ namespace Lifespan.Data_Access_Objects
 			public int hrRapiInit;
 		}
 
+		[StructLayout(LayoutKind.Sequential, CharSet = CharSet.Unicode)]
 		public struct CE_FIND_DATA
 		{
 			public uint dwFileAttributes;
@@ -158,8 +159,9 @@ namespace Lifespan.Data_Access_Objects
 				while (true)
 				{
 					CopyFile = CeReadFile(hCEFile, ref CE_Buffer[0], CE_BUFFER_SIZE, ref CE_BytesRead, 0);
-					if (CopyFile && CE_BytesRead == 0)
+					if (!CopyFile || CE_BytesRead == 0)
 					{
+						functionReturnValue = CopyFile;
 						CopyFile = CeCloseHandle(hCEFile);
 
 						// Write the file
@@ -221,17 +223,28 @@ namespace Lifespan.Data_Access_Objects
 					if (writeIndex > BUFFER_SIZE)
 					{
 						// write a a buffer
-						CeWriteFile(hCEFile, ref buffer[fileIndex], BUFFER_SIZE, ref bufferWritten, 0);
-						fileIndex += BUFFER_SIZE;
+						if (CeWriteFile(hCEFile, ref buffer[fileIndex], BUFFER_SIZE, ref bufferWritten, 0) == 0)
+						{
+							bufferWritten = 0;
+						}
+						fileIndex += bufferWritten;
 					}
 					else if (writeIndex > 0)
 					{
 						// the write index is smaller then the write buffer size thus must be final block
-						CeWriteFile(hCEFile, ref buffer[fileIndex], writeIndex, ref bufferWritten, 0);
-						fileIndex += writeIndex;
+						if (CeWriteFile(hCEFile, ref buffer[fileIndex], writeIndex, ref bufferWritten, 0) == 0)
+						{
+							bufferWritten = 0;
+						}
+						fileIndex += bufferWritten;
 					}
-					// Progress is counted in the bytes the device reports as written, while
-					// fileIndex advances by the bytes requested.
+					if (bufferWritten <= 0)
+					{
+						functionReturnValue = false;
+						break;
+					}
+					// Progress and fileIndex both advance by the bytes the device reports as
+					// written.
 					bufferIndex += bufferWritten;
 				}
 				CeCloseHandle(hCEFile);
