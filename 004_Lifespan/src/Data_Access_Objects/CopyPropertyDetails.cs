@@ -123,11 +123,11 @@ namespace Lifespan.Data_Access_Objects
 				this.ModuleCopy.DecentHomesData = From_DecentHomes.SelectDecentHomes(PropertyCode, server);
 			}
 			this.ModuleCopy.SAP2001DataData = new SAP2001Collection(PropertyCode, server);
-			// These helpers read through this.server rather than the server parameter.
-			this.LoadRdSAP2005(PropertyCode);
-			this.LoadRdSAP2009(PropertyCode);
-			this.LoadRdSAP2009_991(PropertyCode);
-			this.LoadFire(PropertyCode);
+			// These modules are read through the server parameter, like the others here.
+			this.ModuleCopy.SAP2005Data = new SAP2005Collection(PropertyCode, server);
+			this.ModuleCopy.SAP2009Data = new SAP2009Collection(PropertyCode, server);
+			this.ModuleCopy.SAP2009_991Data = new SAP2009_991Collection(PropertyCode, server);
+			this.ModuleCopy.FireData = new FireCollection(PropertyCode, server);
 
 			SpecialistSurveyDao From_SpecialistSurvey = new SpecialistSurveyDao();
 			ModuleCopy.SpecialistSurveyData = From_SpecialistSurvey.SelectMultipleSpecialistSurvey(PropertyCode, server);
@@ -757,14 +757,15 @@ namespace Lifespan.Data_Access_Objects
 			}
 
 			/// <summary>
-			/// A set counts as present only when the data, calculation, improvement and
-			/// improved-intermediate parts were all found.
+			/// A set counts as present only when the data, intermediate, calculation, improvement
+			/// and improved-intermediate parts were all found.
 			/// </summary>
 			public bool IsNull
 			{
 				get
 				{
 					if (this.Data.SAPData == null) return true;
+					if (this.Data.Intermediate == null) return true;
 					if (this.Data.Calculation == null) return true;
 					if (this.Data.ImprovedIntermediate == null) return true;
 					if (this.Data.Improvement == null) return true;
@@ -792,14 +793,14 @@ namespace Lifespan.Data_Access_Objects
 			/// </summary>
 			public SAP2005Collection(int PropertyCode, Lifespan.Common.SQLServer server)
 			{
-				// Both rows must exist. If either is missing the constructor returns early,
-				// ReducedData stays null, and IsNull reports true.
+				// The reduced row must exist. If it is missing the constructor returns early,
+				// ReducedData stays null, and IsNull reports true. The improvement row is optional.
 				DataRow reduced_data = server.GetDataRow("select * from [983 RdSAP2005-Surveys - Energy Survey - Data Reduced] where [PropertyCode] = " + PropertyCode + ";");
 				DataRow improvement_data = server.GetDataRow("select * from [983 RdSAP2005-Surveys - Energy Survey - Improvement Measures] where [PropertyCode] = " + PropertyCode + ";");
 				if (reduced_data == null) return;
-				if (improvement_data == null) return;
 
 				this.Data.ReducedData = SAP2005.SAP2005DataReduced_Return(reduced_data);
+				if (improvement_data == null) return;
 				this.Data.Improvements = improvement_dao.SAP2005Improvements_Return(improvement_data);
 			}
 			/// <summary>
@@ -1017,7 +1018,7 @@ where [991 RdSAP2009-P_Improvements_RDSAP].[PropertyCode] = " + PropertyCode;
 				if (this.IsNull) throw new Exception("Unable to copy Fire data since the source data is null.");
 				// Starts as the source property. It is replaced by the owner of each copied
 				// assessment and then used to reload the summary.
-				int PrevPropertyCode = fireSummary.PropertyCode;
+				int PrevPropertyCode = (fireSummary != null) ? fireSummary.PropertyCode : PropertyCode;
 
 				for (int i = 0; i < fireAssessments.Count; i++)
 				{
@@ -1062,6 +1063,7 @@ where [991 RdSAP2009-P_Improvements_RDSAP].[PropertyCode] = " + PropertyCode;
 					}
 				}
 
+				if (this.fireSummary == null) return;
 				// The summary is read again from the source property and cloned, so the inserted
 				// summary is a separate object from the one loaded earlier.
 				FireSummary sum = (FireSummary)dao.SelectFireSummary(PrevPropertyCode, server).Clone();
