@@ -85,8 +85,10 @@ namespace Lifespan.Data_Access_Objects
 			string safeCodes = string.Join(",", (PropertyCodes ?? string.Empty).Split(',')
 				.Select(code => code.Trim())
 				.Where(code => { int value; return int.TryParse(code, out value); }));
-			// If no piece survives the filter, the IN list is empty, and the query text is still
-			// sent as built.
+			// If no piece survives the filter, there is nothing to match, so an empty list is
+			// returned without querying.
+			if (safeCodes.Length == 0)
+				return drawings;
 			string query = "select " +
 			               "[Description]," +
 			               "[DrawingCode]," +
