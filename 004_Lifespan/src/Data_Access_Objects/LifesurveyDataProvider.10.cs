@@ -110,8 +110,8 @@ namespace Lifespan.Data_Access_Objects
                         // ToString gives an empty string only for a null value. A stored byte
                         // array yields a non-empty type name, so the test below is a null check on
                         // the photo column.
-                        a.PhotographFilename = dr["PhotoFile"].ToString();
-                        if (!string.IsNullOrEmpty(a.PhotographFilename))
+                        a.PhotographFilename = Common.ConvertAdapter.ToString(dr["PhotographFilename"]);
+                        if (!string.IsNullOrEmpty(dr["PhotoFile"].ToString()))
                         {
                             // The stored name is built from the sample ID plus the extension of
                             // the original file. For example, SampleID "S12" and
@@ -154,6 +154,10 @@ namespace Lifespan.Data_Access_Objects
                                 }
                                 a.PhotographFilename = photo.GetUniquePhotographFilename(a.PhotographFilename, server);
                                 Utilities.WriteFileBytes(Path.Combine(SystemSettings.PhotoPath, a.PhotographFilename), (byte[])dr["PhotoFile"]);
+                            }
+                            else if (string.IsNullOrEmpty(a.PhotographFilename))
+                            {
+                                a.PhotographFilename = existing.PhotographFilename;
                             }
                             // The existing header code is carried over so the update targets the
                             // stored assessment instead of creating a second one.
