@@ -86,10 +86,10 @@ namespace Lifespan.Data_Access_Objects
 		/// </summary>
 		public void CreateLookupScaffold(LookupScaffold lookupscaffoldIn, SQLServer server)
 		{
-			// Cost goes in through double.ToString(), which uses the current culture. Under a
-			// culture that uses a comma as the decimal separator, a value such as 12.5 becomes
-			// "12,5", and the SQL then reads it as two values.
-			string cmdStr = "insert into [Lookup - Scaffold] ([Cost],[Height],[Location],[ScaffoldCode],[Type],[Unit]) values (" + lookupscaffoldIn.Cost.ToString() + ", '" + SqlHelpers.SafeSqlLiteral(lookupscaffoldIn.Height) + "' , '" + SqlHelpers.SafeSqlLiteral(lookupscaffoldIn.Location) + "' , '" + SqlHelpers.SafeSqlLiteral(lookupscaffoldIn.ScaffoldCode) + "' , '" + SqlHelpers.SafeSqlLiteral(lookupscaffoldIn.Type) + "' , '" + SqlHelpers.SafeSqlLiteral(lookupscaffoldIn.Unit) + "' )";
+			// Cost goes in through double.ToString() with the invariant culture, so the decimal
+			// separator is always a point whatever the current culture, and the SQL reads a value
+			// such as 12.5 as a single value.
+			string cmdStr = "insert into [Lookup - Scaffold] ([Cost],[Height],[Location],[ScaffoldCode],[Type],[Unit]) values (" + lookupscaffoldIn.Cost.ToString(System.Globalization.CultureInfo.InvariantCulture) + ", '" + SqlHelpers.SafeSqlLiteral(lookupscaffoldIn.Height) + "' , '" + SqlHelpers.SafeSqlLiteral(lookupscaffoldIn.Location) + "' , '" + SqlHelpers.SafeSqlLiteral(lookupscaffoldIn.ScaffoldCode) + "' , '" + SqlHelpers.SafeSqlLiteral(lookupscaffoldIn.Type) + "' , '" + SqlHelpers.SafeSqlLiteral(lookupscaffoldIn.Unit) + "' )";
 			try
 			{
 				server.Execute(cmdStr);
@@ -106,7 +106,7 @@ namespace Lifespan.Data_Access_Objects
 		/// </summary>
 		public void UpdateLookupScaffold(LookupScaffold lookupscaffoldIn, SQLServer server)
 		{
-			string cmdStr = "update [Lookup - Scaffold] set [Cost] = " + lookupscaffoldIn.Cost.ToString() + ", [Height] = '" + SqlHelpers.SafeSqlLiteral(lookupscaffoldIn.Height) + "' , [Location] = '" + SqlHelpers.SafeSqlLiteral(lookupscaffoldIn.Location) + "' , [ScaffoldCode] = '" + SqlHelpers.SafeSqlLiteral(lookupscaffoldIn.ScaffoldCode) + "' , [Type] = '" + SqlHelpers.SafeSqlLiteral(lookupscaffoldIn.Type) + "' , [Unit] = '" + SqlHelpers.SafeSqlLiteral(lookupscaffoldIn.Unit) + "'  where [ScaffoldCode] = '" + SqlHelpers.SafeSqlLiteral(lookupscaffoldIn.ScaffoldCode) + "';";
+			string cmdStr = "update [Lookup - Scaffold] set [Cost] = " + lookupscaffoldIn.Cost.ToString(System.Globalization.CultureInfo.InvariantCulture) + ", [Height] = '" + SqlHelpers.SafeSqlLiteral(lookupscaffoldIn.Height) + "' , [Location] = '" + SqlHelpers.SafeSqlLiteral(lookupscaffoldIn.Location) + "' , [ScaffoldCode] = '" + SqlHelpers.SafeSqlLiteral(lookupscaffoldIn.ScaffoldCode) + "' , [Type] = '" + SqlHelpers.SafeSqlLiteral(lookupscaffoldIn.Type) + "' , [Unit] = '" + SqlHelpers.SafeSqlLiteral(lookupscaffoldIn.Unit) + "'  where [ScaffoldCode] = '" + SqlHelpers.SafeSqlLiteral(lookupscaffoldIn.ScaffoldCode) + "';";
 			try
 			{
 				server.Execute(cmdStr);
