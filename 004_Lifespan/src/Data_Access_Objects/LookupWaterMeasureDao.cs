@@ -152,12 +152,12 @@ namespace Lifespan.Data_Access_Objects
 		}
 
 		/// <summary>
-		/// Returns the new WaterDescriptionCode; UnitCost is appended with current-culture
-		/// formatting, as in WaterMeasureDao.
+		/// Returns the new WaterDescriptionCode; UnitCost is appended with invariant-culture
+		/// formatting.
 		/// </summary>
 		public int CreateLookupWaterMeasure(Lifespan.Transfer_Objects.LookupWaterMeasure LookupWaterMeasure, SQLServer server) 
 		{
-			string sql = "insert into [Lookup - Water Measures] ([GroupDescription],[Description],[UnitCost],[DefaultPriority]) values ('" + SqlHelpers.SafeSqlLiteral(LookupWaterMeasure.GroupDescription) + "' , '" + SqlHelpers.SafeSqlLiteral(LookupWaterMeasure.Description) + "' , " + LookupWaterMeasure.UnitCost + ", '" + SqlHelpers.SafeSqlLiteral(LookupWaterMeasure.DefaultPriority) + "' ); SELECT @@IDENTITY;";
+			string sql = "insert into [Lookup - Water Measures] ([GroupDescription],[Description],[UnitCost],[DefaultPriority]) values ('" + SqlHelpers.SafeSqlLiteral(LookupWaterMeasure.GroupDescription) + "' , '" + SqlHelpers.SafeSqlLiteral(LookupWaterMeasure.Description) + "' , " + LookupWaterMeasure.UnitCost.ToString(System.Globalization.CultureInfo.InvariantCulture) + ", '" + SqlHelpers.SafeSqlLiteral(LookupWaterMeasure.DefaultPriority) + "' ); SELECT @@IDENTITY;";
 
 			try
 			{
@@ -174,7 +174,7 @@ namespace Lifespan.Data_Access_Objects
 		/// </summary>
 		public void UpdateLookupWaterMeasure(Lifespan.Transfer_Objects.LookupWaterMeasure LookupWaterMeasure, SQLServer server) 
 		{
-			string sql = "update [Lookup - Water Measures] set [GroupDescription] = '" + SqlHelpers.SafeSqlLiteral(LookupWaterMeasure.GroupDescription) + "' , [Description] = '" + SqlHelpers.SafeSqlLiteral(LookupWaterMeasure.Description) + "' , [UnitCost] = " + LookupWaterMeasure.UnitCost + ", [DefaultPriority] = '" + SqlHelpers.SafeSqlLiteral(LookupWaterMeasure.DefaultPriority) + "'  where [WaterDescriptionCode] = " + LookupWaterMeasure.WaterDescriptionCode + ";";
+			string sql = "update [Lookup - Water Measures] set [GroupDescription] = '" + SqlHelpers.SafeSqlLiteral(LookupWaterMeasure.GroupDescription) + "' , [Description] = '" + SqlHelpers.SafeSqlLiteral(LookupWaterMeasure.Description) + "' , [UnitCost] = " + LookupWaterMeasure.UnitCost.ToString(System.Globalization.CultureInfo.InvariantCulture) + ", [DefaultPriority] = '" + SqlHelpers.SafeSqlLiteral(LookupWaterMeasure.DefaultPriority) + "'  where [WaterDescriptionCode] = " + LookupWaterMeasure.WaterDescriptionCode + ";";
 
 			try
 			{
