@@ -171,7 +171,7 @@ namespace Lifespan.Data_Access_Objects
         public Dictionary<int, AreaItem> GetPropertyAppraisalDetailsDistrict(SQLServer server, int endYear, SystemSettings.ApplicationMode appMode)
         {
             string sql = @"SELECT SurveysProperties.[DistrictCode] AS Code,
-                SurveysDistricts.[DistrictCode] AS 'Name',
+                SurveysDistricts.[DistrictName] AS 'Name',
                 SUM(SurveysMaintenanceData.[Cost] + SurveysMaintenanceData.[ScaffoldCost]) AS Cost,
 
                 (
@@ -220,7 +220,7 @@ namespace Lifespan.Data_Access_Objects
                     OR SurveysMaintenanceData.[ActionYear] IS NULL)
 
                 GROUP BY SurveysProperties.[DistrictCode],
-                SurveysDistricts.[DistrictCode]
+                SurveysDistricts.[DistrictName]
 
                 ORDER BY Code";
             DataTable dt = new DataTable();
