@@ -79,6 +79,8 @@ namespace Lifespan.Data_Access_Objects {
 			// Leading zeros and padding are gone, and the sign is kept. Duplicates stay in the
 			// list, but the in-clause still matches each row only once.
 			string safePropertyCodes = string.Join(",", propertyCodeList);
+			if (propertyCodeList.Count == 0)
+				return sap2001dataInList;
 
 			// Columns are read by name below, so their order in this list does not matter. A
 			// column dropped from this list makes the matching myRow[...] read throw. There is no
