@@ -94,6 +94,8 @@ namespace Lifespan.Data_Access_Objects
         public ArrayList SelectSAP2001EnergyDataIntermediateIn(string PropertyCodes, SQLServer server)
         {
             ArrayList sap2001energydataintermediateSomeRecords = new ArrayList();
+            if (SanitizeCodeList(PropertyCodes).Length == 0)
+                return sap2001energydataintermediateSomeRecords;
             // The column list here, in the single-row select and in
             // DataRowToSAP2001EnergyDataIntermediate must all name the same columns. Each row is
             // read back by column name, so a column dropped from the select fails at read time.
