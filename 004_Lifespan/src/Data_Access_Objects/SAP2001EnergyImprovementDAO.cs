@@ -1,6 +1,7 @@
 using System;
 using System.Collections;
 using System.Data;
+using System.Globalization;
 using System.Text.RegularExpressions;
 using Lifespan.Common;
 using Lifespan.Transfer_Objects;
@@ -880,19 +881,19 @@ throw new DataAccessException(sqlText, e);
 			sap2001energyimprovementIn.BoilerCode + ", "+ 
 			SqlHelpers.ConvertDateSqlString(sap2001energyimprovementIn.BoilerDatabaseDate) + ", "+ 
 			"'" + SqlHelpers.SafeSqlLiteral(sap2001energyimprovementIn.BoilerDatabaseVersion) +"' , "+ 
-			sap2001energyimprovementIn.BoilerEfficiency + ", "+ 
+			sap2001energyimprovementIn.BoilerEfficiency.ToString(CultureInfo.InvariantCulture) + ", "+ 
 			"'" + SqlHelpers.SafeSqlLiteral(sap2001energyimprovementIn.BoilerManufacturer) +"' , "+ 
 			"'" + SqlHelpers.SafeSqlLiteral(sap2001energyimprovementIn.BoilerModel) +"' , "+ 
 			"'" + SqlHelpers.SafeSqlLiteral(sap2001energyimprovementIn.BoilerOptions) +"' , "+ 
 			"'" + SqlHelpers.SafeSqlLiteral(sap2001energyimprovementIn.BoilerSelect) +"' , "+ 
 			"'" + SqlHelpers.SafeSqlLiteral(sap2001energyimprovementIn.BoilerType) +"' , "+ 
 			"'" + SqlHelpers.SafeSqlLiteral(sap2001energyimprovementIn.BoilerVersion) +"' , "+ 
-			sap2001energyimprovementIn.CarbonIndex + ", "+ 
-			sap2001energyimprovementIn.CarbonValue + ", "+ 
-			sap2001energyimprovementIn.CHPElectricalEfficiency + ", "+ 
-			sap2001energyimprovementIn.CHPfraction + ", "+ 
-			sap2001energyimprovementIn.CHPHeatEfficiency + ", "+ 
-			sap2001energyimprovementIn.CO2Emissions + ", "+ 
+			sap2001energyimprovementIn.CarbonIndex.ToString(CultureInfo.InvariantCulture) + ", "+ 
+			sap2001energyimprovementIn.CarbonValue.ToString(CultureInfo.InvariantCulture) + ", "+ 
+			sap2001energyimprovementIn.CHPElectricalEfficiency.ToString(CultureInfo.InvariantCulture) + ", "+ 
+			sap2001energyimprovementIn.CHPfraction.ToString(CultureInfo.InvariantCulture) + ", "+ 
+			sap2001energyimprovementIn.CHPHeatEfficiency.ToString(CultureInfo.InvariantCulture) + ", "+ 
+			sap2001energyimprovementIn.CO2Emissions.ToString(CultureInfo.InvariantCulture) + ", "+ 
 			"'" + SqlHelpers.SafeSqlLiteral(sap2001energyimprovementIn.Comments) +"' , "+ 
 			SqlHelpers.ConvertBooleanToBit(sap2001energyimprovementIn.CompensatorPresent) + ", "+ 
 			"'" + SqlHelpers.SafeSqlLiteral(sap2001energyimprovementIn.ConsultantName) +"' , "+ 
@@ -900,46 +901,46 @@ throw new DataAccessException(sqlText, e);
 			SqlHelpers.ConvertBooleanToBit(sap2001energyimprovementIn.CylinderPresent) + ", "+ 
 			SqlHelpers.ConvertBooleanToBit(sap2001energyimprovementIn.CylinderStatPresent) + ", "+ 
 			"'" + SqlHelpers.SafeSqlLiteral(sap2001energyimprovementIn.DoorType1AirGap) +"' , "+ 
-			sap2001energyimprovementIn.DoorType1Area + ", "+ 
+			sap2001energyimprovementIn.DoorType1Area.ToString(CultureInfo.InvariantCulture) + ", "+ 
 			"'" + SqlHelpers.SafeSqlLiteral(sap2001energyimprovementIn.DoorType1Coating) +"' , "+ 
 			"'" + SqlHelpers.SafeSqlLiteral(sap2001energyimprovementIn.DoorType1Construction) +"' , "+ 
 			"'" + SqlHelpers.SafeSqlLiteral(sap2001energyimprovementIn.DoorType1Description) +"' , "+ 
 			"'" + SqlHelpers.SafeSqlLiteral(sap2001energyimprovementIn.DoorType1Frame) +"' , "+ 
 			SqlHelpers.ConvertBooleanToBit(sap2001energyimprovementIn.DoorType1HalfGlazed) + ", "+ 
-			sap2001energyimprovementIn.DoorType1UValue + ", "+ 
+			sap2001energyimprovementIn.DoorType1UValue.ToString(CultureInfo.InvariantCulture) + ", "+ 
 			"'" + SqlHelpers.SafeSqlLiteral(sap2001energyimprovementIn.DoorType2AirGap) +"' , "+ 
-			sap2001energyimprovementIn.DoorType2Area + ", "+ 
+			sap2001energyimprovementIn.DoorType2Area.ToString(CultureInfo.InvariantCulture) + ", "+ 
 			"'" + SqlHelpers.SafeSqlLiteral(sap2001energyimprovementIn.DoorType2Coating) +"' , "+ 
 			"'" + SqlHelpers.SafeSqlLiteral(sap2001energyimprovementIn.DoorType2Construction) +"' , "+ 
 			"'" + SqlHelpers.SafeSqlLiteral(sap2001energyimprovementIn.DoorType2Description) +"' , "+ 
 			"'" + SqlHelpers.SafeSqlLiteral(sap2001energyimprovementIn.DoorType2Frame) +"' , "+ 
 			SqlHelpers.ConvertBooleanToBit(sap2001energyimprovementIn.DoorType2HalfGlazed) + ", "+ 
-			sap2001energyimprovementIn.DoorType2UValue + ", "+ 
+			sap2001energyimprovementIn.DoorType2UValue.ToString(CultureInfo.InvariantCulture) + ", "+ 
 			"'" + SqlHelpers.SafeSqlLiteral(sap2001energyimprovementIn.DoorType3AirGap) +"' , "+ 
-			sap2001energyimprovementIn.DoorType3Area + ", "+ 
+			sap2001energyimprovementIn.DoorType3Area.ToString(CultureInfo.InvariantCulture) + ", "+ 
 			"'" + SqlHelpers.SafeSqlLiteral(sap2001energyimprovementIn.DoorType3Coating) +"' , "+ 
 			"'" + SqlHelpers.SafeSqlLiteral(sap2001energyimprovementIn.DoorType3Construction) +"' , "+ 
 			"'" + SqlHelpers.SafeSqlLiteral(sap2001energyimprovementIn.DoorType3Description) +"' , "+ 
 			"'" + SqlHelpers.SafeSqlLiteral(sap2001energyimprovementIn.DoorType3Frame) +"' , "+ 
 			SqlHelpers.ConvertBooleanToBit(sap2001energyimprovementIn.DoorType3HalfGlazed) + ", "+ 
-			sap2001energyimprovementIn.DoorType3UValue + ", "+ 
+			sap2001energyimprovementIn.DoorType3UValue.ToString(CultureInfo.InvariantCulture) + ", "+ 
 			SqlHelpers.ConvertBooleanToBit(sap2001energyimprovementIn.DraughtLobbyPresent) + ", "+ 
 			SqlHelpers.ConvertBooleanToBit(sap2001energyimprovementIn.ElementalCompliance) + ", "+ 
-			sap2001energyimprovementIn.EnergyCost + ", "+ 
+			sap2001energyimprovementIn.EnergyCost.ToString(CultureInfo.InvariantCulture) + ", "+ 
 			SqlHelpers.ConvertBooleanToBit(sap2001energyimprovementIn.FanAssistedPresent) + ", "+ 
-			sap2001energyimprovementIn.FirstFloorArea + ", "+ 
-			sap2001energyimprovementIn.FirstFloorHeight + ", "+ 
-			sap2001energyimprovementIn.GasFireEfficiency + ", "+ 
+			sap2001energyimprovementIn.FirstFloorArea.ToString(CultureInfo.InvariantCulture) + ", "+ 
+			sap2001energyimprovementIn.FirstFloorHeight.ToString(CultureInfo.InvariantCulture) + ", "+ 
+			sap2001energyimprovementIn.GasFireEfficiency.ToString(CultureInfo.InvariantCulture) + ", "+ 
 			"'" + SqlHelpers.SafeSqlLiteral(sap2001energyimprovementIn.GasFireManufacturer) +"' , "+ 
 			"'" + SqlHelpers.SafeSqlLiteral(sap2001energyimprovementIn.GasFireModel) +"' , "+ 
 			"'" + SqlHelpers.SafeSqlLiteral(sap2001energyimprovementIn.GasFireSelect) +"' , "+ 
 			"'" + SqlHelpers.SafeSqlLiteral(sap2001energyimprovementIn.GasFireTestMethod) +"' , "+ 
-			sap2001energyimprovementIn.GroundFloorArea + ", "+ 
-			sap2001energyimprovementIn.GroundFloorHeight + ", "+ 
+			sap2001energyimprovementIn.GroundFloorArea.ToString(CultureInfo.InvariantCulture) + ", "+ 
+			sap2001energyimprovementIn.GroundFloorHeight.ToString(CultureInfo.InvariantCulture) + ", "+ 
 			"'" + SqlHelpers.SafeSqlLiteral(sap2001energyimprovementIn.GroundFloorInsulationThickness) +"' , "+ 
 			"'" + SqlHelpers.SafeSqlLiteral(sap2001energyimprovementIn.GroundFloorInsulationType) +"' , "+ 
-			sap2001energyimprovementIn.GroundFloorPerimeter + ", "+ 
-			sap2001energyimprovementIn.GroundFloorUValue + ", "+ 
+			sap2001energyimprovementIn.GroundFloorPerimeter.ToString(CultureInfo.InvariantCulture) + ", "+ 
+			sap2001energyimprovementIn.GroundFloorUValue.ToString(CultureInfo.InvariantCulture) + ", "+ 
 			"'" + SqlHelpers.SafeSqlLiteral(sap2001energyimprovementIn.HeatingSystemControlType) +"' , "+ 
 			"'" + SqlHelpers.SafeSqlLiteral(sap2001energyimprovementIn.HotWaterHeatingType) +"' , "+ 
 			"'" + SqlHelpers.SafeSqlLiteral(sap2001energyimprovementIn.HotWaterInsulationThickness) +"' , "+ 
@@ -950,7 +951,7 @@ throw new DataAccessException(sqlText, e);
 			SqlHelpers.ConvertBooleanToBit(sap2001energyimprovementIn.IntegratedThermalStorePresent) + ", "+ 
 			sap2001energyimprovementIn.KeepHotElectric + ", "+ 
 			"'" + SqlHelpers.SafeSqlLiteral(sap2001energyimprovementIn.KeepHotFacility) +"' , "+ 
-			sap2001energyimprovementIn.LivingRoomArea + ", "+ 
+			sap2001energyimprovementIn.LivingRoomArea.ToString(CultureInfo.InvariantCulture) + ", "+ 
 			"'" + SqlHelpers.SafeSqlLiteral(sap2001energyimprovementIn.MainsDistributionType) +"' , "+ 
 			sap2001energyimprovementIn.NoOfChimneys + ", "+ 
 			sap2001energyimprovementIn.NoOfFanAssisted + ", "+ 
@@ -958,17 +959,17 @@ throw new DataAccessException(sqlText, e);
 			sap2001energyimprovementIn.NoOfFlues + ", "+ 
 			sap2001energyimprovementIn.NoOfPumpsHeated + ", "+ 
 			sap2001energyimprovementIn.NoOfPumpsUnheated + ", "+ 
-			sap2001energyimprovementIn.NoOfShelteredSides + ", "+ 
+			sap2001energyimprovementIn.NoOfShelteredSides.ToString(CultureInfo.InvariantCulture) + ", "+ 
 			sap2001energyimprovementIn.NoOfStoreys + ", "+ 
 			sap2001energyimprovementIn.NoOfWarmAir + ", "+ 
 			SqlHelpers.ConvertBooleanToBit(sap2001energyimprovementIn.OilPumpPresent) + ", "+ 
-			sap2001energyimprovementIn.OtherArea + ", "+ 
+			sap2001energyimprovementIn.OtherArea.ToString(CultureInfo.InvariantCulture) + ", "+ 
 			"'" + SqlHelpers.SafeSqlLiteral(sap2001energyimprovementIn.OtherDescription) +"' , "+ 
-			sap2001energyimprovementIn.OtherHotWaterInsulationThickness + ", "+ 
-			sap2001energyimprovementIn.OtherHotWaterVolume + ", "+ 
-			sap2001energyimprovementIn.OtherUValue + ", "+ 
+			sap2001energyimprovementIn.OtherHotWaterInsulationThickness.ToString(CultureInfo.InvariantCulture) + ", "+ 
+			sap2001energyimprovementIn.OtherHotWaterVolume.ToString(CultureInfo.InvariantCulture) + ", "+ 
+			sap2001energyimprovementIn.OtherUValue.ToString(CultureInfo.InvariantCulture) + ", "+ 
 			sap2001energyimprovementIn.PercentDraughtStripped + ", "+ 
-			sap2001energyimprovementIn.PressureTestLeakageRate + ", "+ 
+			sap2001energyimprovementIn.PressureTestLeakageRate.ToString(CultureInfo.InvariantCulture) + ", "+ 
 			SqlHelpers.ConvertBooleanToBit(sap2001energyimprovementIn.PressureTestPresent) + ", "+ 
 			"'" + SqlHelpers.SafeSqlLiteral(sap2001energyimprovementIn.PrimaryHeatingFuel) +"' , "+ 
 			"'" + SqlHelpers.SafeSqlLiteral(sap2001energyimprovementIn.PrimaryHeatingFuel2) +"' , "+ 
@@ -976,44 +977,44 @@ throw new DataAccessException(sqlText, e);
 			sap2001energyimprovementIn.PropertyCode + ", "+ 
 			"'" + SqlHelpers.SafeSqlLiteral(sap2001energyimprovementIn.RoofLight2AirGap) +"' , "+ 
 			"'" + SqlHelpers.SafeSqlLiteral(sap2001energyimprovementIn.RoofLight2Angle) +"' , "+ 
-			sap2001energyimprovementIn.RoofLight2Area + ", "+ 
+			sap2001energyimprovementIn.RoofLight2Area.ToString(CultureInfo.InvariantCulture) + ", "+ 
 			"'" + SqlHelpers.SafeSqlLiteral(sap2001energyimprovementIn.RoofLight2Coating) +"' , "+ 
 			"'" + SqlHelpers.SafeSqlLiteral(sap2001energyimprovementIn.RoofLight2Construction) +"' , "+ 
 			"'" + SqlHelpers.SafeSqlLiteral(sap2001energyimprovementIn.RoofLight2Frame) +"' , "+ 
 			"'" + SqlHelpers.SafeSqlLiteral(sap2001energyimprovementIn.RoofLight2Orientation) +"' , "+ 
-			sap2001energyimprovementIn.RoofLight2UValue + ", "+ 
+			sap2001energyimprovementIn.RoofLight2UValue.ToString(CultureInfo.InvariantCulture) + ", "+ 
 			SqlHelpers.ConvertBooleanToBit(sap2001energyimprovementIn.RoofLight2UValueOverride) + ", "+ 
 			"'" + SqlHelpers.SafeSqlLiteral(sap2001energyimprovementIn.RoofLightAirGap) +"' , "+ 
 			"'" + SqlHelpers.SafeSqlLiteral(sap2001energyimprovementIn.RoofLightAngle) +"' , "+ 
-			sap2001energyimprovementIn.RoofLightArea + ", "+ 
+			sap2001energyimprovementIn.RoofLightArea.ToString(CultureInfo.InvariantCulture) + ", "+ 
 			"'" + SqlHelpers.SafeSqlLiteral(sap2001energyimprovementIn.RoofLightCoating) +"' , "+ 
 			"'" + SqlHelpers.SafeSqlLiteral(sap2001energyimprovementIn.RoofLightConstruction) +"' , "+ 
 			"'" + SqlHelpers.SafeSqlLiteral(sap2001energyimprovementIn.RoofLightFrame) +"' , "+ 
 			"'" + SqlHelpers.SafeSqlLiteral(sap2001energyimprovementIn.RoofLightOrientation) +"' , "+ 
-			sap2001energyimprovementIn.RoofLightUValue + ", "+ 
+			sap2001energyimprovementIn.RoofLightUValue.ToString(CultureInfo.InvariantCulture) + ", "+ 
 			SqlHelpers.ConvertBooleanToBit(sap2001energyimprovementIn.RoofLightUValueOverride) + ", "+ 
-			sap2001energyimprovementIn.RoofType1Area + ", "+ 
+			sap2001energyimprovementIn.RoofType1Area.ToString(CultureInfo.InvariantCulture) + ", "+ 
 			"'" + SqlHelpers.SafeSqlLiteral(sap2001energyimprovementIn.RoofType1Construction) +"' , "+ 
 			"'" + SqlHelpers.SafeSqlLiteral(sap2001energyimprovementIn.RoofType1Finish) +"' , "+ 
-			sap2001energyimprovementIn.RoofType1UValue + ", "+ 
-			sap2001energyimprovementIn.RoofType2Area + ", "+ 
+			sap2001energyimprovementIn.RoofType1UValue.ToString(CultureInfo.InvariantCulture) + ", "+ 
+			sap2001energyimprovementIn.RoofType2Area.ToString(CultureInfo.InvariantCulture) + ", "+ 
 			"'" + SqlHelpers.SafeSqlLiteral(sap2001energyimprovementIn.RoofType2Construction) +"' , "+ 
 			"'" + SqlHelpers.SafeSqlLiteral(sap2001energyimprovementIn.RoofType2Finish) +"' , "+ 
-			sap2001energyimprovementIn.RoofType2UValue + ", "+ 
-			sap2001energyimprovementIn.RoofType3Area + ", "+ 
+			sap2001energyimprovementIn.RoofType2UValue.ToString(CultureInfo.InvariantCulture) + ", "+ 
+			sap2001energyimprovementIn.RoofType3Area.ToString(CultureInfo.InvariantCulture) + ", "+ 
 			"'" + SqlHelpers.SafeSqlLiteral(sap2001energyimprovementIn.RoofType3Construction) +"' , "+ 
 			"'" + SqlHelpers.SafeSqlLiteral(sap2001energyimprovementIn.RoofType3Finish) +"' , "+ 
-			sap2001energyimprovementIn.RoofType3UValue + ", "+ 
+			sap2001energyimprovementIn.RoofType3UValue.ToString(CultureInfo.InvariantCulture) + ", "+ 
 			sap2001energyimprovementIn.SAPrating + ", "+ 
 			"'" + SqlHelpers.SafeSqlLiteral(sap2001energyimprovementIn.SAPsystem) +"' , "+ 
-			sap2001energyimprovementIn.SAPvalue + ", "+ 
+			sap2001energyimprovementIn.SAPvalue.ToString(CultureInfo.InvariantCulture) + ", "+ 
 			"'" + SqlHelpers.SafeSqlLiteral(sap2001energyimprovementIn.SAPversion) +"' , "+ 
 			"'" + SqlHelpers.SafeSqlLiteral(sap2001energyimprovementIn.SecondaryHeatingSubType) +"' , "+ 
 			"'" + SqlHelpers.SafeSqlLiteral(sap2001energyimprovementIn.SecondaryHeatingType) +"' , "+ 
-			sap2001energyimprovementIn.SecondFloorArea + ", "+ 
-			sap2001energyimprovementIn.SecondFloorHeight + ", "+ 
+			sap2001energyimprovementIn.SecondFloorArea.ToString(CultureInfo.InvariantCulture) + ", "+ 
+			sap2001energyimprovementIn.SecondFloorHeight.ToString(CultureInfo.InvariantCulture) + ", "+ 
 			"'" + SqlHelpers.SafeSqlLiteral(sap2001energyimprovementIn.Shading) +"' , "+ 
-			sap2001energyimprovementIn.SolarHeatingArea + ", "+ 
+			sap2001energyimprovementIn.SolarHeatingArea.ToString(CultureInfo.InvariantCulture) + ", "+ 
 			SqlHelpers.ConvertBooleanToBit(sap2001energyimprovementIn.SolarHeatingPresent) + ", "+ 
 			"'" + SqlHelpers.SafeSqlLiteral(sap2001energyimprovementIn.StorageCombinationBoiler) +"' , "+ 
 			"'" + SqlHelpers.SafeSqlLiteral(sap2001energyimprovementIn.StorageCombinationBoilerAge) +"' , "+ 
@@ -1021,82 +1022,82 @@ throw new DataAccessException(sqlText, e);
 			SqlHelpers.ConvertDateSqlString(sap2001energyimprovementIn.SurveyDate) + ", "+ 
 			"'" + SqlHelpers.SafeSqlLiteral(sap2001energyimprovementIn.SurveyorName) +"' , "+ 
 			SqlHelpers.ConvertBooleanToBit(sap2001energyimprovementIn.ThermalStoreCPSUAiringCupboard) + ", "+ 
-			sap2001energyimprovementIn.ThirdFloorArea + ", "+ 
-			sap2001energyimprovementIn.ThirdFloorHeight + ", "+ 
+			sap2001energyimprovementIn.ThirdFloorArea.ToString(CultureInfo.InvariantCulture) + ", "+ 
+			sap2001energyimprovementIn.ThirdFloorHeight.ToString(CultureInfo.InvariantCulture) + ", "+ 
 			"'" + SqlHelpers.SafeSqlLiteral(sap2001energyimprovementIn.UnderFloorHeatingType) +"' , "+ 
 			"'" + SqlHelpers.SafeSqlLiteral(sap2001energyimprovementIn.VentilationType) +"' , "+ 
-			sap2001energyimprovementIn.WallType1Area + ", "+ 
+			sap2001energyimprovementIn.WallType1Area.ToString(CultureInfo.InvariantCulture) + ", "+ 
 			"'" + SqlHelpers.SafeSqlLiteral(sap2001energyimprovementIn.WallType1Construction) +"' , "+ 
-			sap2001energyimprovementIn.WallType1UValue + ", "+ 
-			sap2001energyimprovementIn.WallType2Area + ", "+ 
+			sap2001energyimprovementIn.WallType1UValue.ToString(CultureInfo.InvariantCulture) + ", "+ 
+			sap2001energyimprovementIn.WallType2Area.ToString(CultureInfo.InvariantCulture) + ", "+ 
 			"'" + SqlHelpers.SafeSqlLiteral(sap2001energyimprovementIn.WallType2Construction) +"' , "+ 
-			sap2001energyimprovementIn.WallType2UValue + ", "+ 
-			sap2001energyimprovementIn.WallType3Area + ", "+ 
+			sap2001energyimprovementIn.WallType2UValue.ToString(CultureInfo.InvariantCulture) + ", "+ 
+			sap2001energyimprovementIn.WallType3Area.ToString(CultureInfo.InvariantCulture) + ", "+ 
 			"'" + SqlHelpers.SafeSqlLiteral(sap2001energyimprovementIn.WallType3Construction) +"' , "+ 
-			sap2001energyimprovementIn.WallType3UValue + ", "+ 
+			sap2001energyimprovementIn.WallType3UValue.ToString(CultureInfo.InvariantCulture) + ", "+ 
 			"'" + SqlHelpers.SafeSqlLiteral(sap2001energyimprovementIn.WindowType1AirGap) +"' , "+ 
-			sap2001energyimprovementIn.WindowType1Area + ", "+ 
+			sap2001energyimprovementIn.WindowType1Area.ToString(CultureInfo.InvariantCulture) + ", "+ 
 			"'" + SqlHelpers.SafeSqlLiteral(sap2001energyimprovementIn.WindowType1Coating) +"' , "+ 
 			"'" + SqlHelpers.SafeSqlLiteral(sap2001energyimprovementIn.WindowType1Construction) +"' , "+ 
 			"'" + SqlHelpers.SafeSqlLiteral(sap2001energyimprovementIn.WindowType1Frame) +"' , "+ 
 			"'" + SqlHelpers.SafeSqlLiteral(sap2001energyimprovementIn.WindowType1Orientation) +"' , "+ 
-			sap2001energyimprovementIn.WindowType1UValue + ", "+ 
+			sap2001energyimprovementIn.WindowType1UValue.ToString(CultureInfo.InvariantCulture) + ", "+ 
 			SqlHelpers.ConvertBooleanToBit(sap2001energyimprovementIn.WindowType1UValueOverride) + ", "+ 
 			"'" + SqlHelpers.SafeSqlLiteral(sap2001energyimprovementIn.WindowType2AirGap) +"' , "+ 
-			sap2001energyimprovementIn.WindowType2Area + ", "+ 
+			sap2001energyimprovementIn.WindowType2Area.ToString(CultureInfo.InvariantCulture) + ", "+ 
 			"'" + SqlHelpers.SafeSqlLiteral(sap2001energyimprovementIn.WindowType2Coating) +"' , "+ 
 			"'" + SqlHelpers.SafeSqlLiteral(sap2001energyimprovementIn.WindowType2Construction) +"' , "+ 
 			"'" + SqlHelpers.SafeSqlLiteral(sap2001energyimprovementIn.WindowType2Frame) +"' , "+ 
 			"'" + SqlHelpers.SafeSqlLiteral(sap2001energyimprovementIn.WindowType2Orientation) +"' , "+ 
-			sap2001energyimprovementIn.WindowType2UValue + ", "+ 
+			sap2001energyimprovementIn.WindowType2UValue.ToString(CultureInfo.InvariantCulture) + ", "+ 
 			SqlHelpers.ConvertBooleanToBit(sap2001energyimprovementIn.WindowType2UValueOverride) + ", "+ 
 			"'" + SqlHelpers.SafeSqlLiteral(sap2001energyimprovementIn.WindowType3AirGap) +"' , "+ 
-			sap2001energyimprovementIn.WindowType3Area + ", "+ 
+			sap2001energyimprovementIn.WindowType3Area.ToString(CultureInfo.InvariantCulture) + ", "+ 
 			"'" + SqlHelpers.SafeSqlLiteral(sap2001energyimprovementIn.WindowType3Coating) +"' , "+ 
 			"'" + SqlHelpers.SafeSqlLiteral(sap2001energyimprovementIn.WindowType3Construction) +"' , "+ 
 			"'" + SqlHelpers.SafeSqlLiteral(sap2001energyimprovementIn.WindowType3Frame) +"' , "+ 
 			"'" + SqlHelpers.SafeSqlLiteral(sap2001energyimprovementIn.WindowType3Orientation) +"' , "+ 
-			sap2001energyimprovementIn.WindowType3UValue + ", "+ 
+			sap2001energyimprovementIn.WindowType3UValue.ToString(CultureInfo.InvariantCulture) + ", "+ 
 			SqlHelpers.ConvertBooleanToBit(sap2001energyimprovementIn.WindowType3UValueOverride) + ", "+ 
 			"'" + SqlHelpers.SafeSqlLiteral(sap2001energyimprovementIn.WindowType4AirGap) +"' , "+ 
-			sap2001energyimprovementIn.WindowType4Area + ", "+ 
+			sap2001energyimprovementIn.WindowType4Area.ToString(CultureInfo.InvariantCulture) + ", "+ 
 			"'" + SqlHelpers.SafeSqlLiteral(sap2001energyimprovementIn.WindowType4Coating) +"' , "+ 
 			"'" + SqlHelpers.SafeSqlLiteral(sap2001energyimprovementIn.WindowType4Construction) +"' , "+ 
 			"'" + SqlHelpers.SafeSqlLiteral(sap2001energyimprovementIn.WindowType4Frame) +"' , "+ 
 			"'" + SqlHelpers.SafeSqlLiteral(sap2001energyimprovementIn.WindowType4Orientation) +"' , "+ 
-			sap2001energyimprovementIn.WindowType4UValue + ", "+ 
+			sap2001energyimprovementIn.WindowType4UValue.ToString(CultureInfo.InvariantCulture) + ", "+ 
 			SqlHelpers.ConvertBooleanToBit(sap2001energyimprovementIn.WindowType4UValueOverride) + ", "+ 
 			"'" + SqlHelpers.SafeSqlLiteral(sap2001energyimprovementIn.WindowType5AirGap) +"' , "+ 
-			sap2001energyimprovementIn.WindowType5Area + ", "+ 
+			sap2001energyimprovementIn.WindowType5Area.ToString(CultureInfo.InvariantCulture) + ", "+ 
 			"'" + SqlHelpers.SafeSqlLiteral(sap2001energyimprovementIn.WindowType5Coating) +"' , "+ 
 			"'" + SqlHelpers.SafeSqlLiteral(sap2001energyimprovementIn.WindowType5Construction) +"' , "+ 
 			"'" + SqlHelpers.SafeSqlLiteral(sap2001energyimprovementIn.WindowType5Frame) +"' , "+ 
 			"'" + SqlHelpers.SafeSqlLiteral(sap2001energyimprovementIn.WindowType5Orientation) +"' , "+ 
-			sap2001energyimprovementIn.WindowType5UValue + ", "+ 
+			sap2001energyimprovementIn.WindowType5UValue.ToString(CultureInfo.InvariantCulture) + ", "+ 
 			SqlHelpers.ConvertBooleanToBit(sap2001energyimprovementIn.WindowType5UValueOverride) + ", "+ 
 			"'" + SqlHelpers.SafeSqlLiteral(sap2001energyimprovementIn.WindowType6AirGap) +"' , "+ 
-			sap2001energyimprovementIn.WindowType6Area + ", "+ 
+			sap2001energyimprovementIn.WindowType6Area.ToString(CultureInfo.InvariantCulture) + ", "+ 
 			"'" + SqlHelpers.SafeSqlLiteral(sap2001energyimprovementIn.WindowType6Coating) +"' , "+ 
 			"'" + SqlHelpers.SafeSqlLiteral(sap2001energyimprovementIn.WindowType6Construction) +"' , "+ 
 			"'" + SqlHelpers.SafeSqlLiteral(sap2001energyimprovementIn.WindowType6Frame) +"' , "+ 
 			"'" + SqlHelpers.SafeSqlLiteral(sap2001energyimprovementIn.WindowType6Orientation) +"' , "+ 
-			sap2001energyimprovementIn.WindowType6UValue + ", "+ 
+			sap2001energyimprovementIn.WindowType6UValue.ToString(CultureInfo.InvariantCulture) + ", "+ 
 			SqlHelpers.ConvertBooleanToBit(sap2001energyimprovementIn.WindowType6UValueOverride) + ", "+ 
 			"'" + SqlHelpers.SafeSqlLiteral(sap2001energyimprovementIn.WindowType7AirGap) +"' , "+ 
-			sap2001energyimprovementIn.WindowType7Area + ", "+ 
+			sap2001energyimprovementIn.WindowType7Area.ToString(CultureInfo.InvariantCulture) + ", "+ 
 			"'" + SqlHelpers.SafeSqlLiteral(sap2001energyimprovementIn.WindowType7Coating) +"' , "+ 
 			"'" + SqlHelpers.SafeSqlLiteral(sap2001energyimprovementIn.WindowType7Construction) +"' , "+ 
 			"'" + SqlHelpers.SafeSqlLiteral(sap2001energyimprovementIn.WindowType7Frame) +"' , "+ 
 			"'" + SqlHelpers.SafeSqlLiteral(sap2001energyimprovementIn.WindowType7Orientation) +"' , "+ 
-			sap2001energyimprovementIn.WindowType7UValue + ", "+ 
+			sap2001energyimprovementIn.WindowType7UValue.ToString(CultureInfo.InvariantCulture) + ", "+ 
 			SqlHelpers.ConvertBooleanToBit(sap2001energyimprovementIn.WindowType7UValueOverride) + ", "+ 
 			"'" + SqlHelpers.SafeSqlLiteral(sap2001energyimprovementIn.WindowType8AirGap) +"' , "+ 
-			sap2001energyimprovementIn.WindowType8Area + ", "+ 
+			sap2001energyimprovementIn.WindowType8Area.ToString(CultureInfo.InvariantCulture) + ", "+ 
 			"'" + SqlHelpers.SafeSqlLiteral(sap2001energyimprovementIn.WindowType8Coating) +"' , "+ 
 			"'" + SqlHelpers.SafeSqlLiteral(sap2001energyimprovementIn.WindowType8Construction) +"' , "+ 
 			"'" + SqlHelpers.SafeSqlLiteral(sap2001energyimprovementIn.WindowType8Frame) +"' , "+ 
 			"'" + SqlHelpers.SafeSqlLiteral(sap2001energyimprovementIn.WindowType8Orientation) +"' , "+ 
-			sap2001energyimprovementIn.WindowType8UValue + ", "+ 
+			sap2001energyimprovementIn.WindowType8UValue.ToString(CultureInfo.InvariantCulture) + ", "+ 
 			SqlHelpers.ConvertBooleanToBit(sap2001energyimprovementIn.WindowType8UValueOverride) + ", "+ 
 			"'" + SqlHelpers.SafeSqlLiteral(sap2001energyimprovementIn.WinterOperatingTemperature) +"' , "+ 
 			SqlHelpers.ConvertBooleanToBit(sap2001energyimprovementIn.WoodenFloorPresent) + ", "+ 
