@@ -109,6 +109,7 @@ namespace Lifespan
 			pen.DashStyle = this._LineStyle;
 			Graphics gfx = Graphics.FromHwnd( this.Handle );
 			gfx.DrawLine( pen, 0, 5, Width, Height - 5 );
+			gfx.Dispose();
 		}
 	}
 }
