@@ -368,7 +368,7 @@ namespace Lifespan
 
 						if (View == View.Details)
 						{
-							if (VirtualListSize == 0)
+							if (VirtualMode && VirtualListSize == 0)
 							{
 								// An empty virtual list has no rows to anchor to, so every hosted
 								// control is dropped rather than positioned.
@@ -463,6 +463,11 @@ namespace Lifespan
 											//the column order is out of sync and an exception is thrown
 											removalList.Add(new ForRemoval(kvpRow.Value.Column, kvpRow.Value.Row));
 										}
+										catch (IndexOutOfRangeException)
+										{
+											//the hosting column no longer exists
+											removalList.Add(new ForRemoval(kvpRow.Value.Column, kvpRow.Value.Row));
+										}
 									}
 								}
 								RemoveEmbeddedControl(removalList);
@@ -496,7 +501,7 @@ namespace Lifespan
 			Point cPos = PointToClient(Cursor.Position);
 			// The 2 to 16 pixel band is taken as the checkbox area of the first column, matching
 			// where the checkbox is drawn; clicks elsewhere only reach the base handler.
-			if (cPos.X > 2 && cPos.X < 16)
+			if (CheckBoxes && VirtualMode && cPos.X > 2 && cPos.X < 16)
 			{
 				ListViewItem i = GetItemAt(cPos.X, cPos.Y);
 				if (i != null)
