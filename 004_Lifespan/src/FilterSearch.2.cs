@@ -194,7 +194,7 @@ namespace Lifespan
                 // Ecohomes field, and the value combo supplies the compared value.
                 FormToolsDataTracking.FieldItem fieldItem = (FormToolsDataTracking.FieldItem)comboAttributeTypeName.SelectedItem;
                 SurveyModuleItem siEcohomes = new SurveyModuleItem(LifespanDataSets.Ecohomes);
-                PropertyFilter.CustomFilters.Add(new ConventionalFilter(DataDictionary.And, siEcohomes, siEcohomes.GetFieldItem(fieldItem.DatabaseFieldName), DataDictionary.EqualTo, new FieldValue(comboAttributeTypeValue.Text, comboAttributeTypeValue.Text)));
+                if (fieldItem != null) { PropertyFilter.CustomFilters.Add(new ConventionalFilter(DataDictionary.And, siEcohomes, siEcohomes.GetFieldItem(fieldItem.DatabaseFieldName), DataDictionary.EqualTo, new FieldValue(comboAttributeTypeValue.Text, comboAttributeTypeValue.Text))); }
             }
             else if (radioAttributeTypeFire.Checked) //Fire Assessment search
             {
@@ -296,14 +296,15 @@ namespace Lifespan
                 {
                     strHHSRS = "R2Compliant";
                 }
-                else if (strGroup == "Protection against Infection")
+                else if (string.Equals(strGroup, "Protection against Infection", StringComparison.OrdinalIgnoreCase))
                 {
                     strHHSRS = "R3Compliant";
                 }
-                else if (strGroup == "Protection against Accidents")
+                else if (string.Equals(strGroup, "Protection against Accidents", StringComparison.OrdinalIgnoreCase))
                 {
                     strHHSRS = "R4Compliant";
                 }
+                if (strHHSRS == "") { return; }
             }
             else if (strType == "Attribute Compliance")
             {
