@@ -65,7 +65,7 @@ namespace Lifespan{
                 // Anything other than the two named values is treated as Not Applicable and
                 // matched by a null column.
                 strCompare = "Not Applicable";
-                whereoperator = "Is Null";
+                whereoperator = " Is Null";
             }
 
             // For the SAP field a pass means a stored score of at least 65, so "Compliant" gives
