@@ -230,7 +230,7 @@ namespace Lifespan
 				comboSubsetTypesSelector.Text = SurveyDateRange.ToString();
 			}
 			else
-				comboAttributeTypeName.Text = DateTime.Now.ToShortDateString();
+				comboSubsetTypesSelector.Text = DateTime.Now.ToShortDateString();
 		}
 
 		private void buttonAssetTypesAll1_Click(object sender, EventArgs e)
