@@ -228,10 +228,10 @@ namespace Lifespan
                 foreach (ListViewItem AddressItem in Core.Utilities.PropertyFilter.AddressItemArray)
                 {
                     // An item matches if it is ticked in Selected mode, if All mode is chosen, or
-                    // if its Tag equals PropertyCode.
+                    // if its Tag equals PropertyCode in Highlighted mode.
                     if ((AddressItem.Checked && this.ApplyToSelected.Checked) ||
                         this.ApplyToAll.Checked ||
-                        Convert.ToInt32(AddressItem.Tag) == this.PropertyCode)
+                        (this.HighlightedOnly.Checked && Convert.ToInt32(AddressItem.Tag) == this.PropertyCode))
                     {
 
                         // History is read and written before the delete, while the address row
