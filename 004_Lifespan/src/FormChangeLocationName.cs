@@ -226,6 +226,11 @@ namespace Lifespan
                     // "DistrictCode". The value written is the code of the chosen list entry, not
                     // its displayed name.
                     FieldName = UpdateField.ToString() + "Code";
+                    if (LocationNameField.SelectedValue == null)
+                    {
+                        MessageBox.Show("Select a " + UpdateFieldName.Text + " from the list.", this.Text, MessageBoxButtons.OK, MessageBoxIcon.Information);
+                        return;
+                    }
                     Value = LocationNameField.SelectedValue.ToString();
                     break;
                 default:
