@@ -164,7 +164,7 @@ namespace Lifespan
 			catch (Exception Ex)
 			{
 				Utilities.HandleException("Unable to retrieve Document Code '" + DocumentCode + "'", Ex);
-				this.Close();
+				Form_Close();
 				return;
 			}
 			finally
