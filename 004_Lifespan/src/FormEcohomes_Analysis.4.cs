@@ -67,7 +67,15 @@ namespace Lifespan
             // The refresh may set Checked on other compliance boxes, including the one that raised
             // this event. It recomputes them all from the scores rather than trusting their
             // previous state.
-            RefreshFromOverallAssessment();
+            StopEvents = true;
+            try
+            {
+                RefreshFromOverallAssessment();
+            }
+            finally
+            {
+                StopEvents = false;
+            }
 
             // PotentialAverageScore must be written before the next statement, which reads it back
             // from the label's text.
