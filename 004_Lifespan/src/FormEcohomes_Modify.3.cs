@@ -79,8 +79,8 @@ namespace Lifespan
                 }
 
                 // CurrentEcohomes is copied here, before the RdSAP check below, so it holds the
-                // stored values. Later lines fill the controls from ecoHomes, which the check may
-                // replace with a recalculated object.
+                // stored values until a recalculation replaces it. Later lines fill the controls
+                // from ecoHomes, which the check may replace with a recalculated object.
                 CurrentEcohomes = (Ecohomes)ecoHomes.Clone();
 
                 // re-populate the form based on that data
@@ -165,6 +165,7 @@ namespace Lifespan
                         // above this point already show the stored scores. Controls filled after
                         // it, starting with Ene4, show the recalculated ones.
                         ecoHomes = ecohomesBus.CalculateEcohomesAssessment(ecoHomes, sql);
+                        CurrentEcohomes = (Ecohomes)ecoHomes.Clone();
                     }
                 }
                 catch (Exception exp)
@@ -366,8 +367,8 @@ namespace Lifespan
 
                 // Change handlers are re-enabled only after every control has been filled.
                 this.StopEvents = false;
-                // The baseline snapshot comes from CurrentEcohomes, which was copied before the
-                // RdSAP check. It does not come from ecoHomes.
+                // The baseline snapshot comes from CurrentEcohomes, which holds any values
+                // recalculated by the RdSAP check. It does not come from ecoHomes.
                 this.InitialEcohomes = (Ecohomes)this.CurrentEcohomes.Clone();
             }
         }
