@@ -378,8 +378,10 @@ namespace Lifespan
 
 			try
 			{
-				// Recalculates from CurrentEcohomes as it stands. SaveFormData is not called in
-				// this handler.
+				// Copies the reset controls into CurrentEcohomes, then recalculates from it. While
+				// Form_Shown fills the form (StopEvents) the later controls are still empty, so
+				// nothing is copied then.
+				if (!this.StopEvents) SaveFormData();
 				this.CurrentEcohomes = ebo.CalculateEcohomesAssessment(this.CurrentEcohomes, SQLServer);
 				RefreshFormFromCurrentState();
 			}
