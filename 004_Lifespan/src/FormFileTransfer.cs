@@ -275,9 +275,9 @@ namespace Lifespan
         private delegate void AssignWorkerCall(int identity);
         /// <summary>
         /// Runs only on the UI thread, through Invoke. It is called once with -1 from Load and
-        /// after that once per finished entry. A slot is free when it is empty or its thread is not
-        /// in the Running state. The worker that reports completion is waiting inside Invoke at
-        /// that moment, so its own slot qualifies.
+        /// after that once per finished entry. A slot is free when it is empty, its thread has
+        /// ended, or its thread is the worker reporting completion, which is waiting inside Invoke
+        /// at that moment.
         /// </summary>
         private void AssignWorker(int identity)
         {
@@ -296,7 +296,7 @@ namespace Lifespan
             // queue length are never used.
             for (int i = 0; i < Math.Min(maximum_threads, transferqueue.Count); i++)
             {
-                if (TransferWorker[i] == null || TransferWorker[i].ThreadState != ThreadState.Running)
+                if (TransferWorker[i] == null || !TransferWorker[i].IsAlive || TransferWorker[i].Name == identity.ToString())
                 {
                     for (int n = 0; n < transferqueue.Count; n++)
                     {
@@ -400,7 +400,8 @@ namespace Lifespan
                     if (TransferWorker[i] != null)
                     {
                         int identity = Convert.ToInt32(TransferWorker[i].Name);
-                        if (transferqueue[identity].Direction == FileTransfer.Direction.Download)
+                        if (transferqueue[identity].Direction == FileTransfer.Direction.Download
+                            && (!transferqueue[identity].Completed || transferqueue[identity].TransferError))
                         {
                             DeleteFiles.Add(Path.Combine(transferqueue[identity].fullpath, transferqueue[identity].filename));
                         }
@@ -438,9 +439,9 @@ namespace Lifespan
                         }
                     }
                 }
+                this.DialogResult = DialogResult.No;
+                this.Close();
             }
-            this.DialogResult = DialogResult.No;
-            this.Close();
 
         }
 
@@ -564,6 +565,7 @@ namespace Lifespan
                 FileUpload item = new FileUpload(FileQueue.Count, WebServiceCallBack, UploadFilename);
                 item.GetTransferStatus += new FileUpload.TransferProgress(GetTransferStatus);
                 item.OnCompleted += new FileUpload.WorkCompleted(OnCompleted);
+                item.OnError += new RaiseException(Download_RaiseException);
                 FileTransferStore filetransferstore = new FileTransferStore();
                 filetransferstore.Direction = Direction.Upload;
 
@@ -639,6 +641,7 @@ namespace Lifespan
                 int identity;
 
                 public event UploadChunk GetUploadChunk;
+                public event FileTransfer.RaiseException OnError;
                 public event TransferProgress GetTransferStatus;
                 public event WorkCompleted OnCompleted;
 
@@ -663,12 +666,13 @@ namespace Lifespan
                     {
                         Upload();
                     }
-                    catch
+                    catch (Exception ex)
                     {
-
+                        if (OnError != null)
+                            OnError(identity, ex);
                     }
                     // Completion is reported whether Upload succeeded or threw. An upload that
-                    // gives up is marked Completed and never sets TransferError.
+                    // gives up is marked Completed and also sets TransferError.
                     OnCompleted(identity);
                 }
 
@@ -807,6 +811,8 @@ namespace Lifespan
                     {
                         if (RaiseException != null)
                             RaiseException(identity, ex);
+                        if (OnCompleted != null)
+                            OnCompleted(identity);
                     }
                 }
                 private void Download()
@@ -815,7 +821,10 @@ namespace Lifespan
                     req.AllowAutoRedirect = true;
                     req.Proxy = Utilities.SetupProxyAccessAsRequired(url);
                     if (Authentication != null)
+                    {
+                        req.CookieContainer = new CookieContainer();
                         req.CookieContainer.Add(Authentication);
+                    }
                     // GetResponse throws WebException for error status codes. The check below
                     // therefore only sees other non-200 codes.
                     HttpWebResponse response = (HttpWebResponse)req.GetResponse();
@@ -842,23 +851,25 @@ namespace Lifespan
                             stream.Close();
                             return;
                         }
-                        // ContentLength is -1 when the server sends none. The loop is then skipped
-                        // and an empty file is reported as completed.
+                        // ContentLength is -1 when the server sends none. The stream is then read
+                        // until it ends.
                         long length = response.ContentLength;
                         long total = 0;
                         int recieved;
                         byte[] buffer = new byte[10000];
 
-                        while (length > 0)
+                        while (length != 0)
                         {
                             // Read the bytes from the input file.
                             recieved = stream.Read(buffer, 0, 10000);
+                            if (recieved == 0)
+                                break;
                             fs.Write(buffer, 0, recieved);
                             buffer = new byte[10000];
                             length -= recieved;
                             total += recieved;
                             // The chunk size reported is always 10000, whatever was actually read.
-                            GetTransferStatus(identity, new FileTransfer.TransferStatus(response.ContentLength, total, 10000, SaveAs));
+                            GetTransferStatus(identity, new FileTransfer.TransferStatus(response.ContentLength < 0 ? total : response.ContentLength, total, 10000, SaveAs));
                         }
                     }
                     catch
