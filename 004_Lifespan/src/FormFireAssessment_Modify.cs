@@ -554,6 +554,9 @@ namespace Lifespan
             catch (Exception ex)
             {
                 Core.Utilities.HandleException("Unable to load Fire Assessment data.", ex);
+                // Form_Shown closes the form when nothing was loaded.
+                activeAssessment = null;
+                return;
             }
             finally
             {
@@ -1429,41 +1432,24 @@ namespace Lifespan
 				return;
 			}
 			
-			// Store initial values in copy of object: use deep copy to break links to original arraylists
-			initialAssessment.IgnitionSources = new ArrayList();
-            initialAssessment.FuelSources = new ArrayList();
-            initialAssessment.OxygenSources = new ArrayList();
-            initialAssessment.Protectors = new ArrayList();
-
-            // These clones are taken before SaveFormData below, which writes control values into
-            // these same active items. Cloning afterwards would make both sides equal and hide
-            // every edit.
-            foreach (Transfer_Objects.FireHazard fireHazard in activeAssessment.IgnitionSources)
-            {
-                initialAssessment.IgnitionSources.Add((Transfer_Objects.FireHazard)fireHazard.Clone());
-            }
-
-            foreach (Transfer_Objects.FireHazard fireHazard in activeAssessment.FuelSources)
-            {
-                initialAssessment.FuelSources.Add((Transfer_Objects.FireHazard)fireHazard.Clone());
-            }
-
-            foreach (Transfer_Objects.FireHazard fireHazard in activeAssessment.OxygenSources)
-            {
-                initialAssessment.OxygenSources.Add((Transfer_Objects.FireHazard)fireHazard.Clone());
-            }
-
-            foreach (Transfer_Objects.FireProtector fireProtector in activeAssessment.Protectors)
-            {
-                initialAssessment.Protectors.Add((Transfer_Objects.FireProtector)fireProtector.Clone());
-            }
+            bool edited = false;
 
 			// save the form data
-			this.SaveFormData();
+			try
+			{
+				this.SaveFormData();
+			}
+			catch (FormatException)
+			{
+				edited = true;
+			}
+			catch (OverflowException)
+			{
+				edited = true;
+			}
 
-            // Items are compared pairwise by index. Both lists were just built from the same
+            // Items are compared pairwise by index. Both lists were built from the same
             // source, so their counts match.
-            bool edited = false;
 
             for (int i = 0; i < activeAssessment.IgnitionSources.Count; i++)
             {
@@ -1541,11 +1527,46 @@ namespace Lifespan
 
 		public void Form_Shown(object sender, EventArgs e)
 		{
+			if (this.activeAssessment == null)
+			{
+				this.ForceClosing = true;
+				this.Close();
+				return;
+			}
 			// This is the baseline for change detection and history. LoadFormData must have run
 			// before the form is shown, because activeAssessment is cloned here. The snapshot
 			// already includes lookup rows merged during load, so those rows alone do not count as
 			// edits.
 			initialAssessment = (Transfer_Objects.FireAssessment)this.activeAssessment.Clone();
+
+			// Store initial values in copy of object: use deep copy to break links to original arraylists
+			initialAssessment.IgnitionSources = new ArrayList();
+            initialAssessment.FuelSources = new ArrayList();
+            initialAssessment.OxygenSources = new ArrayList();
+            initialAssessment.Protectors = new ArrayList();
+
+            // These clones are taken before any SaveFormData call, which writes control values
+            // into these same active items. Cloning afterwards would make both sides equal and
+            // hide every edit.
+            foreach (Transfer_Objects.FireHazard fireHazard in activeAssessment.IgnitionSources)
+            {
+                initialAssessment.IgnitionSources.Add((Transfer_Objects.FireHazard)fireHazard.Clone());
+            }
+
+            foreach (Transfer_Objects.FireHazard fireHazard in activeAssessment.FuelSources)
+            {
+                initialAssessment.FuelSources.Add((Transfer_Objects.FireHazard)fireHazard.Clone());
+            }
+
+            foreach (Transfer_Objects.FireHazard fireHazard in activeAssessment.OxygenSources)
+            {
+                initialAssessment.OxygenSources.Add((Transfer_Objects.FireHazard)fireHazard.Clone());
+            }
+
+            foreach (Transfer_Objects.FireProtector fireProtector in activeAssessment.Protectors)
+            {
+                initialAssessment.Protectors.Add((Transfer_Objects.FireProtector)fireProtector.Clone());
+            }
             
         }
 		
