@@ -209,6 +209,7 @@ namespace Lifespan
 
         private void btnUp_Click(object sender, EventArgs e)
         {
+            if (ListAssessmentTypes.SelectedIndex < 0) return;
             FireType itmCurrentNone = (FireType)types[ListAssessmentTypes.SelectedIndex];
             int iOldMenuOrder = itmCurrentNone.MenuOrder;
             // MenuOrder 1 is already first, so the list is only reloaded.
@@ -234,11 +235,12 @@ namespace Lifespan
                 dao.upDateFireTypeMenuOrder(types);
             }
             LoadList();
-            ListAssessmentTypes.SelectedIndex = types.IndexOf(itmCurrentNone);
+            ListAssessmentTypes.SelectedIndex = selectedIndex < ListAssessmentTypes.Items.Count ? selectedIndex : -1;
         }
 
         private void btnDown_Click(object sender, EventArgs e)
         {
+            if (ListAssessmentTypes.SelectedIndex < 0) return;
             FireType itmCurrentNone = (FireType)types[ListAssessmentTypes.SelectedIndex];
             int iOldMenuOrder = itmCurrentNone.MenuOrder;
             FireDAO dao = new FireDAO();
@@ -266,7 +268,7 @@ namespace Lifespan
                 dao.upDateFireTypeMenuOrder(types);
             }
             LoadList();
-            ListAssessmentTypes.SelectedIndex = types.IndexOf(itmCurrentNone);
+            ListAssessmentTypes.SelectedIndex = selectedIndex < ListAssessmentTypes.Items.Count ? selectedIndex : -1;
         }
 
         protected override void Dispose(bool disposing)
