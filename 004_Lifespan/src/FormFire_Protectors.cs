@@ -340,10 +340,11 @@ namespace Lifespan
         /// </summary>
         private void lstActiveProtectors_SelectedIndexChanged(object sender, EventArgs e)
         {
-            btnEdit.Enabled = true;
-            btnDelete.Enabled = true;
-            btnUp.Enabled = true;
-            btnDown.Enabled = true;
+            bool hasSelection = lstActiveProtectors.SelectedIndex >= 0;
+            btnEdit.Enabled = hasSelection;
+            btnDelete.Enabled = hasSelection;
+            btnUp.Enabled = hasSelection;
+            btnDown.Enabled = hasSelection;
         }
 
         private void btnNew_Click(object sender, EventArgs e)
@@ -423,8 +424,8 @@ namespace Lifespan
         {
             FireDescription current = (FireDescription) protectors[lstActiveProtectors.SelectedIndex];
             int currentProtectorOrder = current.OrderAppearsOnForm;
-            // Order 1 is the top entry. This also keeps listIndex - 1 from reaching -1.
-            if(currentProtectorOrder > 1)
+            // Order 1 is the top entry. The index check keeps listIndex - 1 from reaching -1.
+            if(currentProtectorOrder > 1 && lstActiveProtectors.SelectedIndex > 0)
             {
                 FireDAO fireDAO = new FireDAO();
                 int listIndex = 0;
@@ -665,7 +666,10 @@ namespace Lifespan
             btnDelete.Enabled = false;
             btnUp.Enabled = false;
             btnDown.Enabled = false;
-            lstActiveProtectors.SelectedIndex = 0;
+            if(lstActiveProtectors.Items.Count > 0)
+            {
+                lstActiveProtectors.SelectedIndex = 0;
+            }
         }
 
         /// <summary>
