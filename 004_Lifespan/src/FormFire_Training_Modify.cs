@@ -242,10 +242,23 @@ namespace Lifespan
                     // Now change all the other order Numbers
                     if (InitialDescription.OrderAppearsOnForm != CurrentDescription.OrderAppearsOnForm)
                     {
-                        // Every other entry at or after the new position is renumbered
+                        // When moving earlier, every other entry at or after the new position is renumbered
                         // consecutively from i+1. For example, moving to 2 with others at 2, 3, 5
                         // gives 3, 4, 5.
                         i = CurrentDescription.OrderAppearsOnForm;
+                        // When moving later, entries between the old and new positions move up one.
+                        if (i > InitialDescription.OrderAppearsOnForm)
+                        {
+                            foreach (FireDescription descr in FireDAO.GetFireTrainingLookup())
+                            {
+                                if ((descr.OrderAppearsOnForm > InitialDescription.OrderAppearsOnForm) && (descr.OrderAppearsOnForm <= i) && (string.Equals(descr.Description, CurrentDescription.Description) == false))
+                                {
+                                    descr.OrderAppearsOnForm = ConvertAdapter.ToInt16(descr.OrderAppearsOnForm - 1);
+                                    FireDAO.UpdateFireDescription(descr);
+                                }
+                            }
+                        }
+                        else
                         foreach (FireDescription descr in FireDAO.GetFireTrainingLookup())
                         {
                             if ((descr.OrderAppearsOnForm >= i) && (string.Equals(descr.Description, CurrentDescription.Description) == false))
