@@ -36,6 +36,7 @@ namespace Lifespan
 			// focus and its message is shown.
 			bool cy = true; // commitment to transaction
 			string cb = ""; // collects up control messages
+			int parsedQuantity;
 
 			MaintenanceData mpData = new MaintenanceData();
 			History history = new History();
@@ -129,10 +130,9 @@ namespace Lifespan
 				};
 
 
-				// Convert.ToInt32 throws on non-numeric text. That exception is outside the try
-				// block below, so it leaves this method rather than being reported as a validation
+				// Text that is not a whole number fails the parse and is reported as a validation
 				// message.
-				if (string.IsNullOrEmpty(RepairQuantity.Text) || (System.Convert.ToInt32(RepairQuantity.Text) <= 0)) 
+				if (string.IsNullOrEmpty(RepairQuantity.Text) || !int.TryParse(RepairQuantity.Text, out parsedQuantity) || (parsedQuantity <= 0)) 
 				{
 					if (cy == true)
 					{
@@ -265,7 +265,7 @@ namespace Lifespan
 					};
 				};
 
-				if (string.IsNullOrEmpty(ReplaceQuantity.Text) || (Convert.ToInt32(ReplaceQuantity.Text) <= 0)) 
+				if (string.IsNullOrEmpty(ReplaceQuantity.Text) || !int.TryParse(ReplaceQuantity.Text, out parsedQuantity) || (parsedQuantity <= 0)) 
 				{
 					if (cy == true)
 					{
@@ -489,10 +489,9 @@ namespace Lifespan
 
 							RatesDataCode = System.Convert.ToInt32(combo0.DataObject[0].ToString());
 
-						    // oldRepair refers to the same object as repairMaintenanceData, not a
-						    // copy. The history diff therefore compares the object with itself
-						    // after the changes.
-						    MaintenanceData oldRepair = repairMaintenanceData;
+						    // oldRepair is loaded separately, so the history diff compares the
+						    // stored values with the edited ones.
+						    MaintenanceData oldRepair = maintenanceDao.SelectMaintenanceData(ConvertAdapter.ToInt32(mpResultsE[0]["MaintenanceDataCode"]), server);
 
                             repairMaintenanceData.ActionYear = System.Convert.ToInt16(RepairYear.Text);
                             repairMaintenanceData.Category1Code = System.Convert.ToInt32(combo0.DataObject[2]);
@@ -564,7 +563,7 @@ namespace Lifespan
 							}
 
 							
-							MaintenanceData oldReplacementMaintenanceData = replaceMaintenanceData;
+							MaintenanceData oldReplacementMaintenanceData = maintenanceDao.SelectMaintenanceData(ConvertAdapter.ToInt32(mpResults[0]["MaintenanceDataCode"]), server);
 							
 							replaceMaintenanceData.ActionYear = aveYear;
                             replaceMaintenanceData.Category1Code = System.Convert.ToInt32(combo0.DataObject[2]);
