@@ -21,9 +21,9 @@ namespace Lifespan
         //----------------------------------------------------------------
         private bool CreateNewPlannedMaintenance()
         {
-            var MaterialArray = MaterialList.Items[MaterialList.SelectedIndex] as ComboObjects;
-            var GroupArray = Group.Items[Group.SelectedIndex] as ComboObjects;
-            var ItemArray = Item.Items[Item.SelectedIndex] as ComboObjects;
+            var MaterialArray = MaterialList.SelectedIndex < 0 ? null : MaterialList.Items[MaterialList.SelectedIndex] as ComboObjects;
+            var GroupArray = Group.SelectedIndex < 0 ? null : Group.Items[Group.SelectedIndex] as ComboObjects;
+            var ItemArray = Item.SelectedIndex < 0 ? null : Item.Items[Item.SelectedIndex] as ComboObjects;
            
             ComboObjects newMaterialArray = null;
             ComboObjects ratesDataArray = null;
@@ -149,9 +149,9 @@ namespace Lifespan
                     }
                 }
 
-                // Convert.ToInt32 and Convert.ToDecimal throw on text that is not a number, so
-                // these checks guard only against empty values and values of zero or less.
-                if (string.IsNullOrEmpty(RepairQuantity.Text) || Convert.ToInt32(RepairQuantity.Text) <= 0)
+                // These checks reject empty values, text that is not a number, and values of
+                // zero or less.
+                if (string.IsNullOrEmpty(RepairQuantity.Text) || !IsPositiveInt(RepairQuantity.Text))
                 {
                     if (booSuccess)
                     {
@@ -161,7 +161,7 @@ namespace Lifespan
                     }
                 }
 
-                if (string.IsNullOrEmpty(RepairUnitCost.Text) || Convert.ToDecimal(RepairUnitCost.Text) <= 0)
+                if (string.IsNullOrEmpty(RepairUnitCost.Text) || !IsPositiveDecimal(RepairUnitCost.Text))
                 {
                     if (booSuccess)
                     {
@@ -171,7 +171,7 @@ namespace Lifespan
                     }
                 }
 
-                if (string.IsNullOrEmpty(RepairCost.Text) || Convert.ToDecimal(RepairCost.Text) <= 0)
+                if (string.IsNullOrEmpty(RepairCost.Text) || !IsPositiveDecimal(RepairCost.Text))
                 {
                     if (booSuccess)
                     {
@@ -185,7 +185,7 @@ namespace Lifespan
                 // quantity and cost are not checked.
                 if (RepairScaffoldCode != "0.00.0")
                 {
-                    if (string.IsNullOrEmpty(RepairScaffoldQuantity.Text) || Convert.ToInt32(RepairScaffoldQuantity.Text) <= 0)
+                    if (string.IsNullOrEmpty(RepairScaffoldQuantity.Text) || !IsPositiveInt(RepairScaffoldQuantity.Text))
                     {
                         if (booSuccess)
                         {
@@ -198,7 +198,7 @@ namespace Lifespan
 
                 if (RepairScaffoldCode != "0.00.0")
                 {
-                    if (string.IsNullOrEmpty(RepairScaffoldCost.Text) || Convert.ToDecimal(RepairScaffoldCost.Text) <= 0)
+                    if (string.IsNullOrEmpty(RepairScaffoldCost.Text) || !IsPositiveDecimal(RepairScaffoldCost.Text))
                     {
                         if (booSuccess)
                         {
@@ -271,7 +271,7 @@ namespace Lifespan
                     }
                 }
 
-                if (string.IsNullOrEmpty(ReplaceQuantity.Text) || Convert.ToInt32(ReplaceQuantity.Text) <= 0)
+                if (string.IsNullOrEmpty(ReplaceQuantity.Text) || !IsPositiveInt(ReplaceQuantity.Text))
                 {
                     if (booSuccess)
                     {
@@ -281,7 +281,7 @@ namespace Lifespan
                     }
                 }
 
-                if (string.IsNullOrEmpty(ReplaceUnitCost.Text) || Convert.ToDecimal(ReplaceUnitCost.Text) <= 0)
+                if (string.IsNullOrEmpty(ReplaceUnitCost.Text) || !IsPositiveDecimal(ReplaceUnitCost.Text))
                 {
                     if (booSuccess)
                     {
@@ -291,7 +291,7 @@ namespace Lifespan
                     }
                 }
 
-                if (string.IsNullOrEmpty(ReplaceCost.Text) || Convert.ToDecimal(ReplaceCost.Text) <= 0)
+                if (string.IsNullOrEmpty(ReplaceCost.Text) || !IsPositiveDecimal(ReplaceCost.Text))
                 {
                     if (booSuccess)
                     {
@@ -313,7 +313,7 @@ namespace Lifespan
 
                 if (ReplaceScaffoldCode != "0.00.0")
                 {
-                    if (string.IsNullOrEmpty(ReplaceScaffoldQuantity.Text) || Convert.ToInt32(ReplaceScaffoldQuantity.Text) <= 0)
+                    if (string.IsNullOrEmpty(ReplaceScaffoldQuantity.Text) || !IsPositiveInt(ReplaceScaffoldQuantity.Text))
                     {
                         if (booSuccess)
                         {
@@ -326,7 +326,7 @@ namespace Lifespan
 
                 if (ReplaceScaffoldCode != "0.00.0")
                 {
-                    if (string.IsNullOrEmpty(ReplaceScaffoldCost.Text) || Convert.ToDecimal(ReplaceScaffoldCost.Text) <= 0)
+                    if (string.IsNullOrEmpty(ReplaceScaffoldCost.Text) || !IsPositiveDecimal(ReplaceScaffoldCost.Text))
                     {
                         if (booSuccess)
                         {
@@ -339,14 +339,14 @@ namespace Lifespan
             }
 
             // The selected combo items are taken out before the success check. A missing selection
-            // gives index -1, and indexing with it throws.
+            // leaves the item null.
             if (strActionType == "Repair and Replace" || strActionType == "Replace Only")
             {
-                newMaterialArray = NewMaterialList.Items[NewMaterialList.SelectedIndex] as ComboObjects; 
+                newMaterialArray = NewMaterialList.SelectedIndex < 0 ? null : NewMaterialList.Items[NewMaterialList.SelectedIndex] as ComboObjects; 
             }
             if (strActionType == "Repair and Replace" || strActionType == "Repair Only")
             {
-                ratesDataArray = RatesDataList.Items[RatesDataList.SelectedIndex] as ComboObjects;
+                ratesDataArray = RatesDataList.SelectedIndex < 0 ? null : RatesDataList.Items[RatesDataList.SelectedIndex] as ComboObjects;
 
             }
             // The wait cursor is set even when validation fails and the message is shown.
@@ -375,9 +375,8 @@ namespace Lifespan
                 // The material's header code is kept as a long here, while the replacement header
                 // code below is narrowed to int.
                 long lngRatesHeaderCode = Convert.ToInt64(MaterialArray.DataObject[0]);
-                // Stays -1 only if neither action branch runs. When the action is "Repair and
-                // Replace", the repair branch below runs second and overwrites the replacement
-                // material's code with the repair rate's header code (DataObject[1]).
+                // Stays -1 only if neither action branch runs. When the action is "Repair
+                // Only", the repair branch below sets the repair rate's header code (DataObject[1]).
                 int intReplacementRatesHeaderCode = -1;
 
                 if (strActionType == "Repair and Replace" || strActionType == "Replace Only")
@@ -385,10 +384,10 @@ namespace Lifespan
                     intReplacementRatesHeaderCode = Convert.ToInt32(newMaterialArray.DataObject[0]);
                 }
 
-                // This runs after the replace branch, so for "Repair and Replace" the value
+                // This runs only for "Repair Only", so for "Repair and Replace" the value
                 // written to the header's RatesHeaderCodeReplacement column and to every
-                // replacement row comes from the repair rate, not from the new material.
-                if (strActionType == "Repair and Replace" || strActionType == "Repair Only")
+                // replacement row comes from the new material.
+                if (strActionType == "Repair Only")
                 {
                     intReplacementRatesHeaderCode = Convert.ToInt32(ratesDataArray.DataObject[1]);
                 }
@@ -430,12 +429,6 @@ namespace Lifespan
                 strCriteria = maintenancedao.GetPropertyAssetsCriteria(PropertyCode, paApply, strSearchTableHeader, strCriteria);
                 strCriteriaData = maintenancedao.GetPropertyAssetsCriteria(PropertyCode, paApply, strSearchTableData, strCriteriaData);
 
-                // The component's existing header and data rows for the chosen properties are
-                // deleted before the new ones are written. These deletes run before the
-                // transaction begins, so a failure during the inserts leaves them deleted.
-                server.Execute(@"DELETE FROM [" + strSearchTableHeader + "] WHERE " + strCriteria);
-                server.Execute(@"DELETE FROM [" + strSearchTableData + "] WHERE " + strCriteriaData);
-
                 // ISNULL(0, ...) always returns 0, because its first argument is never null, so
                 // the code read here is always 0. Header codes used for the data rows are read
                 // back per property further down instead.
@@ -450,6 +443,11 @@ namespace Lifespan
                     // Header and data inserts and the history entries share one transaction, so
                     // any exception rolls back every property's rows written here.
                     server.BeginTransaction();
+                    // The component's existing header and data rows for the chosen properties are
+                    // deleted before the new ones are written. These deletes run inside the
+                    // transaction, so a failure during the inserts restores them.
+                    server.Execute(@"DELETE FROM [" + strSearchTableHeader + "] WHERE " + strCriteria);
+                    server.Execute(@"DELETE FROM [" + strSearchTableData + "] WHERE " + strCriteriaData);
                     for (int i = 0; i < colProperty.Count; i++)
                     {
                         int intPropertyCode = Convert.ToInt32(colProperty[i]);
@@ -657,6 +655,18 @@ namespace Lifespan
                 return false;
             }
 
+        }
+
+        private static bool IsPositiveInt(string text)
+        {
+            int value;
+            return int.TryParse(text, out value) && value > 0;
+        }
+
+        private static bool IsPositiveDecimal(string text)
+        {
+            decimal value;
+            return decimal.TryParse(text, out value) && value > 0;
         }
 
         //----------------------------------------------------------------
