@@ -40,6 +40,7 @@ namespace Lifespan
                         if (oDbAccess.sqlOpenDR(ref oSqlDataReader, "983 RdSAP2005-Surveys - Energy Survey - Data Reduced", "", sSql, "", 0L))
                         {
                             ODetailRecord = SAP2005.SAP2005DataReduced_Return(oSqlDataReader);
+                            oSqlDataReader.Close();
                             // A record with CloneType 1 is saved with CloneType 5 once it has been
                             // batch edited; every other CloneType value is kept as it was.
                             if (ODetailRecord.CloneType == 1)
@@ -230,6 +231,10 @@ namespace Lifespan
             }
             finally
             {
+                if (oSqlDataReader != null && !oSqlDataReader.IsClosed)
+                {
+                    oSqlDataReader.Close();
+                }
                 Cursor.Current = Cursors.Default;
             }
         }
