@@ -576,7 +576,7 @@ namespace Lifespan
 					strAgeBand = "I] 1996-2002";
 					break;
 				case "J] 2003-2007":
-					strAgeBand = "J] 1996-2002";
+					strAgeBand = "J] 2003-2006";
 					break;
 				case "K] 2008 Onwards":
 					strAgeBand = "K] 2007 Onwards";
