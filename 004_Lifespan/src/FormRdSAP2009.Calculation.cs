@@ -135,7 +135,7 @@ namespace Lifespan
                 con = AgeBandMain;
                 Msg = "Invalid Age Band";
             }
-            else if (NoOfStoreys.Text == "")
+            else if (!int.TryParse(NoOfStoreys.Text, out _))
             {
                 MainPanelIndex = 2;
                 PropertyTypeMainIndex = 0;
@@ -303,7 +303,7 @@ namespace Lifespan
                 con = AgeBandExtension;
                 Msg = "Invalid Age Band";
             }
-            else if (NoOfStoreysExtension.Text == "")
+            else if (!int.TryParse(NoOfStoreysExtension.Text, out _))
             {
                 MainPanelIndex = 3;
                 PropertyTypeExtension1Index = 0;
@@ -331,7 +331,7 @@ namespace Lifespan
                 con = WallInsulationEvidenceExtension;
                 Msg = "Invalid Wall Insulation Evidence";
             }
-            else if (GroundFloorPerimeterExtension.Text == "")
+            else if (GroundFloorTypeExtension.Text == "")
             {
                 MainPanelIndex = 3;
                 PropertyTypeExtension1Index = 2;
@@ -429,7 +429,7 @@ namespace Lifespan
                 con = AgeBandExtension2;
                 Msg = "Invalid Age Band";
             }
-            else if (NoOfStoreysExtension2.Text == "")
+            else if (!int.TryParse(NoOfStoreysExtension2.Text, out _))
             {
                 MainPanelIndex = 4;
                 PropertyTypeExtension2Index = 0;
@@ -457,7 +457,7 @@ namespace Lifespan
                 con = WallInsulationEvidenceExtension2;
                 Msg = "Invalid Wall Insulation Evidence";
             }
-            else if (GroundFloorPerimeterExtension2.Text == "")
+            else if (GroundFloorTypeExtension2.Text == "")
             {
                 MainPanelIndex = 4;
                 PropertyTypeExtension2Index = 2;
@@ -557,7 +557,7 @@ namespace Lifespan
                 con = AgeBandExtension3;
                 Msg = "Invalid Age Band";
             }
-            else if (NoOfStoreysExtension3.Text == "")
+            else if (!int.TryParse(NoOfStoreysExtension3.Text, out _))
             {
                 MainPanelIndex = 5;
                 PropertyTypeExtension3Index = 0;
@@ -585,7 +585,7 @@ namespace Lifespan
                 con = WallInsulationEvidenceExtension3;
                 Msg = "Invalid Wall Insulation Evidence";
             }
-            else if (GroundFloorPerimeterExtension3.Text == "")
+            else if (GroundFloorTypeExtension3.Text == "")
             {
                 MainPanelIndex = 5;
                 PropertyTypeExtension3Index = 2;
@@ -684,7 +684,7 @@ namespace Lifespan
                 con = AgeBandExtension4;
                 Msg = "Invalid Age Band";
             }
-            else if (NoOfStoreysExtension4.Text == "")
+            else if (!int.TryParse(NoOfStoreysExtension4.Text, out _))
             {
                 MainPanelIndex = 6;
                 PropertyTypeExtension4Index = 0;
@@ -712,7 +712,7 @@ namespace Lifespan
                 con = WallInsulationEvidenceExtension4;
                 Msg = "Invalid Wall Insulation Evidence";
             }
-            else if (GroundFloorPerimeterExtension4.Text == "")
+            else if (GroundFloorTypeExtension4.Text == "")
             {
                 MainPanelIndex = 6;
                 PropertyTypeExtension4Index = 2;
