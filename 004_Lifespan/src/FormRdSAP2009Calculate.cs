@@ -186,6 +186,7 @@ namespace Lifespan
 		
 		private void buttonOk_Click(object sender, EventArgs e)
 		{
+            buttonOk.Enabled = false;
             // The else-if chain means each item matches at most one option, so no code is added
             // twice in a single pass.
             foreach (ListViewItem item in Utilities.PropertyFilter.AddressItemArray)
