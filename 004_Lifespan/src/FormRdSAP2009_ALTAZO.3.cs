@@ -376,7 +376,7 @@ namespace Lifespan
                     //  Close the connection
                     objSQL.sqlCloseDR(ref objSQLReader);
 
-                    if (fDataValid == true)
+                    if (fDataValid == true && iPC > 0)
                     {
                         // Layout is suspended while up to 22 × 13 labels change, and resumed once
                         // after.
