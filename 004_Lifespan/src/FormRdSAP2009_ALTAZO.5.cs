@@ -386,11 +386,11 @@ namespace Lifespan
                             altazo.A_CostSaving - altazo.B_CostSaving - altazo.C_CostSaving - altazo.D_CostSaving - altazo.E_CostSaving - altazo.F_CostSaving - altazo.G_CostSaving - 
                             altazo.H_CostSaving - altazo.I_CostSaving - altazo.J_CostSaving - altazo.K_CostSaving - altazo.L_CostSaving - altazo.M_CostSaving;
 
-                        // These lines subtract the A_ to M_PrimaryEnergy values, not the
-                        // PEreduction figures that the loop accumulates.
+                        // These lines subtract the A_ to M_ PEreduction figures that the loop
+                        // accumulates.
                         altazo.Potential_PrimaryEnergy = altazo.Current_PrimaryEnergy - 
-                            altazo.A_PrimaryEnergy - altazo.B_PrimaryEnergy - altazo.C_PrimaryEnergy - altazo.D_PrimaryEnergy - altazo.E_PrimaryEnergy - altazo.F_PrimaryEnergy - altazo.G_PrimaryEnergy -
-                            altazo.H_PrimaryEnergy - altazo.I_PrimaryEnergy - altazo.J_PrimaryEnergy - altazo.K_PrimaryEnergy - altazo.L_PrimaryEnergy - altazo.M_PrimaryEnergy;
+                            altazo.A_PEreduction - altazo.B_PEreduction - altazo.C_PEreduction - altazo.D_PEreduction - altazo.E_PEreduction - altazo.F_PEreduction - altazo.G_PEreduction -
+                            altazo.H_PEreduction - altazo.I_PEreduction - altazo.J_PEreduction - altazo.K_PEreduction - altazo.L_PEreduction - altazo.M_PEreduction;
 
                         altazo.Potential_CO2emissionsM2 = altazo.Current_CO2emissionsM2 -
                             altazo.A_CO2reductionM2 - altazo.B_CO2reductionM2 - altazo.C_CO2reductionM2 - altazo.D_CO2reductionM2 - altazo.E_CO2reductionM2 - altazo.F_CO2reductionM2 - altazo.G_CO2reductionM2 -
@@ -401,8 +401,8 @@ namespace Lifespan
                             altazo.H_CostSavingM2 - altazo.I_CostSavingM2 - altazo.J_CostSavingM2 - altazo.K_CostSavingM2 - altazo.L_CostSavingM2 - altazo.M_CostSavingM2;
 
                         altazo.Potential_PrimaryEnergyM2 = altazo.Current_PrimaryEnergyM2 -
-                            altazo.A_PrimaryEnergyM2 - altazo.B_PrimaryEnergyM2 - altazo.C_PrimaryEnergyM2 - altazo.D_PrimaryEnergyM2 - altazo.E_PrimaryEnergyM2 - altazo.F_PrimaryEnergyM2 - altazo.G_PrimaryEnergyM2 -
-                            altazo.H_PrimaryEnergyM2 - altazo.I_PrimaryEnergyM2 - altazo.J_PrimaryEnergyM2 - altazo.K_PrimaryEnergyM2 - altazo.L_PrimaryEnergyM2 - altazo.M_PrimaryEnergyM2;
+                            altazo.A_PEreductionM2 - altazo.B_PEreductionM2 - altazo.C_PEreductionM2 - altazo.D_PEreductionM2 - altazo.E_PEreductionM2 - altazo.F_PEreductionM2 - altazo.G_PEreductionM2 -
+                            altazo.H_PEreductionM2 - altazo.I_PEreductionM2 - altazo.J_PEreductionM2 - altazo.K_PEreductionM2 - altazo.L_PEreductionM2 - altazo.M_PEreductionM2;
 
                         altazo.Potential_CO2emissionsD = altazo.Current_CO2emissionsD -
                             altazo.A_CO2reductionD - altazo.B_CO2reductionD - altazo.C_CO2reductionD - altazo.D_CO2reductionD - altazo.E_CO2reductionD - altazo.F_CO2reductionD - altazo.G_CO2reductionD -
@@ -413,8 +413,8 @@ namespace Lifespan
                             altazo.H_CostSavingD - altazo.I_CostSavingD - altazo.J_CostSavingD - altazo.K_CostSavingD - altazo.L_CostSavingD - altazo.M_CostSavingD;
 
                         altazo.Potential_PrimaryEnergyD = altazo.Current_PrimaryEnergyD -
-                            altazo.A_PrimaryEnergyD - altazo.B_PrimaryEnergyD - altazo.C_PrimaryEnergyD - altazo.D_PrimaryEnergyD - altazo.E_PrimaryEnergyD - altazo.F_PrimaryEnergyD - altazo.G_PrimaryEnergyD -
-                            altazo.H_PrimaryEnergyD - altazo.I_PrimaryEnergyD - altazo.J_PrimaryEnergyD - altazo.K_PrimaryEnergyD - altazo.L_PrimaryEnergyD - altazo.M_PrimaryEnergyD;
+                            altazo.A_PEreductionD - altazo.B_PEreductionD - altazo.C_PEreductionD - altazo.D_PEreductionD - altazo.E_PEreductionD - altazo.F_PEreductionD - altazo.G_PEreductionD -
+                            altazo.H_PEreductionD - altazo.I_PEreductionD - altazo.J_PEreductionD - altazo.K_PEreductionD - altazo.L_PEreductionD - altazo.M_PEreductionD;
 
                         altazo.Enhanced_SAPvalue = altazo.Current_SAPvalue +
                             altazo.A_SAPchange + altazo.B_SAPchange + altazo.C_SAPchange + altazo.D_SAPchange + altazo.E_SAPchange + altazo.F_SAPchange + altazo.G_SAPchange +
@@ -441,10 +441,10 @@ namespace Lifespan
                             altazo.T_CostSaving - altazo.U_CostSaving - altazo.V_CostSaving;
 
                         altazo.Enhanced_PrimaryEnergy = altazo.Current_PrimaryEnergy -
-                            altazo.A_PrimaryEnergy - altazo.B_PrimaryEnergy - altazo.C_PrimaryEnergy - altazo.D_PrimaryEnergy - altazo.E_PrimaryEnergy - altazo.F_PrimaryEnergy - altazo.G_PrimaryEnergy -
-                            altazo.H_PrimaryEnergy - altazo.I_PrimaryEnergy - altazo.J_PrimaryEnergy - altazo.K_PrimaryEnergy - altazo.L_PrimaryEnergy - altazo.M_PrimaryEnergy - 
-                            altazo.N_PrimaryEnergy - altazo.O_PrimaryEnergy - altazo.P_PrimaryEnergy - altazo.Q_PrimaryEnergy - altazo.R_PrimaryEnergy - altazo.S_PrimaryEnergy -
-                            altazo.T_PrimaryEnergy - altazo.U_PrimaryEnergy - altazo.V_PrimaryEnergy;
+                            altazo.A_PEreduction - altazo.B_PEreduction - altazo.C_PEreduction - altazo.D_PEreduction - altazo.E_PEreduction - altazo.F_PEreduction - altazo.G_PEreduction -
+                            altazo.H_PEreduction - altazo.I_PEreduction - altazo.J_PEreduction - altazo.K_PEreduction - altazo.L_PEreduction - altazo.M_PEreduction - 
+                            altazo.N_PEreduction - altazo.O_PEreduction - altazo.P_PEreduction - altazo.Q_PEreduction - altazo.R_PEreduction - altazo.S_PEreduction -
+                            altazo.T_PEreduction - altazo.U_PEreduction - altazo.V_PEreduction;
 
                         altazo.Enhanced_CO2emissionsM2 = altazo.Current_CO2emissionsM2 -
                             altazo.A_CO2reductionM2 - altazo.B_CO2reductionM2 - altazo.C_CO2reductionM2 - altazo.D_CO2reductionM2 - altazo.E_CO2reductionM2 - altazo.F_CO2reductionM2 - altazo.G_CO2reductionM2 -
@@ -459,10 +459,10 @@ namespace Lifespan
                             altazo.T_CostSavingM2 - altazo.U_CostSavingM2 - altazo.V_CostSavingM2;
 
                         altazo.Enhanced_PrimaryEnergyM2 = altazo.Current_PrimaryEnergyM2 -
-                            altazo.A_PrimaryEnergyM2 - altazo.B_PrimaryEnergyM2 - altazo.C_PrimaryEnergyM2 - altazo.D_PrimaryEnergyM2 - altazo.E_PrimaryEnergyM2 - altazo.F_PrimaryEnergyM2 - altazo.G_PrimaryEnergyM2 -
-                            altazo.H_PrimaryEnergyM2 - altazo.I_PrimaryEnergyM2 - altazo.J_PrimaryEnergyM2 - altazo.K_PrimaryEnergyM2 - altazo.L_PrimaryEnergyM2 - altazo.M_PrimaryEnergyM2 - 
-                            altazo.N_PrimaryEnergyM2 - altazo.O_PrimaryEnergyM2 - altazo.P_PrimaryEnergyM2 - altazo.Q_PrimaryEnergyM2 - altazo.R_PrimaryEnergyM2 - altazo.S_PrimaryEnergyM2 -
-                            altazo.T_PrimaryEnergyM2 - altazo.U_PrimaryEnergyM2 - altazo.V_PrimaryEnergyM2;
+                            altazo.A_PEreductionM2 - altazo.B_PEreductionM2 - altazo.C_PEreductionM2 - altazo.D_PEreductionM2 - altazo.E_PEreductionM2 - altazo.F_PEreductionM2 - altazo.G_PEreductionM2 -
+                            altazo.H_PEreductionM2 - altazo.I_PEreductionM2 - altazo.J_PEreductionM2 - altazo.K_PEreductionM2 - altazo.L_PEreductionM2 - altazo.M_PEreductionM2 - 
+                            altazo.N_PEreductionM2 - altazo.O_PEreductionM2 - altazo.P_PEreductionM2 - altazo.Q_PEreductionM2 - altazo.R_PEreductionM2 - altazo.S_PEreductionM2 -
+                            altazo.T_PEreductionM2 - altazo.U_PEreductionM2 - altazo.V_PEreductionM2;
 
                         altazo.Enhanced_CO2emissionsD = altazo.Current_CO2emissionsD -
                             altazo.A_CO2reductionD - altazo.B_CO2reductionD - altazo.C_CO2reductionD - altazo.D_CO2reductionD - altazo.E_CO2reductionD - altazo.F_CO2reductionD - altazo.G_CO2reductionD -
@@ -477,10 +477,10 @@ namespace Lifespan
                             altazo.T_CostSavingD - altazo.U_CostSavingD - altazo.V_CostSavingD;
 
                         altazo.Enhanced_PrimaryEnergyD = altazo.Current_PrimaryEnergyD -
-                            altazo.A_PrimaryEnergyD - altazo.B_PrimaryEnergyD - altazo.C_PrimaryEnergyD - altazo.D_PrimaryEnergyD - altazo.E_PrimaryEnergyD - altazo.F_PrimaryEnergyD - altazo.G_PrimaryEnergyD -
-                            altazo.H_PrimaryEnergyD - altazo.I_PrimaryEnergyD - altazo.J_PrimaryEnergyD - altazo.K_PrimaryEnergyD - altazo.L_PrimaryEnergyD - altazo.M_PrimaryEnergyD - 
-                            altazo.N_PrimaryEnergyD - altazo.O_PrimaryEnergyD - altazo.P_PrimaryEnergyD - altazo.Q_PrimaryEnergyD - altazo.R_PrimaryEnergyD - altazo.S_PrimaryEnergyD -
-                            altazo.T_PrimaryEnergyD - altazo.U_PrimaryEnergyD - altazo.V_PrimaryEnergyD;
+                            altazo.A_PEreductionD - altazo.B_PEreductionD - altazo.C_PEreductionD - altazo.D_PEreductionD - altazo.E_PEreductionD - altazo.F_PEreductionD - altazo.G_PEreductionD -
+                            altazo.H_PEreductionD - altazo.I_PEreductionD - altazo.J_PEreductionD - altazo.K_PEreductionD - altazo.L_PEreductionD - altazo.M_PEreductionD - 
+                            altazo.N_PEreductionD - altazo.O_PEreductionD - altazo.P_PEreductionD - altazo.Q_PEreductionD - altazo.R_PEreductionD - altazo.S_PEreductionD -
+                            altazo.T_PEreductionD - altazo.U_PEreductionD - altazo.V_PEreductionD;
 
                         // Each averaged value is rounded to a whole rating before banding.
                         // Convert.ToInt16 throws if that rating falls outside the short range.
