@@ -365,9 +365,9 @@ namespace Lifespan
             //
             FormRdSAP2009_ALTAZO_Charts fm = new FormRdSAP2009_ALTAZO_Charts();
             fm.InitCharts(altazoDefinition, this.altazo);
-            // PointToScreen converts the form's Location into screen coordinates so the chart
-            // dialog opens relative to this form.
-            fm.Location = this.PointToScreen(this.Location);
+            // The form's Location is already in screen coordinates, so the chart dialog opens
+            // relative to this form.
+            fm.Location = this.Location;
             fm.ShowDialog();
         }
 
