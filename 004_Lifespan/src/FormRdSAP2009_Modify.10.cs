@@ -21,15 +21,17 @@ namespace Lifespan
             // Otherwise no upper floor is changed.
             if (SAP2005General.IsValidNumber(this.GroundFloorAreaExtension2.Text) && SAP2005General.IsValidNumber(this.GroundFloorHeightExtension2.Text) && SAP2005General.IsValidNumber(this.GroundFloorPerimeterExtension2.Text))
             {
-                // An empty storey count is read as 0, so nothing is copied. Any other text goes to
-                // Convert.ToInt32, which throws on non-integer text such as "2.5".
+                // An empty storey count is read as 0, so nothing is copied. Any other text must be
+                // a whole number; non-integer text such as "2.5" shows a message and copies nothing.
                 if (this.NoOfStoreysExtension2.Text == string.Empty)
                 {
                     floorCount = 0;
                 }
-                else
+                else if (!int.TryParse(this.NoOfStoreysExtension2.Text, out floorCount))
                 {
-                    floorCount = Convert.ToInt32(this.NoOfStoreysExtension2.Text);
+                    this.NoOfStoreysExtension2.Focus();
+                    SAP2005General.StopMessage("Invalid No of Floors");
+                    return;
                 }
                 
                 // The ground floor counts as storey 1, so copying starts at 2 storeys. The
@@ -117,9 +119,11 @@ namespace Lifespan
                 {
                     floorCount = 0;
                 }
-                else
+                else if (!int.TryParse(this.NoOfStoreysExtension3.Text, out floorCount))
                 {
-                    floorCount = Convert.ToInt32(this.NoOfStoreysExtension3.Text);
+                    this.NoOfStoreysExtension3.Focus();
+                    SAP2005General.StopMessage("Invalid No of Floors");
+                    return;
                 }
 
                 if (floorCount >= 2)
@@ -201,9 +205,11 @@ namespace Lifespan
                 {
                     floorCount = 0;
                 }
-                else
+                else if (!int.TryParse(this.NoOfStoreysExtension4.Text, out floorCount))
                 {
-                    floorCount = Convert.ToInt32(this.NoOfStoreysExtension4.Text);
+                    this.NoOfStoreysExtension4.Focus();
+                    SAP2005General.StopMessage("Invalid No of Floors");
+                    return;
                 }
 
                 if (floorCount >= 2)
