@@ -277,7 +277,7 @@ namespace Lifespan
                     }
                     else if (objHeatingValues.strFlueType[intInstance] == "None")
                     {
-                        SAP2005General.MakeListNonSelectable(ref FlueType, "None", ref objHeatingControls.lblFlueType);
+                        SAP2005General.MakeListNonSelectable(ref objHeatingControls.cbFlueType, "None", ref objHeatingControls.lblFlueType);
                     }
                     else
                     {
