@@ -502,7 +502,7 @@ namespace Lifespan {
 						Project.County = Convert.ToString(dataReader["County"]);
 						Project.PostCode = Convert.ToString(dataReader["Postcode"]);
 
-                        // This takes the survey date from reNormal, which is only read from the
+                        // The survey date is set again from reNormal once it is read from the
                         // database further down.
                         Project.SurveyDate = Convert.ToString(reNormal.SurveyDate);
                         Project.CertificateDate = DateTime.Today;
@@ -522,6 +522,7 @@ namespace Lifespan {
                             fNormalDataFound = true;
                             //Read values in without running any tests
                             objSAP.ReadReducedEnergyData(dataReader, ref reNormal);
+                            Project.SurveyDate = string.Format("{0:d}", reNormal.SurveyDate);
                             objSql.sqlCloseDR(ref dataReader);
                         }
                     }
@@ -610,6 +611,7 @@ namespace Lifespan {
                         // The improvements are deleted if a calculation or a write failed. Marking
                         // the calculation as failed then makes the reports below get removed too.
                         fCalculationsOK = false;
+                        strTable = "P_Improvements_RDSAP";
                         objSql.sqlDelete(strTable, strFilter);
                     }
 
