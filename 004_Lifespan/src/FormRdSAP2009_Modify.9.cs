@@ -289,7 +289,12 @@ namespace Lifespan
 					// Values over 100 are clamped. For example, "150" becomes "100". Setting Text
 					// raises TextChanged again, which re-enters this method with "100". That value
 					// is not above 100, so the clamp does not repeat.
-					if(System.Convert.ToDouble(DoubleGlazingPercentageMain.Text) > 100)
+					double dblPercentage;
+					if(! double.TryParse(DoubleGlazingPercentageMain.Text, out dblPercentage))
+					{
+						return;
+					}
+					if(dblPercentage > 100)
 					{
 						DoubleGlazingPercentageMain.Text = "100";
 					}
@@ -511,9 +516,11 @@ namespace Lifespan
 				{
 					intTemp = 0;
 				}
-				else
+				else if(! int.TryParse(NoOfStoreys.Text, out intTemp))
 				{
-					intTemp = System.Convert.ToInt32(NoOfStoreys.Text);
+					NoOfStoreys.Focus();
+					SAP2005General.StopMessage("Invalid No of Floors");
+					return;
 				}
 
 				// The storey count includes the ground floor. For example, 3 storeys copy the
@@ -598,9 +605,11 @@ namespace Lifespan
 				{
 					intTemp = 0;
 				}
-				else
+				else if(! int.TryParse(NoOfStoreysExtension.Text, out intTemp))
 				{
-					intTemp = System.Convert.ToInt32(NoOfStoreysExtension.Text);
+					NoOfStoreysExtension.Focus();
+					SAP2005General.StopMessage("Invalid No of Floors");
+					return;
 				}
 
 				// The extension count also includes its ground floor. For example, 2 storeys fill
