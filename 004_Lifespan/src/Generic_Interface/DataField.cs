@@ -91,7 +91,7 @@ namespace Lifespan.Generic_Interface
         {
 
             //Error (invalid field and row will not be loaded)
-            if (data.Length > schema.MaxLength && schema.MaxLength > 0)
+            if (data != null && data.Length > schema.MaxLength && schema.MaxLength > 0)
             {
                 // A MaxLength of zero or less means no limit. With a MaxLength of 10, a
                 // 12-character value fails here.
@@ -121,7 +121,7 @@ namespace Lifespan.Generic_Interface
                 }
             }
             //If data is empty
-            if (data == String.Empty || data.Equals("null",StringComparison.CurrentCultureIgnoreCase))
+            if (String.IsNullOrEmpty(data) || data.Equals("null",StringComparison.CurrentCultureIgnoreCase))
             {
                 // The text "null" in any letter case counts as empty, as does "".
                 if (schema.Required)
