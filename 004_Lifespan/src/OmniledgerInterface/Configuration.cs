@@ -289,10 +289,13 @@ namespace Lifespan.OmniledgerInterface
 
         private void Configuration_Load(object sender, EventArgs e)
         {
-            // Only the folders are restored. The three export checkboxes start checked from the
-            // designer each time the dialog opens.
+            // The folders and the three export checkboxes are restored from the stored settings
+            // each time the dialog opens.
             OmniledgerImportFolder.Text = SystemSettings.OmniledgerImportFolder;
             OmniledgerExportFolder.Text = SystemSettings.OmniledgerExportFolder;
+            chkExportDecentHomes.Checked = SystemSettings.OmniledgerExportDecentHomesCompliance;
+            chkExportAsbestos.Checked = SystemSettings.OmniledgerExportAsbestosFlag;
+            chkExportSAPScore.Checked = SystemSettings.OmniledgerExportSAPScore;
         }
 
         private void SelectImportFolder_Click(object sender, EventArgs e)
