@@ -20,6 +20,7 @@ namespace Lifespan
     public partial class PropertyAssets : Form
     {
         private Login loginFrm = new Login();   
+        private static Mutex instanceMutex;
 
         //Use this constructor to login automatically - used for testing and only works with MS SQL
         private PropertyAssets()
@@ -57,6 +58,7 @@ namespace Lifespan
             // A named mutex is shared across processes. If createdNew is false, another process
             // already created this name.
             Mutex mutex = new Mutex(false, "LifespanHousing", out createdNew);
+            instanceMutex = mutex;
             if (!createdNew)
             {
                 MessageBox.Show("Lifespan is already running, only one instance is supported at this time.", "Lifespan already running", MessageBoxButtons.OK, MessageBoxIcon.Asterisk);
