@@ -30,7 +30,7 @@ namespace Lifespan
             PropertyFilter.StopPropertyRatingsThread();
             // Only one load runs at a time; a second request while the load thread is running is
             // refused with a message instead of being queued.
-            if (PropertyAddressList != null && PropertyAddressList.ThreadState == System.Threading.ThreadState.Running)
+            if (PropertyAddressList != null && PropertyAddressList.IsAlive)
             {
                 MessageBox.Show("The property address list is currently loading please wait until it completes", "Busy please wait",
                     MessageBoxButtons.OK, MessageBoxIcon.Information);
@@ -484,7 +484,7 @@ namespace Lifespan
                         PropertyFilter.StartPropertyRatingsThread(propertyRankingColumnHeader.Index, PropertyFilter.QueryFilter, true);
                         // The selection handler is run again because sorting the array changes
                         // which property sits at the selected index.
-                        dynamicPropertyList_SelectedIndexChanged(this, EventArgs.Empty);
+                        dynamicPropertyList_SelectedIndexChanged(dynamicPropertyList, EventArgs.Empty);
                         Cursor.Current = Cursors.Default;
                     }
                 }
