@@ -647,6 +647,8 @@ namespace Lifespan
 								// Save the images somewhere where Aspose.Words can get it
 								strTempFile = Path.Combine(Environment.GetFolderPath(System.Environment.SpecialFolder.InternetCache), ConvertAdapter.ToString(dtHomeFinder.Rows[j]["PhotographFilename"]));
 								newImage.Save(strTempFile);
+								newImage.Dispose();
+								imgOriginal.Dispose();
 
 								html = html.Replace("_Photo_", "<img src=\"" + strTempFile + "\" />");
 							}
