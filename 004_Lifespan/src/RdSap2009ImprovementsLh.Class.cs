@@ -976,11 +976,10 @@ namespace Lifespan
         /// </summary>
         public override bool Equals(object obj)
         {
-            // A null argument throws NullReferenceException instead of returning false, so callers
-            // must check for null before comparing.
+            // A null argument returns false.
             if (obj == null)
             {
-                throw (new NullReferenceException("Object to be compared cannot be null"));
+                return false;
             }
 
             RdSap2009ImprovementsLh o;
@@ -1462,10 +1461,9 @@ namespace Lifespan
         /// </summary>
         public override int GetHashCode()
         {
-            // The hash comes from object identity, not from the fields that Equals compares. Two
-            // distinct instances that Equals reports as equal can still hash differently, so a
-            // hash-based lookup finds only the same instance.
-            return base.GetHashCode();
+            // The hash comes from PropertyCode and EnergyCode, which Equals compares first, so
+            // instances that Equals reports as equal always hash the same.
+            return PropertyCode ^ EnergyCode;
         }
     }
 }
