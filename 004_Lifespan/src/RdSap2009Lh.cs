@@ -1062,10 +1062,9 @@ namespace Lifespan
         /// </summary>
         public override bool Equals(object obj)
         {
-            // A null argument raises NullReferenceException instead of returning false. Callers
-            // comparing against a possibly missing record must check for null first.
+            // A null argument returns false.
             if (obj == null)
-                throw new NullReferenceException("Object to be compared cannot be null");
+                return false;
             // A cast failure when obj is not an RdSap2009Lh is caught below and reported as "not
             // equal".
             try
@@ -2087,12 +2086,12 @@ namespace Lifespan
         }
 
         /// <summary>
-        /// Returns the base object hash. It depends on the instance, not on the field values that
-        /// Equals compares.
+        /// Returns a hash built from PropertyCode and EnergyCode. Equals compares both fields, so
+        /// records that compare equal get the same hash.
         /// </summary>
         public override int GetHashCode()
         {
-            return base.GetHashCode();
+            return unchecked(PropertyCode * 31 + EnergyCode);
         }
     }
 }
