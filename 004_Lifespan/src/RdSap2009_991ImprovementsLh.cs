@@ -879,7 +879,7 @@ namespace Lifespan
         {
             if (obj == null)
             {
-                throw new NullReferenceException("Object to be compared cannot be null");
+                return false;
             }
 
             RdSap2009_991ImprovementsLh o;
@@ -2980,7 +2980,7 @@ namespace Lifespan
         /// <returns></returns>
         public override int GetHashCode()
         {
-            return base.GetHashCode();
+            return unchecked(this.PropertyCode * 31 + this.EnergyCode);
         }
         #endregion
 
