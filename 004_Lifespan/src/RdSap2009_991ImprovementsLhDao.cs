@@ -1,5 +1,7 @@
 using System;
 using System.Data;
+using System.Globalization;
+using System.Threading;
 using Lifespan.Common;
 
 namespace Lifespan {
@@ -913,7 +915,12 @@ public class RdSap2009_991ImprovementsLhDao
         // on A, B and Q only (3), and Current, S_Potential, Potential and Enhanced at 8 each (32).
         // 1 + 374 + 3 + 32 = 410. EnergyCode is not in the list, so a new row gets whatever the
         // table itself gives that column.
-        string query = "insert into [P_Improvements_RDSAP] (" +
+        CultureInfo previousCulture = Thread.CurrentThread.CurrentCulture;
+        Thread.CurrentThread.CurrentCulture = CultureInfo.InvariantCulture;
+        string query;
+        try
+        {
+        query = "insert into [P_Improvements_RDSAP] (" +
             "[PropertyCode]," +
             "[A_RecNumber]," +
             "[A_SAPvalue]," +
@@ -1736,6 +1743,10 @@ public class RdSap2009_991ImprovementsLhDao
             rdsap2009_991improvementslhIn.Enhanced_CO2emissions + ", " +
             rdsap2009_991improvementslhIn.Enhanced_EnergyCost +
             ")";
+        } finally
+        {
+            Thread.CurrentThread.CurrentCulture = previousCulture;
+        }
         try
         {
             // Execute is the only call inside the try. Errors raised while building the query text
@@ -1770,7 +1781,12 @@ public class RdSap2009_991ImprovementsLhDao
         // Every other column is overwritten from the object. Any property the caller left at its
         // default, such as 0, false or an empty band, replaces what was stored. For that reason
         // the object is normally one returned by Select and then changed.
-        string query = "update [P_Improvements_RDSAP] set " +
+        CultureInfo previousCulture = Thread.CurrentThread.CurrentCulture;
+        Thread.CurrentThread.CurrentCulture = CultureInfo.InvariantCulture;
+        string query;
+        try
+        {
+        query = "update [P_Improvements_RDSAP] set " +
             "[PropertyCode] = " + rdsap2009_991improvementslhIn.PropertyCode + ", " +
             "[A_RecNumber] = " + rdsap2009_991improvementslhIn.A_RecNumber + ", " +
             "[A_SAPvalue] = " + rdsap2009_991improvementslhIn.A_SAPvalue + ", " +
@@ -2183,6 +2199,10 @@ public class RdSap2009_991ImprovementsLhDao
             "[Enhanced_EnergyCost] = " + rdsap2009_991improvementslhIn.Enhanced_EnergyCost + " " +
             "where [PropertyCode] = " + rdsap2009_991improvementslhIn.PropertyCode +
             ";";
+        } finally
+        {
+            Thread.CurrentThread.CurrentCulture = previousCulture;
+        }
         try
         {
             // Only Execute is inside the try. A null object has already thrown while the query was
