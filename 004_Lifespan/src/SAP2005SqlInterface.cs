@@ -295,7 +295,10 @@ namespace Lifespan
             bool blnRecords = true;
 
             if (this.sqlOpenDR2(ref rstData, strSQL) == false)
+            {
+                sqlCloseDR(ref rstData);
                 return;
+            }
 
             //all ok so carry on.
 
@@ -328,7 +331,10 @@ namespace Lifespan
             bool blnRecords = true;
 
             if (this.sqlOpenDR2(ref rstData, strSQL) == false)
+            {
+                sqlCloseDR(ref rstData);
                 return;
+            }
 
             lv.Enabled = true;
             lv.BackColor = System.Drawing.Color.White;
@@ -380,8 +386,7 @@ namespace Lifespan
                 functionReturnValue = dr.Read();
             }
 
-            // A reader without rows is closed here: the fill helpers return without closing it,
-            // and the connection takes one open reader at a time.
+            // A reader without rows is closed here: the connection takes one open reader at a time.
             if (!functionReturnValue && dr != null)
                 dr.Close();
 
