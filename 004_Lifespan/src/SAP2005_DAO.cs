@@ -54,14 +54,14 @@ namespace Lifespan
         }
 
         /// <summary>
-        /// Compares all twelve fields. A null argument throws rather than returning false, and an
+        /// Compares all twelve fields. A null argument returns false, and an
         /// object of any other type returns false through the failed cast.
         /// </summary>
         public override bool Equals(object obj)
         {
             if (obj == null)
             {
-                throw new NullReferenceException("Object to be compared cannot be null");
+                return false;
             }
 
             SAP2005lodged other;
@@ -126,12 +126,11 @@ namespace Lifespan
         }
 
         /// <summary>
-        /// Falls back to reference identity, so two records that Equals calls equal can still hash
-        /// differently; hashed collections will not match them by value.
+        /// Built from PropertyCode, which Equals compares, so equal records hash alike.
         /// </summary>
         public override int GetHashCode()
         {
-            return base.GetHashCode();
+            return this.PropertyCode;
         }
     }
 
