@@ -379,10 +379,10 @@ namespace Lifespan.Transfer_Objects {
         }
 
         /// <summary>
-        /// Returns the object-identity hash, not one built from the fields Equals compares.
+        /// Returns a hash built from fields Equals compares, so records equal by value hash alike.
         /// </summary>
         public override int GetHashCode() {
-            return base.GetHashCode();
+            return unchecked(this.ApplianceCode * 31 + this.PropertyCode);
         }
     }
 }
