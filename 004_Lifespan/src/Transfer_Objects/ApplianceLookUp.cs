@@ -64,12 +64,12 @@ namespace Lifespan.Transfer_Objects {
 
         /// <summary>
         /// Equality looks only at Description. Two entries with different Codes or tables but the
-        /// same text compare equal. A null argument throws, and an argument of another type returns
+        /// same text compare equal. A null argument returns false, and an argument of another type returns
         /// false.
         /// </summary>
         public override bool Equals(object obj) {
             if (obj == null) {
-                throw new NullReferenceException("Object to be compared cannot be null");
+                return false;
             }
             try {
                 ApplianceLookUp ApplianceLookUp = (ApplianceLookUp)obj;
@@ -84,7 +84,7 @@ namespace Lifespan.Transfer_Objects {
         }
 
         public override int GetHashCode() {
-            return base.GetHashCode();
+            return this.Description == null ? 0 : this.Description.GetHashCode();
         }
     }
 }
