@@ -135,7 +135,23 @@ namespace Lifespan.Transfer_Objects
         // GetHashCode
         public override int GetHashCode()
         {
-            return base.GetHashCode();
+            // Built from the same fields as Equals. Cost is left out because doubles that compare
+            // equal can hash differently.
+            unchecked
+            {
+                int hash = 17;
+                hash = hash * 31 + CyclicalDataCode;
+                hash = hash * 31 + MaintenanceHeaderCode;
+                hash = hash * 31 + PropertyCode;
+                hash = hash * 31 + IsCostOverridden.GetHashCode();
+                hash = hash * 31 + ScheduledDate.GetHashCode();
+                hash = hash * 31 + IsCompleted.GetHashCode();
+                hash = hash * 31 + CompletedDate.GetHashCode();
+                hash = hash * 31 + ContractorID;
+                hash = hash * 31 + (AttachedDocument == null ? 0 : AttachedDocument.GetHashCode());
+                hash = hash * 31 + (AttachedPhotograph == null ? 0 : AttachedPhotograph.GetHashCode());
+                return hash;
+            }
         }
     }
 }
