@@ -554,6 +554,7 @@ namespace Lifespan.Transfer_Objects
             DH2KeyAge9 = o.DH2KeyAge9;
             DH2KeyCompliant = o.DH2KeyCompliant;
             DH2KeyMinimumCost = o.DH2KeyMinimumCost;
+            DH2KeyNonCompliantAttributes = o.DH2KeyNonCompliantAttributes;
             DH2KeyPoor1 = o.DH2KeyPoor1;
             DH2KeyPoor10 = o.DH2KeyPoor10;
             DH2KeyPoor11 = o.DH2KeyPoor11;
@@ -585,6 +586,7 @@ namespace Lifespan.Transfer_Objects
             DH2OtherAge3 = o.DH2OtherAge3;
             DH2OtherCompliant = o.DH2OtherCompliant;
             DH2OtherMinimumCost = o.DH2OtherMinimumCost;
+            DH2OtherNonCompliantAttributes = o.DH2OtherNonCompliantAttributes;
             DH2OtherPoor1 = o.DH2OtherPoor1;
             DH2OtherPoor2 = o.DH2OtherPoor2;
             DH2OtherPoor3 = o.DH2OtherPoor3;
@@ -706,9 +708,7 @@ namespace Lifespan.Transfer_Objects
         /// </summary>
         public override bool Equals(object obj)
         {
-            // A null argument raises NullReferenceException here instead of returning false, so
-            // callers must check for null before calling.
-            if (obj == null) throw new NullReferenceException("Object to be compared cannot be null");
+            if (obj == null) return false;
             // The cast below throws for an object of another type. The catch turns that into
             // false, so comparing with a non-DecentHomes object gives false rather than an
             // exception.
@@ -967,7 +967,7 @@ namespace Lifespan.Transfer_Objects
 
         public override int GetHashCode()
         {
-            return base.GetHashCode();
+            return unchecked(DHCode * 397 ^ PropertyCode);
         }
 
         /// <summary>
