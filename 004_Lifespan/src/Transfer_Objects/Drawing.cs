@@ -23,7 +23,7 @@ namespace Lifespan.Transfer_Objects
 
         public override bool Equals ( object obj )
         {
-            if (obj == null) throw new NullReferenceException( "Object to be compared cannot be null" );
+            if (obj == null) return false;
 
             Drawing o;
 
@@ -41,7 +41,16 @@ namespace Lifespan.Transfer_Objects
 
         public override int GetHashCode ()
         {
-            return base.GetHashCode ();
+            unchecked
+            {
+                int hash = 17;
+                hash = hash * 31 + ( this.Description == null ? 0 : this.Description.GetHashCode() );
+                hash = hash * 31 + this.DrawingCode;
+                hash = hash * 31 + ( this.Filename == null ? 0 : this.Filename.GetHashCode() );
+                hash = hash * 31 + this.PropertyCode;
+                hash = hash * 31 + this.SpecialistCode;
+                return hash;
+            }
         }
         
         public string Description;
