@@ -91,9 +91,8 @@ namespace Lifespan.Transfer_Objects
         {
             if (obj == null)
             {
-                // A null argument throws rather than returning false, so callers must check for
-                // null before comparing.
-                throw new NullReferenceException("Object to be compared cannot be null");
+                // A null argument is never equal to this object.
+                return false;
             }
 
             LocationCategory comparingObj = null;
@@ -151,7 +150,7 @@ namespace Lifespan.Transfer_Objects
         /// <returns>int</returns>
         public override int GetHashCode()
         {
-            return base.GetHashCode();
+            return Code;
         }
     }
 }
