@@ -28,8 +28,7 @@ namespace Lifespan.Transfer_Objects
         // Copy constructor
         public Photograph(Photograph o)
         {
-            // Copies only these seven fields; Updated, SurveyorName and SurveyDate keep their
-            // defaults (false, null, null) in the copy.
+            // Copies all ten fields, including Updated, SurveyorName and SurveyDate.
             this.Description = o.Description;
             this.Filename = o.Filename;
             this.MainPhotograph = o.MainPhotograph;
@@ -37,6 +36,9 @@ namespace Lifespan.Transfer_Objects
             this.Portrait = o.Portrait;
             this.PropertyCode = o.PropertyCode;
             this.SpecialistCode = o.SpecialistCode;
+            this.Updated = o.Updated;
+            this.SurveyorName = o.SurveyorName;
+            this.SurveyDate = o.SurveyDate;
         }
         #endregion
 
@@ -44,8 +46,7 @@ namespace Lifespan.Transfer_Objects
 
         public object Clone()
         {
-            // A clone is built through the copy constructor, so it carries the same seven fields
-            // and nothing else.
+            // A clone is built through the copy constructor, so it carries the same fields.
             return new Photograph(this);
         }
         #endregion
@@ -53,11 +54,10 @@ namespace Lifespan.Transfer_Objects
 
         public override bool Equals(object obj)
         {
-            // A null argument throws instead of returning false, so callers must check for null
-            // first.
+            // A null argument is never equal to this object.
             if (obj == null)
             {
-                throw new NullReferenceException("Object to be compared cannot be null");
+                return false;
             }
             Photograph o;
             try
@@ -69,7 +69,7 @@ namespace Lifespan.Transfer_Objects
             {
                 return false;
             }
-            // Compares the same seven fields the copy constructor copies, so a copy or clone
+            // Compares seven of the fields the copy constructor copies, so a copy or clone
             // equals its source.
             if (this.Description != o.Description) return false;
             if (this.Filename != o.Filename) return false;
@@ -83,7 +83,7 @@ namespace Lifespan.Transfer_Objects
 
         public override int GetHashCode()
         {
-            return base.GetHashCode();
+            return unchecked(PhotographCode * 397 ^ PropertyCode);
         }
         #endregion
     }
