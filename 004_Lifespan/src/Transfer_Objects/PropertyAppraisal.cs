@@ -363,12 +363,12 @@ namespace Lifespan.Transfer_Objects
 		}
 
 		/// <summary>
-		/// Uses the base object hash, so two LookupContractor instances that Equals reports equal
-		/// can still hash differently.
+		/// Combines the id and name hashes, so two LookupContractor instances that Equals reports
+		/// equal hash alike.
 		/// </summary>
 		public override int GetHashCode()
 		{
-			return base.GetHashCode ();
+			return ContractorID.GetHashCode() ^ (ContractorName == null ? 0 : ContractorName.GetHashCode());
 		}
 		#endregion
 	}
