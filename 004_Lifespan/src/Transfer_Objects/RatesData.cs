@@ -586,10 +586,9 @@ namespace Lifespan.Transfer_Objects {
         /// </summary>
         public override bool Equals(object obj)
         {
-            // A null argument throws rather than returning false, so callers must test for null
-            // first.
+            // A null argument is never equal to this instance.
             if (obj == null) {
-                throw new System.NullReferenceException("Object to be compared cannot be null");
+                return false;
             }
 
             // Attempt cast
@@ -776,8 +775,8 @@ namespace Lifespan.Transfer_Objects {
         /// </summary>
         public override int GetHashCode()
         {
-            // The hash depends on the instance, not on the compared fields.
-            return (base.GetHashCode());
+            // The hash uses two of the fields that Equals compares, so equal objects hash alike.
+            return unchecked(RatesDataCode * 397 ^ RatesHeaderCode);
         }
     }
 }
