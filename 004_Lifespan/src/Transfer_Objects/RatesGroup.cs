@@ -60,10 +60,9 @@ namespace Lifespan.Transfer_Objects {
         /// </summary>
         public override bool Equals(object obj)
         {
-            // A null argument throws rather than returning false, so callers must test for null
-            // first.
+            // A null argument is never equal to this instance.
             if (obj == null) {
-                throw new System.NullReferenceException("Object to be compared cannot be null");
+                return false;
             }
 
             // Attempt cast
@@ -93,8 +92,15 @@ namespace Lifespan.Transfer_Objects {
         /// </summary>
         public override int GetHashCode()
         {
-            // The hash depends on the instance, not on the four compared fields.
-            return (base.GetHashCode());
+            // The hash depends on the four compared fields, not on the instance.
+            unchecked {
+                int hash = 17;
+                hash = hash * 31 + (Group == null ? 0 : Group.GetHashCode());
+                hash = hash * 31 + Marked.GetHashCode();
+                hash = hash * 31 + RatesGroupCode;
+                hash = hash * 31 + RatesTypeCode;
+                return hash;
+            }
         }
 
         public override string ToString()
