@@ -820,11 +820,10 @@ namespace Lifespan.Transfer_Objects
         public override bool Equals(object obj)
         {
            
-            // A null argument throws instead of returning false, so a caller comparing against a
-            // record that may be missing must test for null first.
+            // A null argument is never equal to a record, so it returns false.
             if (obj == null)
             {
-                throw new NullReferenceException("Object to be compared cannot be null");
+                return false;
             }
 
             RdSAP983DataReduced o;
@@ -838,8 +837,8 @@ namespace Lifespan.Transfer_Objects
             }
             catch
             {
-                // Any exception from the cast is swallowed and turned into false, so Equals only
-                // throws for a null argument.
+                // Any exception from the cast is swallowed and turned into false, so Equals does
+                // not throw.
                 return false;
             }
 
@@ -1231,12 +1230,11 @@ namespace Lifespan.Transfer_Objects
         }
 
         /// <summary>
-        /// Returns the identity-based hash inherited from object, not one built from the fields, so
-        /// two records that Equals reports equal generally get different hash codes.
+        /// Built from PropertyCode and EnergyCode, which Equals compares, so equal records hash alike.
         /// </summary>
         public override int GetHashCode()
         {
-            return base.GetHashCode();
+            return unchecked((PropertyCode * 397) ^ EnergyCode);
         }
    }
 }
