@@ -541,14 +541,13 @@ namespace Lifespan.Transfer_Objects
 
         /// <summary>
         /// Compares field by field with exact equality and stops at the first difference. A null
-        /// argument throws instead of returning false, so callers must check for null before
-        /// calling.
+        /// argument returns false.
         /// </summary>
         public override bool Equals(Object obj)
         {
             if (obj == null)
             {
-                throw new NullReferenceException("Object to be compared cannot be null");
+                return false;
             }
 
             SAP2001EnergyCalculation tmp;
@@ -810,7 +809,7 @@ namespace Lifespan.Transfer_Objects
 
         public override int GetHashCode()
         {
-            return base.GetHashCode();
+            return unchecked((PropertyCode * 397) ^ EnergyCode);
         }
         #endregion
 
