@@ -305,13 +305,13 @@ namespace Lifespan.Transfer_Objects
 
         /// <summary>
         /// Compares two records field by field and returns false at the first difference. This lets
-        /// a caller check whether an edited copy differs from the saved record. Passing null throws
-        /// instead of returning false.
+        /// a caller check whether an edited copy differs from the saved record. Passing null returns
+        /// false.
         /// </summary>
         public override bool Equals(object obj)
         {
             if (null == obj)
-                throw new NullReferenceException("Object to be compared cannot be null");
+                return false;
             SAP2001EnergyDataIntermediate objectToBeCompared;
             try
             {
@@ -551,11 +551,11 @@ namespace Lifespan.Transfer_Objects
         }
 
         /// <summary>
-        /// Uses the base object hash rather than a hash of the field values.
+        /// Built from PropertyCode and EnergyCode, which Equals compares.
         /// </summary>
         public override int GetHashCode()
         {
-            return base.GetHashCode();
+            return unchecked((PropertyCode * 397) ^ EnergyCode);
         }
     }
 }
