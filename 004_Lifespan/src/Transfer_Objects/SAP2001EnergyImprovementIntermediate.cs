@@ -266,14 +266,13 @@ namespace Lifespan.Transfer_Objects
         /// <summary>
         /// Two records are equal only when every field below matches. A new field must be added
         /// here, in the copy constructor and in the declarations together, or copies and
-        /// comparisons will silently ignore it. Passing null throws instead of returning false, so
-        /// callers must check for null before comparing.
+        /// comparisons will silently ignore it. Passing null returns false.
         /// </summary>
         public override bool Equals(object obj)
         {
             if(obj==null)
             {
-                throw new System.NullReferenceException("Object to be compared cannot be null");
+                return false;
             }
 
             SAP2001EnergyImprovementIntermediate o;
@@ -412,11 +411,11 @@ namespace Lifespan.Transfer_Objects
             return true;
         }
         /// <summary>
-        /// The hash comes from object identity, not from the fields compared in Equals.
+        /// The hash comes from fields compared in Equals, so equal records share a hash code.
         /// </summary>
         public override int GetHashCode()
         {
-            return base.GetHashCode();
+            return PropertyCode ^ (EnergyCode * 397);
         }
 
         #endregion
