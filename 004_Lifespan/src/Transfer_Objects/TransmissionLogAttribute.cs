@@ -73,10 +73,9 @@ namespace Lifespan.Transfer_Objects {
         /// </summary>
         public override bool Equals(object obj)
         {
-            // A null argument throws instead of returning false, so callers comparing against a
-            // possibly missing record must test for null first.
+            // A null argument is never equal to this record.
             if (obj == null) {
-                throw new System.NullReferenceException("Object to be compared cannot be null");
+                return false;
             }
 
             // Attempt cast
@@ -106,9 +105,17 @@ namespace Lifespan.Transfer_Objects {
         /// </summary>
         public override int GetHashCode()
         {
-            // The hash comes from the instance, not the field values, so two Equal records usually
-            // hash differently.
-            return (base.GetHashCode());
+            // The hash comes from the same field values that Equals compares.
+            unchecked {
+                int h = 17;
+                h = h * 31 + (Attribute == null ? 0 : Attribute.GetHashCode());
+                h = h * 31 + AttributeCode.GetHashCode();
+                h = h * 31 + (ErrorDescription == null ? 0 : ErrorDescription.GetHashCode());
+                h = h * 31 + Order.GetHashCode();
+                h = h * 31 + PropertyCode.GetHashCode();
+                h = h * 31 + (Type == null ? 0 : Type.GetHashCode());
+                return h;
+            }
         }
     }
 }
