@@ -589,7 +589,7 @@ namespace Lifespan.Transfer_Objects
 
         public override int GetHashCode()
         {
-            return base.GetHashCode();
+            return Code ^ (UserName == null ? 0 : UserName.GetHashCode());
         }
 
     }
