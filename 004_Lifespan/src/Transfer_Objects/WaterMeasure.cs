@@ -49,7 +49,7 @@ namespace Lifespan.Transfer_Objects
 
         public override int GetHashCode ()
         {
-            return base.GetHashCode ();
+            unchecked { return ( ( this.WaterMeasureCode * 397 ) ^ this.WaterAssessmentCode ) * 397 ^ this.Quantity ^ this.Cost.GetHashCode (); }
         }
         
         public int WaterMeasureCode;
