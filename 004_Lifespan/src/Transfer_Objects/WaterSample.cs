@@ -122,7 +122,7 @@ namespace Lifespan.Transfer_Objects
 		
 		public override int GetHashCode() 
 		{			
-			return base.GetHashCode();
+			return unchecked(WaterSampleCode * 397) ^ WaterAssessmentCode;
 		}
 
 		#endregion
