@@ -1335,6 +1335,8 @@ namespace Lifespan.Transfer_Objects
 				return false;
 			if (R7_9Class != o.R7_9Class)
 				return false;
+			if (SurveyorName != o.SurveyorName)
+				return false;
 			// Reached only if every listed field matched.
 			return true;
 		}
