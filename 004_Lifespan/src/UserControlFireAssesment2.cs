@@ -62,7 +62,7 @@ namespace Lifespan
                     DataQuery2 += "WHERE([Surveys - Fire - Hazards].FireAssessmentCode = " + activeAssessment.FireAssessmentCode + ") and [Lookup - Fire Descriptions].[DescriptionGroup] = 'Source of Ignition' order by [Lookup - Fire Descriptions].OrderAppearsOnForm ";
                     Fuel += "WHERE([Surveys - Fire - Hazards].FireAssessmentCode = " + activeAssessment.FireAssessmentCode + ") and [Lookup - Fire Descriptions].[DescriptionGroup] = 'Source of Fuel' order by [Lookup - Fire Descriptions].OrderAppearsOnForm ";
                     Oxygen += "WHERE([Surveys - Fire - Hazards].FireAssessmentCode = " + activeAssessment.FireAssessmentCode + ") and [Lookup - Fire Descriptions].[DescriptionGroup] = 'Source of Oxygen' order by [Lookup - Fire Descriptions].OrderAppearsOnForm ";
-                    Protectors += "WHERE([Surveys - Fire - Risk Protectors].PropertyCode = " + activeAssessment.FireAssessmentCode + ") and [Lookup - Fire Descriptions].[Type] = 'Risk Protection' order by [Lookup - Fire Descriptions].OrderAppearsOnForm ";
+                    Protectors += "WHERE([Surveys - Fire - Risk Protectors].PropertyCode = " + activeAssessment.PropertyCode + ") and [Lookup - Fire Descriptions].[Type] = 'Risk Protection' order by [Lookup - Fire Descriptions].OrderAppearsOnForm ";
 
                     RegionQueryList = new List<AsposeWordsWrapper.RegionQuery>();
                     // Each region is linked to the main data by FireAssessmentCode and sorted by
