@@ -50,6 +50,7 @@ namespace Lifespan
                 return;
             }
 
+            Enabled = false;
             Clear();
         }
 
