@@ -136,8 +136,8 @@ namespace Lifespan
                 SAP2005WS.SAP2005ImprovementsWS = oSAP2005_improvements.SelectSAP2005Improvements(this.PropertyCode);
                
                 // get SAP object from database
-                if (sapSql.sqlOpenDR(ref dataReader, "983 RdSAP2005-Surveys - Energy Survey - Data Reduced", "",
-                    condition) && !assessmentWasManuallyInserted)
+                if (!assessmentWasManuallyInserted && sapSql.sqlOpenDR(ref dataReader, "983 RdSAP2005-Surveys - Energy Survey - Data Reduced", "",
+                    condition))
                 {
                     RdSAP2005Panel.Visible = true;
                     InputTabControl.Visible = true;
@@ -146,8 +146,14 @@ namespace Lifespan
 
                     // The survey object is built from the open reader. The reader is then closed
                     // straight away, so none of the control assignments below touch the database.
-                    SAP2005DataReduced = SAP2005.SAP2005DataReduced_Return(dataReader);
-                    sapSql.sqlCloseDR(ref dataReader);
+                    try
+                    {
+                        SAP2005DataReduced = SAP2005.SAP2005DataReduced_Return(dataReader);
+                    }
+                    finally
+                    {
+                        sapSql.sqlCloseDR(ref dataReader);
+                    }
 
 
                     #region FormatTabImprovementMeasures
