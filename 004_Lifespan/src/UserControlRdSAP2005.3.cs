@@ -79,7 +79,7 @@ namespace Lifespan
             groupBox1.Visible = false;
             groupBox2.Visible = false;
             // Create mode enables New only for users with the energy-efficiency module permission,
-            // and it sets Edit and Delete to the opposite of New.
+            // and it disables Edit and Delete.
             contextMenuStripRdSAP2005_Mode(Lifespan.Core.Utilities.EditMode.Create);
             // This drops the reference to the record being edited, so any later edit has to start
             // from a freshly loaded or created record.
@@ -441,10 +441,10 @@ namespace Lifespan
             else
                 ToolStripMenuItemNew.Enabled = false;
 
-            // Edit and Delete are always the opposite of New, so New can never be enabled at the
-            // same time as Edit or Delete.
-            ToolStripMenuItemEdit.Enabled = !ToolStripMenuItemNew.Enabled;
-            ToolStripMenuItemDelete.Enabled = !ToolStripMenuItemNew.Enabled;
+            // Edit and Delete are enabled only outside Create mode, so New can never be enabled at
+            // the same time as Edit or Delete.
+            ToolStripMenuItemEdit.Enabled = (EditMode != Lifespan.Core.Utilities.EditMode.Create);
+            ToolStripMenuItemDelete.Enabled = (EditMode != Lifespan.Core.Utilities.EditMode.Create);
         }
     }
 }
