@@ -130,7 +130,7 @@ namespace Lifespan {
 				// rewritten as Yes or No. Convert.ToBoolean on the value's string form throws for
 				// anything other than a True or False string, so a value of any other form stops
 				// the merge for that field.
-				if (e.FieldName == "BasementPresent" || e.FieldName.StartsWith("RoofLight") || e.FieldName == "FanAssistedPresent" || e.FieldName == "MainsGasAvailable" || e.FieldName == "CylinderStatPresent" || e.FieldName == "SolarHeatingPresent" || e.FieldName == "PVpresent" || e.FieldName == "ConservatoryPresent" || e.FieldName == "ConservatoryDoubleGlazed") {
+				if (e.FieldName == "BasementPresent" || (e.FieldName.StartsWith("Rooflight", StringComparison.OrdinalIgnoreCase) && e.FieldValue is bool) || e.FieldName == "FanAssistedPresent" || e.FieldName == "MainsGasAvailable" || e.FieldName == "CylinderStatPresent" || e.FieldName == "SolarHeatingPresent" || e.FieldName == "PVpresent" || e.FieldName == "ConservatoryPresent" || e.FieldName == "ConservatoryDoubleGlazed") {
 						e.Text = ConvertAdapter.BooleanToYesNo(Convert.ToBoolean(e.FieldValue.ToString()));
 				}
 			}
