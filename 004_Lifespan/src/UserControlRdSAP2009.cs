@@ -94,6 +94,8 @@ namespace Lifespan
             #endregion
 
             Lifespan.Common.SQLServer objSQLServer = Lifespan.Core.Utilities.CreateSqlServer();
+            SAP2005SqlInterface objSQLInterface = null;
+            SqlDataReader objSQLReader = null;
 
             try
             {
@@ -187,8 +189,8 @@ namespace Lifespan
                 // previously loaded property stays attached to this control.
                 objRdSAP2009Data = null;
 
-                SAP2005SqlInterface objSQLInterface = new SAP2005SqlInterface();
-                SqlDataReader objSQLReader = null;
+                objSQLInterface = new SAP2005SqlInterface();
+                objSQLReader = null;
 
 
                 # region Display Current Mode Data
@@ -753,6 +755,8 @@ namespace Lifespan
             finally
             {
                 Cursor.Current = Cursors.Default;
+                if (objSQLReader != null && !objSQLReader.IsClosed)
+                    objSQLInterface.sqlCloseDR(ref objSQLReader);
                 // Disposed here on every path after it was created, including the
                 // address-not-found return and exceptions.
                 objSQLServer.Dispose();
