@@ -495,10 +495,10 @@ namespace Lifespan
 
             public void FieldMerging(Aspose.Words.Reporting.FieldMergingArgs e)
             {
-                Regex R1_1_R1_3_Flags = new Regex(@"R1_[1]|[0-9]");
-                Regex R2_2_R2_17_Flags = new Regex(@"R2_[1]|[0-9]");
-                Regex R3_1_R3_10_Flags = new Regex(@"R3_[1]|[0-9]");
-                Regex R4_1_R4_10_Flags = new Regex(@"R4_[1]|[0-9]");
+                Regex R1_1_R1_3_Flags = new Regex(@"R1_([1]|[0-9])");
+                Regex R2_2_R2_17_Flags = new Regex(@"R2_([1]|[0-9])");
+                Regex R3_1_R3_10_Flags = new Regex(@"R3_([1]|[0-9])");
+                Regex R4_1_R4_10_Flags = new Regex(@"R4_([1]|[0-9])");
                 Regex R6_1_R6_8_Flags = new Regex(@"R6_[1-8]");
                 Regex R7_1_R7_9_Flags = new Regex(@"R7_[1-9]");
 
