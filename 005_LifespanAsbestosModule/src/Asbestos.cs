@@ -606,7 +606,7 @@ namespace Lifespan.AsbestosModule
 
         public override int GetHashCode()
         {
-            return base.GetHashCode();
+            return AsbestosHeaderCode ^ AsbestosSummaryCode ^ PropertyCode;
         }
 
         // Private Methods (1) 
