@@ -99,7 +99,18 @@ namespace Lifespan.AsbestosModule {
 			return this == (AsbestosEvent)obj;
 		}
 
-		public override Int32 GetHashCode() { return base.GetHashCode(); }
+		public override Int32 GetHashCode() {
+			unchecked {
+				Int32 h = 17;
+				h = h * 31 + AsbestosDataCode;
+				h = h * 31 + AsbestosHeaderCode;
+				h = h * 31 + AsbestosSummaryCode;
+				h = h * 31 + PropertyCode;
+				h = h * 31 + (SurveyorName == null ? 0 : SurveyorName.GetHashCode());
+				h = h * 31 + ReviewDate.GetHashCode();
+				return h;
+			}
+		}
 
 		/// <summary>
 		/// Both null counts as equal; exactly one null counts as unequal.
