@@ -1,4 +1,5 @@
 using System;
+using System.Globalization;
 
 namespace Lifespan.Common
 {
@@ -53,9 +54,8 @@ namespace Lifespan.Common
 
         public static string ConvertDateSqlString(DateTime dateIn)
         {
-            // Uses the current culture's ToString, which must produce dd/mm/yyyy for style 103 to
-            // parse it correctly.
-            return "convert(datetime, '" + SafeSqlLiteral(dateIn.ToString()) + "', 103)";
+            // Style 103 reads dd/mm/yyyy, so the date is always written with the day before the month.
+            return "convert(datetime, '" + SafeSqlLiteral(dateIn.ToString("dd/MM/yyyy HH:mm:ss", CultureInfo.InvariantCulture)) + "', 103)";
         }
 
         public static string ConvertDateSqlString(DateTime? dateIn)
