@@ -451,7 +451,7 @@ namespace Lifespan
         {
             return (strHotWaterHeatingType.Contains("From main heating system") || strHotWaterHeatingType.Contains("From combi boiler")
                 || strHotWaterHeatingType.Contains("From storage combi boiler") || strHotWaterHeatingType.Contains("From CPSU")
-                    || strHotWaterHeatingType.Contains("From Electric CPSU") || strHotWaterHeatingType.Contains("From thermal store")
+                    || strHotWaterHeatingType.Contains("From electric CPSU") || strHotWaterHeatingType.Contains("From thermal store")
                         || strHotWaterHeatingType.Contains("From micro-cogeneration") || strHotWaterHeatingType.Contains("From heat pump"));
         }
 
@@ -459,7 +459,7 @@ namespace Lifespan
         {
             return (strHotWaterHeatingType == "From main heating system" ||  strHotWaterHeatingType == "From combi boiler"
                 || strHotWaterHeatingType == "From storage combi boiler" ||  strHotWaterHeatingType == "From CPSU"
-                    || strHotWaterHeatingType == "From Electric CPSU" || strHotWaterHeatingType == "From thermal store"
+                    || strHotWaterHeatingType == "From electric CPSU" || strHotWaterHeatingType == "From thermal store"
                         || strHotWaterHeatingType == "From micro-cogeneration" || strHotWaterHeatingType == "From heat pump");
         }
 
