@@ -166,6 +166,20 @@ namespace LifespanTests
             Assert.Equal(new[] { "/tmp/omni-in", "/tmp/omni-out" }, new[] { new SystemOrganisationSettings().OmniledgerImportFolder, new SystemOrganisationSettings().OmniledgerExportFolder });
         }
 
+        // Omniledger > Configuration: an export option cleared and saved stays cleared when the settings are opened and saved again.
+        [Fact]
+        public void OmniledgerSettingsKeepAClearedExportOption()
+        {
+            for (int i = 0; i < 2; i++)
+                using (var form = new Lifespan.OmniledgerInterface.Configuration())
+                {
+                    form.Show();
+                    if (i == 0) Field<CheckBox>(form, "chkExportSAPScore").Checked = false;
+                    Field<Button>(form, "Save").PerformClick();
+                }
+            Assert.False(new SystemOrganisationSettings().OmniledgerExportSAPScore);
+        }
+
         [Fact]
         public void OmniledgerImportAddsThePropertiesOfTheNewestFile()
         {
@@ -267,6 +281,22 @@ namespace LifespanTests
             Wait(() => done);
             Assert.Equal(new[] { 300.0, 15.0 }, new[] { ConvertAdapter.ToDouble(server.ExecuteScalar("select [Cost] from [Surveys - Maintenance - Data] where [PropertyCode] = " + property)),
                 ConvertAdapter.ToDouble(server.ExecuteScalar("select [Cost] from [Lookup - Rates Data] where [RatesDataCode] = " + rate)) });
+        }
+
+        // Apply: the last section of the works belongs to a property outside the model (its works fall after the model's years), so a move of its rate leaves it alone.
+        [Fact]
+        public void ApplyingAMoveLeavesTheLastSectionOutsideTheModelAlone()
+        {
+            int property = Works("AM-1", "'Replace', 2060, 200");
+            var model = new CostModel { StartYear = 2058, EndYear = 2059 };
+            var command = new ModellingCommandContainer { CommandType = ModellingCommandContainer.CommandTypes.MoveWorks };
+            command.MoveWorksCommands.Add(new MoveWorksCommand { RatesDataCode = rate, OriginalYearRangeStart = 2060, OriginalYearRangeEnd = 2060, NewYear = 2062 });
+            model.ModellingCommands.Add(command);
+            bool done = false;
+            model.ApplyModelCompleteEvent += () => done = true;
+            model.RunApplyEnhancedModel();
+            Wait(() => done);
+            Assert.Equal(2060, ConvertAdapter.ToInt32(server.ExecuteScalar("select [ActionYear] from [Surveys - Maintenance - Data] where [PropertyCode] = " + property)));
         }
 
 
@@ -425,6 +455,13 @@ namespace LifespanTests
             Assert.Equal(new[] { 500.0, 70.0 }, new[] { ConvertAdapter.ToDouble(totals["2036:Total"]), ConvertAdapter.ToDouble(totals["2037:Total"]) });
         }
 
+
+        // The SAP 2001 relationship: a rating on a table point gives that point's rating, one between points lies between them.
+        [Fact]
+        public void Sap2001RelationshipKeepsTheTablePointsOfMainsGas()
+        {
+            Assert.Equal(new[] { 50, 54 }, new[] { 50, 55 }.Select(rating => new SAP2001BusObj().SAP2001Relationships(SAP2001BusObj.PrimaryHeatingFuel.MainsGas, rating)));
+        }
 
         [Fact]
         public void WhqsAssessmentFailsTheCategoryAndPricesTheFailedAttribute()

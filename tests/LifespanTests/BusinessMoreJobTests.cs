@@ -394,6 +394,17 @@ namespace LifespanTests
             Assert.StartsWith("XW-1,,Exported,", lines.Single(l => l.StartsWith("XW-1,")));
         }
 
+        // The WHQS export writes each cost in the column where the WHQS import reads it, so its file can be imported again.
+        [Fact]
+        public void WhqsExportWritesEachCostInTheImportsColumn()
+        {
+            int property = Property(server, "XW-2");
+            server.Execute("insert into [Surveys - WHQS] ([PropertyCode], [R2_8Cost], [R4_1Cost]) values (" + property + ", '280', '410')");
+            string[] fields = Exported(7, property).Single(l => l.StartsWith("XW-2,")).Split(',');
+            var columns = new Lifespan.Generic_Interface.RowSchema(Utilities.SurveyComponent.WHQS).columnSchemas.Cast<Lifespan.Generic_Interface.ColumnSchema>().Select(c => c.Name).ToList();
+            Assert.Equal(new[] { "280", "410" }, new[] { fields[columns.IndexOf("R2_8Cost")], fields[columns.IndexOf("R4_1Cost")] });
+        }
+
         /// <summary>A property with a district, estate, block and archetype of its own, each named by the prefix; returns its code.</summary>
         int Located(string uprn, string prefix)
         {

@@ -27,6 +27,24 @@ namespace LifespanTests
             Assert.Equal("NULL", SqlHelpers.ConvertDateSqlString((DateTime?)null));
             Assert.Equal("convert(smalldatetime, '01/02/2010', 103)", SqlHelpers.ConvertDateSqlString("01/02/2010"));
         }
+
+        [Fact]
+        public void ConvertDateSqlStringWritesTheDayFirstWhateverTheCulture()
+        {
+            System.Globalization.CultureInfo culture = System.Threading.Thread.CurrentThread.CurrentCulture;
+            System.Threading.Thread.CurrentThread.CurrentCulture = new System.Globalization.CultureInfo("en-US");
+            try { Assert.Equal("convert(datetime, '25/12/2010 13:05:00', 103)", SqlHelpers.ConvertDateSqlString(new DateTime(2010, 12, 25, 13, 5, 0))); }
+            finally { System.Threading.Thread.CurrentThread.CurrentCulture = culture; }
+        }
+    }
+
+    public class DataAccessExceptionTests
+    {
+        [Fact]
+        public void MessageWithoutAnInnerExceptionStillGivesTheSql()
+        {
+            Assert.Equal("Inner Exception: \"\"\r\nSQL Print:" + Environment.NewLine + "\"select 1\"", new DataAccessException("select 1").Message);
+        }
     }
 
     public class ConvertAdapterTests

@@ -105,5 +105,25 @@ namespace LifespanTests
                 }
             }
         }
+
+        // Improvements saved on a host whose culture writes a decimal comma keep their fractions.
+        [Fact]
+        public void ImprovementsSavedUnderADecimalCommaCultureKeepTheirFractions()
+        {
+            var culture = Thread.CurrentThread.CurrentCulture;
+            Thread.CurrentThread.CurrentCulture = new System.Globalization.CultureInfo("de-DE");
+            try
+            {
+                using (var server = new SQLServer(database.ConnectionString))
+                {
+                    var dao = new RdSap2009_991ImprovementsLhDao();
+                    dao.Createrdsap2009_991improvementslh(new RdSap2009_991ImprovementsLh { PropertyCode = 99101, A_SAPvalue = 12.5 }, server);
+                    dao.Updaterdsap2009_991improvementslh(new RdSap2009_991ImprovementsLh { PropertyCode = 99101, A_SAPvalue = 12.5, B_SAPvalue = 7.25 }, server);
+                    var saved = server.GetDataRow("select [A_SAPvalue], [B_SAPvalue] from [P_Improvements_RDSAP] where [PropertyCode] = 99101");
+                    Assert.Equal(new[] { 12.5, 7.25 }, new[] { Convert.ToDouble(saved["A_SAPvalue"]), Convert.ToDouble(saved["B_SAPvalue"]) });
+                }
+            }
+            finally { Thread.CurrentThread.CurrentCulture = culture; }
+        }
     }
 }

@@ -61,6 +61,24 @@ namespace LifespanTests
             }
         }
 
+        // Copy Ground Floor of the second extension with a storey count that is not a whole number shows the form's message and copies nothing.
+        [Fact]
+        public void RdSAP2009ExtensionFloorCopyStopsAtAStoreyCountThatIsNotWhole()
+        {
+            using (var server = new SQLServer(database.ConnectionString))
+            using (var form = screens.RdSAP2009Form("E2-1EX", server, out int code))
+            {
+                RdSAP2009.SAP2009sqlInterface.sqlSetConnectionString(null);
+                form.NoOfStoreysExtension2.Text = "2.5";
+                form.GroundFloorAreaExtension2.Text = "20";
+                form.GroundFloorHeightExtension2.Text = "2.4";
+                form.GroundFloorPerimeterExtension2.Text = "18";
+                string before = form.FirstFloorAreaExtension2.Text;
+                var shown = ShellJobTests.Answering("OK", () => Click(form, "CopyGroundFloorExtension2_Click"));
+                Assert.Equal(new[] { "Invalid No of Floors", before }, new[] { string.Join("|", shown), form.FirstFloorAreaExtension2.Text });
+            }
+        }
+
         [Fact]
         public void RdSAP2009CommentsMenuInsertsTheStandardPhraseAtTheCaret()
         {
@@ -102,8 +120,11 @@ namespace LifespanTests
                 Field<ComboBox>(form, "DatasetName").Text = "Actual Data, May";
                 EnergyScreenMoreTests.Answer(() => Click(form, "btnCalculateNotional_Click"), "OK", "Yes");
                 RdSAP2009.SAP2009sqlInterface.sqlSetConnectionString(null);
-                System.Data.DataRow saved = server.GetDataRow("select r.[TotalCount], r.[E_AffectedCount] from [P_CarbonInHomes_Def] d inner join [P_CarbonInHomes_Results] r on r.[ProjectCode] = d.[ProjectCode] where d.[AssessmentName] = 'E2-1HA Estate' and r.[DatasetType] = 'Actual Data'");
+                System.Data.DataRow saved = server.GetDataRow("select r.[TotalCount], r.[E_AffectedCount], r.[Current_PrimaryEnergy], r.[Potential_PrimaryEnergy], r.[Potential_PEreduction], r.[Enhanced_PEreduction] from [P_CarbonInHomes_Def] d inner join [P_CarbonInHomes_Results] r on r.[ProjectCode] = d.[ProjectCode] where d.[AssessmentName] = 'E2-1HA Estate' and r.[DatasetType] = 'Actual Data'");
                 Assert.Equal(new[] { 1, 1 }, new[] { ConvertAdapter.ToInt32(saved["TotalCount"]), ConvertAdapter.ToInt32(saved["E_AffectedCount"]) });
+                // The primary energy the chosen measure saved since installed comes off the potential and the enhanced figures.
+                double reduction = ConvertAdapter.ToDouble(saved["Potential_PEreduction"]);
+                Assert.Equal(new[] { true, true, true }, new[] { reduction > 0, Math.Abs(ConvertAdapter.ToDouble(saved["Current_PrimaryEnergy"]) - reduction - ConvertAdapter.ToDouble(saved["Potential_PrimaryEnergy"])) < 0.001, ConvertAdapter.ToDouble(saved["Enhanced_PEreduction"]) == reduction });
             }
         }
 

@@ -735,6 +735,19 @@ namespace LifespanTests
             return report;
         }
 
+        // A package grouped also by postcode, one of the address fields its programmes carry, still builds them.
+        [Fact]
+        public void PackageGroupedByPostcodeBuildsItsProgrammes()
+        {
+            int visit;
+            var report = Package("PG-1", 2034, out visit);
+            var address = new Lifespan.Business_Objects.DataDictionary.SurveyModuleItem(Lifespan.Business_Objects.DataDictionary.LifespanDataSets.PropertyAddress);
+            report.ReportGroupings.Add(new Lifespan.Business_Objects.ConventionalGrouping(address, address.GetFieldItem("Postcode")));
+            report.RunReportQuery();
+            var works = report.GetProgrammes(new System.Collections.Generic.List<string> { "PG-1" });
+            Assert.Equal(new object[] { "PG-1", "CM0^" + visit, 80.0 }, new object[] { works[0].UPRN, works[0].ExternalReference, works[0].Cost });
+        }
+
         [Fact]
         public void SendPackagePostsTheTickedPropertysWorksToTheProject()
         {
