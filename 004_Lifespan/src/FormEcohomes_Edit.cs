@@ -338,6 +338,7 @@ namespace Lifespan
         {
             if (this.ValidateFormData())
             {
+                this.buttonOk.Enabled = false;
                 PropertyAssetsProgressBar bar = new PropertyAssetsProgressBar();
                 bar.LoadFormData(PropertyAssetsProgressBar.OperationType.ProgressBarOnly);
                 this.ResetProgressEvent += new ResetProgressEventDelegate(bar.ResetProgress);
