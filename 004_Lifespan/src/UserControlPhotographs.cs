@@ -61,6 +61,7 @@ namespace Lifespan
 			}
 			listViewPhotographs.Items.Clear();
 			ShowPicture(null);
+			Enabled = false;
 		}
 
 		private static string FilePath(Photograph photograph)
@@ -72,6 +73,7 @@ namespace Lifespan
 		{
 			clearControl();
 			propertyCode = PropertyCode;
+			Enabled = true;
 			SQLServer server = Utilities.CreateSqlServer();
 			try
 			{
