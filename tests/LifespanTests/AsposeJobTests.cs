@@ -137,6 +137,53 @@ namespace LifespanTests
             }
         }
 
+        // UserControlFireAssesment2 fire report of the highlighted assessment alone: its risk protectors are listed.
+        [Fact]
+        public void FireReportOfTheHighlightedAssessmentListsItsProtectors()
+        {
+            using (var server = new SQLServer(database.ConnectionString))
+            using (var fire = new UserControlFireAssesment2())
+            {
+                TwoProperties("FP", server, out int first, out int second);
+                int type = Convert.ToInt32(server.ExecuteScalar("insert into [Lookup - Fire - Types] ([Type]) values ('Stairs'); select @@IDENTITY"));
+                int doors = Convert.ToInt32(server.ExecuteScalar("insert into [Lookup - Fire Descriptions] ([Description], [DescriptionGroup], [Type], [OrderAppearsOnForm]) values ('Fire doors', 'Doors', 'Risk Protection', 1); select @@IDENTITY"));
+                int assessment;
+                do  // one assessment, its code apart from the property's
+                {
+                    assessment = Convert.ToInt32(server.ExecuteScalar("insert into [Surveys - Fire - Assessments] ([PropertyCode], [AssessmentTypeCode], [RoomLocation], [SurveyorName]) values (@p, @t, 'Stairwell', 'F Officer'); select @@IDENTITY",
+                        new SqlParameter("@p", first), new SqlParameter("@t", type)));
+                    if (assessment == first) server.Execute("delete from [Surveys - Fire - Assessments] where [FireAssessmentCode] = @a", new SqlParameter("@a", assessment));
+                } while (assessment == first);
+                server.Execute("insert into [Surveys - Fire - Risk Protectors] ([PropertyCode], [FireAssessmentCode], [FireDescriptionCode], [Compliant], [Priority], [Action], [Cost], [Completed]) values (@p, @a, @d, 'No', 'High', 'Fit self-closer', 250, 0)",
+                    new SqlParameter("@p", first), new SqlParameter("@a", assessment), new SqlParameter("@d", doors));
+                ShellJobTests.PropertyList(server, new[] { first }, first);
+                ModuleScreenTests.Call(fire, "LoadFormData", first);
+                ListView list = ShellJobTests.Field<ListView>(fire, "listViewFireAssesments");
+                IntPtr handle = list.Handle;
+                list.Items[0].Selected = true;
+                string file = Path.Combine(folder, "fire item.doc");
+                MethodInfo method = typeof(UserControlFireAssesment2).GetMethod("fireAssessmentToolStripMenuItem_Click", BindingFlags.NonPublic | BindingFlags.Instance);
+                List<string> shown = null;
+                var open = Application.OpenForms.OfType<PropertyAssetsProgressBar>().ToList();
+                BehindTheLicence.Run(() => shown = ShellJobTests.Answering("OK", () =>
+                {
+                    method.Invoke(fire, new object[] { fire, EventArgs.Empty });
+                    ShellMoreJobTests.WaitFor(() => !Application.OpenForms.OfType<PropertyAssetsProgressBar>().Except(open).Any());
+                }, dialog =>
+                {
+                    ShellJobTests.Field<RadioButton>(dialog, "radioHighlightedItem").Checked = true;
+                    ShellJobTests.Field<TextBox>(dialog, "textFilePath").Text = file;
+                    ShellJobTests.Field<CheckBox>(dialog, "checkLaunch").Checked = false;
+                    ShellJobTests.Field<Button>(dialog, "buttonOK").PerformClick();
+                }), method);
+
+                string[] lines = WordText(file).Split('\n');
+                Assert.True(Array.IndexOf(lines, "FP-1") >= 0, string.Join("\n", shown));
+                Assert.Contains("Fire doors", lines);
+                Assert.Contains("Fit self-closer", lines);
+            }
+        }
+
         // UserControlRdSAP2005 assessment report, behind its licence line.
         [Fact]
         public void RdSAP2005AssessmentMergesEachSurvey()
@@ -157,6 +204,26 @@ namespace LifespanTests
                 string Value(int from, string field) => lines[Array.IndexOf(lines, field, from) + 1];
                 Assert.Equal(new[] { "62", "D", "Yes", "No" }, new[] { "SAPrating", "SAPband", "MainsGasAvailable", "BasementPresent" }.Select(f => Value(one, f)));
                 Assert.Equal(new[] { "38", "F", "No", "No" }, new[] { "SAPrating", "SAPband", "MainsGasAvailable", "BasementPresent" }.Select(f => Value(two, f)));
+            }
+        }
+
+        // UserControlRdSAP2005 assessment report: the rooflight flags print as Yes or No, an unset one as nothing.
+        [Fact]
+        public void RdSAP2005AssessmentPrintsRooflightsAsYesOrNo()
+        {
+            using (var server = new SQLServer(database.ConnectionString))
+            using (var screen = new UserControlRdSAP2005())
+            {
+                TwoProperties("RL", server, out int first, out int second);
+                server.Execute("insert into [983 RdSAP2005-Surveys - Energy Survey - Data Reduced] ([PropertyCode], [BasementPresent], [MainsGasAvailable], [CylinderStatPresent], [SolarHeatingPresent], [PVpresent], [ConservatoryPresent], [ConservatoryDoubleGlazed], [FanAssistedPresent], [Rooflight1], [Rooflight2]) values (@p, 0, 1, 1, 0, 0, 0, 0, 0, 1, 0)",
+                    new SqlParameter("@p", first));
+                ShellJobTests.PropertyList(server, new[] { first }, first);
+                string dialogs = Report(screen, "rdSAP2005AssessmentToolStripMenuItem_Click", Path.Combine(folder, "rooflights.doc"));
+
+                string[] lines = WordText(Path.Combine(folder, "rooflights.doc")).Split('\n');
+                int one = Array.IndexOf(lines, "RL-1");
+                Assert.True(one >= 0, dialogs);
+                Assert.Equal(new[] { "Yes", "No", "" }, new[] { "Rooflight1", "Rooflight2", "Rooflight3" }.Select(f => lines[Array.IndexOf(lines, f, one) + 1]));
             }
         }
 
