@@ -36,7 +36,6 @@ namespace Lifespan
 			// focus and its message is shown.
 			bool cy = true; // commitment to transaction
 			string cb = ""; // collects up control messages
-			int parsedQuantity;
 
 			MaintenanceData mpData = new MaintenanceData();
 			History history = new History();
@@ -132,7 +131,7 @@ namespace Lifespan
 
 				// Text that is not a whole number fails the parse and is reported as a validation
 				// message.
-				if (string.IsNullOrEmpty(RepairQuantity.Text) || !int.TryParse(RepairQuantity.Text, out parsedQuantity) || (parsedQuantity <= 0)) 
+				if (string.IsNullOrEmpty(RepairQuantity.Text) || !IsPositiveInt(RepairQuantity.Text)) 
 				{
 					if (cy == true)
 					{
@@ -142,7 +141,7 @@ namespace Lifespan
 					};
 				};
 
-				if (string.IsNullOrEmpty(RepairUnitCost.Text) || (System.Convert.ToDecimal(RepairUnitCost.Text) <= 0m)) 
+				if (string.IsNullOrEmpty(RepairUnitCost.Text) || !IsPositiveDecimal(RepairUnitCost.Text)) 
 				{
 					if (cy == true)
 					{
@@ -152,7 +151,7 @@ namespace Lifespan
 					};
 				};
 
-				if (string.IsNullOrEmpty(RepairCost.Text) || (System.Convert.ToDecimal(RepairCost.Text) <= 0m)) 
+				if (string.IsNullOrEmpty(RepairCost.Text) || !IsPositiveDecimal(RepairCost.Text)) 
 				{
 					if (cy == true)
 					{
@@ -166,7 +165,7 @@ namespace Lifespan
 				// "0.00.0" is chosen.
 				if (RepairScaffoldCode != "0.00.0")
 				{
-					if (string.IsNullOrEmpty(RepairScaffoldQuantity.Text) || (Convert.ToInt32(RepairScaffoldQuantity.Text) <= 0))
+					if (string.IsNullOrEmpty(RepairScaffoldQuantity.Text) || !IsPositiveInt(RepairScaffoldQuantity.Text))
 					{
 						if (cy == true)
 						{
@@ -179,7 +178,7 @@ namespace Lifespan
 
 				if (RepairScaffoldCode != "0.00.0")
 				{
-					if (string.IsNullOrEmpty(RepairScaffoldCost.Text) || (System.Convert.ToDecimal(RepairScaffoldCost.Text) <= 0m)) 
+					if (string.IsNullOrEmpty(RepairScaffoldCost.Text) || !IsPositiveDecimal(RepairScaffoldCost.Text)) 
 					{
 						if (cy == true)
 						{
@@ -265,7 +264,7 @@ namespace Lifespan
 					};
 				};
 
-				if (string.IsNullOrEmpty(ReplaceQuantity.Text) || !int.TryParse(ReplaceQuantity.Text, out parsedQuantity) || (parsedQuantity <= 0)) 
+				if (string.IsNullOrEmpty(ReplaceQuantity.Text) || !IsPositiveInt(ReplaceQuantity.Text)) 
 				{
 					if (cy == true)
 					{
@@ -275,7 +274,7 @@ namespace Lifespan
 					};
 				};
 
-				if (string.IsNullOrEmpty(ReplaceUnitCost.Text) || (Convert.ToDecimal(ReplaceUnitCost.Text) <= 0m)) 
+				if (string.IsNullOrEmpty(ReplaceUnitCost.Text) || !IsPositiveDecimal(ReplaceUnitCost.Text)) 
 				{
 					if (cy == true)
 					{
@@ -285,7 +284,7 @@ namespace Lifespan
 					};
 				};
 
-				if (string.IsNullOrEmpty(ReplaceCost.Text) || (Convert.ToDecimal(ReplaceCost.Text) <= 0m)) 
+				if (string.IsNullOrEmpty(ReplaceCost.Text) || !IsPositiveDecimal(ReplaceCost.Text)) 
 				{
 					if (cy == true)
 					{
@@ -295,7 +294,7 @@ namespace Lifespan
 					};
 				};
 
-				if (string.IsNullOrEmpty(ReplaceLife.Text) || (Convert.ToInt32(ReplaceLife.Text) <= 0)) 
+				if (string.IsNullOrEmpty(ReplaceLife.Text) || !IsPositiveInt(ReplaceLife.Text)) 
 				{
 					if (cy == true)
 					{
@@ -307,7 +306,7 @@ namespace Lifespan
 
 				if (ReplaceScaffoldCode != "0.00.0")
 				{
-					if (string.IsNullOrEmpty(ReplaceScaffoldQuantity.Text) || (Convert.ToInt32(ReplaceScaffoldQuantity.Text) <= 0))
+					if (string.IsNullOrEmpty(ReplaceScaffoldQuantity.Text) || !IsPositiveInt(ReplaceScaffoldQuantity.Text))
 					{
 						if (cy == true)
 						{
@@ -320,7 +319,7 @@ namespace Lifespan
 
 				if (ReplaceScaffoldCode != "0.00.0")
 				{
-					if (string.IsNullOrEmpty(ReplaceScaffoldCost.Text) || (System.Convert.ToDecimal(ReplaceScaffoldCost.Text) <= 0m)) 
+					if (string.IsNullOrEmpty(ReplaceScaffoldCost.Text) || !IsPositiveDecimal(ReplaceScaffoldCost.Text)) 
 					{
 						if (cy == true)
 						{
