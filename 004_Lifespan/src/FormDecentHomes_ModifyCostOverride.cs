@@ -265,7 +265,7 @@ namespace Lifespan
 					// Do i update this property
 					if (ApplyToSelected.Checked && item.Checked
 					    || ApplyToAll.Checked
-					    || Convert.ToInt32(item.Tag) == this.PropertyCode)
+					    || HighlightedOnly.Checked && Convert.ToInt32(item.Tag) == this.PropertyCode)
 					{
 						// Grab Property
 						var dhcurrent = daoDH.SelectDecentHomes(Convert.ToInt32(item.Tag), SQLServer);
