@@ -53,6 +53,26 @@ namespace LifespanTests
             }
         }
 
+        // An SAP 2001 improvement record with a fractional boiler efficiency is saved whole under a
+        // culture that writes a decimal comma.
+        [Fact]
+        public void Sap2001ImprovementIsSavedUnderADecimalCommaCulture()
+        {
+            System.Globalization.CultureInfo culture = Thread.CurrentThread.CurrentCulture;
+            Thread.CurrentThread.CurrentCulture = new System.Globalization.CultureInfo("de-DE");
+            try
+            {
+                using (var server = new SQLServer(database.ConnectionString))
+                {
+                    new AddressDao().CreateAddress(new Address { UPRN = "E-DC", Address1 = "1 Mill Lane" }, server);
+                    int code = new AddressDao().SelectAddress("E-DC", server).PropertyCode;
+                    new SAP2001EnergyImprovementDao().CreateSAP2001EnergyImprovement(new SAP2001EnergyImprovement { PropertyCode = code, BoilerEfficiency = 0.85 }, server);
+                    Assert.Equal(0.85, new SAP2001EnergyImprovementDao().SelectSAP2001EnergyImprovement(code, server).BoilerEfficiency);
+                }
+            }
+            finally { Thread.CurrentThread.CurrentCulture = culture; }
+        }
+
         // New on the RdSAP 9.91 tab opens a session for the property's UPRN; when the editing window
         // closes, the tab shows the survey the session rated and saved.
         [Fact]

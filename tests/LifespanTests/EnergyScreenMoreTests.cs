@@ -175,6 +175,42 @@ namespace LifespanTests
             }
         }
 
+        // The download window keeps the whole of a certificate the register sends without a length (chunked).
+        [Fact]
+        public void DownloadSentWithoutALengthIsSavedWhole()
+        {
+            var free = new TcpListener(IPAddress.Loopback, 0);
+            free.Start();
+            string address = "http://localhost:" + ((IPEndPoint)free.LocalEndpoint).Port + "/";
+            free.Stop();
+            byte[] certificate = System.Text.Encoding.ASCII.GetBytes("%PDF-1.4 lodged certificate 0920-0040-0000-0000-0003");
+            var register = new HttpListener();
+            register.Prefixes.Add(address);
+            register.Start();
+            register.BeginGetContext(r =>
+            {
+                HttpListenerContext context = register.EndGetContext(r);
+                context.Response.ContentType = "application/pdf";
+                context.Response.SendChunked = true;
+                context.Response.OutputStream.Write(certificate, 0, certificate.Length);
+                context.Response.Close();
+            }, null);
+            string saved = Path.Combine(SystemSettings.TempPath, "0920-0040-0000-0000-0003.pdf");
+            var queue = new FormFileTransfer.FileTransfer();
+            queue.AppendDownload(address + "RetrieveReport.aspx?rrn=0920-0040-0000-0000-0003", saved, null);
+            using (var window = new FormFileTransfer())
+            {
+                window.LoadFormData("Lodged certificate", queue, true);
+                Answer(() =>
+                {
+                    window.Show();
+                    for (int i = 0; i < 200 && window.Visible; i++) { Application.DoEvents(); Thread.Sleep(50); }
+                }, "OK");
+            }
+            register.Close();
+            Assert.Equal(certificate, File.ReadAllBytes(saved));
+        }
+
         // 1a: Copy writes the survey to the ticked properties of the filter.
         [Fact]
         public void RdSAP2005SurveyIsCopiedToTheTickedProperties()

@@ -167,6 +167,18 @@ namespace LifespanTests
         }
 
         [Fact]
+        public void FireAssessmentThatCannotBeReadIsReportedAndItsFormCloses()
+        {
+            using (var form = new FormFireAssessment_Modify(0, 0))
+            {
+                List<string> dialogs = Dialogs(() => form.LoadFormData(-1));
+                form.UpdateParentControl += () => { };
+                Assert.Null(Record.Exception(() => Dialogs(() => { form.Show(); Application.DoEvents(); })));
+                Assert.Equal(new object[] { 1, false }, new object[] { dialogs.Count, form.Visible });
+            }
+        }
+
+        [Fact]
         public void DecentHomesCostOverrideWritesTheStoredValuesBeforeTheNew()
         {
             using (var server = new SQLServer(database.ConnectionString))

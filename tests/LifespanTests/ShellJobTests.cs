@@ -275,6 +275,22 @@ namespace LifespanTests
         }
 
         [Fact]
+        public void DeleteTickedPropertiesKeepsTheUntickedHighlightedProperty()
+        {
+            int ticked = Property(server, "DT-1"), highlighted = Property(server, "DT-2");
+            PropertyList(server, new[] { ticked, highlighted }, ticked);
+            using (var form = new FormAddress_Delete())
+            {
+                form.LoadFormData(highlighted);
+                form.UpdateAddressList += () => { };
+                form.Show();
+                Field<RadioButton>(form, "ApplyToSelected").Checked = true;
+                Answering("Yes", () => Field<Button>(form, "buttonSave").PerformClick());
+            }
+            Assert.Equal(new[] { "DT-2" }, server.GetDataTable("select UPRN from [Surveys - Properties] where UPRN like 'DT-%'").Rows.Cast<System.Data.DataRow>().Select(r => r[0].ToString()));
+        }
+
+        [Fact]
         public void CopyAPropertyMakesANewUprnWithTheAddressAndTheSurveys()
         {
             int source = Property(server, "C-1");

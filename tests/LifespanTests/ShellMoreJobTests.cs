@@ -348,6 +348,29 @@ namespace LifespanTests
         }
 
         [Fact]
+        public void HhsrsCriteriaSearchListsThePropertiesCompliantInTheChosenGroup()
+        {
+            foreach (string[] p in new[] { new[] { "HS-1", "1" }, new[] { "HS-2", "0" } })
+                server.Execute("insert into [Surveys - HHSRS] ([PropertyCode], [R4Compliant]) values (" + Property(server, p[0]) + ", " + p[1] + ")");
+            using (PropertyAssets window = Shown())
+            {
+                Run(window, "buttonFilter_Click");
+                using (Form search = Application.OpenForms.OfType<FilterSearch>().Single())
+                {
+                    Field<CheckBox>(search, "checkBoxClassicSearch").Checked = true;
+                    Field<RadioButton>(search, "radioAttributeTypeHHSRS").PerformClick();
+                    Field<ComboBox>(search, "HHSRStype").Text = "Criteria Compliance";
+                    Run(search, "comboHHSRSCategory_SelectedIndexChanged");
+                    Field<ComboBox>(search, "HHSRSgroup").SelectedItem = "Protection Against Accidents";
+                    Field<ComboBox>(search, "HHSRSvalue").Text = "Compliant";
+                    Answering("OK", () => Field<Button>(search, "buttonFind").PerformClick());
+                    Loaded(window);
+                }
+                Assert.Equal(new[] { "HS-1" }, Utilities.PropertyFilter.AddressItemArray.Select(i => i.Text).Where(t => t.StartsWith("HS-")));
+            }
+        }
+
+        [Fact]
         public void StaffToolsGivesAFireAssessmentWithoutSummaryItsSummary()
         {
             int code = Property(server, "FM-1");
