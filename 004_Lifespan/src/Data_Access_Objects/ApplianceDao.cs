@@ -85,7 +85,9 @@ namespace Lifespan.Data_Access_Objects
 		{
 			ArrayList appliances = new ArrayList();
 			// The list is rebuilt by SafePropertyCodeList rather than pasted in, so only integer
-			// codes reach the IN clause. If no entry parses, the list is an empty string.
+			// codes reach the IN clause. If no entry parses, no appliance is selected.
+			if (SafePropertyCodeList(PropertyCodes).Length == 0)
+				return appliances;
 			string sqlCmd = "select [ApplianceCode],[PropertyCode],[ApplianceID],[FuelType],[Appliance],[ApplianceType],[Location1],[Location2],[BrandName],[ModelName],[Version],[SystemType],[FlueType],[ValveType],[TenantAppliance],[InstalledBy],[InstalledDate],[WarrantyPeriod],[WarrantyExpiryDate],[ServicedByCompanyName],[ServicedByEngineerName],[ServicedByCertificateNumber],[ServiceDate],[ActionRequired],[ActionTaken],[NextServiceDate],[PhotoFilename],[CertificateFilename],[WarrantyFilename],[ServiceComments],[LetterDate1],[LetterDate2],[LetterDate3],[Access1],[Access2],[Access3],[Card1],[Card2],[Card3],[AccessComments],[ServicedByCompanyName2],[ServicedByEngineerName2],[ServicedByCertificateNumber2],[ActionRequired2],[ServiceDate2],[ServicedByCompanyName3],[ServicedByEngineerName3],[ServicedByCertificateNumber3],[ActionRequired3],[ServiceDate3],[ServicedByCompanyName4],[ServicedByEngineerName4],[ServicedByCertificateNumber4],[ActionRequired4],[ServiceDate4],[ServicedByCompanyName5],[ServicedByEngineerName5],[ServicedByCertificateNumber5],[ActionRequired5],[ServiceDate5],[ApplianceNumber],[PhotoPortrait],[CertificatePortrait],[WarrantyPortrait],[ServiceCost],[ServiceCost2],[ServiceCost3],[ServiceCost4],[ServiceCost5],[Updated] from [Surveys - Appliances] where [PropertyCode] in (" + SafePropertyCodeList(PropertyCodes) + ")";
 
 			try

@@ -51,6 +51,8 @@ namespace Lifespan.Data_Access_Objects
         public ArrayList SelectMaintenanceHeaderIn(string PropertyCodes, SQLServer server)
         {
             ArrayList maintenanceheaderin = new ArrayList();
+            if (string.IsNullOrEmpty(SanitizeCodeList(PropertyCodes)))
+                return maintenanceheaderin;
             // The property codes go through SanitizeCodeList before being placed in the IN list.
             // The sort puts rates type menu order first and ActionType last, so entries for the
             // same item and material sit together.

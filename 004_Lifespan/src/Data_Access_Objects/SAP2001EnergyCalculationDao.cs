@@ -75,6 +75,8 @@ namespace Lifespan.Data_Access_Objects
             // The kept codes are joined with commas and no spaces. For the example above, the
             // result is "12,7", which goes inside the in (...) list.
             string safePropertyCodes = string.Join(",", codeList.ToArray());
+            if (codeList.Count == 0)
+                return sap2001energycalculations;
 
             // The column list must keep naming every field the loop below reads, or the lookup by
             // column name fails for the whole call.
