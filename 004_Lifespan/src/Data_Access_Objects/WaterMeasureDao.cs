@@ -92,10 +92,10 @@ namespace Lifespan.Data_Access_Objects
 		/// </summary>
 		public int CreateWaterMeasure(Lifespan.Transfer_Objects.WaterMeasure WaterMeasure, SQLServer server) 
 		{
-			// Cost is appended with the current culture's formatting, so it must format with a dot
-			// as decimal separator for the SQL to parse. @@IDENTITY returns the last identity made
-			// in the session, which can be one a trigger created.
-			string sql = "insert into [Surveys - Water - Measures] ([WaterAssessmentCode],[DescriptionGroup],[Description],[Priority],[Action],[Quantity],[Cost],[Location]) values (" + WaterMeasure.WaterAssessmentCode + ", '" + SqlHelpers.SafeSqlLiteral(WaterMeasure.DescriptionGroup) + "' , '" + SqlHelpers.SafeSqlLiteral(WaterMeasure.Description) + "' , '" + SqlHelpers.SafeSqlLiteral(WaterMeasure.Priority) + "' , '" + SqlHelpers.SafeSqlLiteral(WaterMeasure.Action) + "' , " + WaterMeasure.Quantity + ", " + WaterMeasure.Cost + ", '" + SqlHelpers.SafeSqlLiteral(WaterMeasure.Location) + "'  ); SELECT @@IDENTITY;";
+			// Cost is appended with invariant-culture formatting, so its decimal separator is always
+			// a dot for the SQL to parse. @@IDENTITY returns the last identity made in the session,
+			// which can be one a trigger created.
+			string sql = "insert into [Surveys - Water - Measures] ([WaterAssessmentCode],[DescriptionGroup],[Description],[Priority],[Action],[Quantity],[Cost],[Location]) values (" + WaterMeasure.WaterAssessmentCode + ", '" + SqlHelpers.SafeSqlLiteral(WaterMeasure.DescriptionGroup) + "' , '" + SqlHelpers.SafeSqlLiteral(WaterMeasure.Description) + "' , '" + SqlHelpers.SafeSqlLiteral(WaterMeasure.Priority) + "' , '" + SqlHelpers.SafeSqlLiteral(WaterMeasure.Action) + "' , " + WaterMeasure.Quantity + ", " + WaterMeasure.Cost.ToString(System.Globalization.CultureInfo.InvariantCulture) + ", '" + SqlHelpers.SafeSqlLiteral(WaterMeasure.Location) + "'  ); SELECT @@IDENTITY;";
 
 			try
 			{
@@ -112,7 +112,7 @@ namespace Lifespan.Data_Access_Objects
 		{
 			// The WHERE uses WaterMeasureCode, so the object must come from a read or a create; a
 			// code matching no row updates nothing, without error.
-			string sql = "update [Surveys - Water - Measures] set [WaterAssessmentCode] = " + WaterMeasure.WaterAssessmentCode + ", [DescriptionGroup] = '" + SqlHelpers.SafeSqlLiteral(WaterMeasure.DescriptionGroup) + "' , [Description] = '" + SqlHelpers.SafeSqlLiteral(WaterMeasure.Description) + "' , [Priority] = '" + SqlHelpers.SafeSqlLiteral(WaterMeasure.Priority) + "' , [Action] = '" + SqlHelpers.SafeSqlLiteral(WaterMeasure.Action) + "' , [Quantity] = " + WaterMeasure.Quantity + ", [Cost] = " + WaterMeasure.Cost + ", [Location] = '" + SqlHelpers.SafeSqlLiteral(WaterMeasure.Location) + "'  where [WaterMeasureCode] = " + WaterMeasure.WaterMeasureCode + ";";
+			string sql = "update [Surveys - Water - Measures] set [WaterAssessmentCode] = " + WaterMeasure.WaterAssessmentCode + ", [DescriptionGroup] = '" + SqlHelpers.SafeSqlLiteral(WaterMeasure.DescriptionGroup) + "' , [Description] = '" + SqlHelpers.SafeSqlLiteral(WaterMeasure.Description) + "' , [Priority] = '" + SqlHelpers.SafeSqlLiteral(WaterMeasure.Priority) + "' , [Action] = '" + SqlHelpers.SafeSqlLiteral(WaterMeasure.Action) + "' , [Quantity] = " + WaterMeasure.Quantity + ", [Cost] = " + WaterMeasure.Cost.ToString(System.Globalization.CultureInfo.InvariantCulture) + ", [Location] = '" + SqlHelpers.SafeSqlLiteral(WaterMeasure.Location) + "'  where [WaterMeasureCode] = " + WaterMeasure.WaterMeasureCode + ";";
 
 			try
 			{
