@@ -259,6 +259,34 @@ namespace LifespanTests
             }
         }
 
+        // The rates list keeps each rate's code when a grouping was picked for moving works first.
+        [Fact]
+        public void RatesListKeepsTheRateCodesWhenAGroupingWasPickedForMovingWorks()
+        {
+            PropertyList(server, new[] { Works("CG-1", "Grouped", "2067, 10") });
+            int rate = ConvertAdapter.ToInt32(server.ExecuteScalar("select max([RatesDataCode]) from [Lookup - Rates Data]"));
+            object listed = null;
+            using (var form = new CostModelling())
+            {
+                form.Show();
+                var model = Field<CostModel>(form, "CurrentModel");
+                model.StartYear = 2067;
+                model.EndYear = 2067;
+                RunModels(form, () => Click(form, "MenuItemRefresh_Click"));
+                Answering("OK", () => Click(form, "NewCommandItem_Clicked"), wizard =>
+                {
+                    Field<ComboBox>(wizard, "CommandType").SelectedItem = "Move Works";
+                    Field<ComboBox>(wizard, "GroupingLevels").SelectedIndex = 1;
+                    Field<ComboBox>(wizard, "CommandType").SelectedItem = "Change a Rate";
+                    ListView rates = Field<ListView>(wizard, "ListViewRates");
+                    Wait(() => rates.VirtualListSize > 0);
+                    listed = rates.Items[0].Tag;
+                    Field<Button>(wizard, "Cancel").PerformClick();
+                });
+            }
+            Assert.Equal(rate, listed);
+        }
+
         [Fact]
         public void ModelOpenedFromTheModelManagerIsRun()
         {

@@ -306,6 +306,23 @@ namespace LifespanTests
             Assert.Equal(1234.0, new DecentHomesDao().SelectDecentHomes(copy.PropertyCode, server).TotalCost);
         }
 
+        // A copy takes the fire assessments of a property that has no fire summary.
+        [Fact]
+        public void CopyAPropertyCopiesFireAssessmentsThatHaveNoSummary()
+        {
+            int source = Property(server, "NF-1");
+            int type = ConvertAdapter.ToInt32(server.ExecuteScalar("insert into [Lookup - Fire - Types] ([Type], [MenuOrder]) values ('Kitchen', 1); select @@IDENTITY"));
+            server.Execute("insert into [Surveys - Fire - Assessments] ([PropertyCode], [AssessmentTypeCode], [FloorNumber]) values (" + source + ", " + type + ", '1')");
+            using (var form = new FormCopyProperty())
+            {
+                form.LoadFormData(source);
+                Field<TextBox>(form, "uprn").Text = "NF-2";
+                Assert.True(Save(form));
+            }
+            int copy = new AddressDao().SelectAddress("NF-2", server).PropertyCode;
+            Assert.Equal(1, ConvertAdapter.ToInt32(server.ExecuteScalar("select count(*) from [Surveys - Fire - Assessments] where [PropertyCode] = " + copy)));
+        }
+
         [Fact]
         public void CopyComponentsCopiesTheChosenSurveysToTheTickedProperties()
         {

@@ -328,6 +328,24 @@ namespace LifespanTests
             Assert.Equal(new object[] { "admin", "JM-1" }, new object[] { saved.UserName, saved.DeserialiseCustomFilterContainer(saved.FilterDesignXml).CustomFilters[0].BuildHumanQuery().Trim() });
         }
 
+        // A filter saved again from the same window keeps the change instead of being refused as a duplicate.
+        [Fact]
+        public void CustomFilterSavedAgainFromTheSameWindowKeepsTheChange()
+        {
+            ShellJobTests.PropertyList(server, new int[0]);
+            Utilities.PropertyFilter.CustomFilters.Add(UprnFilter("TS-1"));
+            using (var form = new CustomFilters())
+            {
+                form.Show();
+                Field<TextBox>(form, "FilterName").Text = "Saved twice";
+                Answering("OK", () => Field<Button>(form, "SaveForJustMe").PerformClick());
+                Field<CheckBox>(form, "ExcludeSold").Checked = !Field<CheckBox>(form, "ExcludeSold").Checked;
+                Answering("OK", () => Field<Button>(form, "SaveForJustMe").PerformClick());
+                var saved = new Lifespan.Data_Access_Objects.CustomFilterDesignDao().SelectMultipleCustomFilterDesign(server).Single(d => d.Name == "Saved twice");
+                Assert.Equal(Field<CheckBox>(form, "ExcludeSold").Checked, saved.DeserialiseCustomFilterContainer(saved.FilterDesignXml).AssetFilters.ExcludeSold);
+            }
+        }
+
         [Fact]
         public void ClassicFilterFindListsThePropertiesOfThePostcode()
         {
@@ -836,6 +854,23 @@ namespace LifespanTests
                 Func<Lifespan.Business_Objects.AbstractReport> shown = () => Field<Lifespan.Business_Objects.AbstractReport>(form, "CurrentReport");
                 WaitFor(() => shown().ReportTable.Rows.Count > 1);
                 Assert.Equal(new object[] { "Gutters 2033", "RW-1" }, new object[] { shown().ReportName, shown().ReportTable.Rows[1][1] });
+            }
+        }
+
+        // A click on the tick column's header leaves the package's rows as they are.
+        [Fact]
+        public void PackageHeaderClickOnTheTickColumnLeavesTheRowsAsTheyAre()
+        {
+            int visit;
+            var report = Package("HC-1", 2034, out visit);
+            using (var form = new CustomReports_ProjectManagement())
+            {
+                form.LoadFormData(report, new Lifespan.Transfer_Objects.CustomReportDesign());
+                form.Show();
+                WaitFor(() => report.ReportTable.Rows.Count > 1);
+                string before = string.Join("|", report.ReportTable.Rows.Cast<System.Data.DataRow>().Select(r => r[0]));
+                Run(form, "ReportGridView_CellContentClick", Field<DataGridView>(form, "ReportGridView"), new DataGridViewCellEventArgs(0, -1));
+                Assert.Equal(before, string.Join("|", report.ReportTable.Rows.Cast<System.Data.DataRow>().Select(r => r[0])));
             }
         }
 
