@@ -18,9 +18,9 @@ Partial Public Class RdSAP2009Calculations
         Dim RE_Booster As New RdSAP2009Data
         Dim RE_Retest As New RdSAP2009Data
         Dim Energy_Booster As New SAP2009Data
-        Dim Calculations_Booster As New SAP2009Calculations.a
+        Dim Calculations_Booster As New SAP2009Calculations.SAP2009Calc
         Dim Energy_Retest As New SAP2009Data
-        Dim Calculations_Retest As New SAP2009Calculations.a
+        Dim Calculations_Retest As New SAP2009Calculations.SAP2009Calc
         ' s_NA stays in place when the roof is not slated or its insulation type is known, so only
         ' the explicit type and thickness tests decide for that part.
         Dim sLoftNormal As String = s_NA

@@ -14,7 +14,7 @@ Partial Public Class RdSAP2009Calculations
     ''' </summary>
     Public Sub RDCalculateEnergyBanding(ByVal objRdData As RdSAP2009Data, _
                                        ByRef objData As SAP2009Calculations.SAP2009Data, _
-                                       ByRef objCalc As SAP2009Calculations.a, _
+                                       ByRef objCalc As SAP2009Calculations.SAP2009Calc, _
                                        ByRef objBanding As SAP2009Calculations.SAP2009EnergyBanding)
 
         Dim dblTempArea As Double

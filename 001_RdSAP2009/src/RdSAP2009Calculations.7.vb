@@ -15,7 +15,7 @@ Partial Public Class RdSAP2009Calculations
     ''' Each Save parameter pairs with the Enhanced one after it, in the same order RestoreData
     ''' uses, so one argument list serves both calls.
     ''' </summary>
-    Private Sub SaveData(ByRef RE_Save As RdSAP2009Data, ByVal RE_Enhanced As RdSAP2009Data, ByRef Energy_Save As SAP2009Data, ByVal Energy_Enhanced As SAP2009Data, ByRef Calculations_Save As a, ByVal Calculations_Enhanced As a, ByRef RE_Save2 As RdSAP2009Data, ByVal RE_Enhanced2 As RdSAP2009Data, ByRef Energy_Save2 As SAP2009Data, ByVal Energy_Enhanced2 As SAP2009Data, ByRef Calculations_Save2 As a, ByVal Calculations_Enhanced2 As a)
+    Private Sub SaveData(ByRef RE_Save As RdSAP2009Data, ByVal RE_Enhanced As RdSAP2009Data, ByRef Energy_Save As SAP2009Data, ByVal Energy_Enhanced As SAP2009Data, ByRef Calculations_Save As SAP2009Calc, ByVal Calculations_Enhanced As SAP2009Calc, ByRef RE_Save2 As RdSAP2009Data, ByVal RE_Enhanced2 As RdSAP2009Data, ByRef Energy_Save2 As SAP2009Data, ByVal Energy_Enhanced2 As SAP2009Data, ByRef Calculations_Save2 As SAP2009Calc, ByVal Calculations_Enhanced2 As SAP2009Calc)
 
         '*****************************************************************************************
         'Procedure : SaveData
@@ -39,7 +39,7 @@ Partial Public Class RdSAP2009Calculations
     ''' <summary>
     ''' Mirror of SaveData. Here the Enhanced parameters are ByRef and receive the saved values.
     ''' </summary>
-    Private Sub RestoreData(ByVal RE_Save As RdSAP2009Data, ByRef RE_Enhanced As RdSAP2009Data, ByVal Energy_Save As SAP2009Data, ByRef Energy_Enhanced As SAP2009Data, ByVal Calculations_Save As a, ByRef Calculations_Enhanced As a, ByVal RE_Save2 As RdSAP2009Data, ByRef RE_Enhanced2 As RdSAP2009Data, ByVal Energy_Save2 As SAP2009Data, ByRef Energy_Enhanced2 As SAP2009Data, ByVal Calculations_Save2 As a, ByRef Calculations_Enhanced2 As a)
+    Private Sub RestoreData(ByVal RE_Save As RdSAP2009Data, ByRef RE_Enhanced As RdSAP2009Data, ByVal Energy_Save As SAP2009Data, ByRef Energy_Enhanced As SAP2009Data, ByVal Calculations_Save As SAP2009Calc, ByRef Calculations_Enhanced As SAP2009Calc, ByVal RE_Save2 As RdSAP2009Data, ByRef RE_Enhanced2 As RdSAP2009Data, ByVal Energy_Save2 As SAP2009Data, ByRef Energy_Enhanced2 As SAP2009Data, ByVal Calculations_Save2 As SAP2009Calc, ByRef Calculations_Enhanced2 As SAP2009Calc)
 
         '*****************************************************************************************
         'Procedure : RestoreData
@@ -134,7 +134,7 @@ Partial Public Class RdSAP2009Calculations
         Return strRoofConstruction = "Pitched (Thatched)"
     End Function
 
-    Private Function IsHeatingSuperseded(ByVal RE_Normal As RdSAP2009Data, ByVal Calculations_Normal As a) As Boolean
+    Private Function IsHeatingSuperseded(ByVal RE_Normal As RdSAP2009Data, ByVal Calculations_Normal As SAP2009Calc) As Boolean
 
         '*****************************************************************************************
         'Procedure : IsHeatingSuperseded
@@ -204,7 +204,7 @@ Partial Public Class RdSAP2009Calculations
 
     End Function
 
-    Private Function IsMeasureRecommended_T(ByVal RE_Normal As RdSAP2009Data, ByVal Calculations_Normal As a) As Boolean
+    Private Function IsMeasureRecommended_T(ByVal RE_Normal As RdSAP2009Data, ByVal Calculations_Normal As SAP2009Calc) As Boolean
 
         '*****************************************************************************************
         'Procedure : IsMeasureRecommended_T
@@ -413,7 +413,7 @@ Partial Public Class RdSAP2009Calculations
     ''' Both ByRef flags are only ever set to True here and never cleared, so the caller must reset
     ''' them to False before each call.
     ''' </summary>
-    Sub SwitchHeatingSystemsElements(ByRef pReducedData As RdSAP2009Data, ByVal pData As SAP2009Data, ByVal pCalculations As a, ByRef fMainHeatingSwitched As Boolean, ByRef fSecondaryHeatingSwitched As Boolean)
+    Sub SwitchHeatingSystemsElements(ByRef pReducedData As RdSAP2009Data, ByVal pData As SAP2009Data, ByVal pCalculations As SAP2009Calc, ByRef fMainHeatingSwitched As Boolean, ByRef fSecondaryHeatingSwitched As Boolean)
 
         '*****************************************************************************************
         'Procedure : SwitchHeatingSystemsElements

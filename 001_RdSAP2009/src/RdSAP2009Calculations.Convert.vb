@@ -101,7 +101,7 @@ Partial Public Class RdSAP2009Calculations
         End Select
     End Function
 
-    Public Function CalculateRDSAP2009(ByRef objRdData As RdSAP2009Data, ByRef objData As SAP2009Data, ByRef objCalc As a, ByVal intCalculationType As sapCalculationType, ByVal fShowErrorMessage As Boolean, ByVal dblSolarVolume As Double, ByVal strWaterHeatingFuel As String) As Boolean
+    Public Function CalculateRDSAP2009(ByRef objRdData As RdSAP2009Data, ByRef objData As SAP2009Data, ByRef objCalc As SAP2009Calc, ByVal intCalculationType As sapCalculationType, ByVal fShowErrorMessage As Boolean, ByVal dblSolarVolume As Double, ByVal strWaterHeatingFuel As String) As Boolean
         Dim r As RdSAP2009Data = objRdData
         CalculateRDSAP2009_Initialise()
         objData = New SAP2009Data

@@ -14,9 +14,9 @@ Partial Public Class RdSAP2009Calculations
 
     Private Delegate Function MeasureChange(ByRef RE As RdSAP2009Data, ByVal Energy_Normal As SAP2009Data) As Boolean
 
-    Public Function RDCalculateImprovementMeasures(ByVal RE_Normal As RdSAP2009Data, ByVal Calculations_Normal As a, ByRef RE_Enhanced As RdSAP2009Data, ByRef Energy_Enhanced As SAP2009Data, ByRef Calculations_Enhanced As a, ByRef IM As SAP2009Improvements, ByRef EnergyUse As SAP2009EnergyUse, ByVal intCalculationType As sapCalculationType, ByVal fShowErrorMessage As Boolean) As Boolean
+    Public Function RDCalculateImprovementMeasures(ByVal RE_Normal As RdSAP2009Data, ByVal Calculations_Normal As SAP2009Calc, ByRef RE_Enhanced As RdSAP2009Data, ByRef Energy_Enhanced As SAP2009Data, ByRef Calculations_Enhanced As SAP2009Calc, ByRef IM As SAP2009Improvements, ByRef EnergyUse As SAP2009EnergyUse, ByVal intCalculationType As sapCalculationType, ByVal fShowErrorMessage As Boolean) As Boolean
         Dim Energy_Normal As New SAP2009Data
-        Dim Calc_Normal As a = Nothing
+        Dim Calc_Normal As SAP2009Calc = Nothing
         Dim RE_Base As RdSAP2009Data = RE_Normal
         fCalculateImprovements = True
         IM = New SAP2009Improvements
@@ -189,7 +189,7 @@ Partial Public Class RdSAP2009Calculations
 
         ' U, V and the current energy use, on the SAP data; the potential energy use is that of the
         ' dwelling after M, at the latest fuel prices as there.
-        Dim Calculations_Enhanced2 As a = Nothing, Energy_Potential As SAP2009Data = Nothing, Calc_Potential As a = Nothing
+        Dim Calculations_Enhanced2 As SAP2009Calc = Nothing, Energy_Potential As SAP2009Data = Nothing, Calc_Potential As SAP2009Calc = Nothing
         Dim fOK As Boolean = CalculateImprovementMeasures(Energy_Normal, Energy_Enhanced, Calculations_Enhanced, IM, EnergyUse, Calculations_Enhanced2)
         UseLatestFuelPrices = True
         If CalculateRDSAP2009(RE_Potential, Energy_Potential, Calc_Potential, intCalculationType, False) Then CalculateEnergyUse(Energy_Potential, Calc_Potential, EnergyUse.Potential_EnergyUse, EnergyUse.Potential_CO2Emissions, EnergyUse.Potential_LightingCost, EnergyUse.Potential_HeatingCost, EnergyUse.Potential_HWCost)
@@ -234,14 +234,14 @@ Partial Public Class RdSAP2009Calculations
         Return fOK
     End Function
 
-    Private Sub TryMeasure(ByVal strLetter As String, ByVal intRecNumber As Integer, ByRef RE_Enhanced As RdSAP2009Data, ByRef Energy_Enhanced As SAP2009Data, ByRef Calculations_Enhanced As a, ByVal Energy_Normal As SAP2009Data, ByRef IM As SAP2009Improvements, ByVal intCalculationType As sapCalculationType, ByVal fnChange As MeasureChange)
+    Private Sub TryMeasure(ByVal strLetter As String, ByVal intRecNumber As Integer, ByRef RE_Enhanced As RdSAP2009Data, ByRef Energy_Enhanced As SAP2009Data, ByRef Calculations_Enhanced As SAP2009Calc, ByVal Energy_Normal As SAP2009Data, ByRef IM As SAP2009Improvements, ByVal intCalculationType As sapCalculationType, ByVal fnChange As MeasureChange)
         Dim RE_Try As RdSAP2009Data = RE_Enhanced
         If Not fnChange(RE_Try, Energy_Normal) Then
             Return
         End If
         strImprovementMeasure = strLetter
         Dim Energy_Try As SAP2009Data = Nothing
-        Dim Calc_Try As a = Nothing
+        Dim Calc_Try As SAP2009Calc = Nothing
         If Not CalculateRDSAP2009(RE_Try, Energy_Try, Calc_Try, intCalculationType, False) Then
             SetMeasure(IM, strLetter, "Status", "NA")
             Return

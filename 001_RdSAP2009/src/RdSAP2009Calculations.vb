@@ -386,7 +386,7 @@ Partial Public Class RdSAP2009Calculations
 
     Public Function CalculateRDSAP2009(ByRef objRdData As RdSAP2009Data, _
             ByRef objData As SAP2009Data, _
-            ByRef objCalc As SAP2009Calculations.a, _
+            ByRef objCalc As SAP2009Calculations.SAP2009Calc, _
             ByVal intCalculationType As SAP2009Calculations.sapCalculationType, _
             ByVal fShowErrorMessage As Boolean) As Boolean
 

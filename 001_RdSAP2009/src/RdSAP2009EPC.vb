@@ -19,7 +19,7 @@ Public Class RdSAP2009EPC
     Private ReadOnly objUD As SAP2009General.UserDetails
     Private ReadOnly objSD As SAP2009General.SchemeDetails
     Private ReadOnly objRdData As RdSAP2009Data
-    Private ReadOnly objCalc As SAP2009Calculations.a
+    Private ReadOnly objCalc As SAP2009Calculations.SAP2009Calc
     Private ReadOnly objData As SAP2009Calculations.SAP2009Data
     Private ReadOnly aAddenda() As String
     Private ReadOnly strRRN As String
@@ -35,7 +35,7 @@ Public Class RdSAP2009EPC
     Private Shared ReadOnly aEEColours() As XColor = {XColor.FromArgb(0, 128, 84), XColor.FromArgb(25, 180, 89), XColor.FromArgb(141, 206, 70), XColor.FromArgb(255, 213, 0), XColor.FromArgb(252, 170, 101), XColor.FromArgb(239, 128, 35), XColor.FromArgb(233, 21, 59)}
     Private Shared ReadOnly aEIColours() As XColor = {XColor.FromArgb(206, 232, 250), XColor.FromArgb(165, 212, 245), XColor.FromArgb(105, 180, 232), XColor.FromArgb(40, 140, 210), XColor.FromArgb(150, 150, 150), XColor.FromArgb(110, 110, 110), XColor.FromArgb(70, 70, 70)}
 
-    Public Sub New(ByVal objRHI As SAP2009Calculations.SAP2009HeatDemand, ByVal objIM As SAP2009Calculations.SAP2009Improvements, ByVal objEnergyUse As SAP2009Calculations.SAP2009EnergyUse, ByVal objBanding As SAP2009Calculations.SAP2009EnergyBanding, ByVal objRec As SAP2009Outputs.SAP2009Recommendations, ByVal objProject As SAP2009Calculations.SAP2009Project, ByVal objUD As SAP2009General.UserDetails, ByVal objSD As SAP2009General.SchemeDetails, ByVal objRdData As RdSAP2009Data, ByVal objCalc As SAP2009Calculations.a, ByVal objData As SAP2009Calculations.SAP2009Data, ByVal AddendaItemText() As String, ByVal strRRN As String, ByVal strRPDText As String)
+    Public Sub New(ByVal objRHI As SAP2009Calculations.SAP2009HeatDemand, ByVal objIM As SAP2009Calculations.SAP2009Improvements, ByVal objEnergyUse As SAP2009Calculations.SAP2009EnergyUse, ByVal objBanding As SAP2009Calculations.SAP2009EnergyBanding, ByVal objRec As SAP2009Outputs.SAP2009Recommendations, ByVal objProject As SAP2009Calculations.SAP2009Project, ByVal objUD As SAP2009General.UserDetails, ByVal objSD As SAP2009General.SchemeDetails, ByVal objRdData As RdSAP2009Data, ByVal objCalc As SAP2009Calculations.SAP2009Calc, ByVal objData As SAP2009Calculations.SAP2009Data, ByVal AddendaItemText() As String, ByVal strRRN As String, ByVal strRPDText As String)
         Me.objRHI = objRHI : Me.objIM = objIM : Me.objEnergyUse = objEnergyUse : Me.objBanding = objBanding
         Me.objRec = objRec : Me.objProject = objProject : Me.objUD = objUD : Me.objSD = objSD
         Me.objRdData = objRdData : Me.objCalc = objCalc : Me.objData = objData

@@ -502,7 +502,7 @@ Partial Public Class SAP2009Calculations
     End Structure
 
     ''' <summary>The SAP 2009 worksheet: one field per worksheet box (dblFieldNNN), monthly arrays (aFieldNNN, 12 months, index 0-11) and fuel prices/factors.</summary>
-    Public Structure a
+    Public Structure SAP2009Calc
         Public _dblEspace As Double
         Public _dblEwater As Double
         Public _dblResponsiveness As Double

@@ -176,9 +176,9 @@ Partial Public Class SAP2009Calculations
     ''' objData. sapCalculationType_RHI gives the heat demand with the standard (not actual)
     ''' heating pattern. Returns False and sets ErrorMessage when the data cannot be rated.
     ''' </summary>
-    Public Function CalculateSAP2009(ByRef objData As SAP2009Data, ByRef objCalc As a, ByVal intCalculationType As sapCalculationType, ByVal fShowErrorMessage As Boolean) As Boolean
+    Public Function CalculateSAP2009(ByRef objData As SAP2009Data, ByRef objCalc As SAP2009Calc, ByVal intCalculationType As sapCalculationType, ByVal fShowErrorMessage As Boolean) As Boolean
         ErrorMessage = ""
-        objCalc = New a
+        objCalc = New SAP2009Calc
         Dim m As Integer
         With objCalc
             ReDim .aField22(11) : ReDim .aField22a(11) : ReDim .aField22b(11) : ReDim .aField25(11)
@@ -195,12 +195,12 @@ Partial Public Class SAP2009Calculations
         End With
         ' Every other monthly array of the worksheet starts as twelve zero months.
         Dim objBoxed As ValueType = objCalc   ' not Object: Visual Basic copies a boxed structure passed as Object
-        For Each objField As Reflection.FieldInfo In GetType(a).GetFields()
+        For Each objField As Reflection.FieldInfo In GetType(SAP2009Calc).GetFields()
             If objField.FieldType.IsArray AndAlso objField.FieldType.GetArrayRank() = 1 AndAlso objField.GetValue(objBoxed) Is Nothing Then
                 objField.SetValue(objBoxed, Array.CreateInstance(objField.FieldType.GetElementType(), 12))
             End If
         Next
-        objCalc = CType(objBoxed, a)
+        objCalc = CType(objBoxed, SAP2009Calc)
 
         '--- 1. Dimensions: floors are the InternalFloor envelopes (area, storey height).
         Dim dblTFA As Double = 0, dblVolume As Double = 0, intStoreys As Integer = 0
@@ -590,7 +590,7 @@ Partial Public Class SAP2009Calculations
     End Function
 
     ''' <summary>Sections 9a-13a for individual heating systems.</summary>
-    Private Sub CalculateIndividual(ByRef objData As SAP2009Data, ByRef objCalc As a)
+    Private Sub CalculateIndividual(ByRef objData As SAP2009Data, ByRef objCalc As SAP2009Calc)
         Dim m As Integer
         Dim strTariff As String = If(objData.ElectricityTariff = vbNullString, Tariff_Standard, objData.ElectricityTariff)
         Dim fSecondary As Boolean = objData.SecondaryHeatingType <> vbNullString And objData.SecondaryHeatingType <> "None" And objData.SecondaryHeatingType <> s_NA
@@ -755,7 +755,7 @@ Partial Public Class SAP2009Calculations
     End Sub
 
     ''' <summary>Sections 9b-13b for community heating: heat from the scheme's sources through the network.</summary>
-    Private Sub CalculateCommunity(ByRef objData As SAP2009Data, ByRef objCalc As a)
+    Private Sub CalculateCommunity(ByRef objData As SAP2009Data, ByRef objCalc As SAP2009Calc)
         Dim aSources() As String = {objData.CommunityHeatingSource1, objData.CommunityHeatingSource2, objData.CommunityHeatingSource3, objData.CommunityHeatingSource4, objData.CommunityHeatingSource5}
         Dim aFuels() As String = {objData.CommunityHeatingFuel1, objData.CommunityHeatingFuel2, objData.CommunityHeatingFuel3, objData.CommunityHeatingFuel4, objData.CommunityHeatingFuel5}
         Dim aEff() As Double = {objData.CommunityHeatingEfficiency1, objData.CommunityHeatingEfficiency2, objData.CommunityHeatingEfficiency3, objData.CommunityHeatingEfficiency4, objData.CommunityHeatingEfficiency5}

@@ -12,7 +12,7 @@ Partial Public Class SAP2009Outputs
     ''' state intY, aCol and objGFX. objCalc._fStoragePresent is set in section 5 and read again in
     ''' section 6, so those two sections must keep this order.
     ''' </summary>
-    Private Sub SaveBRegs(objData As SAP2009Calculations.SAP2009Data, ByRef objCalc As SAP2009Calculations.a, objCalcDER As SAP2009Calculations.a)
+    Private Sub SaveBRegs(objData As SAP2009Calculations.SAP2009Data, ByRef objCalc As SAP2009Calculations.SAP2009Calc, objCalcDER As SAP2009Calculations.SAP2009Calc)
 
         ' Slots 1 to 5 hold walls, party walls, floors, roofs and curtain walls or openings. Slot
         ' 0 is never used.

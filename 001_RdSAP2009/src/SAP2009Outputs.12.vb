@@ -22,7 +22,7 @@ Partial Public Class SAP2009Outputs
     ''' figures come from the objCalc arrays, so the calculation must have run on the same objData
     ''' first.
     ''' </summary>
-    Private Sub SaveOverheating(ByVal objData As SAP2009Calculations.SAP2009Data, ByVal objCalc As SAP2009Calculations.a)
+    Private Sub SaveOverheating(ByVal objData As SAP2009Calculations.SAP2009Data, ByVal objCalc As SAP2009Calculations.SAP2009Calc)
 
         DrawSectionHeading("1. Overheating Assessment Data")
 
@@ -306,7 +306,7 @@ Partial Public Class SAP2009Outputs
 
 
     Private Sub SaveZCHCertificate(ByVal objData As SAP2009Calculations.SAP2009Data,
-                                   ByVal objCalc As SAP2009Calculations.a)
+                                   ByVal objCalc As SAP2009Calculations.SAP2009Calc)
 
     End Sub
 

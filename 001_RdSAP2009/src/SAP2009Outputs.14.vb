@@ -19,7 +19,7 @@ Partial Public Class SAP2009Outputs
     ''' up to at least index 9, and intY must hold the starting position. Because intY is a field,
     ''' the position reached here carries on to whatever is drawn next.
     ''' </summary>
-    Private Sub SaveImprovementsRDSAP(ByVal objData As SAP2009Data, ByVal objCalc As a, ByVal objIM As SAP2009Improvements)
+    Private Sub SaveImprovementsRDSAP(ByVal objData As SAP2009Data, ByVal objCalc As SAP2009Calc, ByVal objIM As SAP2009Improvements)
 
         intY = intY + 10
 

@@ -18,7 +18,7 @@ Partial Public Class SAP2009Outputs
     ''' is a series of DrawString calls for its cells, closed by one DrawStringY call. The order of
     ''' calls within a row therefore decides which cells share a line.
     ''' </summary>
-    Private Sub SaveEPCDataRDSAP(ByVal objData As SAP2009Calculations.SAP2009Data, ByVal objCalc As SAP2009Calculations.a, ByVal objEnergyUse As SAP2009Calculations.SAP2009EnergyUse, ByVal objBanding As SAP2009Calculations.SAP2009EnergyBanding, ByVal objIM As SAP2009Calculations.SAP2009Improvements, ByVal objHeatDemand As SAP2009Calculations.SAP2009HeatDemand)
+    Private Sub SaveEPCDataRDSAP(ByVal objData As SAP2009Calculations.SAP2009Data, ByVal objCalc As SAP2009Calculations.SAP2009Calc, ByVal objEnergyUse As SAP2009Calculations.SAP2009EnergyUse, ByVal objBanding As SAP2009Calculations.SAP2009EnergyBanding, ByVal objIM As SAP2009Calculations.SAP2009Improvements, ByVal objHeatDemand As SAP2009Calculations.SAP2009HeatDemand)
         Dim arrSplit() As String
         Dim strInfo As String
         Dim dblSaving As Double

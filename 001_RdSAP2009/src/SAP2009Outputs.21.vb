@@ -17,7 +17,7 @@ Partial Public Class SAP2009Outputs
     ''' and all default to False.
     ''' </summary>
     Public Sub CalculateEnergyBanding(ByVal objData As SAP2009Data, _
-ByVal objCalc As SAP2009Calculations.a, _
+ByVal objCalc As SAP2009Calculations.SAP2009Calc, _
 ByRef objBanding As SAP2009EnergyBanding, _
 Optional ByVal fMainHeatingSwitched As Boolean = False, _
 Optional ByVal fMainHeatingAssumed As Boolean = False, _

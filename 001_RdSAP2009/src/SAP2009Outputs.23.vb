@@ -24,16 +24,16 @@ Partial Public Class SAP2009Outputs
     ''' Lighting and solar water heating are tried only when they come in unrated: the RdSAP driver
     ''' rates them in their letter places and hands in the dwelling with them.
     ''' </summary>
-    Public Function CalculateImprovementMeasures(ByRef Energy_Normal As SAP2009Data, ByRef Energy_Enhanced As SAP2009Data, ByRef Calculations_Enhanced As a, ByRef IM As SAP2009Improvements, ByRef EnergyUse As SAP2009EnergyUse, ByRef Calculations_Enhanced2 As a) As Boolean
+    Public Function CalculateImprovementMeasures(ByRef Energy_Normal As SAP2009Data, ByRef Energy_Enhanced As SAP2009Data, ByRef Calculations_Enhanced As SAP2009Calc, ByRef IM As SAP2009Improvements, ByRef EnergyUse As SAP2009EnergyUse, ByRef Calculations_Enhanced2 As SAP2009Calc) As Boolean
 
         Dim Energy_Current As New SAP2009Data
         Dim Energy_Normal2 As New SAP2009Data
-        Dim Calculations_Current As New SAP2009Outputs.a
+        Dim Calculations_Current As New SAP2009Outputs.SAP2009Calc
 
         Dim Energy_Type1_Before As New SAP2009Data
         Dim Energy_Type1_After As New SAP2009Data
-        Dim Calculations_Type1 As SAP2009Outputs.a
-        Dim Calculations_Type2 As SAP2009Outputs.a
+        Dim Calculations_Type1 As SAP2009Outputs.SAP2009Calc
+        Dim Calculations_Type2 As SAP2009Outputs.SAP2009Calc
         Dim hasGasCombiBoiler As Boolean
         Dim dblEfficiency1 As Double
         Dim dblEfficiency2 As Double
@@ -605,7 +605,7 @@ Partial Public Class SAP2009Outputs
     ''' Fills energy use, CO2 and the three cost figures from a finished calculation. Individual
     ''' main heating reads the 2xx worksheet fields; other heating reads the 3xx set.
     ''' </summary>
-    Public Sub CalculateEnergyUse(ByVal objData As SAP2009Data, ByVal objCalc As a, ByRef dblEnergyUse As Double, ByRef dblCO2Emissions As Double, ByRef dblLightingCost As Double, ByRef dblHeatingCost As Double, ByRef dblHWCost As Double)
+    Public Sub CalculateEnergyUse(ByVal objData As SAP2009Data, ByVal objCalc As SAP2009Calc, ByRef dblEnergyUse As Double, ByRef dblCO2Emissions As Double, ByRef dblLightingCost As Double, ByRef dblHeatingCost As Double, ByRef dblHWCost As Double)
         dblEnergyUse = RoundUp(objData.PrimaryEnergyM2, 0)
 
         If IsMH_Individual(objData.PrimaryHeatingType) Then

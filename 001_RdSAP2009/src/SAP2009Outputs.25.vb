@@ -14,7 +14,7 @@ Partial Public Class SAP2009Outputs
     ''' so the element order here is the order in the report.
     ''' </summary>
     Private Sub PopulateSAPHeating(ByVal objData As SAP2009Calculations.SAP2009Data,
-                                   ByVal objCalc As SAP2009Calculations.a,
+                                   ByVal objCalc As SAP2009Calculations.SAP2009Calc,
                                    ByVal objRdData As RdSAP2009Data,
                                    ByVal objWriter As System.Xml.XmlWriter,
                                    ByVal strPrefix As String, ByVal strNS As String)

@@ -17,7 +17,7 @@ Partial Public Class SAP2009Outputs
     Private Sub SaveCalculations( _
         ByVal intOutputType As sapOutputType, _
         ByVal objData As SAP2009Data, _
-        ByRef objCalc As a)
+        ByRef objCalc As SAP2009Calc)
 
         DrawSectionHeading("1. Overall Dwelling Dimensions")
         ' The bookmark uses objPage as it stands after the heading is drawn. Keep each

@@ -22,7 +22,7 @@ Partial Public Class SAP2009Outputs
     Private Sub SaveCalculationsIndividual( _
    ByVal intOutputType As sapOutputType, _
    ByVal objData As SAP2009Data, _
-   ByVal objCalc As SAP2009Calculations.a)
+   ByVal objCalc As SAP2009Calculations.SAP2009Calc)
 
 
         ' Outlines.Add reads objPage at the moment it is called. Keep each bookmark directly after

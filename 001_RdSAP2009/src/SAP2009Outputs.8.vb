@@ -14,7 +14,7 @@ Partial Public Class SAP2009Outputs
     ''' 11b only for SAP and SAPI. The order of calls is the order of rows on the page, because each
     ''' call draws at the shared Y position and some also move it down.
     ''' </summary>
-    Private Sub SaveCalculationsCommunity(ByVal intOutputType As sapOutputType, ByVal objData As SAP2009Data, ByVal objCalc As a)
+    Private Sub SaveCalculationsCommunity(ByVal intOutputType As sapOutputType, ByVal objData As SAP2009Data, ByVal objCalc As SAP2009Calc)
         DrawSectionHeading("9b. Energy Requirements - Community Heating Scheme")
         ' Adds a bookmark for the section to the PDF outline, pointing at objPage; True leaves the
         ' entry open.

@@ -15,7 +15,7 @@ Partial Public Class SAP2009Outputs
     ''' and &lt;&gt; between strings, and Select Case on strings, case-insensitive. That is why
     ''' "On/Off" from the product tables and "On/off" from user input give the same burner code.
     ''' </summary>
-    Public Sub SaveXMLRDSAP(ByVal strFileName As String, ByVal objProject As SAP2009Calculations.SAP2009Project, ByVal objData As SAP2009Calculations.SAP2009Data, ByVal objCalc As SAP2009Calculations.a, ByVal objBanding As SAP2009Calculations.SAP2009EnergyBanding, ByVal objEnergyUse As SAP2009Calculations.SAP2009EnergyUse, ByVal objIM As SAP2009Calculations.SAP2009Improvements, ByVal objRHI As SAP2009Calculations.SAP2009HeatDemand, ByVal objRdData As RdSAP2009Data, ByVal objRec As SAP2009Outputs.SAP2009Recommendations, ByVal objSD As SAP2009General.SchemeDetails, ByVal objUD As SAP2009General.UserDetails, ByVal RPDText As String, ByVal AddendaItems() As String)
+    Public Sub SaveXMLRDSAP(ByVal strFileName As String, ByVal objProject As SAP2009Calculations.SAP2009Project, ByVal objData As SAP2009Calculations.SAP2009Data, ByVal objCalc As SAP2009Calculations.SAP2009Calc, ByVal objBanding As SAP2009Calculations.SAP2009EnergyBanding, ByVal objEnergyUse As SAP2009Calculations.SAP2009EnergyUse, ByVal objIM As SAP2009Calculations.SAP2009Improvements, ByVal objRHI As SAP2009Calculations.SAP2009HeatDemand, ByVal objRdData As RdSAP2009Data, ByVal objRec As SAP2009Outputs.SAP2009Recommendations, ByVal objSD As SAP2009General.SchemeDetails, ByVal objUD As SAP2009General.UserDetails, ByVal RPDText As String, ByVal AddendaItems() As String)
         Dim DwellingType As Integer
         Dim iLanguageCode As Integer, iLZCIndex As Integer
         Dim bCommunityBiomass As Boolean

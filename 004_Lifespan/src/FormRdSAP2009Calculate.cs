@@ -134,11 +134,11 @@ namespace Lifespan
 
         private SAP2009Data feNormal = new SAP2009Data();
         private RdSAP2009Data reNormal = new RdSAP2009Data();
-        private RdSAP2009.SAP2009Calculations.a calcNormal = new RdSAP2009.SAP2009Calculations.a();
+        private RdSAP2009.SAP2009Calculations.SAP2009Calc calcNormal = new RdSAP2009.SAP2009Calculations.SAP2009Calc();
 
         private SAP2009Data feImproved = new SAP2009Data();
         private RdSAP2009Data reImproved = new RdSAP2009Data();
-        private RdSAP2009.SAP2009Calculations.a calcImproved = new RdSAP2009.SAP2009Calculations.a();
+        private RdSAP2009.SAP2009Calculations.SAP2009Calc calcImproved = new RdSAP2009.SAP2009Calculations.SAP2009Calc();
 
         private SAP2009Improvements im = new SAP2009Improvements();
         private SAP2009EnergyUse EnergyUse = new SAP2009EnergyUse();
@@ -301,11 +301,11 @@ namespace Lifespan
                         // carry into this calculation.
                         reNormal = new RdSAP2009Data();
                         feNormal = new SAP2009Data();
-                        calcNormal = new RdSAP2009.SAP2009Calculations.a();
+                        calcNormal = new RdSAP2009.SAP2009Calculations.SAP2009Calc();
 
                         reImproved = new RdSAP2009Data();
                         feImproved = new SAP2009Data();
-                        calcImproved = new RdSAP2009.SAP2009Calculations.a();
+                        calcImproved = new RdSAP2009.SAP2009Calculations.SAP2009Calc();
 
                         im = new SAP2009Improvements();
                         EnergyUse = new SAP2009EnergyUse();

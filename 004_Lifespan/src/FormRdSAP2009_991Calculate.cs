@@ -86,10 +86,10 @@ namespace Lifespan
         {
             RdSAP2009Data reNormal = new RdSAP2009Data();
             SAP2009Data feNormal = new SAP2009Data();
-            a calcNormal = new a();
+            SAP2009Calc calcNormal = new SAP2009Calc();
             RdSAP2009Data reImproved = new RdSAP2009Data();
             SAP2009Data feImproved = new SAP2009Data();
-            a calcImproved = new a();
+            SAP2009Calc calcImproved = new SAP2009Calc();
             SAP2009Improvements im = new SAP2009Improvements();
             SAP2009EnergyUse EnergyUse = new SAP2009EnergyUse();
             bool bCalculateOK = false;

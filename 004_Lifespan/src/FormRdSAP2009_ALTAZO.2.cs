@@ -12,7 +12,7 @@ namespace Lifespan
         /// Adds to the altazo totals rather than replacing them, so a caller must reset altazo before the
         /// first call. Calling it twice for one dwelling counts it twice.
         /// </summary>
-        private void CalculateHeatingWaterLighting(ref SAP2009Data objData, ref RdSAP2009.SAP2009Calculations.a objCalc)
+        private void CalculateHeatingWaterLighting(ref SAP2009Data objData, ref RdSAP2009.SAP2009Calculations.SAP2009Calc objCalc)
         {
             // The individual branch reads the 2xx fields and the other branch reads the 3xx
             // fields, and they never mix. Water in this branch adds the summer values to the main

@@ -30,7 +30,7 @@ namespace Lifespan
                 objSAP2009Data,
                 objSAP2009Data_Enhanced;
 
-            RdSAP2009.SAP2009Calculations.a
+            RdSAP2009.SAP2009Calculations.SAP2009Calc
                 objSAP2009Results,
                 objSAP2009Results_Enhanced;
 
@@ -188,11 +188,11 @@ namespace Lifespan
                         // the previous property carries over through them.
                         objRdSAP2009Data = new RdSAP2009Data();
                         objSAP2009Data = new SAP2009Data();
-                        objSAP2009Results = new RdSAP2009.SAP2009Calculations.a();
+                        objSAP2009Results = new RdSAP2009.SAP2009Calculations.SAP2009Calc();
 
                         objRdSAP2009Data_Enhanced = new RdSAP2009Data();
                         objSAP2009Data_Enhanced = new SAP2009Data();
-                        objSAP2009Results_Enhanced = new RdSAP2009.SAP2009Calculations.a();
+                        objSAP2009Results_Enhanced = new RdSAP2009.SAP2009Calculations.SAP2009Calc();
 
                         objSAP2009Improvements = new SAP2009Improvements();
 

@@ -21,20 +21,20 @@ namespace Lifespan
 		{
             RdSAP2009Data red_data_reference = new RdSAP2009Data();
             SAP2009Data sap_data_reference = new SAP2009Data();
-            RdSAP2009.SAP2009Calculations.a sap_calculations_reference = new RdSAP2009.SAP2009Calculations.a();
+            RdSAP2009.SAP2009Calculations.SAP2009Calc sap_calculations_reference = new RdSAP2009.SAP2009Calculations.SAP2009Calc();
             RdSAP2009Data red_data_reference_mix = new RdSAP2009Data();
             SAP2009Data sap_data_reference_mix = new SAP2009Data();
-            RdSAP2009.SAP2009Calculations.a sap_calculations_reference_mix = new RdSAP2009.SAP2009Calculations.a();
+            RdSAP2009.SAP2009Calculations.SAP2009Calc sap_calculations_reference_mix = new RdSAP2009.SAP2009Calculations.SAP2009Calc();
 
             RdSAP2009Data red_data_actual = new RdSAP2009Data();
             SAP2009Data sap_data_actual = new SAP2009Data();
-            RdSAP2009.SAP2009Calculations.a sap_calculations_actual = new RdSAP2009.SAP2009Calculations.a();
+            RdSAP2009.SAP2009Calculations.SAP2009Calc sap_calculations_actual = new RdSAP2009.SAP2009Calculations.SAP2009Calc();
             SAP2009Improvements sap_improvements = new SAP2009Improvements();
             SAP2009EnergyUse sap_energy_use = new SAP2009EnergyUse();
 
             RdSAP2009Data red_data_mix = new RdSAP2009Data();
             SAP2009Data sap_data_mix = new SAP2009Data();
-            RdSAP2009.SAP2009Calculations.a sap_calculations_mix = new RdSAP2009.SAP2009Calculations.a();
+            RdSAP2009.SAP2009Calculations.SAP2009Calc sap_calculations_mix = new RdSAP2009.SAP2009Calculations.SAP2009Calc();
             SAP2009Improvements sap_improvements_mix = new SAP2009Improvements();
             SAP2009EnergyUse sap_energy_use_mix = new SAP2009EnergyUse();
 
@@ -165,24 +165,24 @@ namespace Lifespan
                         // Actual Assessment
                         red_data_actual = new RdSAP2009Data();
                         sap_data_actual = new SAP2009Data();
-                        sap_calculations_actual = new RdSAP2009.SAP2009Calculations.a();
+                        sap_calculations_actual = new RdSAP2009.SAP2009Calculations.SAP2009Calc();
                         sap_improvements = new SAP2009Improvements();
                         sap_energy_use = new SAP2009EnergyUse();
 
                         // Global Mix Assessment
                         red_data_mix = new RdSAP2009Data();
                         sap_data_mix = new SAP2009Data();
-                        sap_calculations_mix = new RdSAP2009.SAP2009Calculations.a();
+                        sap_calculations_mix = new RdSAP2009.SAP2009Calculations.SAP2009Calc();
                         sap_improvements_mix = new SAP2009Improvements();
                         sap_energy_use_mix = new SAP2009EnergyUse();
 
                         // Reference Assessment
                         red_data_reference = new RdSAP2009Data();
                         sap_data_reference = new SAP2009Data();
-                        sap_calculations_reference = new RdSAP2009.SAP2009Calculations.a();
+                        sap_calculations_reference = new RdSAP2009.SAP2009Calculations.SAP2009Calc();
                         red_data_reference_mix = new RdSAP2009Data();
                         sap_data_reference_mix = new SAP2009Data();
-                        sap_calculations_reference_mix = new RdSAP2009.SAP2009Calculations.a();
+                        sap_calculations_reference_mix = new RdSAP2009.SAP2009Calculations.SAP2009Calc();
 
                         // PropertyCode is joined into the reference query unquoted, so it is
                         // treated as numeric SQL text.

@@ -36,19 +36,19 @@ namespace Lifespan
       Project = new SAP2009Project();
 
       feNormal = new SAP2009Data();
-      calcNormal = new RdSAP2009.SAP2009Calculations.a();
+      calcNormal = new RdSAP2009.SAP2009Calculations.SAP2009Calc();
 
       reNormalRHI = new RdSAP2009Data();
       feNormalRHI = new SAP2009Data();
-      calcNormalRHI = new RdSAP2009.SAP2009Calculations.a();
+      calcNormalRHI = new RdSAP2009.SAP2009Calculations.SAP2009Calc();
 
       reImproved = new RdSAP2009Data();
       feImproved = new SAP2009Data();
-      calcImproved = new RdSAP2009.SAP2009Calculations.a();
+      calcImproved = new RdSAP2009.SAP2009Calculations.SAP2009Calc();
 
       reImprovedRHI = new RdSAP2009Data();
       feImprovedRHI = new SAP2009Data();
-      calcImprovedRHI = new RdSAP2009.SAP2009Calculations.a();
+      calcImprovedRHI = new RdSAP2009.SAP2009Calculations.SAP2009Calc();
 
       im = new SAP2009Improvements();
       eb = new SAP2009EnergyBanding();
@@ -167,7 +167,7 @@ namespace Lifespan
             {
               reImproved = new RdSAP2009Data();
               feImproved = new SAP2009Data();
-              calcImproved = new RdSAP2009.SAP2009Calculations.a();
+              calcImproved = new RdSAP2009.SAP2009Calculations.SAP2009Calc();
               EnergyUse = new SAP2009EnergyUse();
               fErrorFree = objSAP.RDCalculateImprovementMeasures(reNormal, calcNormal, ref reImproved, ref feImproved, ref calcImproved, ref im, ref EnergyUse, sapCalculationType.Normal, false);
             }

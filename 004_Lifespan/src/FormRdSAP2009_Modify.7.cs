@@ -460,19 +460,19 @@ namespace Lifespan {
 
 					reNormal = new RdSAP2009.SAP2009.RdSAP2009Data();
 					feNormal = new SAP2009Data();
-					calcNormal = new RdSAP2009.SAP2009Calculations.a();
+					calcNormal = new RdSAP2009.SAP2009Calculations.SAP2009Calc();
 
 					reNormalRHI = new RdSAP2009.SAP2009.RdSAP2009Data();
 					feNormalRHI = new SAP2009Data();
-					calcNormalRHI = new RdSAP2009.SAP2009Calculations.a();
+					calcNormalRHI = new RdSAP2009.SAP2009Calculations.SAP2009Calc();
 
 					reImproved = new RdSAP2009.SAP2009.RdSAP2009Data();
 					feImproved = new SAP2009Data();
-					calcImproved = new RdSAP2009.SAP2009Calculations.a();
+					calcImproved = new RdSAP2009.SAP2009Calculations.SAP2009Calc();
 
 					reImprovedRHI = new RdSAP2009.SAP2009.RdSAP2009Data();
 					feImprovedRHI = new SAP2009Data();
-					calcImprovedRHI = new RdSAP2009.SAP2009Calculations.a();
+					calcImprovedRHI = new RdSAP2009.SAP2009Calculations.SAP2009Calc();
 
 					im = new SAP2009Improvements();
 					eb = new SAP2009EnergyBanding();

@@ -197,7 +197,7 @@ namespace Lifespan {
 		/// produce ratings that match neither.
 		/// </summary>
 		private RdSAP2009Data	reNormal;
-		private RdSAP2009.SAP2009Calculations.a calcNormal;
+		private RdSAP2009.SAP2009Calculations.SAP2009Calc calcNormal;
 
 		/// <summary>
 		/// A second normal set, kept apart from the main one so its runs cannot overwrite the
@@ -212,7 +212,7 @@ namespace Lifespan {
 		/// <summary>
 		/// Holds the calculation for the second normal set only.
 		/// </summary>
-		private RdSAP2009.SAP2009Calculations.a calcNormalRHI;
+		private RdSAP2009.SAP2009Calculations.SAP2009Calc calcNormalRHI;
 		
 		//
 		// Improved Conditions:
@@ -228,7 +228,7 @@ namespace Lifespan {
 		/// Results for the improved set. The potential and enhanced figures shown on the
 		/// improvements page come from calculations of this kind.
 		/// </summary>
-		private RdSAP2009.SAP2009Calculations.a calcImproved;
+		private RdSAP2009.SAP2009Calculations.SAP2009Calc calcImproved;
 
 		/// <summary>
 		/// Improved counterpart of the second normal set. It follows the same pairing rule as the
@@ -239,7 +239,7 @@ namespace Lifespan {
 		/// <summary>
 		/// Holds the calculation for the second improved set only.
 		/// </summary>
-		private RdSAP2009.SAP2009Calculations.a calcImprovedRHI;
+		private RdSAP2009.SAP2009Calculations.SAP2009Calc calcImprovedRHI;
 
 		// Compliance
 		//

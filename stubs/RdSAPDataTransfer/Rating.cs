@@ -47,7 +47,7 @@ namespace RdSAPDataTransferService
                 re.PropertyCode = propertyCode;
 
                 SAP2009Data fe = new SAP2009Data(), feImproved = new SAP2009Data();
-                a results = new a(), resultsImproved = new a();
+                SAP2009Calc results = new SAP2009Calc(), resultsImproved = new SAP2009Calc();
                 RdSAP2009Data reImproved = new RdSAP2009Data();
                 SAP2009EnergyUse energyUse = new SAP2009EnergyUse();
                 calc.LoadStaticValues();

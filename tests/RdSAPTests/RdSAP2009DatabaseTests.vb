@@ -65,7 +65,7 @@ Public Class RdSAP2009DatabaseTests
         Dim calc As New RdSAP2009Calculations
         Dim rLetter = Dwelling(True), rText = Dwelling(True)
         rText.AgeBandMain = "C] 1930-1949"
-        Dim fe As SAP2009Calculations.SAP2009Data = Nothing, c1 As SAP2009Calculations.a = Nothing, c2 As SAP2009Calculations.a = Nothing
+        Dim fe As SAP2009Calculations.SAP2009Data = Nothing, c1 As SAP2009Calculations.SAP2009Calc = Nothing, c2 As SAP2009Calculations.SAP2009Calc = Nothing
         calc.CalculateRDSAP2009_Initialise2()
         Assert.True(calc.CalculateRDSAP2009(rLetter, fe, c1, SAP2009Calculations.sapCalculationType.sapCalculationType_SAP, False), calc.ErrorMessage)
         calc.CalculateRDSAP2009_Initialise2()
@@ -82,7 +82,7 @@ Public Class RdSAP2009DatabaseTests
         For Each fGasSemi As Boolean In {True, False}
             Dim re = Dwelling(fGasSemi), reI As RdSAP2009Data = Nothing
             Dim fe As SAP2009Calculations.SAP2009Data = Nothing, feI As SAP2009Calculations.SAP2009Data = Nothing
-            Dim c As SAP2009Calculations.a = Nothing, cI As SAP2009Calculations.a = Nothing
+            Dim c As SAP2009Calculations.SAP2009Calc = Nothing, cI As SAP2009Calculations.SAP2009Calc = Nothing
             Dim im As New SAP2009Calculations.SAP2009Improvements, eu As New SAP2009Calculations.SAP2009EnergyUse
             calc.CalculateRDSAP2009_Initialise2()
             Assert.True(calc.CalculateRDSAP2009(re, fe, c, SAP2009Calculations.sapCalculationType.sapCalculationType_SAP, False), calc.ErrorMessage)
@@ -119,7 +119,7 @@ Public Class RdSAP2009DatabaseTests
             re.MainsGasAvailable = fGas : re.MeterType = "Single" : re.PrimaryHeatingGroup = 6 : re.PrimaryHeatingControlType = "Appliance thermostats"
             re.PrimaryHeatingType2 = If(fGas, "Gas", "Electricity") : re.PrimaryHeatingType3 = If(fGas, "Gas fired room htrs", "Electric room htrs")
             re.PrimaryHeatingType4 = If(fGas, "Gas fire, open flue, 1980 or later", "Panel, conv or radiant emitters") : re.HeatingCodePrimary = If(fGas, 602, 691)
-            Dim feI As SAP2009Calculations.SAP2009Data = Nothing, cI As SAP2009Calculations.a = Nothing
+            Dim feI As SAP2009Calculations.SAP2009Data = Nothing, cI As SAP2009Calculations.SAP2009Calc = Nothing
             Dim im As New SAP2009Calculations.SAP2009Improvements, eu As New SAP2009Calculations.SAP2009EnergyUse
             calc.CalculateRDSAP2009_Initialise2()
             Assert.True(calc.RDCalculateImprovementMeasures(re, Nothing, reI, feI, cI, im, eu, SAP2009Calculations.sapCalculationType.sapCalculationType_SAP, False), calc.ErrorMessage)
@@ -143,7 +143,7 @@ Public Class RdSAP2009DatabaseTests
         Dim calc As New RdSAP2009Calculations
         Dim wallU As New List(Of Double), sap As New List(Of Integer)
         For Each strRegion As String In {"England and Wales", "Scotland"}
-            Dim re = Dwelling(False), fe As SAP2009Calculations.SAP2009Data = Nothing, c As SAP2009Calculations.a = Nothing
+            Dim re = Dwelling(False), fe As SAP2009Calculations.SAP2009Data = Nothing, c As SAP2009Calculations.SAP2009Calc = Nothing
             re.Region = strRegion : re.AgeBandMain = "H"
             calc.CalculateRDSAP2009_Initialise2()
             Assert.True(calc.CalculateRDSAP2009(re, fe, c, SAP2009Calculations.sapCalculationType.sapCalculationType_SAP, False), calc.ErrorMessage)

@@ -9,7 +9,7 @@ Public Class RdSAP2009JobTests
     End Sub
 
     ' Rates the gas semi of RdSAP2009DatabaseTests as the form does first.
-    Private Shared Function Rated(calc As RdSAP2009Calculations, ByRef re As RdSAP2009Data, ByRef fe As SAP2009Calculations.SAP2009Data, ByRef c As SAP2009Calculations.a) As Boolean
+    Private Shared Function Rated(calc As RdSAP2009Calculations, ByRef re As RdSAP2009Data, ByRef fe As SAP2009Calculations.SAP2009Data, ByRef c As SAP2009Calculations.SAP2009Calc) As Boolean
         re = RdSAP2009DatabaseTests.Dwelling(True)
         calc.CalculateRDSAP2009_Initialise2()
         Return calc.CalculateRDSAP2009(re, fe, c, SAP2009Calculations.sapCalculationType.sapCalculationType_SAP, False)
@@ -21,7 +21,7 @@ Public Class RdSAP2009JobTests
         Dim calc As New RdSAP2009Calculations
         Dim re As RdSAP2009Data = RdSAP2009DatabaseTests.Dwelling(True), reI As RdSAP2009Data = Nothing
         Dim fe As SAP2009Calculations.SAP2009Data = Nothing, feI As SAP2009Calculations.SAP2009Data = Nothing
-        Dim c As SAP2009Calculations.a = Nothing, cI As SAP2009Calculations.a = Nothing
+        Dim c As SAP2009Calculations.SAP2009Calc = Nothing, cI As SAP2009Calculations.SAP2009Calc = Nothing
         Dim hd As New SAP2009Calculations.SAP2009HeatDemand
         calc.CalculateRDSAP2009_Initialise2()
         Assert.True(calc.CalculateRDSAP2009(re, fe, c, SAP2009Calculations.sapCalculationType.sapCalculationType_RHI, False), calc.ErrorMessage)
@@ -35,7 +35,7 @@ Public Class RdSAP2009JobTests
     <Fact>
     Public Sub EnergyBandingDescribesTheRatedHouse()
         Dim calc As New RdSAP2009Calculations
-        Dim re As RdSAP2009Data = Nothing, fe As SAP2009Calculations.SAP2009Data = Nothing, c As SAP2009Calculations.a = Nothing
+        Dim re As RdSAP2009Data = Nothing, fe As SAP2009Calculations.SAP2009Data = Nothing, c As SAP2009Calculations.SAP2009Calc = Nothing
         Assert.True(Rated(calc, re, fe, c), calc.ErrorMessage)
         ' As the form saves a house without extensions.
         re.GroundFloorType = "Ground Floor" : re.AgeBandExtension = SAP2009Calculations.s_NA : re.AgeBandExtension2 = SAP2009Calculations.s_NA
@@ -51,7 +51,7 @@ Public Class RdSAP2009JobTests
     <Fact>
     Public Sub RatedSurveySavedWithTheFieldListsReadsBack()
         Dim calc As New RdSAP2009Calculations
-        Dim re As RdSAP2009Data = Nothing, fe As SAP2009Calculations.SAP2009Data = Nothing, c As SAP2009Calculations.a = Nothing
+        Dim re As RdSAP2009Data = Nothing, fe As SAP2009Calculations.SAP2009Data = Nothing, c As SAP2009Calculations.SAP2009Calc = Nothing
         Assert.True(Rated(calc, re, fe, c), calc.ErrorMessage)
         re.PropertyCode = 2009001
         Dim back As New RdSAP2009Data
@@ -70,7 +70,7 @@ Public Class RdSAP2009JobTests
     <Fact>
     Public Sub WorksheetReportShowsTheHousesRating()
         Dim calc As New RdSAP2009Calculations
-        Dim re As RdSAP2009Data = Nothing, fe As SAP2009Calculations.SAP2009Data = Nothing, c As SAP2009Calculations.a = Nothing
+        Dim re As RdSAP2009Data = Nothing, fe As SAP2009Calculations.SAP2009Data = Nothing, c As SAP2009Calculations.SAP2009Calc = Nothing
         Assert.True(Rated(calc, re, fe, c), calc.ErrorMessage)
         Dim project As New SAP2009Calculations.SAP2009Project
         project.Address1 = "1 Mill Lane" : project.PostCode = "YO1 1AA"

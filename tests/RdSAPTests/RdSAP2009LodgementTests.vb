@@ -27,8 +27,8 @@ Public Class RdSAP2009LodgementTests
         Return community
     End Function
 
-    Private Shared Function Rate(ByRef re As RdSAP2009Data, ByRef fe As SAP2009Calculations.SAP2009Data, ByRef c As SAP2009Calculations.a, ByRef im As SAP2009Calculations.SAP2009Improvements, ByRef eu As SAP2009Calculations.SAP2009EnergyUse) As RdSAP2009Calculations
-        Dim calc As New RdSAP2009Calculations, reI As RdSAP2009Data = Nothing, feI As SAP2009Calculations.SAP2009Data = Nothing, cI As SAP2009Calculations.a = Nothing
+    Private Shared Function Rate(ByRef re As RdSAP2009Data, ByRef fe As SAP2009Calculations.SAP2009Data, ByRef c As SAP2009Calculations.SAP2009Calc, ByRef im As SAP2009Calculations.SAP2009Improvements, ByRef eu As SAP2009Calculations.SAP2009EnergyUse) As RdSAP2009Calculations
+        Dim calc As New RdSAP2009Calculations, reI As RdSAP2009Data = Nothing, feI As SAP2009Calculations.SAP2009Data = Nothing, cI As SAP2009Calculations.SAP2009Calc = Nothing
         im = New SAP2009Calculations.SAP2009Improvements : eu = New SAP2009Calculations.SAP2009EnergyUse
         calc.CalculateRDSAP2009_Initialise2()
         Assert.True(calc.CalculateRDSAP2009(re, fe, c, SAP2009Calculations.sapCalculationType.sapCalculationType_SAP, False), calc.ErrorMessage)
@@ -41,7 +41,7 @@ Public Class RdSAP2009LodgementTests
     Public Sub FlatAboveHeatedSpaceLosesNoHeatThroughItsFloor()
         Dim fe As New List(Of SAP2009Calculations.SAP2009Data), sap As New List(Of Integer)
         For Each strFloor As String In {"Above Heated Space", "Above Unheated Space"}
-            Dim re = RdSAP2009DatabaseTests.Dwelling(True), f As SAP2009Calculations.SAP2009Data = Nothing, c As SAP2009Calculations.a = Nothing
+            Dim re = RdSAP2009DatabaseTests.Dwelling(True), f As SAP2009Calculations.SAP2009Data = Nothing, c As SAP2009Calculations.SAP2009Calc = Nothing
             re.DwellingType1 = "Flat" : re.DwellingType2 = "Mid-Terrace" : re.DwellingType3 = "Mid-Floor" : re.BlockFloorType = strFloor
             re.RoofConstructionMain = "Another Dwelling Above" : re.FirstFloorArea = 0 : re.NoOfStoreys = 1
             Dim calc As New RdSAP2009Calculations
@@ -58,7 +58,7 @@ Public Class RdSAP2009LodgementTests
     ' Loft insulation on the gas semi's 100 mm loft gains less than a SAP point: the status is saved as its text.
     <Fact>
     Public Sub MeasureGainingTooLittleIsSavedWithItsStatusText()
-        Dim re = RdSAP2009DatabaseTests.Dwelling(True), fe As SAP2009Calculations.SAP2009Data = Nothing, c As SAP2009Calculations.a = Nothing
+        Dim re = RdSAP2009DatabaseTests.Dwelling(True), fe As SAP2009Calculations.SAP2009Data = Nothing, c As SAP2009Calculations.SAP2009Calc = Nothing
         Dim im As SAP2009Calculations.SAP2009Improvements = Nothing, eu As SAP2009Calculations.SAP2009EnergyUse = Nothing
         Rate(re, fe, c, im, eu)
         Assert.Equal("SAP Improvement Too Small", im.A_Status)
@@ -68,7 +68,7 @@ Public Class RdSAP2009LodgementTests
     ' gas semi's cavity fill, draught-proofing, lighting and boiler bring its heating and hot water down.
     <Fact>
     Public Sub PotentialCostsAreThoseWithTheKeptMeasures()
-        Dim re = RdSAP2009DatabaseTests.Dwelling(True), fe As SAP2009Calculations.SAP2009Data = Nothing, c As SAP2009Calculations.a = Nothing
+        Dim re = RdSAP2009DatabaseTests.Dwelling(True), fe As SAP2009Calculations.SAP2009Data = Nothing, c As SAP2009Calculations.SAP2009Calc = Nothing
         Dim im As SAP2009Calculations.SAP2009Improvements = Nothing, eu As SAP2009Calculations.SAP2009EnergyUse = Nothing
         Rate(re, fe, c, im, eu)
         Assert.True(eu.Potential_HeatingCost < eu.Current_HeatingCost And eu.Potential_HWCost < eu.Current_HWCost, eu.Potential_HeatingCost & " " & eu.Potential_HWCost)
@@ -76,7 +76,7 @@ Public Class RdSAP2009LodgementTests
     End Sub
 
     ' The lodgement XML of the rated dwelling with disclosure code 3, as the program writes it.
-    Private Shared Function LodgementXml(calc As RdSAP2009Calculations, ByRef re As RdSAP2009Data, ByRef fe As SAP2009Calculations.SAP2009Data, ByRef c As SAP2009Calculations.a, ByRef im As SAP2009Calculations.SAP2009Improvements, ByRef eu As SAP2009Calculations.SAP2009EnergyUse) As String
+    Private Shared Function LodgementXml(calc As RdSAP2009Calculations, ByRef re As RdSAP2009Data, ByRef fe As SAP2009Calculations.SAP2009Data, ByRef c As SAP2009Calculations.SAP2009Calc, ByRef im As SAP2009Calculations.SAP2009Improvements, ByRef eu As SAP2009Calculations.SAP2009EnergyUse) As String
         Dim eb As New SAP2009Calculations.SAP2009EnergyBanding
         calc.RDCalculateEnergyBanding(re, fe, c, eb)
         re.RPD = 3 : fe.RPD = re.RPD : fe.SurveyDate = "01/03/2010"
@@ -94,7 +94,7 @@ Public Class RdSAP2009LodgementTests
     ' postcode's region (SAP_MET), the survey's count of low energy outlets (3 of 6) and its water heating code (901, from the scheme).
     <Fact>
     Public Sub LodgementXmlCarriesTheStoredRelatedPartyCodeTheRegionCodeTheLowEnergyOutletsAndTheWaterHeatingCode()
-        Dim re = CommunityDwelling(), fe As SAP2009Calculations.SAP2009Data = Nothing, c As SAP2009Calculations.a = Nothing
+        Dim re = CommunityDwelling(), fe As SAP2009Calculations.SAP2009Data = Nothing, c As SAP2009Calculations.SAP2009Calc = Nothing
         Dim im As SAP2009Calculations.SAP2009Improvements = Nothing, eu As SAP2009Calculations.SAP2009EnergyUse = Nothing
         re.Region2 = "Midlands (England)" : re.NoOfLights = 6 : re.NoOfLEL = 3 : re.LELPercentage = 50
         Dim strXml As String = LodgementXml(Rate(re, fe, c, im, eu), re, fe, c, im, eu)
@@ -104,7 +104,7 @@ Public Class RdSAP2009LodgementTests
     ' A Scottish dwelling lodges the potential ratings its certificate shows, and its region's code.
     <Fact>
     Public Sub ScottishLodgementCarriesThePotentialRatings()
-        Dim re = SavedDwelling(), fe As SAP2009Calculations.SAP2009Data = Nothing, c As SAP2009Calculations.a = Nothing
+        Dim re = SavedDwelling(), fe As SAP2009Calculations.SAP2009Data = Nothing, c As SAP2009Calculations.SAP2009Calc = Nothing
         Dim im As SAP2009Calculations.SAP2009Improvements = Nothing, eu As SAP2009Calculations.SAP2009EnergyUse = Nothing
         re.Region = "Scotland" : re.Region2 = "East (Scotland)"
         Dim strXml As String = LodgementXml(Rate(re, fe, c, im, eu), re, fe, c, im, eu)
@@ -128,7 +128,7 @@ Public Class RdSAP2009LodgementTests
 
     ' The dwelling rated and its certificate's summary rows worked out.
     Private Shared Function Banding(ByVal re As RdSAP2009Data) As SAP2009Calculations.SAP2009EnergyBanding
-        Dim fe As SAP2009Calculations.SAP2009Data = Nothing, c As SAP2009Calculations.a = Nothing
+        Dim fe As SAP2009Calculations.SAP2009Data = Nothing, c As SAP2009Calculations.SAP2009Calc = Nothing
         Dim im As SAP2009Calculations.SAP2009Improvements = Nothing, eu As SAP2009Calculations.SAP2009EnergyUse = Nothing
         Dim eb As New SAP2009Calculations.SAP2009EnergyBanding
         Rate(re, fe, c, im, eu).RDCalculateEnergyBanding(re, fe, c, eb)

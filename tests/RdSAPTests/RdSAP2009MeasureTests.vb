@@ -20,7 +20,7 @@ Public Class RdSAP2009MeasureTests
         r.CylinderInsulationType = strCylinderInsulation : r.CylinderInsulationThickness = "25mm"
         Dim calc As New RdSAP2009Calculations, reI As RdSAP2009Data = Nothing
         Dim fe As SAP2009Calculations.SAP2009Data = Nothing, feI As SAP2009Calculations.SAP2009Data = Nothing
-        Dim c As SAP2009Calculations.a = Nothing, cI As SAP2009Calculations.a = Nothing
+        Dim c As SAP2009Calculations.SAP2009Calc = Nothing, cI As SAP2009Calculations.SAP2009Calc = Nothing
         Dim im As New SAP2009Calculations.SAP2009Improvements, eu As New SAP2009Calculations.SAP2009EnergyUse
         calc.CalculateRDSAP2009_Initialise2()
         Assert.True(calc.CalculateRDSAP2009(r, fe, c, SAP2009Calculations.sapCalculationType.sapCalculationType_SAP, False), calc.ErrorMessage)

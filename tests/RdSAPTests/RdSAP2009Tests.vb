@@ -43,7 +43,7 @@ Public Class RdSAP2009Tests
     Public Sub Worksheet_RatesTypicalGasHouseInBandD()
         Dim calc As New SAP2009Calculations
         Dim d = TypicalHouse()
-        Dim r As SAP2009Calculations.a = Nothing
+        Dim r As SAP2009Calculations.SAP2009Calc = Nothing
         Assert.True(calc.CalculateSAP2009(d, r, SAP2009Calculations.sapCalculationType.sapCalculationType_SAP, False), calc.ErrorMessage)
         Assert.Equal(80.0, r.dblField4, 6)
         Assert.Equal(192.0, r.dblField5, 6)
@@ -59,7 +59,7 @@ Public Class RdSAP2009Tests
         Dim calc As New SAP2009Calculations
         Dim poor = TypicalHouse(), good = TypicalHouse()
         good.Envelopes(2).UValue = 0.3
-        Dim r1 As SAP2009Calculations.a = Nothing, r2 As SAP2009Calculations.a = Nothing
+        Dim r1 As SAP2009Calculations.SAP2009Calc = Nothing, r2 As SAP2009Calculations.SAP2009Calc = Nothing
         calc.CalculateSAP2009(poor, r1, SAP2009Calculations.sapCalculationType.sapCalculationType_SAP, False)
         calc.CalculateSAP2009(good, r2, SAP2009Calculations.sapCalculationType.sapCalculationType_SAP, False)
         Assert.True(good.SAPValue > poor.SAPValue)
@@ -70,7 +70,7 @@ Public Class RdSAP2009Tests
     Public Sub Worksheet_RefusesDwellingWithoutFloors()
         Dim calc As New SAP2009Calculations
         Dim d As New SAP2009Calculations.SAP2009Data
-        Dim r As SAP2009Calculations.a = Nothing
+        Dim r As SAP2009Calculations.SAP2009Calc = Nothing
         Assert.False(calc.CalculateSAP2009(d, r, SAP2009Calculations.sapCalculationType.sapCalculationType_SAP, False))
         Assert.NotEqual("", calc.ErrorMessage)
     End Sub
@@ -100,7 +100,7 @@ Public Class RdSAP2009Tests
         solar.SolarHeatingPresent = True : solar.SolarHeatingArea = 3 : solar.SolarHeatingCollectorType = "Evacuated tube"
         solar.SolarHeatingCollectorOrientation = "South" : solar.SolarHeatingCollectorAngle = "30 degrees"
         solar.PVPresent = True : solar.PVPower = 2.5 : solar.PVOrientation = "South" : solar.PVAngle = "30 degrees"
-        Dim r1 As SAP2009Calculations.a = Nothing, r2 As SAP2009Calculations.a = Nothing
+        Dim r1 As SAP2009Calculations.SAP2009Calc = Nothing, r2 As SAP2009Calculations.SAP2009Calc = Nothing
         calc.CalculateSAP2009(plain, r1, SAP2009Calculations.sapCalculationType.sapCalculationType_SAP, False)
         calc.CalculateSAP2009(solar, r2, SAP2009Calculations.sapCalculationType.sapCalculationType_SAP, False)
         Assert.True(r2.aField63.Sum() < 0)
@@ -113,7 +113,7 @@ Public Class RdSAP2009Tests
         Dim calc As New SAP2009Calculations
         Dim d = TypicalHouse()
         d.BoilerInterlock = False
-        Dim r As SAP2009Calculations.a = Nothing
+        Dim r As SAP2009Calculations.SAP2009Calc = Nothing
         calc.CalculateSAP2009(d, r, SAP2009Calculations.sapCalculationType.sapCalculationType_SAP, False)
         Assert.Equal(73.0, r.dblField206, 9)
         Assert.True(r._fReductionNoInterlock)
