@@ -16,24 +16,24 @@ namespace Lifespan
         private FireDescription InitialDescription = new FireDescription();
         private int listCount;
         private Utilities.EditMode editmode;
-        private FormFire_Training_Modify.UpdateHandler cu;
+        private FormFire_Training_Modify.UpdateHandler updateParentControl;
         private Validator validator = new Validator();
         private bool ForceClosing = false;
         //Events.
         public event FormFire_Training_Modify.UpdateHandler UpdateParentControl
         {
             // Lock-free subscribe: the delegate is combined into a copy, and CompareExchange only
-            // stores it if cu still holds the value that was read. Otherwise the loop retries, so
+            // stores it if updateParentControl still holds the value that was read. Otherwise the loop retries, so
             // concurrent adds are not lost.
             add
             {
-                FormFire_Training_Modify.UpdateHandler updateHandler = this.cu;
+                FormFire_Training_Modify.UpdateHandler updateHandler = this.updateParentControl;
                 UpdateHandler updateHandler2;
                 do
                 {
                     updateHandler2 = updateHandler;
                     UpdateHandler value2 = (FormFire_Training_Modify.UpdateHandler)Delegate.Combine(updateHandler2, value);
-                    updateHandler = System.Threading.Interlocked.CompareExchange<FormFire_Training_Modify.UpdateHandler>(ref this.cu, value2, updateHandler2);
+                    updateHandler = System.Threading.Interlocked.CompareExchange<FormFire_Training_Modify.UpdateHandler>(ref this.updateParentControl, value2, updateHandler2);
                 }
                 while (updateHandler != updateHandler2);
             }
@@ -41,13 +41,13 @@ namespace Lifespan
             // in.
             remove
             {
-                FormFire_Training_Modify.UpdateHandler updateHandler = this.cu;
+                FormFire_Training_Modify.UpdateHandler updateHandler = this.updateParentControl;
                 UpdateHandler updateHandler2;
                 do
                 {
                     updateHandler2 = updateHandler;
                     UpdateHandler value2 = (FormFire_Training_Modify.UpdateHandler)Delegate.Remove(updateHandler2, value);
-                    updateHandler = System.Threading.Interlocked.CompareExchange<FormFire_Training_Modify.UpdateHandler>(ref this.cu, value2, updateHandler2);
+                    updateHandler = System.Threading.Interlocked.CompareExchange<FormFire_Training_Modify.UpdateHandler>(ref this.updateParentControl, value2, updateHandler2);
                 }
                 while (updateHandler != updateHandler2);
             }
@@ -271,7 +271,7 @@ namespace Lifespan
                     }
                 }
                 //Call onto the parent form.
-                cu();
+                updateParentControl();
                 //We've saved, then allow programmatic closure without prompting user to save changes.
                 ForceClosing = true;
                 Close();
