@@ -85,13 +85,13 @@ namespace Lifespan.Generic_Interface
             {
                 mySQLServer.BeginTransaction();
 
-                int yyy = 1;
+                int rowNumber = 1;
                 foreach (DataFileRow aRow in ImportRows)
                 {
                     // The counter is 1-based to match the displayed text, for example "Importing 3
                     // / 10" for the third of ten rows.
-                    UpdateProgress("Importing " + yyy.ToString() + " / " + ImportRows.Count.ToString(), true);
-                    yyy++;
+                    UpdateProgress("Importing " + rowNumber.ToString() + " / " + ImportRows.Count.ToString(), true);
+                    rowNumber++;
 
                     // Rows that failed validation are skipped silently here. Their reasons were
                     // already written to the log during validation.
