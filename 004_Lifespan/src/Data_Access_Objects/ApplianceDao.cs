@@ -252,17 +252,17 @@ namespace Lifespan.Data_Access_Objects
 				DataTable myTable = server.GetDataTable(sqlCmd);
 				foreach(DataRow row in myTable.Rows)
 				{					
-					string temp = (ConvertAdapter.ToString(row["ApplianceID"]));
+					string idSuffix = (ConvertAdapter.ToString(row["ApplianceID"]));
 					// Strips the "UPRN-" prefix and keeps only the trailing number. For example,
 					// "100-3" becomes "3".
-					temp = (temp.Replace(pAddress.UPRN +"-","")).ToString().Trim();	
+					idSuffix = (idSuffix.Replace(pAddress.UPRN +"-","")).ToString().Trim();	
 					
-					int temp2 = ConvertAdapter.ToInt32(temp);
+					int idNumber = ConvertAdapter.ToInt32(idSuffix);
 					// Tracks the highest number seen plus one, so gaps left by deleted appliances
 					// are not reused. For example, IDs 1 and 3 give 4, not 2.
-					if(temp2 >= count)
+					if(idNumber >= count)
 					{
-						count = temp2 + 1;
+						count = idNumber + 1;
 					}					
 				}
 				// The number is not reserved here. Two callers working before either inserts can
