@@ -96,11 +96,11 @@ namespace Lifespan.Core {
                 if (ResetProgressEvent != null) ResetProgressEvent(data.Rows.Count, 1);
                 
                 // If we choose to, we print field names
-                Style spotifyHeaderStyle = new Style();
-                spotifyHeaderStyle.Font.IsBold = true;
-                spotifyHeaderStyle.VerticalAlignment = TextAlignmentType.Center;
-                spotifyHeaderStyle.Borders[BorderType.BottomBorder].LineStyle = CellBorderType.Medium;  
-                spotifyHeaderStyle.Borders[BorderType.TopBorder].LineStyle = CellBorderType.Medium;
+                Style headerStyle = new Style();
+                headerStyle.Font.IsBold = true;
+                headerStyle.VerticalAlignment = TextAlignmentType.Center;
+                headerStyle.Borders[BorderType.BottomBorder].LineStyle = CellBorderType.Medium;  
+                headerStyle.Borders[BorderType.TopBorder].LineStyle = CellBorderType.Medium;
 
                 int i = 0;
                 foreach (DataColumn colum in data.Columns) {
@@ -109,7 +109,7 @@ namespace Lifespan.Core {
                     } else {            
                         ws.Cells[NewStartRow, i].PutValue(colum.ColumnName);  
                     }
-                    ws.Cells[NewStartRow, i].SetStyle(spotifyHeaderStyle); // make the field names bold         
+                    ws.Cells[NewStartRow, i].SetStyle(headerStyle); // make the field names bold         
                     i = i + 1;
                 }
                 NewStartRow += 2;  // making a space between our headers and values
