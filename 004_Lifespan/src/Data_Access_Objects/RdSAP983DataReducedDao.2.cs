@@ -375,7 +375,7 @@ namespace Lifespan.Data_Access_Objects
 			+ ",[_BoilerECase]"
 			+ ",[_BoilerEWater]"
 
-			//#349 - save comments to database
+			// save comments to database
 			+ ",[Comments]"
 
 			+ ",[CloneType]"
@@ -756,9 +756,9 @@ namespace Lifespan.Data_Access_Objects
 					_BoilerECase = ConvertAdapter.ToDouble(dr["_BoilerECase"]),
 					_BoilerEWater = ConvertAdapter.ToDouble(dr["_BoilerEWater"]),
 
-					//#349 - save comments to database
+					// save comments to database
 					Comments = ConvertAdapter.ToString(dr["Comments"]),
-					//#320 - allow assessments to be cloned - which option has been selected for cloned house
+					// allow assessments to be cloned - which option has been selected for cloned house
 					CloneType = ConvertAdapter.ToInt32(dr["CloneType"])
 				};
 			}
