@@ -163,7 +163,7 @@ namespace LifespanTests
             }
         }
 
-        // Calculate, the lighting changed, Calculate again and Save on a survey with no saved measures, as a new one has none, save the second rating and its certificate (issue 31 item 1).
+        // Calculate, the lighting changed, Calculate again and Save on a survey with no saved measures, as a new one has none, save the second rating and its certificate.
         [Fact]
         public void RdSAP2009SecondCalculateIsSavedWithTheCertificate()
         {
@@ -185,7 +185,7 @@ namespace LifespanTests
             }
         }
 
-        // After Calculate the LEL percentage box shows the share of low-energy outlets the rating used (issue 31 item 6).
+        // After Calculate the LEL percentage box shows the share of low-energy outlets the rating used.
         [Fact]
         public void RdSAP2009CalculateShowsTheLightingShare()
         {
