@@ -17,7 +17,7 @@ namespace LifespanTests
 
         public CostModelExportJobTests(ShippedDatabase database) { this.database = database; }
 
-        // Business job 15: Export > Standard Breakdown writes the standard model's visible columns as a table.
+        // Export > Standard Breakdown writes the standard model's visible columns as a table.
         [Fact]
         public void StandardBreakdownIsWrittenAsATable()
         {

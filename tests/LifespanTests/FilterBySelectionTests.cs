@@ -48,7 +48,7 @@ namespace LifespanTests
             Utilities.PropertyFilter = new PropertyListFilter(server, ref list);
         }
 
-        // Modules job 8: WHQS > Filter By Selection on an item's classification keeps the properties classed alike.
+        // WHQS > Filter By Selection on an item's classification keeps the properties classed alike.
         [Fact]
         public void WhqsFilterBySelectionKeepsThePropertiesWithTheClickedValue()
         {

@@ -76,7 +76,7 @@ namespace LifespanTests
             }
         }
 
-        // Modules job 9: WHQS > Summary (Excel), after the wrapper's licence line: a row per property, each sub-item class under its name.
+        // WHQS > Summary (Excel), after the wrapper's licence line: a row per property, each sub-item class under its name.
         [Fact]
         public void WhqsSummaryWorkbookListsEachPropertysClasses()
         {
@@ -96,7 +96,7 @@ namespace LifespanTests
             }
         }
 
-        // Modules job 16: Fire > Action Plan, after the wrapper's licence line: the protectors not complied with, and those of the property alone, by priority.
+        // Fire > Action Plan, after the wrapper's licence line: the protectors not complied with, and those of the property alone, by priority.
         [Fact]
         public void FireActionPlanListsTheProtectorsToActOnByPriority()
         {
@@ -121,7 +121,7 @@ namespace LifespanTests
             }
         }
 
-        // Modules job 18: Edit Attachment saves the attachment's new description, under the same summary and file, and the list shows it.
+        // Edit Attachment saves the attachment's new description, under the same summary and file, and the list shows it.
         [Fact]
         public void FireSummaryAttachmentIsEditedFromThePanel()
         {
@@ -144,7 +144,7 @@ namespace LifespanTests
             }
         }
 
-        // Modules job 18: View Attachment shows an image attachment from the document folder in the photograph viewer.
+        // View Attachment shows an image attachment from the document folder in the photograph viewer.
         [Fact]
         public void FireSummaryImageAttachmentIsViewed()
         {
@@ -179,7 +179,7 @@ namespace LifespanTests
             }
         }
 
-        // Modules job 19: Edit Event saves the chosen event's new comments and the list shows them (the summary review declined).
+        // Edit Event saves the chosen event's new comments and the list shows them (the summary review declined).
         [Fact]
         public void FireSummaryEventIsEditedFromThePanel()
         {
@@ -201,7 +201,7 @@ namespace LifespanTests
             }
         }
 
-        // Modules job 20: Up on the fire assessment types moves the chosen type before the one above it and keeps it chosen, so a second Up moves it again.
+        // Up on the fire assessment types moves the chosen type before the one above it and keeps it chosen, so a second Up moves it again.
         [Fact]
         public void FireAssessmentTypeIsMovedUpTwice()
         {
@@ -223,7 +223,7 @@ namespace LifespanTests
             }
         }
 
-        // Modules job 20: Print Preview on the fire assessment types, after its licence line: the types in their order on a sheet of their own.
+        // Print Preview on the fire assessment types, after its licence line: the types in their order on a sheet of their own.
         [Fact]
         public void FireAssessmentTypesArePrintedInTheirOrder()
         {
@@ -272,7 +272,7 @@ namespace LifespanTests
             }
         }
 
-        // Modules job 27: Ecohomes analysis > Selected Improvements: each assessed property marked where the ticked credit improves it.
+        // Ecohomes analysis > Selected Improvements: each assessed property marked where the ticked credit improves it.
         [Fact]
         public void EcohomesSelectedImprovementsMarksThePropertiesImproved()
         {
@@ -281,7 +281,7 @@ namespace LifespanTests
                 .SequenceEqual(new[] { cell(2, 6), cell(4, 0), cell(4, 6), cell(5, 0), cell(5, 6), cell(8, 5), cell(8, 6) }), dialogs);
         }
 
-        // Modules job 27: Ecohomes analysis > Linked Maintenance: the ticked credit's linked rates (none here) and a row per assessed property.
+        // Ecohomes analysis > Linked Maintenance: the ticked credit's linked rates (none here) and a row per assessed property.
         [Fact]
         public void EcohomesLinkedMaintenanceListsEachPropertyAndTheCreditsLinks()
         {

@@ -72,7 +72,7 @@ namespace LifespanTests
             }
         }
 
-        // Job 5: the WHQS panel shows the selected property's assessment, an item's own classification over its tick.
+        // The WHQS panel shows the selected property's assessment, an item's own classification over its tick.
         [Fact]
         public void WhqsPanelShowsTheSavedAssessment()
         {
@@ -87,7 +87,7 @@ namespace LifespanTests
             }
         }
 
-        // Job 12: the fire panel lists the property's assessments and shows its summary; a chosen row loads its assessment and hazards.
+        // The fire panel lists the property's assessments and shows its summary; a chosen row loads its assessment and hazards.
         [Fact]
         public void FirePanelListsAssessmentsAndShowsTheSummary()
         {
@@ -108,7 +108,7 @@ namespace LifespanTests
             }
         }
 
-        // Job 14: Edit Fire Summary makes the property's summary from the dialog and the panel shows it.
+        // Edit Fire Summary makes the property's summary from the dialog and the panel shows it.
         [Fact]
         public void FireSummaryIsSavedFromItsDialogAndShown()
         {
@@ -124,7 +124,7 @@ namespace LifespanTests
             }
         }
 
-        // Job 17: Copy writes the chosen assessment, its hazards and a summary to the other properties of the filter.
+        // Copy writes the chosen assessment, its hazards and a summary to the other properties of the filter.
         [Fact]
         public void FireAssessmentIsCopiedToTheFilteredProperties()
         {
@@ -147,7 +147,7 @@ namespace LifespanTests
             }
         }
 
-        // Job 18: a new attachment of the fire summary is stored in the document folder, recorded and listed.
+        // A new attachment of the fire summary is stored in the document folder, recorded and listed.
         [Fact]
         public void FireSummaryAttachmentIsStoredAndListed()
         {
@@ -168,7 +168,7 @@ namespace LifespanTests
             Directory.Delete(folder, true);
         }
 
-        // Job 20: a new fire assessment type is saved after the last one and listed.
+        // A new fire assessment type is saved after the last one and listed.
         [Fact]
         public void FireAssessmentTypeIsAddedAfterTheLast()
         {
@@ -184,7 +184,7 @@ namespace LifespanTests
             }
         }
 
-        // Job 23: a new training description is saved at the end of the training list and listed.
+        // A new training description is saved at the end of the training list and listed.
         [Fact]
         public void FireTrainingDescriptionIsAddedToTheList()
         {
@@ -199,7 +199,7 @@ namespace LifespanTests
             }
         }
 
-        // Job 36: a photograph edited from the panel is saved with its new description and main flag.
+        // A photograph edited from the panel is saved with its new description and main flag.
         [Fact]
         public void PhotographIsEditedAndSaved()
         {
@@ -218,7 +218,7 @@ namespace LifespanTests
             }
         }
 
-        // Job 42: the appraisal panel gives the property's outstanding work against the rest of the filter.
+        // The appraisal panel gives the property's outstanding work against the rest of the filter.
         [Fact]
         public void PropertyAppraisalComparesTheWorkWithTheFilter()
         {

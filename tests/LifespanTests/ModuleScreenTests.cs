@@ -85,7 +85,7 @@ namespace LifespanTests
             return (T)Member(screen.GetType(), t => t.GetField(name, BindingFlags.NonPublic | BindingFlags.Instance | BindingFlags.DeclaredOnly)).GetValue(screen);
         }
 
-        // Job 31: a new appliance is numbered, saved and listed by type.
+        // A new appliance is numbered, saved and listed by type.
         [Fact]
         public void NewApplianceIsNumberedSavedAndListed()
         {
@@ -102,7 +102,7 @@ namespace LifespanTests
             }
         }
 
-        // Job 34: a new specialist survey is saved with its specialist and cost and listed.
+        // A new specialist survey is saved with its specialist and cost and listed.
         [Fact]
         public void NewSpecialistSurveyIsSavedAndListed()
         {
@@ -117,7 +117,7 @@ namespace LifespanTests
             }
         }
 
-        // Job 1: the Decent Homes panel shows the property's saved assessment.
+        // The Decent Homes panel shows the property's saved assessment.
         [Fact]
         public void DecentHomesPanelShowsTheSavedAssessment()
         {
@@ -134,7 +134,7 @@ namespace LifespanTests
             }
         }
 
-        // Job 6: a new WHQS assessment (the dialog the WHQS screen's New opens) is calculated, saved and shown.
+        // A new WHQS assessment (the dialog the WHQS screen's New opens) is calculated, saved and shown.
         [Fact]
         public void NewWhqsAssessmentIsCalculatedAndSaved()
         {
@@ -150,7 +150,7 @@ namespace LifespanTests
             }
         }
 
-        // Job 33: a water measure description is added to its group.
+        // A water measure description is added to its group.
         [Fact]
         public void WaterDescriptionIsAddedToItsGroup()
         {
@@ -162,7 +162,7 @@ namespace LifespanTests
             }
         }
 
-        // Job 45: a condition is added to the lookup the modules choose from.
+        // A condition is added to the lookup the modules choose from.
         [Fact]
         public void ConditionIsAddedToTheLookup()
         {
@@ -173,7 +173,7 @@ namespace LifespanTests
             }
         }
 
-        // Job 40: a property attribute is added to those the attributes screen offers.
+        // A property attribute is added to those the attributes screen offers.
         [Fact]
         public void PropertyAttributeIsAddedToTheLookup()
         {
@@ -184,7 +184,7 @@ namespace LifespanTests
             }
         }
 
-        // Job 7: an item failed in the WHQS item editor, its cost entered over the lookup's, fails the assessment.
+        // An item failed in the WHQS item editor, its cost entered over the lookup's, fails the assessment.
         [Fact]
         public void WhqsItemFailedWithItsCostFailsTheAssessment()
         {
@@ -200,7 +200,7 @@ namespace LifespanTests
             }
         }
 
-        // Job 8: WHQS > Copy writes the assessment to the ticked properties only.
+        // WHQS > Copy writes the assessment to the ticked properties only.
         [Fact]
         public void WhqsAssessmentIsCopiedToTheTickedProperties()
         {
@@ -223,7 +223,7 @@ namespace LifespanTests
             }
         }
 
-        // Job 11: a new HHSRS survey is scored from the risk bands and saved with its compliance and cost.
+        // A new HHSRS survey is scored from the risk bands and saved with its compliance and cost.
         [Fact]
         public void NewHhsrsSurveyIsScoredAndSaved()
         {
@@ -238,7 +238,7 @@ namespace LifespanTests
             }
         }
 
-        // Job 11: the HHSRS survey form captions each hazard with the data dictionary's name of it.
+        // The HHSRS survey form captions each hazard with the data dictionary's name of it.
         [Fact]
         public void HhsrsSurveyFormCaptionsTheHazardsByName()
         {
@@ -257,7 +257,7 @@ namespace LifespanTests
             }
         }
 
-        // Job 11: a cost that is not a number keeps the HHSRS survey form open, its message naming the field by the caption beside it.
+        // A cost that is not a number keeps the HHSRS survey form open, its message naming the field by the caption beside it.
         [Fact]
         public void HhsrsCostNotANumberIsNamedByItsCaption()
         {
@@ -275,7 +275,7 @@ namespace LifespanTests
             }
         }
 
-        // Job 32: a water risk assessment and a sample taken under it are saved and listed.
+        // A water risk assessment and a sample taken under it are saved and listed.
         [Fact]
         public void WaterAssessmentAndItsSampleAreSavedAndListed()
         {
@@ -294,7 +294,7 @@ namespace LifespanTests
             }
         }
 
-        // Job 21: a hazard description is added to the chosen assessment type and group.
+        // A hazard description is added to the chosen assessment type and group.
         [Fact]
         public void FireHazardDescriptionIsAddedToItsTypeAndGroup()
         {
@@ -311,7 +311,7 @@ namespace LifespanTests
             }
         }
 
-        // Job 30: a visit entered under a cyclical component is saved with its cost.
+        // A visit entered under a cyclical component is saved with its cost.
         [Fact]
         public void CyclicalVisitIsSavedUnderItsComponent()
         {
@@ -330,6 +330,6 @@ namespace LifespanTests
             }
         }
 
-        // Job 43: Copy a Property writes the property under the new UPRN with its surveys.
+        // Copy a Property writes the property under the new UPRN with its surveys.
     }
 }

@@ -32,7 +32,7 @@ namespace LifespanTests
             return new AddressDao().SelectAddress(uprn, server).PropertyCode;
         }
 
-        // Modules job 24: New on the Ecohomes panel saves the assessment entered in its form and lists it.
+        // New on the Ecohomes panel saves the assessment entered in its form and lists it.
         [Fact]
         public void EcohomesAssessmentIsSavedFromThePanelAndListed()
         {
@@ -49,7 +49,7 @@ namespace LifespanTests
             }
         }
 
-        // Modules job 8: WHQS > Delete removes the property's assessment once confirmed.
+        // WHQS > Delete removes the property's assessment once confirmed.
         [Fact]
         public void WhqsDeleteRemovesTheAssessment()
         {
@@ -65,7 +65,7 @@ namespace LifespanTests
             }
         }
 
-        // Modules job 8: WHQS > Recalculate rates the stored assessment again and saves it.
+        // WHQS > Recalculate rates the stored assessment again and saves it.
         [Fact]
         public void WhqsRecalculateSavesTheAssessmentsNewRating()
         {
@@ -94,7 +94,7 @@ namespace LifespanTests
             return code;
         }
 
-        // Modules job 19: Delete Event removes the chosen event of the fire summary and the list shows the rest.
+        // Delete Event removes the chosen event of the fire summary and the list shows the rest.
         [Fact]
         public void FireSummaryEventIsDeletedFromThePanel()
         {
@@ -114,7 +114,7 @@ namespace LifespanTests
             }
         }
 
-        // Modules job 18: Delete Attachment removes the chosen attachment of the fire summary from its list.
+        // Delete Attachment removes the chosen attachment of the fire summary from its list.
         [Fact]
         public void FireSummaryAttachmentIsDeletedFromThePanel()
         {
@@ -133,7 +133,7 @@ namespace LifespanTests
             }
         }
 
-        // Modules job 20: Delete on the fire assessment types removes the chosen type once confirmed.
+        // Delete on the fire assessment types removes the chosen type once confirmed.
         [Fact]
         public void FireAssessmentTypeIsDeleted()
         {
@@ -152,7 +152,7 @@ namespace LifespanTests
             }
         }
 
-        // Modules job 37: New on the plans panel stores the chosen drawing in the drawing folder, records and lists it.
+        // New on the plans panel stores the chosen drawing in the drawing folder, records and lists it.
         [Fact]
         public void PlanIsStoredInTheDrawingFolderAndListed()
         {
@@ -448,7 +448,7 @@ namespace LifespanTests
                 Assert.Contains("009001", EnergyReportJobTests.Text(report));
             }
         }
-        // Modules job 22: Up on the risk protectors moves the chosen protector before the one above it.
+        // Up on the risk protectors moves the chosen protector before the one above it.
         [Fact]
         public void FireRiskProtectorIsMovedUp()
         {
@@ -470,7 +470,7 @@ namespace LifespanTests
                 }
             }
         }
-        // Modules job 28: New on the planned maintenance panel saves the component chosen from the schedule of rates, priced at the rate, and lists it.
+        // New on the planned maintenance panel saves the component chosen from the schedule of rates, priced at the rate, and lists it.
         [Fact]
         public void PlannedMaintenanceComponentIsSavedFromThePanelAndListed()
         {

@@ -78,7 +78,7 @@ namespace LifespanTests
             return codes;
         }
 
-        // Business job 46: the Omniledger batch exports the open maintenance, then imports the newest property file.
+        // The Omniledger batch exports the open maintenance, then imports the newest property file.
         [Fact]
         public void OmniledgerBatchExportsThenImports()
         {
@@ -107,7 +107,7 @@ namespace LifespanTests
                 XDocument.Load(Path.Combine(folder, "PMUDate.XML")).Root.Elements("Update").Select(e => (string)e.Element("PKey")).Concat(new[] { imported.Address1, imported.Postcode }));
         }
 
-        // Business job 53: the appliance servicing report lists the properties' appliances by next service date.
+        // The appliance servicing report lists the properties' appliances by next service date.
         [Fact]
         public void ApplianceServicingReportListsTheAppliancesByNextServiceDate()
         {
@@ -122,7 +122,7 @@ namespace LifespanTests
                 new[] { cell(2, 0), cell(4, 0), cell(4, 6), cell(4, 10), cell(5, 0), cell(5, 6) }.Concat(shown));
         }
 
-        // Business job 53: the appliance performance report gives each appointment's days to service and their average.
+        // The appliance performance report gives each appointment's days to service and their average.
         [Fact]
         public void AppliancePerformanceReportAveragesTheDaysToService()
         {
@@ -138,7 +138,7 @@ namespace LifespanTests
                 new[] { cell(2, 13), cell(4, 0), cell(4, 13), cell(5, 0), cell(5, 13), cell(7, 0), cell(7, 13) });
         }
 
-        // Business job 56: the Ecohomes summary report lists each assessment and the group's averages.
+        // The Ecohomes summary report lists each assessment and the group's averages.
         [Fact]
         public void EcohomesSummaryReportListsTheAssessmentsAndTheirAverages()
         {
@@ -152,7 +152,7 @@ namespace LifespanTests
                 new[] { cell(4, 0), cell(4, 11), cell(4, 15), cell(5, 0), cell(5, 11), cell(5, 15), cell(7, 0), cell(7, 11), cell(7, 15) });
         }
 
-        // Business job 56: archiving copies every current assessment into the archive under one date.
+        // Archiving copies every current assessment into the archive under one date.
         [Fact]
         public void EcohomesArchiveCopiesTheAssessments()
         {
@@ -165,7 +165,7 @@ namespace LifespanTests
                 archived.Rows.Cast<DataRow>().SelectMany(r => new[] { r[0], r[1] }).Concat(new object[] { archived.Rows.Cast<DataRow>().Select(r => r[2]).Distinct().Count() }));
         }
 
-        // Business job 56: the Ecohomes performance report averages the scores of each archive date, then of the current assessments.
+        // The Ecohomes performance report averages the scores of each archive date, then of the current assessments.
         [Fact]
         public void EcohomesPerformanceReportAveragesEachArchiveDate()
         {
@@ -179,7 +179,7 @@ namespace LifespanTests
                 .SequenceEqual(new[] { cell(4, 0), cell(4, 5), cell(5, 0), cell(5, 5), cell(8, 0), cell(8, 5) }), string.Join("\n", shown));
         }
 
-        // Business job 56: the Ecohomes performance chart shows a series per section total over the archive dates.
+        // The Ecohomes performance chart shows a series per section total over the archive dates.
         [Fact]
         public void EcohomesPerformanceChartShowsEachTotalOverTheArchiveDates()
         {

@@ -19,7 +19,7 @@ namespace LifespanTests
 
         public UnopenedWindowJobTests(ShippedDatabase database) { server = LogOn(database); }
 
-        // Modules job 26: Ecohomes batch edit: a ticked credit gives the selected properties' assessments its available figure, with history.
+        // Ecohomes batch edit: a ticked credit gives the selected properties' assessments its available figure, with history.
         [Fact]
         public void EcohomesBatchEditSetsTheCreditOnTheSelectedProperties()
         {

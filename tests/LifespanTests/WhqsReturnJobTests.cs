@@ -14,7 +14,7 @@ using static LifespanTests.ModuleScreenTests;
 
 namespace LifespanTests
 {
-    /// <summary>The WHQS panel's Welsh Government returns (modules job 10), each run by its menu item's handler behind the Aspose licence check.</summary>
+    /// <summary>The WHQS panel's Welsh Government returns, each run by its menu item's handler behind the Aspose licence check.</summary>
     public class WhqsReturnJobTests : IClassFixture<ShippedDatabase>
     {
         readonly ShippedDatabase database;
@@ -45,7 +45,7 @@ namespace LifespanTests
             }
         }
 
-        // Modules job 10: WG Return - Stock Compliance: the compliant dwellings, and each component's, counted fully compliant or subject to acceptable fails.
+        // WG Return - Stock Compliance: the compliant dwellings, and each component's, counted fully compliant or subject to acceptable fails.
         [Fact]
         public void WgStockComplianceReturnCountsTheCompliantStock()
         {
@@ -54,7 +54,7 @@ namespace LifespanTests
                 .SequenceEqual(new[] { cell(4, 0), cell(4, 1), cell(4, 2), cell(11, 0), cell(11, 1), cell(11, 2), cell(18, 0), cell(18, 1), cell(18, 2) }), boxes);
         }
 
-        // Modules job 10: WG Return - WHQS Analysis: a row per assessed dwelling, each component's result beside its items' classes.
+        // WG Return - WHQS Analysis: a row per assessed dwelling, each component's result beside its items' classes.
         [Fact]
         public void WgAnalysisReturnRatesEachDwellingsComponents()
         {

@@ -15,7 +15,7 @@ Public Class RdSAP2009JobTests
         Return calc.CalculateRDSAP2009(re, fe, c, SAP2009Calculations.sapCalculationType.sapCalculationType_SAP, False)
     End Function
 
-    ' Job 4: the loft and cavity what-ifs of the plain heat loss run lower the space heating demand.
+    ' The loft and cavity what-ifs of the plain heat loss run lower the space heating demand.
     <Fact>
     Public Sub HeatDemandFallsWithLoftAndCavityInsulation()
         Dim calc As New RdSAP2009Calculations
@@ -31,7 +31,7 @@ Public Class RdSAP2009JobTests
         Assert.True(hd.RHISpaceHeating_CavityOnly < hd.RHISpaceHeating AndAlso hd.RHIWaterHeating > 0)
     End Sub
 
-    ' Job 5: the EPC's element lines for the rated house.
+    ' The EPC's element lines for the rated house.
     <Fact>
     Public Sub EnergyBandingDescribesTheRatedHouse()
         Dim calc As New RdSAP2009Calculations
@@ -66,7 +66,7 @@ Public Class RdSAP2009JobTests
                      {back.DwellingType2, back.WallConstructionMain, back.PrimaryHeatingType4, CStr(back.GroundFloorArea), CStr(back.SAPrating), CStr(back.CylinderStatPresent)})
     End Sub
 
-    ' Job 7: the SAP worksheet report of the rated house.
+    ' The SAP worksheet report of the rated house.
     <Fact>
     Public Sub WorksheetReportShowsTheHousesRating()
         Dim calc As New RdSAP2009Calculations
@@ -90,7 +90,7 @@ Public Class RdSAP2009JobTests
         End Using
     End Function
 
-    ' Job 10: default costs from the shipped Product_IndicativeCosts, per light for E and per
+    ' Default costs from the shipped Product_IndicativeCosts, per light for E and per
     ' habitable room for L.
     <Fact>
     Public Sub IndicativeCostsScaleByLightsAndRooms()

@@ -20,7 +20,7 @@ Public Class RdSAP983JobTests
         Return calc
     End Function
 
-    ' Job 2: the edited survey gets its measures again on the same improvements object.
+    ' The edited survey gets its measures again on the same improvements object.
     <Fact>
     Public Sub RecalculateGivesTheEditedSurveyItsOwnMeasures()
         Dim objCalc As New CalculateRdSAP983(objDatabase.ConnectionString)
@@ -32,7 +32,7 @@ Public Class RdSAP983JobTests
         Assert.True(im2.A_SAPchange > 0)
     End Sub
 
-    ' Job 5: the EPC's element lines and bands for the rated house.
+    ' The EPC's element lines and bands for the rated house.
     <Fact>
     Public Sub ElementBandsDescribeTheRatedHouse()
         Dim re As SAP2005Calculations.SAP2005DataReduced = Nothing, rd As SAP2005Calculations.SAP2005Data = Nothing, ri As SAP2005Calculations.PhaseOutputs = Nothing
@@ -42,7 +42,7 @@ Public Class RdSAP983JobTests
         Assert.Equal({"Walls", "Cavity wall, as built, no insulation (assumed)", "Poor", "Poor"}, {eb.Element1_1, eb.Description1_1, eb.CostBand1_1, eb.CO2Band1_1})
     End Sub
 
-    ' Job 6: the EPC's estimates in the units it shows them.
+    ' The EPC's estimates in the units it shows them.
     <Fact>
     Public Sub EstimatesGiveTonnesAndYearlyCosts()
         Dim re As SAP2005Calculations.SAP2005DataReduced = Nothing, rd As SAP2005Calculations.SAP2005Data = Nothing, ri As SAP2005Calculations.PhaseOutputs = Nothing
@@ -53,7 +53,7 @@ Public Class RdSAP983JobTests
         Assert.True(heating > water AndAlso water > 0 AndAlso lighting > 0)
     End Sub
 
-    ' Job 8: every saved survey gets its heating and fuel codes from the lookups by its texts.
+    ' Every saved survey gets its heating and fuel codes from the lookups by its texts.
     <Fact>
     Public Sub HeatingCodesAreFilledForEverySavedSurvey()
         Dim calc As New SAP2005Calculations(objDatabase.ConnectionString)
@@ -70,7 +70,7 @@ Public Class RdSAP983JobTests
         End Using
     End Sub
 
-    ' Job 9: TER, DER and the Code for Sustainable Homes reduction for the rated house.
+    ' TER, DER and the Code for Sustainable Homes reduction for the rated house.
     <Fact>
     Public Sub TargetAndDwellingEmissionRatesGiveTheCodeReduction()
         Dim re As SAP2005Calculations.SAP2005DataReduced = Nothing, rd As SAP2005Calculations.SAP2005Data = Nothing, ri As SAP2005Calculations.PhaseOutputs = Nothing
@@ -86,7 +86,7 @@ Public Class RdSAP983JobTests
         Assert.Equal({-25, 0}, {CInt(ri.CO2reduction), CInt(ri.CSH)})
     End Sub
 
-    ' Job 10: a survey saved with the field lists reads back the same.
+    ' A survey saved with the field lists reads back the same.
     <Fact>
     Public Sub ReducedSurveySavedWithTheFieldListsReadsBack()
         Dim calc As New SAP2005Calculations(objDatabase.ConnectionString)
@@ -105,7 +105,7 @@ Public Class RdSAP983JobTests
                      {back.DwellingType2, back.WallConstructionMain, back.PrimaryHeatingType4, CStr(back.GroundFloorArea), CStr(back.CylinderStatPresent), CStr(back.SurveyDate)})
     End Sub
 
-    ' Job 13: the deflator is written on its row of the fuel prices.
+    ' The deflator is written on its row of the fuel prices.
     <Fact>
     Public Sub EnergyCostDeflatorIsWrittenOnItsRow()
         Dim calc As New SAP2005Calculations(objDatabase.ConnectionString)

@@ -8,7 +8,7 @@ Public Class RdSAP2009AltazoJobTests
     Public Sub New(db As ShippedDatabase)
     End Sub
 
-    ' 001 job 8: the summary report of a potential assessment with loft insulation chosen.
+    ' The summary report of a potential assessment with loft insulation chosen.
     <Fact>
     Public Sub CarbonInHomesSummaryShowsTheChosenMeasures()
         Dim def As New SAP2009Outputs.sCarbonInHomes_Def
@@ -41,7 +41,7 @@ Public Class RdSAP983SqlInterfaceJobTests
         Me.objDatabase = objDatabase
     End Sub
 
-    ' 002 job 14: a row appended, updated, found, counted and deleted through the helper's calls.
+    ' A row appended, updated, found, counted and deleted through the helper's calls.
     <Fact>
     Public Sub RowIsAppendedUpdatedFoundCountedAndDeleted()
         Dim sql As New SAP2005Calculations(objDatabase.ConnectionString)

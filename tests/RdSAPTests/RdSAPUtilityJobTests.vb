@@ -9,7 +9,7 @@ Public Class RdSAPUtilityJobTests
     Public Sub New(db As ShippedDatabase)
     End Sub
 
-    ' Job 11: the CiHA charts label a saving with its share of the current figure, and colour a
+    ' The CiHA charts label a saving with its share of the current figure, and colour a
     ' bar by that share (FormRdSAP2009_ALTAZO_Charts).
     <Fact>
     Public Sub ChartLabelsShowTheSavingsShareOfTheCurrentFigure()
