@@ -39,8 +39,8 @@ Partial Public Class SAP2009Outputs
         DrawSectionHeading("1. Survey Details")
         DrawStringC2("Assessment Date", CStr(objData.SurveyDate))
         DrawStringC2("Certificate Date", CStr(objProject.CertificateDate))
-        DrawStringC2("Evidence of Competency", CStr(objData.Competency))
-        DrawStringC2("Related Party Disclosure", CStr(strRPD))
+        DrawStringC2("Evidence of Competency", objData.Competency)
+        DrawStringC2("Related Party Disclosure", strRPD)
         ' An addendum slot counts only when its value is above zero, so zero or a negative value
         ' prints nothing. The "Addenda to EPC" heading and its rule appear only if at least one of
         ' the ten slots is set.
@@ -53,27 +53,27 @@ Partial Public Class SAP2009Outputs
             DrawStringY("Addenda to EPC", aCol(1), XFontStyle.Bold, 8)
             ' The slots print in order from 1 to 10 and are not sorted. If the same code is in two
             ' slots, it prints twice.
-            If (objData.Addenda1 > 0) Then DrawStringY(CStr(GetAddenda(CInt(objData.Addenda1))), aCol(1), XFontStyle.Regular, 8)
-            If (objData.Addenda2 > 0) Then DrawStringY(CStr(GetAddenda(CInt(objData.Addenda2))), aCol(1), XFontStyle.Regular, 8)
-            If (objData.Addenda3 > 0) Then DrawStringY(CStr(GetAddenda(CInt(objData.Addenda3))), aCol(1), XFontStyle.Regular, 8)
-            If (objData.Addenda4 > 0) Then DrawStringY(CStr(GetAddenda(CInt(objData.Addenda4))), aCol(1), XFontStyle.Regular, 8)
-            If (objData.Addenda5 > 0) Then DrawStringY(CStr(GetAddenda(CInt(objData.Addenda5))), aCol(1), XFontStyle.Regular, 8)
-            If (objData.Addenda6 > 0) Then DrawStringY(CStr(GetAddenda(CInt(objData.Addenda6))), aCol(1), XFontStyle.Regular, 8)
-            If (objData.Addenda7 > 0) Then DrawStringY(CStr(GetAddenda(CInt(objData.Addenda7))), aCol(1), XFontStyle.Regular, 8)
-            If (objData.Addenda8 > 0) Then DrawStringY(CStr(GetAddenda(CInt(objData.Addenda8))), aCol(1), XFontStyle.Regular, 8)
-            If (objData.Addenda9 > 0) Then DrawStringY(CStr(GetAddenda(CInt(objData.Addenda9))), aCol(1), XFontStyle.Regular, 8)
-            If (objData.Addenda10 > 0) Then DrawStringY(CStr(GetAddenda(CInt(objData.Addenda10))), aCol(1), XFontStyle.Regular, 8)
+            If (objData.Addenda1 > 0) Then DrawStringY(GetAddenda(CInt(objData.Addenda1)), aCol(1), XFontStyle.Regular, 8)
+            If (objData.Addenda2 > 0) Then DrawStringY(GetAddenda(CInt(objData.Addenda2)), aCol(1), XFontStyle.Regular, 8)
+            If (objData.Addenda3 > 0) Then DrawStringY(GetAddenda(CInt(objData.Addenda3)), aCol(1), XFontStyle.Regular, 8)
+            If (objData.Addenda4 > 0) Then DrawStringY(GetAddenda(CInt(objData.Addenda4)), aCol(1), XFontStyle.Regular, 8)
+            If (objData.Addenda5 > 0) Then DrawStringY(GetAddenda(CInt(objData.Addenda5)), aCol(1), XFontStyle.Regular, 8)
+            If (objData.Addenda6 > 0) Then DrawStringY(GetAddenda(CInt(objData.Addenda6)), aCol(1), XFontStyle.Regular, 8)
+            If (objData.Addenda7 > 0) Then DrawStringY(GetAddenda(CInt(objData.Addenda7)), aCol(1), XFontStyle.Regular, 8)
+            If (objData.Addenda8 > 0) Then DrawStringY(GetAddenda(CInt(objData.Addenda8)), aCol(1), XFontStyle.Regular, 8)
+            If (objData.Addenda9 > 0) Then DrawStringY(GetAddenda(CInt(objData.Addenda9)), aCol(1), XFontStyle.Regular, 8)
+            If (objData.Addenda10 > 0) Then DrawStringY(GetAddenda(CInt(objData.Addenda10)), aCol(1), XFontStyle.Regular, 8)
         End If
 
         NewLine()           ' Blank line
 
         DrawSectionHeading("2. Classification")
-        DrawStringC2("Country", CStr(objData.Region))
-        DrawStringC2("Region", CStr(objData.Region2))
-        DrawStringC2("Transaction Type", CStr(objData.TransactionType))
+        DrawStringC2("Country", objData.Region)
+        DrawStringC2("Region", objData.Region2)
+        DrawStringC2("Transaction Type", objData.TransactionType)
         ' DwellingType1 also decides whether section 11 appears.
-        DrawStringC2("Dwelling Type", CStr(objData.DwellingType1))
-        DrawStringC2("Detachment/Position", CStr(objData.DwellingType2))
+        DrawStringC2("Dwelling Type", objData.DwellingType1)
+        DrawStringC2("Detachment/Position", objData.DwellingType2)
         DrawStringC2("Welsh Language EPC", BooleanToYesNo(objData.WelshEPC))
 
         ' Age-Band
@@ -107,9 +107,9 @@ Partial Public Class SAP2009Outputs
         DrawStringC2("Number of Habitable Rooms", CStr(objData.NoOfRooms))
         DrawStringC2("Number of Heated Habitable Rooms", CStr(objData.NoOfHeatedRooms))
         ' ConservatoryType also decides whether section 10 appears.
-        DrawStringC2("Conservatory Type", CStr(objData.ConservatoryType))
-        DrawStringC2("Ventilation Type", CStr(objData.VentilationType))
-        DrawStringC2("Terrain Type", CStr(objData.TerrainType))
+        DrawStringC2("Conservatory Type", objData.ConservatoryType)
+        DrawStringC2("Ventilation Type", objData.VentilationType)
+        DrawStringC2("Terrain Type", objData.TerrainType)
 
         ' Floors
         DrawLine()
@@ -146,9 +146,9 @@ Partial Public Class SAP2009Outputs
         If (objData.PVPresent) Then
             If objData.PVKnown Then
                 DrawStringC2("PV Unit Power (kWp)", CStr(objData.PVPower))
-                DrawStringC2("Angle", CStr(objData.PVAngle))
-                DrawStringC2("Orientation", CStr(objData.PVOrientation))
-                DrawStringC2("Shading", CStr(objData.PVShading))
+                DrawStringC2("Angle", objData.PVAngle)
+                DrawStringC2("Orientation", objData.PVOrientation)
+                DrawStringC2("Shading", objData.PVShading)
             Else
                 DrawStringC2("Percentage of External Roof Area with PVs", CStr(objData.PVPercentage))
             End If
@@ -168,9 +168,9 @@ Partial Public Class SAP2009Outputs
         ' Main walls always print. Each extension block below prints only when that extension's
         ' age band is set.
         DrawStringY("Main Property", aCol(1), XFontStyle.Bold, 8)
-        DrawStringC2("Construction", CStr(objData.WallConstructionMain))
-        DrawStringC2("Insulation Type", CStr(objData.WallInsulationMain))
-        DrawStringC2("Insulation Evidence", CStr(objData.WallInsulationEvidenceMain))
+        DrawStringC2("Construction", objData.WallConstructionMain)
+        DrawStringC2("Insulation Type", objData.WallInsulationMain)
+        DrawStringC2("Insulation Evidence", objData.WallInsulationEvidenceMain)
 
         ' Extension 1
         If objData.AgeBandExtension <> s_NA Then
@@ -178,36 +178,36 @@ Partial Public Class SAP2009Outputs
             ' the extension is present.
             DrawLine()
             DrawStringY("Extension (1)", aCol(1), XFontStyle.Bold, 8)
-            DrawStringC2("Construction", CStr(objData.WallConstructionExtension))
-            DrawStringC2("Insulation Type", CStr(objData.WallInsulationExtension))
-            DrawStringC2("Insulation Evidence", CStr(objData.WallInsulationEvidenceExtension))
+            DrawStringC2("Construction", objData.WallConstructionExtension)
+            DrawStringC2("Insulation Type", objData.WallInsulationExtension)
+            DrawStringC2("Insulation Evidence", objData.WallInsulationEvidenceExtension)
         End If
 
         ' Extension 2
         If objData.AgeBandExtension2 <> s_NA Then
             DrawLine()
             DrawStringY("Extension (2)", aCol(1), XFontStyle.Bold, 8)
-            DrawStringC2("Construction", CStr(objData.WallConstructionExtension2))
-            DrawStringC2("Insulation Type", CStr(objData.WallInsulationExtension2))
-            DrawStringC2("Insulation Evidence", CStr(objData.WallInsulationEvidenceExtension2))
+            DrawStringC2("Construction", objData.WallConstructionExtension2)
+            DrawStringC2("Insulation Type", objData.WallInsulationExtension2)
+            DrawStringC2("Insulation Evidence", objData.WallInsulationEvidenceExtension2)
         End If
 
         ' Extension 3
         If objData.AgeBandExtension3 <> s_NA Then
             DrawLine()
             DrawStringY("Extension (3)", aCol(1), XFontStyle.Bold, 8)
-            DrawStringC2("Construction", CStr(objData.WallConstructionExtension3))
-            DrawStringC2("Insulation Type", CStr(objData.WallInsulationExtension3))
-            DrawStringC2("Insulation Evidence", CStr(objData.WallInsulationEvidenceExtension3))
+            DrawStringC2("Construction", objData.WallConstructionExtension3)
+            DrawStringC2("Insulation Type", objData.WallInsulationExtension3)
+            DrawStringC2("Insulation Evidence", objData.WallInsulationEvidenceExtension3)
         End If
 
         ' Extension 4
         If objData.AgeBandExtension4 <> s_NA Then
             DrawLine()
             DrawStringY("Extension (4)", aCol(1), XFontStyle.Bold, 8)
-            DrawStringC2("Construction", CStr(objData.WallConstructionExtension4))
-            DrawStringC2("Insulation Type", CStr(objData.WallInsulationExtension4))
-            DrawStringC2("Insulation Evidence", CStr(objData.WallInsulationEvidenceExtension4))
+            DrawStringC2("Construction", objData.WallConstructionExtension4)
+            DrawStringC2("Insulation Type", objData.WallInsulationExtension4)
+            DrawStringC2("Insulation Evidence", objData.WallInsulationEvidenceExtension4)
         End If
 
         ' Alternative Wall
@@ -215,20 +215,20 @@ Partial Public Class SAP2009Outputs
         ' The alternative wall block always prints its heading, whether or not an alternative wall
         ' exists.
         DrawStringY("Alternative", aCol(1), XFontStyle.Bold, 8)
-        DrawStringC2("Location", CStr(objData.WallLocationAlt))
+        DrawStringC2("Location", objData.WallLocationAlt)
         ' The location row always prints, even when it is s_NA. The construction, insulation and
         ' area rows print only when an alternative wall location is set.
         If objData.WallLocationAlt <> s_NA Then
-            DrawStringC2("Construction", CStr(objData.WallConstructionAlt))
-            DrawStringC2("Insulation", CStr(objData.WallInsulationAlt))
-            DrawStringC2("Insulation Evidence", CStr(objData.WallInsulationEvidenceAlt))
+            DrawStringC2("Construction", objData.WallConstructionAlt)
+            DrawStringC2("Insulation", objData.WallInsulationAlt)
+            DrawStringC2("Insulation Evidence", objData.WallInsulationEvidenceAlt)
             DrawStringC2("Area (m²)", CStr(objData.WallAreaAlt))
         End If
 
         ' Windows
         NewLine()           ' Blank line
         DrawSectionHeading("5. Windows")
-        DrawStringC2("Area Type", CStr(objData.WindowAreaMain))
+        DrawStringC2("Area Type", objData.WindowAreaMain)
 
         ' The measured windows table is used only for these two area types. Any other value,
         ' including a typical area, takes the percentage path below. Because of Option Compare
@@ -244,86 +244,86 @@ Partial Public Class SAP2009Outputs
             DrawStringY("Roof Window", aCol(7), CType(-1, XFontStyle), 8)
             ' Window 1 is always printed once the table is shown. Windows 2 to 12 are printed only
             ' when their location is not s_NA.
-            DrawString(CStr(objData.WindowLocation1), aCol(1), XFontStyle.Regular, 8)
-            DrawString(CStr(objData.WindowType1), aCol(2), CType(-1, XFontStyle), 8)
+            DrawString(objData.WindowLocation1, aCol(1), XFontStyle.Regular, 8)
+            DrawString(objData.WindowType1, aCol(2), CType(-1, XFontStyle), 8)
             DrawString(CStr(objData.WindowArea1), aCol(5), CType(-1, XFontStyle), 8)
             DrawStringY(BooleanToYesNo(objData.Rooflight1), aCol(7), CType(-1, XFontStyle), 8)
 
             ' Each window slot is tested on its own, so a later slot still prints when an earlier
             ' one is s_NA. The rows keep the header's columns: 1, 2, 5 and 7.
             If (objData.WindowLocation2 <> s_NA) Then
-                DrawString(CStr(objData.WindowLocation2), aCol(1), CType(-1, XFontStyle), 8)
-                DrawString(CStr(objData.WindowType2), aCol(2), CType(-1, XFontStyle), 8)
+                DrawString(objData.WindowLocation2, aCol(1), CType(-1, XFontStyle), 8)
+                DrawString(objData.WindowType2, aCol(2), CType(-1, XFontStyle), 8)
                 DrawString(CStr(objData.WindowArea2), aCol(5), CType(-1, XFontStyle), 8)
                 DrawStringY(BooleanToYesNo(objData.Rooflight2), aCol(7), CType(-1, XFontStyle), 8)
             End If
 
             If (objData.WindowLocation3 <> s_NA) Then
-                DrawString(CStr(objData.WindowLocation3), aCol(1), CType(-1, XFontStyle), 8)
-                DrawString(CStr(objData.WindowType3), aCol(2), CType(-1, XFontStyle), 8)
+                DrawString(objData.WindowLocation3, aCol(1), CType(-1, XFontStyle), 8)
+                DrawString(objData.WindowType3, aCol(2), CType(-1, XFontStyle), 8)
                 DrawString(CStr(objData.WindowArea3), aCol(5), CType(-1, XFontStyle), 8)
                 DrawStringY(BooleanToYesNo(objData.Rooflight3), aCol(7), CType(-1, XFontStyle), 8)
             End If
 
             If (objData.WindowLocation4 <> s_NA) Then
-                DrawString(CStr(objData.WindowLocation4), aCol(1), CType(-1, XFontStyle), 8)
-                DrawString(CStr(objData.WindowType4), aCol(2), CType(-1, XFontStyle), 8)
+                DrawString(objData.WindowLocation4, aCol(1), CType(-1, XFontStyle), 8)
+                DrawString(objData.WindowType4, aCol(2), CType(-1, XFontStyle), 8)
                 DrawString(CStr(objData.WindowArea4), aCol(5), CType(-1, XFontStyle), 8)
                 DrawStringY(BooleanToYesNo(objData.Rooflight4), aCol(7), CType(-1, XFontStyle), 8)
             End If
 
             If (objData.WindowLocation5 <> s_NA) Then
-                DrawString(CStr(objData.WindowLocation5), aCol(1), CType(-1, XFontStyle), 8)
-                DrawString(CStr(objData.WindowType5), aCol(2), CType(-1, XFontStyle), 8)
+                DrawString(objData.WindowLocation5, aCol(1), CType(-1, XFontStyle), 8)
+                DrawString(objData.WindowType5, aCol(2), CType(-1, XFontStyle), 8)
                 DrawString(CStr(objData.WindowArea5), aCol(5), CType(-1, XFontStyle), 8)
                 DrawStringY(BooleanToYesNo(objData.Rooflight5), aCol(7), CType(-1, XFontStyle), 8)
             End If
 
             If (objData.WindowLocation6 <> s_NA) Then
-                DrawString(CStr(objData.WindowLocation6), aCol(1), CType(-1, XFontStyle), 8)
-                DrawString(CStr(objData.WindowType6), aCol(2), CType(-1, XFontStyle), 8)
+                DrawString(objData.WindowLocation6, aCol(1), CType(-1, XFontStyle), 8)
+                DrawString(objData.WindowType6, aCol(2), CType(-1, XFontStyle), 8)
                 DrawString(CStr(objData.WindowArea6), aCol(5), CType(-1, XFontStyle), 8)
                 DrawStringY(BooleanToYesNo(objData.Rooflight6), aCol(7), CType(-1, XFontStyle), 8)
             End If
 
             If (objData.WindowLocation7 <> s_NA) Then
-                DrawString(CStr(objData.WindowLocation7), aCol(1), CType(-1, XFontStyle), 8)
-                DrawString(CStr(objData.WindowType7), aCol(2), CType(-1, XFontStyle), 8)
+                DrawString(objData.WindowLocation7, aCol(1), CType(-1, XFontStyle), 8)
+                DrawString(objData.WindowType7, aCol(2), CType(-1, XFontStyle), 8)
                 DrawString(CStr(objData.WindowArea7), aCol(5), CType(-1, XFontStyle), 8)
                 DrawStringY(BooleanToYesNo(objData.Rooflight7), aCol(7), CType(-1, XFontStyle), 8)
             End If
 
             If (objData.WindowLocation8 <> s_NA) Then
-                DrawString(CStr(objData.WindowLocation8), aCol(1), CType(-1, XFontStyle), 8)
-                DrawString(CStr(objData.WindowType8), aCol(2), CType(-1, XFontStyle), 8)
+                DrawString(objData.WindowLocation8, aCol(1), CType(-1, XFontStyle), 8)
+                DrawString(objData.WindowType8, aCol(2), CType(-1, XFontStyle), 8)
                 DrawString(CStr(objData.WindowArea8), aCol(5), CType(-1, XFontStyle), 8)
                 DrawStringY(BooleanToYesNo(objData.Rooflight8), aCol(7), CType(-1, XFontStyle), 8)
             End If
 
             If (objData.WindowLocation9 <> s_NA) Then
-                DrawString(CStr(objData.WindowLocation9), aCol(1), CType(-1, XFontStyle), 8)
-                DrawString(CStr(objData.WindowType9), aCol(2), CType(-1, XFontStyle), 8)
+                DrawString(objData.WindowLocation9, aCol(1), CType(-1, XFontStyle), 8)
+                DrawString(objData.WindowType9, aCol(2), CType(-1, XFontStyle), 8)
                 DrawString(CStr(objData.WindowArea9), aCol(5), CType(-1, XFontStyle), 8)
                 DrawStringY(BooleanToYesNo(objData.Rooflight9), aCol(7), CType(-1, XFontStyle), 8)
             End If
 
             If (objData.WindowLocation10 <> s_NA) Then
-                DrawString(CStr(objData.WindowLocation10), aCol(1), CType(-1, XFontStyle), 8)
-                DrawString(CStr(objData.WindowType10), aCol(2), CType(-1, XFontStyle), 8)
+                DrawString(objData.WindowLocation10, aCol(1), CType(-1, XFontStyle), 8)
+                DrawString(objData.WindowType10, aCol(2), CType(-1, XFontStyle), 8)
                 DrawString(CStr(objData.WindowArea10), aCol(5), CType(-1, XFontStyle), 8)
                 DrawStringY(BooleanToYesNo(objData.Rooflight10), aCol(7), CType(-1, XFontStyle), 8)
             End If
 
             If (objData.WindowLocation11 <> s_NA) Then
-                DrawString(CStr(objData.WindowLocation11), aCol(1), CType(-1, XFontStyle), 8)
-                DrawString(CStr(objData.WindowType11), aCol(2), CType(-1, XFontStyle), 8)
+                DrawString(objData.WindowLocation11, aCol(1), CType(-1, XFontStyle), 8)
+                DrawString(objData.WindowType11, aCol(2), CType(-1, XFontStyle), 8)
                 DrawString(CStr(objData.WindowArea11), aCol(5), CType(-1, XFontStyle), 8)
                 DrawStringY(BooleanToYesNo(objData.Rooflight11), aCol(7), CType(-1, XFontStyle), 8)
             End If
 
             If (objData.WindowLocation12 <> s_NA) Then
-                DrawString(CStr(objData.WindowLocation12), aCol(1), CType(-1, XFontStyle), 8)
-                DrawString(CStr(objData.WindowType12), aCol(2), CType(-1, XFontStyle), 8)
+                DrawString(objData.WindowLocation12, aCol(1), CType(-1, XFontStyle), 8)
+                DrawString(objData.WindowType12, aCol(2), CType(-1, XFontStyle), 8)
                 DrawString(CStr(objData.WindowArea12), aCol(5), CType(-1, XFontStyle), 8)
                 DrawStringY(BooleanToYesNo(objData.Rooflight12), aCol(7), CType(-1, XFontStyle), 8)
             End If
@@ -337,8 +337,8 @@ Partial Public Class SAP2009Outputs
             ' trap for No Double Glazing case
             If (objData.DoubleGlazingPercentageMain > 0) Then
                 ' proceed with details
-                DrawStringC2("Multiple Glazing Type", CStr(objData.DoubleGlazingTypeMain))
-                DrawStringC2("Multiple Glazing Installed", CStr(objData.DoubleGlazingInstalledMain))
+                DrawStringC2("Multiple Glazing Type", objData.DoubleGlazingTypeMain)
+                DrawStringC2("Multiple Glazing Installed", objData.DoubleGlazingInstalledMain)
             End If
         End If
 
@@ -348,26 +348,26 @@ Partial Public Class SAP2009Outputs
         NewLine()           ' Blank line
         DrawSectionHeading("6. Floors")
         DrawStringY("Main Property", aCol(1), XFontStyle.Bold, 8)
-        DrawStringC2("Type", CStr(objData.GroundFloorType))
+        DrawStringC2("Type", objData.GroundFloorType)
         ' Construction and insulation rows print only when the floor is "Ground Floor". Any other
         ' floor type shows its type alone.
         If objData.GroundFloorType = "Ground Floor" Then
-            DrawStringC2("Construction", CStr(objData.GroundFloorConstruction))
-            DrawStringC2("Insulation Type", CStr(objData.GroundFloorInsulation))
-            DrawStringC2("Insulation Evidence", CStr(objData.GroundFloorInsulationEvidence))
+            DrawStringC2("Construction", objData.GroundFloorConstruction)
+            DrawStringC2("Insulation Type", objData.GroundFloorInsulation)
+            DrawStringC2("Insulation Evidence", objData.GroundFloorInsulationEvidence)
         End If
 
         ' Extension 1
         If objData.AgeBandExtension <> s_NA Then
             DrawLine()
             DrawStringY("Extension (1)", aCol(1), XFontStyle.Bold, 8)
-            DrawStringC2("Type", CStr(objData.GroundFloorTypeExtension))
+            DrawStringC2("Type", objData.GroundFloorTypeExtension)
             ' The extension floor follows the same rule as the main floor: details appear only for
             ' "Ground Floor".
             If objData.GroundFloorTypeExtension = "Ground Floor" Then
-                DrawStringC2("Construction", CStr(objData.GroundFloorConstructionExtension))
-                DrawStringC2("Insulation Type", CStr(objData.GroundFloorInsulationExtension))
-                DrawStringC2("Insulation Evidence", CStr(objData.GroundFloorInsulationEvidenceExtension))
+                DrawStringC2("Construction", objData.GroundFloorConstructionExtension)
+                DrawStringC2("Insulation Type", objData.GroundFloorInsulationExtension)
+                DrawStringC2("Insulation Evidence", objData.GroundFloorInsulationEvidenceExtension)
             End If
         End If
 
@@ -375,11 +375,11 @@ Partial Public Class SAP2009Outputs
         If objData.AgeBandExtension2 <> s_NA Then
             DrawLine()
             DrawStringY("Extension (2)", aCol(1), XFontStyle.Bold, 8)
-            DrawStringC2("Type", CStr(objData.GroundFloorTypeExtension2))
+            DrawStringC2("Type", objData.GroundFloorTypeExtension2)
             If objData.GroundFloorTypeExtension2 = "Ground Floor" Then
-                DrawStringC2("Construction", CStr(objData.GroundFloorConstructionExtension2))
-                DrawStringC2("Insulation Type", CStr(objData.GroundFloorInsulationExtension2))
-                DrawStringC2("Insulation Evidence", CStr(objData.GroundFloorInsulationEvidenceExtension2))
+                DrawStringC2("Construction", objData.GroundFloorConstructionExtension2)
+                DrawStringC2("Insulation Type", objData.GroundFloorInsulationExtension2)
+                DrawStringC2("Insulation Evidence", objData.GroundFloorInsulationEvidenceExtension2)
             End If
         End If
 
@@ -387,11 +387,11 @@ Partial Public Class SAP2009Outputs
         If objData.AgeBandExtension3 <> s_NA Then
             DrawLine()
             DrawStringY("Extension (3)", aCol(1), XFontStyle.Bold, 8)
-            DrawStringC2("Type", CStr(objData.GroundFloorTypeExtension3))
+            DrawStringC2("Type", objData.GroundFloorTypeExtension3)
             If objData.GroundFloorTypeExtension3 = "Ground Floor" Then
-                DrawStringC2("Construction", CStr(objData.GroundFloorConstructionExtension3))
-                DrawStringC2("Insulation Type", CStr(objData.GroundFloorInsulationExtension3))
-                DrawStringC2("Insulation Evidence", CStr(objData.GroundFloorInsulationEvidenceExtension3))
+                DrawStringC2("Construction", objData.GroundFloorConstructionExtension3)
+                DrawStringC2("Insulation Type", objData.GroundFloorInsulationExtension3)
+                DrawStringC2("Insulation Evidence", objData.GroundFloorInsulationEvidenceExtension3)
             End If
         End If
 
@@ -399,11 +399,11 @@ Partial Public Class SAP2009Outputs
         If objData.AgeBandExtension4 <> s_NA Then
             DrawLine()
             DrawStringY("Extension (4)", aCol(1), XFontStyle.Bold, 8)
-            DrawStringC2("Type", CStr(objData.GroundFloorTypeExtension4))
+            DrawStringC2("Type", objData.GroundFloorTypeExtension4)
             If objData.GroundFloorTypeExtension4 = "Ground Floor" Then
-                DrawStringC2("Construction", CStr(objData.GroundFloorConstructionExtension4))
-                DrawStringC2("Insulation Type", CStr(objData.GroundFloorInsulationExtension4))
-                DrawStringC2("Insulation Evidence", CStr(objData.GroundFloorInsulationEvidenceExtension4))
+                DrawStringC2("Construction", objData.GroundFloorConstructionExtension4)
+                DrawStringC2("Insulation Type", objData.GroundFloorInsulationExtension4)
+                DrawStringC2("Insulation Evidence", objData.GroundFloorInsulationEvidenceExtension4)
             End If
         End If
 
@@ -413,20 +413,20 @@ Partial Public Class SAP2009Outputs
         NewLine()           ' Blank line
         DrawSectionHeading("7. Roofs")
         DrawStringY("Main Property", aCol(1), XFontStyle.Bold, 8)
-        DrawStringC2("Construction", CStr(objData.RoofConstructionMain))
+        DrawStringC2("Construction", objData.RoofConstructionMain)
         ' When another dwelling or the same dwelling is above, only the construction is printed,
         ' since that roof has no loft or insulation of its own.
         If (objData.RoofConstructionMain <> "Another Dwelling Above") And (objData.RoofConstructionMain <> "Same Dwelling Above") Then
             ' The loft access row appears only for pitched roofs with slates or tiles.
             If objData.RoofConstructionMain = "Pitched (Slates or Tiles)" Then DrawStringC2("Access to Loft", BooleanToYesNo(objData.RoofAccessMain))
-            DrawStringC2("Insulation Type", CStr(objData.RoofInsulationTypeMain))
+            DrawStringC2("Insulation Type", objData.RoofInsulationTypeMain)
             ' Thickness, extra insulation and evidence are skipped when the insulation type is
             ' "None" or equals DistributionLossSource_Unknown. The same rule applies to each
             ' extension below.
             If Not ((objData.RoofInsulationTypeMain = "None") Or (objData.RoofInsulationTypeMain = DistributionLossSource_Unknown)) Then
-                DrawStringC2("Insulation Thickness", CStr(objData.RoofInsulationThicknessMain))
+                DrawStringC2("Insulation Thickness", objData.RoofInsulationThicknessMain)
                 DrawStringC2("Additional Insulation", BooleanToYesNo(objData.RoofInsulationExtraMain))
-                DrawStringC2("Insulation Evidence", CStr(objData.RoofInsulationEvidenceMain))
+                DrawStringC2("Insulation Evidence", objData.RoofInsulationEvidenceMain)
             End If
         End If
 
@@ -434,14 +434,14 @@ Partial Public Class SAP2009Outputs
         If objData.AgeBandExtension <> s_NA Then
             DrawLine()
             DrawStringY("Extension (1)", aCol(1), XFontStyle.Bold, 8)
-            DrawStringC2("Construction", CStr(objData.RoofConstructionExtension))
+            DrawStringC2("Construction", objData.RoofConstructionExtension)
             If (objData.RoofConstructionExtension <> "Another Dwelling Above") And (objData.RoofConstructionExtension <> "Same Dwelling Above") Then
                 If objData.RoofConstructionExtension = "Pitched (Slates or Tiles)" Then DrawStringC2("Access to Loft", BooleanToYesNo(objData.RoofAccessExtension))
-                DrawStringC2("Insulation Type", CStr(objData.RoofInsulationTypeExtension))
+                DrawStringC2("Insulation Type", objData.RoofInsulationTypeExtension)
                 If Not ((objData.RoofInsulationTypeExtension = "None") Or (objData.RoofInsulationTypeExtension = DistributionLossSource_Unknown)) Then
-                    DrawStringC2("Insulation Thickness", CStr(objData.RoofInsulationThicknessExtension))
+                    DrawStringC2("Insulation Thickness", objData.RoofInsulationThicknessExtension)
                     DrawStringC2("Additional Insulation", BooleanToYesNo(objData.RoofInsulationExtraExtension))
-                    DrawStringC2("Insulation Evidence", CStr(objData.RoofInsulationEvidenceExtension))
+                    DrawStringC2("Insulation Evidence", objData.RoofInsulationEvidenceExtension)
                 End If
             End If
         End If
@@ -450,14 +450,14 @@ Partial Public Class SAP2009Outputs
         If objData.AgeBandExtension2 <> s_NA Then
             DrawLine()
             DrawStringY("Extension (2)", aCol(1), XFontStyle.Bold, 8)
-            DrawStringC2("Construction", CStr(objData.RoofConstructionExtension2))
+            DrawStringC2("Construction", objData.RoofConstructionExtension2)
             If (objData.RoofConstructionExtension2 <> "Another Dwelling Above") And (objData.RoofConstructionExtension2 <> "Same Dwelling Above") Then
                 If objData.RoofConstructionExtension2 = "Pitched (Slates or Tiles)" Then DrawStringC2("Access to Loft", BooleanToYesNo(objData.RoofAccessExtension2))
-                DrawStringC2("Insulation Type", CStr(objData.RoofInsulationTypeExtension2))
+                DrawStringC2("Insulation Type", objData.RoofInsulationTypeExtension2)
                 If Not ((objData.RoofInsulationTypeExtension2 = "None") Or (objData.RoofInsulationTypeExtension2 = DistributionLossSource_Unknown)) Then
-                    DrawStringC2("Insulation Thickness", CStr(objData.RoofInsulationThicknessExtension2))
+                    DrawStringC2("Insulation Thickness", objData.RoofInsulationThicknessExtension2)
                     DrawStringC2("Additional Insulation", BooleanToYesNo(objData.RoofInsulationExtraExtension2))
-                    DrawStringC2("Insulation Evidence", CStr(objData.RoofInsulationEvidenceExtension2))
+                    DrawStringC2("Insulation Evidence", objData.RoofInsulationEvidenceExtension2)
                 End If
             End If
         End If
@@ -466,14 +466,14 @@ Partial Public Class SAP2009Outputs
         If objData.AgeBandExtension3 <> s_NA Then
             DrawLine()
             DrawStringY("Extension (3)", aCol(1), XFontStyle.Bold, 8)
-            DrawStringC2("Construction", CStr(objData.RoofConstructionExtension3))
+            DrawStringC2("Construction", objData.RoofConstructionExtension3)
             If (objData.RoofConstructionExtension3 <> "Another Dwelling Above") And (objData.RoofConstructionExtension3 <> "Same Dwelling Above") Then
                 If objData.RoofConstructionExtension3 = "Pitched (Slates or Tiles)" Then DrawStringC2("Access to Loft", BooleanToYesNo(objData.RoofAccessExtension3))
-                DrawStringC2("Insulation Type", CStr(objData.RoofInsulationTypeExtension3))
+                DrawStringC2("Insulation Type", objData.RoofInsulationTypeExtension3)
                 If Not ((objData.RoofInsulationTypeExtension3 = "None") Or (objData.RoofInsulationTypeExtension3 = DistributionLossSource_Unknown)) Then
-                    DrawStringC2("Insulation Thickness", CStr(objData.RoofInsulationThicknessExtension3))
+                    DrawStringC2("Insulation Thickness", objData.RoofInsulationThicknessExtension3)
                     DrawStringC2("Additional Insulation", BooleanToYesNo(objData.RoofInsulationExtraExtension3))
-                    DrawStringC2("Insulation Evidence", CStr(objData.RoofInsulationEvidenceExtension3))
+                    DrawStringC2("Insulation Evidence", objData.RoofInsulationEvidenceExtension3)
                 End If
             End If
         End If
@@ -482,14 +482,14 @@ Partial Public Class SAP2009Outputs
         If objData.AgeBandExtension4 <> s_NA Then
             DrawLine()
             DrawStringY("Extension (4)", aCol(1), XFontStyle.Bold, 8)
-            DrawStringC2("Construction", CStr(objData.RoofConstructionExtension4))
+            DrawStringC2("Construction", objData.RoofConstructionExtension4)
             If (objData.RoofConstructionExtension4 <> "Another Dwelling Above") And (objData.RoofConstructionExtension4 <> "Same Dwelling Above") Then
                 If objData.RoofConstructionExtension4 = "Pitched (Slates or Tiles)" Then DrawStringC2("Access to Loft", BooleanToYesNo(objData.RoofAccessExtension4))
-                DrawStringC2("Insulation Type", CStr(objData.RoofInsulationTypeExtension4))
+                DrawStringC2("Insulation Type", objData.RoofInsulationTypeExtension4)
                 If Not ((objData.RoofInsulationTypeExtension4 = "None") Or (objData.RoofInsulationTypeExtension4 = DistributionLossSource_Unknown)) Then
-                    DrawStringC2("Insulation Thickness", CStr(objData.RoofInsulationThicknessExtension4))
+                    DrawStringC2("Insulation Thickness", objData.RoofInsulationThicknessExtension4)
                     DrawStringC2("Additional Insulation", BooleanToYesNo(objData.RoofInsulationExtraExtension4))
-                    DrawStringC2("Insulation Evidence", CStr(objData.RoofInsulationEvidenceExtension4))
+                    DrawStringC2("Insulation Evidence", objData.RoofInsulationEvidenceExtension4)
                 End If
             End If
         End If
@@ -510,15 +510,15 @@ Partial Public Class SAP2009Outputs
             ' one. So when the main property has no room in roof, the first extension block begins
             ' with a rule straight under the section heading.
             DrawStringY("Main Property", aCol(1), XFontStyle.Bold, 8)
-            DrawStringC2("Insulation Type", CStr(objData.RoomsInRoofInsulationTypeMain))
+            DrawStringC2("Insulation Type", objData.RoomsInRoofInsulationTypeMain)
             ' Rooms-in-roof insulation follows the roof rule. There are no details when the type
             ' is "None" or equals DistributionLossSource_Unknown.
             If Not ((objData.RoomsInRoofInsulationTypeMain = "None") Or (objData.RoomsInRoofInsulationTypeMain = DistributionLossSource_Unknown)) Then
-                DrawStringC2("Ceiling Insulation Thickness", CStr(objData.RoomsInRoofInsulationThicknessMain))
+                DrawStringC2("Ceiling Insulation Thickness", objData.RoomsInRoofInsulationThicknessMain)
                 ' The thickness for the walls and sloping parts is printed only for "All
                 ' Elements". Every other type shows just the ceiling thickness.
-                If objData.RoomsInRoofInsulationTypeMain = "All Elements" Then DrawStringC2("Walls and Sloping Part Insulation Thickness", CStr(objData.RoomsInRoofWallInsulationThicknessMain))
-                DrawStringC2("Insulation Evidence", CStr(objData.RoomsInRoofInsulationEvidenceMain))
+                If objData.RoomsInRoofInsulationTypeMain = "All Elements" Then DrawStringC2("Walls and Sloping Part Insulation Thickness", objData.RoomsInRoofWallInsulationThicknessMain)
+                DrawStringC2("Insulation Evidence", objData.RoomsInRoofInsulationEvidenceMain)
             End If
         End If
 
@@ -526,11 +526,11 @@ Partial Public Class SAP2009Outputs
         If objData.AgeBandRoofExtension <> s_NA Then
             DrawLine()
             DrawStringY("Extension (1)", aCol(1), XFontStyle.Bold, 8)
-            DrawStringC2("Insulation Type", CStr(objData.RoomsInRoofInsulationTypeExtension))
+            DrawStringC2("Insulation Type", objData.RoomsInRoofInsulationTypeExtension)
             If Not ((objData.RoomsInRoofInsulationTypeExtension = "None") Or (objData.RoomsInRoofInsulationTypeExtension = DistributionLossSource_Unknown)) Then
-                DrawStringC2("Ceiling Insulation Thickness", CStr(objData.RoomsInRoofInsulationThicknessExtension))
-                If objData.RoomsInRoofInsulationTypeExtension = "All Elements" Then DrawStringC2("Walls and Sloping Part Insulation Thickness", CStr(objData.RoomsInRoofWallInsulationThicknessExtension))
-                DrawStringC2("Insulation Evidence", CStr(objData.RoomsInRoofInsulationEvidenceExtension))
+                DrawStringC2("Ceiling Insulation Thickness", objData.RoomsInRoofInsulationThicknessExtension)
+                If objData.RoomsInRoofInsulationTypeExtension = "All Elements" Then DrawStringC2("Walls and Sloping Part Insulation Thickness", objData.RoomsInRoofWallInsulationThicknessExtension)
+                DrawStringC2("Insulation Evidence", objData.RoomsInRoofInsulationEvidenceExtension)
             End If
         End If
 
@@ -538,11 +538,11 @@ Partial Public Class SAP2009Outputs
         If objData.AgeBandRoofExtension2 <> s_NA Then
             DrawLine()
             DrawStringY("Extension (2)", aCol(1), XFontStyle.Bold, 8)
-            DrawStringC2("Insulation Type", CStr(objData.RoomsInRoofInsulationTypeExtension2))
+            DrawStringC2("Insulation Type", objData.RoomsInRoofInsulationTypeExtension2)
             If Not ((objData.RoomsInRoofInsulationTypeExtension2 = "None") Or (objData.RoomsInRoofInsulationTypeExtension2 = DistributionLossSource_Unknown)) Then
-                DrawStringC2("Ceiling Insulation Thickness", CStr(objData.RoomsInRoofInsulationThicknessExtension2))
-                If objData.RoomsInRoofInsulationTypeExtension2 = "All Elements" Then DrawStringC2("Walls and Sloping Part Insulation Thickness", CStr(objData.RoomsInRoofWallInsulationThicknessExtension2))
-                DrawStringC2("Insulation Evidence", CStr(objData.RoomsInRoofInsulationEvidenceExtension2))
+                DrawStringC2("Ceiling Insulation Thickness", objData.RoomsInRoofInsulationThicknessExtension2)
+                If objData.RoomsInRoofInsulationTypeExtension2 = "All Elements" Then DrawStringC2("Walls and Sloping Part Insulation Thickness", objData.RoomsInRoofWallInsulationThicknessExtension2)
+                DrawStringC2("Insulation Evidence", objData.RoomsInRoofInsulationEvidenceExtension2)
             End If
         End If
 
@@ -550,11 +550,11 @@ Partial Public Class SAP2009Outputs
         If objData.AgeBandRoofExtension3 <> s_NA Then
             DrawLine()
             DrawStringY("Extension (3)", aCol(1), XFontStyle.Bold, 8)
-            DrawStringC2("Insulation Type", CStr(objData.RoomsInRoofInsulationTypeExtension3))
+            DrawStringC2("Insulation Type", objData.RoomsInRoofInsulationTypeExtension3)
             If Not ((objData.RoomsInRoofInsulationTypeExtension3 = "None") Or (objData.RoomsInRoofInsulationTypeExtension3 = DistributionLossSource_Unknown)) Then
-                DrawStringC2("Ceiling Insulation Thickness", CStr(objData.RoomsInRoofInsulationThicknessExtension3))
-                If objData.RoomsInRoofInsulationTypeExtension3 = "All Elements" Then DrawStringC2("Walls and Sloping Part Insulation Thickness", CStr(objData.RoomsInRoofWallInsulationThicknessExtension3))
-                DrawStringC2("Insulation Evidence", CStr(objData.RoomsInRoofInsulationEvidenceExtension3))
+                DrawStringC2("Ceiling Insulation Thickness", objData.RoomsInRoofInsulationThicknessExtension3)
+                If objData.RoomsInRoofInsulationTypeExtension3 = "All Elements" Then DrawStringC2("Walls and Sloping Part Insulation Thickness", objData.RoomsInRoofWallInsulationThicknessExtension3)
+                DrawStringC2("Insulation Evidence", objData.RoomsInRoofInsulationEvidenceExtension3)
             End If
         End If
 
@@ -562,11 +562,11 @@ Partial Public Class SAP2009Outputs
         If objData.AgeBandRoofExtension4 <> s_NA Then
             DrawLine()
             DrawStringY("Extension (4)", aCol(1), XFontStyle.Bold, 8)
-            DrawStringC2("Insulation Type", CStr(objData.RoomsInRoofInsulationTypeExtension4))
+            DrawStringC2("Insulation Type", objData.RoomsInRoofInsulationTypeExtension4)
             If Not ((objData.RoomsInRoofInsulationTypeExtension4 = "None") Or (objData.RoomsInRoofInsulationTypeExtension4 = DistributionLossSource_Unknown)) Then
-                DrawStringC2("Ceiling Insulation Thickness", CStr(objData.RoomsInRoofInsulationThicknessExtension4))
-                If objData.RoomsInRoofInsulationTypeExtension4 = "All Elements" Then DrawStringC2("Walls and Sloping Part Insulation Thickness", CStr(objData.RoomsInRoofWallInsulationThicknessExtension4))
-                DrawStringC2("Insulation Evidence", CStr(objData.RoomsInRoofInsulationEvidenceExtension4))
+                DrawStringC2("Ceiling Insulation Thickness", objData.RoomsInRoofInsulationThicknessExtension4)
+                If objData.RoomsInRoofInsulationTypeExtension4 = "All Elements" Then DrawStringC2("Walls and Sloping Part Insulation Thickness", objData.RoomsInRoofWallInsulationThicknessExtension4)
+                DrawStringC2("Insulation Evidence", objData.RoomsInRoofInsulationEvidenceExtension4)
             End If
         End If
 
@@ -576,7 +576,7 @@ Partial Public Class SAP2009Outputs
         ' Dimensions 
         ' *************
         DrawSectionHeading("9. Dimensions")
-        DrawStringC2("Dimension Type", CStr(objData.DimensionType))
+        DrawStringC2("Dimension Type", objData.DimensionType)
         DrawLine()
         ' The header columns are 1, 2, 4 and 6. Every storey row below writes to the same columns,
         ' so any column change must be made in both places.
@@ -889,7 +889,7 @@ Partial Public Class SAP2009Outputs
             ' Section 11 appears only when DwellingType1 is "Flat" or "Maisonette", ignoring case.
             NewLine()           ' Blank line
             DrawSectionHeading("11. Flats and Maisonettes")
-            DrawStringC2("Heat Loss Corridor Type", CStr(objData.BlockCorridorType))
+            DrawStringC2("Heat Loss Corridor Type", objData.BlockCorridorType)
             ' The corridor wall length is asked for only with an unheated corridor. Other corridor
             ' types print no length row.
             If objData.BlockCorridorType = "Unheated Corridor" Then DrawStringC2("Length of Wall Between Flat and Corridor (m)", CStr(objData.BlockWallLength))
@@ -903,14 +903,14 @@ Partial Public Class SAP2009Outputs
         ' *************
         NewLine()           ' Blank line
         DrawSectionHeading("12. Main Heating System (1)")
-        DrawStringC2("Heating Source", CStr(objData.PrimaryHeatingType1))
+        DrawStringC2("Heating Source", objData.PrimaryHeatingType1)
         ' When the main heating source is "None", only the source row prints and the rest of
         ' section 12 is skipped. The blank line after this If still prints.
         If objData.PrimaryHeatingType1 <> "None" Then
-            DrawStringC2("Heating Fuel", CStr(objData.PrimaryHeatingType2))
+            DrawStringC2("Heating Fuel", objData.PrimaryHeatingType2)
 
             ' output boiler results
-            DrawStringC2("Efficiency Source", CStr(objData.BoilerSelect))
+            DrawStringC2("Efficiency Source", objData.BoilerSelect)
             DrawLine()
             ' BoilerSelect decides the layout. The database path prints brand, model and
             ' qualifier. Any other source prints the type and description from the list.
@@ -921,23 +921,23 @@ Partial Public Class SAP2009Outputs
                 DrawStringY("Product Database - V4 (Revision No " & GetCurrentProductDatabaseVersion & ", Revised on " & GetCurrentProductDatabaseDate & ")", aCol(1), XFontStyle.Bold, 8)
 
 
-                DrawStringC2("Brand Name", CStr(objData.BoilerManufacturer))
-                DrawStringC2("Model Name", CStr(objData.BoilerModel))
-                DrawStringC2("Model Qualifier", CStr(objData.BoilerVersion))
+                DrawStringC2("Brand Name", objData.BoilerManufacturer)
+                DrawStringC2("Model Name", objData.BoilerModel)
+                DrawStringC2("Model Qualifier", objData.BoilerVersion)
             Else
                 ' BOILER_SOURCE_LIST supplies the heading for the non-database path of the first
                 ' system.
                 DrawStringY(BOILER_SOURCE_LIST, aCol(1), XFontStyle.Bold, 8)
 
-                DrawStringC2("Heating Type", CStr(objData.PrimaryHeatingType3))
-                DrawStringC2("Heating Description", CStr(objData.PrimaryHeatingType4))
+                DrawStringC2("Heating Type", objData.PrimaryHeatingType3)
+                DrawStringC2("Heating Description", objData.PrimaryHeatingType4)
             End If
             DrawStringC2("Heating Efficiency (%)", CStr(objData.BoilerEfficiency))
 
             ' main heating controls
             DrawLine()
             DrawStringY("Main Heating System Controls", aCol(1), XFontStyle.Bold, 8)
-            DrawStringC2("Control Type", CStr(objData.PrimaryHeatingControlType))
+            DrawStringC2("Control Type", objData.PrimaryHeatingControlType)
 
             ' other
             DrawLine()
@@ -950,8 +950,8 @@ Partial Public Class SAP2009Outputs
                 DrawStringC2("Fan Assisted Flue", BooleanToYesNo(objData.FanAssistedPresent))
             End If
             ' The emitter row is left out when PrimaryHeatingEmitterType is s_NA.
-            If (objData.PrimaryHeatingEmitterType <> s_NA) Then DrawStringC2("Heat Emitter Type", CStr(objData.PrimaryHeatingEmitterType))
-            DrawStringC2("Electricity Meter Type", CStr(objData.MeterType))
+            If (objData.PrimaryHeatingEmitterType <> s_NA) Then DrawStringC2("Heat Emitter Type", objData.PrimaryHeatingEmitterType)
+            DrawStringC2("Electricity Meter Type", objData.MeterType)
             DrawStringC2("Mains Gas Available", BooleanToYesNo(objData.MainsGasAvailable))
 
         End If
@@ -967,27 +967,27 @@ Partial Public Class SAP2009Outputs
             ' Section 13 appears whenever the second source is not "None". It is not tested
             ' against s_NA.
             DrawSectionHeading("13. Main Heating System (2)")
-            DrawStringC2("Heating Source", CStr(objData.PrimaryHeatingType1_2))
-            DrawStringC2("Heating Fuel", CStr(objData.PrimaryHeatingType2_2))
+            DrawStringC2("Heating Source", objData.PrimaryHeatingType1_2)
+            DrawStringC2("Heating Fuel", objData.PrimaryHeatingType2_2)
 
             'output secondary boiler results
-            DrawStringC2("Efficiency Source", CStr(objData.BoilerSelect_2))
+            DrawStringC2("Efficiency Source", objData.BoilerSelect_2)
 
             DrawLine()
             If IsBoilerEfficiencySourceDatabase(objData.BoilerSelect_2) Then
                 DrawStringY("Product Database - V4 (Revision No " & GetCurrentProductDatabaseVersion & ", Revised on " & GetCurrentProductDatabaseDate & ")", aCol(1), XFontStyle.Bold, 8)
 
-                DrawStringC2("Brand Name", CStr(objData.BoilerManufacturer_2))
-                DrawStringC2("Model Name", CStr(objData.BoilerModel_2))
-                DrawStringC2("Model Qualifier", CStr(objData.BoilerVersion_2))
+                DrawStringC2("Brand Name", objData.BoilerManufacturer_2)
+                DrawStringC2("Model Name", objData.BoilerModel_2)
+                DrawStringC2("Model Qualifier", objData.BoilerVersion_2)
 
             Else
                 ' The second system uses the same headings and layout rule as the first one,
                 ' chosen by BoilerSelect_2.
                 DrawStringY(BOILER_SOURCE_LIST, aCol(1), XFontStyle.Bold, 8)
 
-                DrawStringC2("Heating Type", CStr(objData.PrimaryHeatingType3_2))
-                DrawStringC2("Heating Description", CStr(objData.PrimaryHeatingType4_2))
+                DrawStringC2("Heating Type", objData.PrimaryHeatingType3_2)
+                DrawStringC2("Heating Description", objData.PrimaryHeatingType4_2)
             End If
             DrawStringC2("Heating Efficiency (%)", CStr(objData.BoilerEfficiency_2))
             DrawStringC2("2nd System Supplies DHW Only", BooleanToYesNo(objData.BoilerDHWOnly_2))
@@ -998,7 +998,7 @@ Partial Public Class SAP2009Outputs
             ' main heating controls
             DrawLine()
             DrawStringY("Main Heating System Controls", aCol(1), XFontStyle.Bold, 8)
-            DrawStringC2("Control Type", CStr(objData.PrimaryHeatingControlType_2))
+            DrawStringC2("Control Type", objData.PrimaryHeatingControlType_2)
 
             ' output other results
             DrawLine()
@@ -1012,7 +1012,7 @@ Partial Public Class SAP2009Outputs
                 DrawStringC2("Fan Assisted Flue", BooleanToYesNo(objData.FanAssistedPresent_2))
             End If
             ' The emitter row is dropped when PrimaryHeatingEmitterType_2 is s_NA.
-            If (objData.PrimaryHeatingEmitterType_2 <> s_NA) Then DrawStringC2("Heat Emitter Type", CStr(objData.PrimaryHeatingEmitterType_2))
+            If (objData.PrimaryHeatingEmitterType_2 <> s_NA) Then DrawStringC2("Heat Emitter Type", objData.PrimaryHeatingEmitterType_2)
 
             ' This blank line sits inside the If, so no extra gap appears when the second system
             ' is absent. The blank line before section 13 has already been printed above.
@@ -1031,7 +1031,7 @@ Partial Public Class SAP2009Outputs
             ' below print for every community scheme.
             If (objData.PrimaryHeatingType1 = "Community scheme - CHP") Then
                 DrawStringY("Community Schemes - CHP", aCol(1), XFontStyle.Bold, 8)
-                DrawStringC2("CHP Fuel", CStr(objData.CHPFuel))
+                DrawStringC2("CHP Fuel", objData.CHPFuel)
                 DrawStringC2("Heat Efficiency of CHP Unit", CStr(objData.CHPHeatEfficiency))
                 DrawStringC2("Electrical Efficiency of CHP Unit", CStr(objData.CHPElectricalEfficiency))
                 DrawStringC2("Fraction of Heat from CHP Unit", CStr(objData.CHPfraction))
@@ -1039,7 +1039,7 @@ Partial Public Class SAP2009Outputs
             End If
 
             DrawStringY("Community Schemes - All", aCol(1), XFontStyle.Bold, 8)
-            DrawStringC2("Heat Distribution System", CStr(objData.MainsDistributionType))
+            DrawStringC2("Heat Distribution System", objData.MainsDistributionType)
             ' This blank line is inside the If, so section 15 follows straight on when there is no
             ' community scheme.
             NewLine()   ' Blank line
@@ -1050,8 +1050,8 @@ Partial Public Class SAP2009Outputs
         ' *************
         DrawSectionHeading("15. Secondary Heating System")
         ' Section 15 always prints. When the fuel is "None", the type row is left out.
-        DrawStringC2("Heating Fuel", CStr(objData.SecondaryHeatingType1))
-        If objData.SecondaryHeatingType1 <> "None" Then DrawStringC2("Heating Type", CStr(objData.SecondaryHeatingType2))
+        DrawStringC2("Heating Fuel", objData.SecondaryHeatingType1)
+        If objData.SecondaryHeatingType1 <> "None" Then DrawStringC2("Heating Type", objData.SecondaryHeatingType2)
 
         ' *************
         ' Water Heating System
@@ -1060,7 +1060,7 @@ Partial Public Class SAP2009Outputs
         DrawSectionHeading("16. Water Heating System")
         ' The heading is printed again under the section title.
         DrawStringY("Water Heating System", aCol(1), XFontStyle.Bold, 8)
-        DrawStringC2("Heating Type", CStr(objData.WaterHeatingType))
+        DrawStringC2("Heating Type", objData.WaterHeatingType)
         ' The community hot water check comes first. If WaterHeatingType is "None", only the
         ' heating type row prints.
         If IsWH_CommunityHotWaterOnly(objData.WaterHeatingType) Then
@@ -1068,19 +1068,19 @@ Partial Public Class SAP2009Outputs
             ' These rows describe the community scheme that supplies hot water only, so no
             ' cylinder or solar rows follow.
             DrawStringY("Community Scheme - Hot Water Only", aCol(1), XFontStyle.Bold, 8)
-            DrawStringC2("Heating Source", CStr(objData.DHWOnlySource))
-            DrawStringC2("Heating Fuel", CStr(objData.DHWOnlyFuel))
+            DrawStringC2("Heating Source", objData.DHWOnlySource)
+            DrawStringC2("Heating Fuel", objData.DHWOnlyFuel)
             DrawStringC2("Efficiency (%)", CStr(objData.DHWOnlyHeatEfficiency))
             DrawStringC2("Fraction of Heat", CStr(objData.DHWOnlyFraction))
             ' The CHP electrical efficiency row appears only when the source equals
             ' HeatSource_CHP.
             If (objData.DHWOnlySource = HeatSource_CHP) Then DrawStringC2("CHP Electrical Efficiency (%)", CStr(objData.DHWOnlyElectricalEfficiency))
-            DrawStringC2("Charging Method", CStr(objData.DHWOnlyCharging))
-            DrawStringC2("Heat Distribution System", CStr(objData.DHWOnlyMainsDistributionType))
+            DrawStringC2("Charging Method", objData.DHWOnlyCharging)
+            DrawStringC2("Heat Distribution System", objData.DHWOnlyMainsDistributionType)
         ElseIf objData.WaterHeatingType <> "None" Then
             ' The off-peak row applies only to the two electric immersion types.
             If (objData.WaterHeatingType = "Electric Single Immersion") Or (objData.WaterHeatingType = "Electric Dual Immersion") Then DrawStringC2("Electric Immersion Off-Peak", BooleanToYesNo(objData.ElectricImmersionOffPeak))
-            DrawStringC2("Fuel Type", CStr(objData.WaterHeatingFuel))
+            DrawStringC2("Fuel Type", objData.WaterHeatingFuel)
 
             ' hot water cylinder
             DrawLine()
@@ -1088,12 +1088,12 @@ Partial Public Class SAP2009Outputs
             ' closing rule are both skipped, so only one rule comes before the solar rows.
             If (objData.CylinderSize <> s_NA) Then
                 DrawStringY("Hot Water Cylinder", aCol(1), XFontStyle.Bold, 8)
-                DrawStringC2("Volume", CStr(objData.CylinderSize))
+                DrawStringC2("Volume", objData.CylinderSize)
                 ' With "No Access", only the volume is shown, because the insulation and
                 ' thermostat rows cannot be filled in.
                 If (objData.CylinderSize <> "No Access") Then
-                    DrawStringC2("Insulation Type", CStr(objData.CylinderInsulationType))
-                    DrawStringC2("Insulation Thickness", CStr(objData.CylinderInsulationThickness))
+                    DrawStringC2("Insulation Type", objData.CylinderInsulationType)
+                    DrawStringC2("Insulation Thickness", objData.CylinderInsulationThickness)
                     DrawStringC2("Thermostat", BooleanToYesNo(objData.CylinderStatPresent))
                 End If
                 DrawLine()
