@@ -394,7 +394,7 @@ Public Class RdSAP2009EPCHelper
             ' The base value is UPRN (10) + swapped date (6) + random (2) + report digit (1) = 19
             ' digits, which EncodeValues and every table below depend on.
             p_ls_BaseVal = UPRN
-            p_ls_BaseVal = p_ls_BaseVal & DateTimeCompliment(CStr(p_ld_Date.ToString))
+            p_ls_BaseVal = p_ls_BaseVal & DateTimeCompliment(p_ld_Date.ToString)
 
             If p_ln_RandN <= 9 Then
                 p_ls_BaseVal = p_ls_BaseVal & "0" & p_ln_RandN

@@ -87,7 +87,7 @@ Partial Public Class SAP2009Outputs
 
             ' Envelope types not listed here set intI to 0 and are left out of the U-value table.
             ' Exposed and ground floors share slot 3. Pitched and flat roofs share slot 4.
-            Select Case (CType(objEnvelopeData.EnvelopeTypeCode, sapEnvelopeType))
+            Select Case (objEnvelopeData.EnvelopeTypeCode)
                 Case sapEnvelopeType.sapEnvelopeType_ExternalWall ' 1
                     intI = 1
                     sDesc(intI) = "External Walls"
@@ -208,7 +208,7 @@ Partial Public Class SAP2009Outputs
                               objData.BoilerSelect,
                               objData.BoilerType,
                               objData.BoilerOptions,
-                              CBool(objData.HetasApproved),
+                              objData.HetasApproved,
                               objData.BoilerDescription,
                               objData.PrimaryHeatingGroup,
                               objData.BoilerCode,

@@ -83,7 +83,7 @@ Public Class RdSAP983JobTests
         Assert.True(calc.CalculateCSH(rd, ri), calc.ErrorMessage)
         ' The 1930s house emits more than the new-build target: a negative reduction, no Code level.
         Assert.True(dblTER > 0 AndAlso rd.DERValue > dblTER)
-        Assert.Equal({-25, 0}, {CInt(ri.CO2reduction), CInt(ri.CSH)})
+        Assert.Equal({-25, 0}, {ri.CO2reduction, ri.CSH})
     End Sub
 
     ' A survey saved with the field lists reads back the same.
