@@ -60,8 +60,8 @@ namespace Lifespan
 
             // Both are clones, so edits in the dialog never touch the caller's filter, and the
             // initial copy stays as it was loaded.
-            CurrentCustomFilter = (CustomFilter)CustomFilterIn.Clone();
-            InitialCustomFilter = (CustomFilter)CustomFilterIn.Clone();
+            CurrentCustomFilter = CustomFilterIn.Clone();
+            InitialCustomFilter = CustomFilterIn.Clone();
         }
 
         private void CustomFilter_Modify_Shown(object sender, EventArgs e)

@@ -571,15 +571,15 @@ namespace Lifespan
 
 				// The selection background is only painted here when HideSelection is off; with
 				// HideSelection on, OnDrawItem fills the whole row instead.
-				if ((e.ItemState & ListViewItemStates.Selected) != 0 && !HideSelection && (e.Item as ListViewItem).Selected)
+				if ((e.ItemState & ListViewItemStates.Selected) != 0 && !HideSelection && e.Item.Selected)
 				{
-					if ((e.Item as ListViewItem).Selected && Focused)
+					if (e.Item.Selected && Focused)
 						e.Graphics.FillRectangle(SystemBrushes.Highlight, e.Bounds);
 					else
 						e.Graphics.FillRectangle(SystemBrushes.ButtonFace, e.Bounds);
 				}
 
-				if ((e.Item as ListViewItem).Selected && Focused)
+				if (e.Item.Selected && Focused)
 				{
 					if (HideSelection)
 						e.Graphics.DrawString(text, e.Item.Font, new SolidBrush(e.Item.BackColor), e.Bounds.X + 20, e.Bounds.Y + 1);

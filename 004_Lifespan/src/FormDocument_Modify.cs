@@ -142,7 +142,7 @@ namespace Lifespan
 				else
 				{
 					this.Text = "Edit Document";
-					CurrentDocument = (Document) ad.SelectDocument(this.DocumentCode);
+					CurrentDocument = ad.SelectDocument(this.DocumentCode);
 					// Throwing here sends control to the catch block, which reports the error and
 					// closes the form.
 					if (CurrentDocument == null)

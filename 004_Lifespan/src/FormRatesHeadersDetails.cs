@@ -207,7 +207,7 @@ namespace Lifespan
                 data.CyclicalCost = (double)Shown(boxes.CyclicalCost);
                 data.CyclicalFrequency = (int)Shown(boxes.CyclicalFrequency);
                 for (int i = 0; i < boxes.DecentHomes.Items.Count; i++)
-                    typeof(RatesData).GetField((string)((ListItem)boxes.DecentHomes.Items[i]).Value).SetValue(data, boxes.DecentHomes.GetItemChecked(i));
+                    typeof(RatesData).GetField(((ListItem)boxes.DecentHomes.Items[i]).Value).SetValue(data, boxes.DecentHomes.GetItemChecked(i));
                 if (boxes.Data == null)
                 {
                     data.OriginalCost = data.Cost;

@@ -414,7 +414,7 @@ namespace Lifespan
                         // to a failed rating.
                         if (bData == true &&  bCalculateOK != false )
                         {
-                            im.PropertyCode = (int)PropertyCode;
+                            im.PropertyCode = PropertyCode;
                             strTable = "P_Improvements_RDSAP";
                             // bImprovements records whether a row was found earlier. It picks an
                             // insert for a new row or an update for an existing one.
@@ -448,7 +448,7 @@ namespace Lifespan
                             if (Sql.sqlOpenDR(ref dr, strTable, "", strWhere) == true)
                             {
                                 Project.UserID                = 0;
-                                Project.PropertyCode = (int)PropertyCode;
+                                Project.PropertyCode = PropertyCode;
                                 Project.UPRN = Convert.ToString(dr["UPRN"]);
                                 Project.Address1 = Convert.ToString(dr["Address1"]);
                                 Project.Address2 = Convert.ToString(dr["Address2"]);

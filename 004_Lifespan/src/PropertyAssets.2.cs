@@ -195,9 +195,9 @@ namespace Lifespan
                     // end of the array are skipped, and a ranking already shown is never
                     // overwritten.
                     if (Utilities.PropertyFilter.AddressItemArray != null && Utilities.PropertyFilter.AddressItemArray.Length > 0 && Utilities.PropertyFilter.AddressItemArray.Length > kvp.Key &&
-                        Utilities.PropertyFilter.AddressItemArray[kvp.Key].SubItems.Count > (int)e.SubItem &&
-                        String.IsNullOrEmpty(Utilities.PropertyFilter.AddressItemArray[kvp.Key].SubItems[(int)e.SubItem].Text)) 
-                        Utilities.PropertyFilter.AddressItemArray[kvp.Key].SubItems[(int)e.SubItem].Text = String.Format(Utilities.culture, "{0:N0}", kvp.Value.OverallRanking); 
+                        Utilities.PropertyFilter.AddressItemArray[kvp.Key].SubItems.Count > e.SubItem &&
+                        String.IsNullOrEmpty(Utilities.PropertyFilter.AddressItemArray[kvp.Key].SubItems[e.SubItem].Text)) 
+                        Utilities.PropertyFilter.AddressItemArray[kvp.Key].SubItems[e.SubItem].Text = String.Format(Utilities.culture, "{0:N0}", kvp.Value.OverallRanking); 
                 }
                 // The dictionary is emptied so the next batch starts fresh, and Refresh repaints
                 // the virtual list because only cell text has changed.

@@ -138,7 +138,7 @@ namespace Lifespan
 				{
 					// The scope value from the dialog is cast back to paApply to pick which
 					// property codes go into the IN list.
-					strSql = "[Surveys - Properties].PropertyCode IN " + Utilities.GetPropertyCodeInCriteria((Utilities.paApply)f.intApply);
+					strSql = "[Surveys - Properties].PropertyCode IN " + Utilities.GetPropertyCodeInCriteria(f.intApply);
 				}
 
 				strSql = "\r\n" +
@@ -229,7 +229,7 @@ namespace Lifespan
 				}
 				else
 				{
-					strSql = "[Surveys - Properties].PropertyCode IN " + Utilities.GetPropertyCodeInCriteria((Utilities.paApply)f.intApply);
+					strSql = "[Surveys - Properties].PropertyCode IN " + Utilities.GetPropertyCodeInCriteria(f.intApply);
 				}
 
 				strSql = "\r\nselect " +
@@ -305,7 +305,7 @@ namespace Lifespan
 				}
 				else
 				{
-					strSql = "[Surveys - Properties].PropertyCode IN " + Utilities.GetPropertyCodeInCriteria((Utilities.paApply)f.intApply);
+					strSql = "[Surveys - Properties].PropertyCode IN " + Utilities.GetPropertyCodeInCriteria(f.intApply);
 				}
 
 				strSql = "\r\nselect [Surveys - Properties].[UPRN]," +
@@ -384,7 +384,7 @@ namespace Lifespan
 				}
 				else
 				{
-					strSql = "[Surveys - Properties].PropertyCode IN " + Utilities.GetPropertyCodeInCriteria((Utilities.paApply)f.intApply);
+					strSql = "[Surveys - Properties].PropertyCode IN " + Utilities.GetPropertyCodeInCriteria(f.intApply);
 				}
 
 				strSql = "\r\nselect " +
@@ -460,7 +460,7 @@ namespace Lifespan
 				}
 				else
 				{
-					strSql = "[Surveys - Properties].PropertyCode IN " + Utilities.GetPropertyCodeInCriteria((Utilities.paApply)f.intApply);
+					strSql = "[Surveys - Properties].PropertyCode IN " + Utilities.GetPropertyCodeInCriteria(f.intApply);
 				}
 
 				// Each compliance column takes the first matching survey row. A '1' shows as
@@ -558,7 +558,7 @@ namespace Lifespan
 
 			// Each detail comes from a single TOP 1 subquery per property. Only photographs
 			// flagged as MainPhotograph are considered for the picture.
-			string strSql = "select Address1, Town, (SELECT TOP 1 [FileName] FROM [Surveys - Photographs] WHERE [Surveys - Photographs].[PropertyCode]=[Surveys - Properties].[PropertyCode] and [MainPhotograph] = 1) As PhotographFilename, (SELECT TOP 1 [Value] FROM [Surveys - Property Attributes] WHERE [Surveys - Property Attributes].[PropertyCode]=[Surveys - Properties].[PropertyCode] and [Attribute] = 'HFDescription1') As HFDescription1, (SELECT TOP 1 [Value] FROM [Surveys - Property Attributes] WHERE [Surveys - Property Attributes].[PropertyCode]=[Surveys - Properties].[PropertyCode] and [Attribute] = 'HFDescription2') As HFDescription2, (SELECT TOP 1 [Value] FROM [Surveys - Property Attributes] WHERE [Surveys - Property Attributes].[PropertyCode]=[Surveys - Properties].[PropertyCode] and [Attribute] = 'HFAvailableDate') As HFAvailableDate, (SELECT TOP 1 [Value] FROM [Surveys - Property Attributes] WHERE [Surveys - Property Attributes].[PropertyCode]=[Surveys - Properties].[PropertyCode] and [Attribute] = 'HFReference') As HFReference from [Surveys - Properties] where PropertyCode IN " + Utilities.GetPropertyCodeInCriteria((Utilities.paApply)f.intApply);
+			string strSql = "select Address1, Town, (SELECT TOP 1 [FileName] FROM [Surveys - Photographs] WHERE [Surveys - Photographs].[PropertyCode]=[Surveys - Properties].[PropertyCode] and [MainPhotograph] = 1) As PhotographFilename, (SELECT TOP 1 [Value] FROM [Surveys - Property Attributes] WHERE [Surveys - Property Attributes].[PropertyCode]=[Surveys - Properties].[PropertyCode] and [Attribute] = 'HFDescription1') As HFDescription1, (SELECT TOP 1 [Value] FROM [Surveys - Property Attributes] WHERE [Surveys - Property Attributes].[PropertyCode]=[Surveys - Properties].[PropertyCode] and [Attribute] = 'HFDescription2') As HFDescription2, (SELECT TOP 1 [Value] FROM [Surveys - Property Attributes] WHERE [Surveys - Property Attributes].[PropertyCode]=[Surveys - Properties].[PropertyCode] and [Attribute] = 'HFAvailableDate') As HFAvailableDate, (SELECT TOP 1 [Value] FROM [Surveys - Property Attributes] WHERE [Surveys - Property Attributes].[PropertyCode]=[Surveys - Properties].[PropertyCode] and [Attribute] = 'HFReference') As HFReference from [Surveys - Properties] where PropertyCode IN " + Utilities.GetPropertyCodeInCriteria(f.intApply);
 
 			Aspose.Words.License license = new Aspose.Words.License();
 			// The Words licence is set before any Document is created.

@@ -209,7 +209,7 @@ namespace LifespanTests
             using (var form = new FormSettingsSpecialist())
             {
                 form.Show();
-                var groups = (ComboBox)All(form).OfType<ComboBox>().Single();
+                var groups = All(form).OfType<ComboBox>().Single();
                 groups.SelectedItem = "Problems";
                 All(form).OfType<TextBox>().Single().Text = "Rising damp";
                 Run(form, "buttonSave_Click");

@@ -1116,9 +1116,9 @@ namespace Lifespan.Business_Objects
 		public string GetFailureClassification(Whqs whqs, string CompliantFieldname)
 		{
 			FieldInfo CompliantInfo = whqs.GetType().GetField(CompliantFieldname);
-			object compliant = (object) CompliantInfo.GetValue(whqs);
+			object compliant = CompliantInfo.GetValue(whqs);
 			FieldInfo ClassificationInfo = whqs.GetType().GetField(CompliantFieldname + "Class");
-			string classification = (string) ConvertAdapter.ToString(ClassificationInfo.GetValue(whqs));
+			string classification = ConvertAdapter.ToString(ClassificationInfo.GetValue(whqs));
 			if (String.IsNullOrEmpty(classification))
 				return CompliantToFailureClassification(compliant);
 			else
@@ -1134,9 +1134,9 @@ namespace Lifespan.Business_Objects
 		public Whqs SetComplianceAndClassification (Whqs whqs, string CompliantFieldname)
 		{
 			FieldInfo CompliantInfo = whqs.GetType().GetField(CompliantFieldname);
-			object compliant = (object) CompliantInfo.GetValue(whqs);
+			object compliant = CompliantInfo.GetValue(whqs);
 			FieldInfo ClassificationInfo = whqs.GetType().GetField(CompliantFieldname + "Class");
-			string classification = (string) ConvertAdapter.ToString(ClassificationInfo.GetValue(whqs));
+			string classification = ConvertAdapter.ToString(ClassificationInfo.GetValue(whqs));
 			if (String.IsNullOrEmpty(classification))
 				ClassificationInfo.SetValue(whqs, CompliantToFailureClassification(compliant));
 			else
@@ -1254,15 +1254,14 @@ namespace Lifespan.Business_Objects
 		public WHQSCriteria SetCriteriaByFieldname(Whqs whqs, string CompliantFieldname)
 		{
 			FieldInfo CompliantInfo = whqs.GetType().GetField(CompliantFieldname);
-			object compliant = (object) CompliantInfo.GetValue(whqs);
+			object compliant = CompliantInfo.GetValue(whqs);
 			FieldInfo ClassificationInfo = whqs.GetType().GetField(CompliantFieldname + "Class");
-			string classification = (string) ConvertAdapter.ToString(ClassificationInfo.GetValue(whqs));
+			string classification = ConvertAdapter.ToString(ClassificationInfo.GetValue(whqs));
 			FieldInfo CostInfo = whqs.GetType().GetField(CompliantFieldname + "Cost");
-			string cost = (string) ConvertAdapter.ToString(CostInfo.GetValue(whqs));
+			string cost = ConvertAdapter.ToString(CostInfo.GetValue(whqs));
 			FieldInfo OverrideInfo = whqs.GetType().GetField(CompliantFieldname + "Override");
-			// A null override value is converted through ConvertAdapter before the cast, which
-			// needs a bool result.
-			bool Override = (bool) ConvertAdapter.ToBoolean(OverrideInfo.GetValue(whqs));
+			// A null override value is converted through ConvertAdapter, which gives a bool result.
+			bool Override = ConvertAdapter.ToBoolean(OverrideInfo.GetValue(whqs));
 			return new WHQSCriteria(CompliantFieldname, compliant, cost, Override, classification);
 		}
 

@@ -66,13 +66,13 @@ namespace Lifespan.Data_Access_Objects
                             }
 
                             var propertyAttribute = new PropertyAttribute();
-                            propertyAttribute.Attribute = (string)ConvertAdapter.ToString(surveyPropertyAttributesRow["Attribute"]);
+                            propertyAttribute.Attribute = ConvertAdapter.ToString(surveyPropertyAttributesRow["Attribute"]);
                             propertyAttribute.MenuOrder = ConvertAdapter.ToInt16(lookupPropertyAttribute.MenuOrder);
                             propertyAttribute.PropertyCode = addressDao.GetPropertyCode(uPRN, server);
-                            propertyAttribute.Value = (string)ConvertAdapter.ToString(surveyPropertyAttributesRow["Value"]);
+                            propertyAttribute.Value = ConvertAdapter.ToString(surveyPropertyAttributesRow["Value"]);
                             propertyAttribute.ValueCode = ConvertAdapter.ToInt32(valueCode);
-                            propertyAttribute.Updated = (bool)ConvertAdapter.ToBoolean(surveyPropertyAttributesRow["Updated"]);
-                            propertyAttribute.SurveyorName = (string)ConvertAdapter.ToString(surveyPropertyAttributesRow["SurveyorName"]);
+                            propertyAttribute.Updated = ConvertAdapter.ToBoolean(surveyPropertyAttributesRow["Updated"]);
+                            propertyAttribute.SurveyorName = ConvertAdapter.ToString(surveyPropertyAttributesRow["SurveyorName"]);
                             propertyAttribute.SurveyDate = ConvertAdapter.ToNullableDateTime(surveyPropertyAttributesRow["SurveyDate"]);
 
                             PropertyAttribute existingPropertyAttribute = propertyAttributeDao.SelectPropertyAttribute(propertyAttribute.PropertyCode, propertyAttribute.Attribute, server);
@@ -175,7 +175,7 @@ and [IsLocked] = 1
                                     if (locked_item_row == null) {
                                         var header = new MaintenanceHeader();
                                         header.PropertyCode = addressDao.GetPropertyCode(uPRN, server);
-                                        header.ActionType = (string)ConvertAdapter.ToString(surveyMaintenanceRow["ActionType"]);
+                                        header.ActionType = ConvertAdapter.ToString(surveyMaintenanceRow["ActionType"]);
                                         header.MaintenanceGroupCode = ConvertAdapter.ToInt32(surveyMaintenanceRow["MaintenanceGroupCode"]);
                                         header.RatesHeaderCode = ConvertAdapter.ToInt32(surveyMaintenanceRow["RatesHeaderCode"]);
                                         header.RatesItemCode = ConvertAdapter.ToInt32(surveyMaintenanceRow["RatesItemCode"]);
@@ -183,12 +183,12 @@ and [IsLocked] = 1
                                         header.RatesHeaderCodeReplacement = ConvertAdapter.ToInt32(surveyMaintenanceRow["ReplaceRatesHeaderCode"]);
                                         header.MaintenanceGroup = server.GetDataRow("SELECT TOP 1 [MaintenanceGroup] FROM [Lookup - Maintenance Groups] WHERE [MaintenanceGroupCode] = " + header.MaintenanceGroupCode)[0].ToString();
                                         header.Item = server.GetDataRow("SELECT TOP 1 [Item] FROM [Lookup - Rates Items] WHERE [RatesItemCode] = " + header.RatesItemCode)[0].ToString();
-                                        header.Updated = (bool)ConvertAdapter.ToBoolean(surveyMaintenanceRow["Updated"]);
-                                        header.SurveyorName = (string)ConvertAdapter.ToString(surveyMaintenanceRow["SurveyorName"]);
+                                        header.Updated = ConvertAdapter.ToBoolean(surveyMaintenanceRow["Updated"]);
+                                        header.SurveyorName = ConvertAdapter.ToString(surveyMaintenanceRow["SurveyorName"]);
                                         header.SurveyDate = ConvertAdapter.ToNullableDateTime(surveyMaintenanceRow["SurveyDate"]);
                                         header.InstallationDate = ConvertAdapter.ToNullableDateTime(surveyMaintenanceRow["InstallationDate"]);
-                                        header.Status = (string)ConvertAdapter.ToString(surveyMaintenanceRow["Status"]);
-                                        header.StatusComments = (string)ConvertAdapter.ToString(surveyMaintenanceRow["StatusComments"]);
+                                        header.Status = ConvertAdapter.ToString(surveyMaintenanceRow["Status"]);
+                                        header.StatusComments = ConvertAdapter.ToString(surveyMaintenanceRow["StatusComments"]);
 
                                         var history = new History();
 

@@ -130,7 +130,7 @@ namespace Lifespan.Data_Access_Objects
                 lookuppropertyattribute.Mandatory3 = ConvertAdapter.ToBoolean(dr["Mandatory3"]);
                 lookuppropertyattribute.Mandatory4 = ConvertAdapter.ToBoolean(dr["Mandatory4"]);
                 lookuppropertyattribute.Mandatory5 = ConvertAdapter.ToBoolean(dr["Mandatory5"]);
-                lookuppropertyattribute.MenuOrder = (short)ConvertAdapter.ToInt16(dr["MenuOrder"]);
+                lookuppropertyattribute.MenuOrder = ConvertAdapter.ToInt16(dr["MenuOrder"]);
                 lookuppropertyattribute.SpecialistCode = ConvertAdapter.ToInt32(dr["SpecialistCode"]);
                 lookuppropertyattribute.ValueList = ConvertAdapter.ToBoolean(dr["ValueList"]);
                 return lookuppropertyattribute;
@@ -158,7 +158,7 @@ namespace Lifespan.Data_Access_Objects
                 lookuppropertyattribute.Mandatory3 = ConvertAdapter.ToBoolean(dr["Mandatory3"]);
                 lookuppropertyattribute.Mandatory4 = ConvertAdapter.ToBoolean(dr["Mandatory4"]);
                 lookuppropertyattribute.Mandatory5 = ConvertAdapter.ToBoolean(dr["Mandatory5"]);
-                lookuppropertyattribute.MenuOrder = (short)ConvertAdapter.ToInt16(dr["MenuOrder"]);
+                lookuppropertyattribute.MenuOrder = ConvertAdapter.ToInt16(dr["MenuOrder"]);
                 lookuppropertyattribute.SpecialistCode = ConvertAdapter.ToInt32(dr["SpecialistCode"]);
                 lookuppropertyattribute.ValueList = ConvertAdapter.ToBoolean(dr["ValueList"]);
                 return lookuppropertyattribute;
@@ -267,7 +267,7 @@ namespace Lifespan.Data_Access_Objects
                 p.Mandatory3 = ConvertAdapter.ToBoolean(dr["Mandatory3"]);
                 p.Mandatory4 = ConvertAdapter.ToBoolean(dr["Mandatory4"]);
                 p.Mandatory5 = ConvertAdapter.ToBoolean(dr["Mandatory5"]);
-                p.MenuOrder = (short)ConvertAdapter.ToInt16(dr["MenuOrder"]);
+                p.MenuOrder = ConvertAdapter.ToInt16(dr["MenuOrder"]);
                 p.SpecialistCode = ConvertAdapter.ToInt32(dr["SpecialistCode"]);
                 p.ValueList = ConvertAdapter.ToBoolean(dr["ValueList"]);
             }

@@ -93,7 +93,7 @@ namespace Lifespan.Generic_Interface
 						appliance = new Appliance();
 						// UPRN is cast straight to string, so this relies on validation having
 						// guaranteed a string value for every valid row.
-						appliance.PropertyCode = addressDao.GetPropertyCode((string)row.GetDataField("UPRN").Data, sqlServer);
+						appliance.PropertyCode = addressDao.GetPropertyCode(row.GetDataField("UPRN").Data, sqlServer);
 						appliance.Updated = false;
 						appliance.ApplianceID = ConvertAdapter.ToString(row.GetDataField("ApplianceID").Data);
 						appliance.FuelType = ConvertAdapter.ToString(row.GetDataField("FuelType").Data);
@@ -172,7 +172,7 @@ namespace Lifespan.Generic_Interface
 						// appliances. Example: UPRN "1001" with number 3 gives "1001-3".
 						if (string.IsNullOrEmpty(appliance.ApplianceID) || existingAppliance == null)
 						{
-							appliance.ApplianceID = (string)row.GetDataField("UPRN").Data + "-" + appliance.ApplianceNumber;
+							appliance.ApplianceID = row.GetDataField("UPRN").Data + "-" + appliance.ApplianceNumber;
 						}
 
 						// The same existingAppliance value decides insert or update and the
@@ -203,7 +203,7 @@ namespace Lifespan.Generic_Interface
 						// Each row adds one history record in the same transaction as the
 						// appliance change, so history and data commit or roll back together.
 						history.TableName = "Surveys - Appliances";
-						history.UPRN = (string)row.GetDataField("UPRN").Data;
+						history.UPRN = row.GetDataField("UPRN").Data;
 						history.Address = addressDao.GetAddress(appliance.PropertyCode, sqlServer);
 						history.RecordDescription = string.Empty;
 						// existingAppliance is null for new appliances, so the change comparison
