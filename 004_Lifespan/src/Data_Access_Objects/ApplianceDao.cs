@@ -255,7 +255,7 @@ namespace Lifespan.Data_Access_Objects
 					string idSuffix = (ConvertAdapter.ToString(row["ApplianceID"]));
 					// Strips the "UPRN-" prefix and keeps only the trailing number. For example,
 					// "100-3" becomes "3".
-					idSuffix = (idSuffix.Replace(pAddress.UPRN +"-","")).ToString().Trim();	
+					idSuffix = idSuffix.Replace(pAddress.UPRN + "-", "").Trim();	
 					
 					int idNumber = ConvertAdapter.ToInt32(idSuffix);
 					// Tracks the highest number seen plus one, so gaps left by deleted appliances
