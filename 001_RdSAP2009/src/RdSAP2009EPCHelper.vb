@@ -58,9 +58,7 @@ Public Class RdSAP2009EPCHelper
 
     Public Shared Function GetResource(ByVal resourcename As String) As String
 
-        Dim resourcepath As String = System.IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "resources\epc_files\" & resourcename)
-
-        Return resourcepath
+        Return System.IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "resources\epc_files\" & resourcename)
 
     End Function
 

@@ -168,23 +168,20 @@ Partial Public Class SAP2009Outputs
         ' DateValue parses using the current culture and drops any time part. The same text can
         ' give a different day and month on a machine with other regional settings.
         Dim objDate As Date = DateValue(strDate)
-        Dim strDateXML As String = Format(objDate, "yyyy-MM-dd")
-        Return strDateXML
+        Return Format(objDate, "yyyy-MM-dd")
     End Function
 
     Private Function FormatMonthYearXML(ByVal strDate As String) As String
         Dim objDate As Date = DateValue(strDate)
         ' MMM gives the month's short name in the current culture, not a number.
-        Dim strDateXML As String = Format(objDate, "MMM-yyyy")
-        Return strDateXML
+        Return Format(objDate, "MMM-yyyy")
     End Function
 
     Private Function FormatCurrentTimeXML() As String
         Dim objDate As Date = Now
         ' T and Z are not format specifiers here and are copied literally. f keeps only one digit
         ' of the fractional second. The value comes from Now, which is the local clock.
-        Dim strDateXML As String = Format(objDate, "yyyy-MM-ddTHH:mm:ss.fZ")
-        Return strDateXML
+        Return Format(objDate, "yyyy-MM-ddTHH:mm:ss.fZ")
     End Function
 
     Private Function GlazedAreaCode(ByVal value As String) As Integer

@@ -13,8 +13,7 @@ namespace Lifespan
 		/// </summary>
 		private string SqlText(string strValue)
 		{
-			string result = "'" + SqlHelpers.SafeSqlLiteral(strValue) + "'";
-			return result;
+			return "'" + SqlHelpers.SafeSqlLiteral(strValue) + "'";
 		}
 		#endregion
 

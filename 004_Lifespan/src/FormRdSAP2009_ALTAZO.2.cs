@@ -67,14 +67,12 @@ namespace Lifespan
         {
             // The reduction is passed first and the total second. Swapping them inverts the ratio.
             // The "N2" format gives two decimals with group separators, for example " (12.50%)".
-            string strPercentage = " (" + objGeneral.Percentage(dblCO2reduction, dblCO2emissions).ToString("N2") + "%)";
-            return strPercentage;
+            return " (" + objGeneral.Percentage(dblCO2reduction, dblCO2emissions).ToString("N2") + "%)";
         }
 
         private string GetCostPercentage(double dblEnergyCost, double dblCostSaving)
         {
-            string strPercentage = " (" + objGeneral.Percentage(dblCostSaving, dblEnergyCost).ToString("N2") + "%)";
-            return strPercentage;
+            return " (" + objGeneral.Percentage(dblCostSaving, dblEnergyCost).ToString("N2") + "%)";
         }
 
     }

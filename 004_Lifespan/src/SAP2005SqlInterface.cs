@@ -19,11 +19,7 @@ namespace Lifespan
         public bool sqlFindField(string strTableName, string strFieldName, ref object objFieldValue, string strWhereCriteria)
         {
 
-            bool functionReturnValue = false;
-
-            functionReturnValue = this.sqlFindField(strTableName, strFieldName, ref objFieldValue, strWhereCriteria, "");
-
-            return functionReturnValue;
+            return this.sqlFindField(strTableName, strFieldName, ref objFieldValue, strWhereCriteria, "");
         }
 
         public bool sqlFindField(string strTableName, string strFieldName, ref object objFieldValue, string strWhereCriteria, string strOrderBy)
@@ -115,30 +111,24 @@ namespace Lifespan
             if (strCriteria != "")
                 strSQL = strSQL + " WHERE (" + strCriteria + ")";
 
-            long functionReturnValue = (int)sqlExecuteAggregate(strSQL);
-            return functionReturnValue;
+            return (int)sqlExecuteAggregate(strSQL);
         }
 
         public long sqlCount2(string strSQL)
         {
             strSQL = "SELECT COUNT(*) " + strSQL;
-            long functionReturnValue = (int)sqlExecuteAggregate(strSQL);
-            return functionReturnValue;
+            return (int)sqlExecuteAggregate(strSQL);
         }
 
         //open the recordset
         public bool sqlOpenDR(ref System.Data.SqlClient.SqlDataReader dr, string strTableName)
         {
-            bool functionReturnValue = false;
-            functionReturnValue = this.sqlOpenDR(ref dr, strTableName, "", "", "", 0);
-            return functionReturnValue;
+            return this.sqlOpenDR(ref dr, strTableName, "", "", "", 0);
         }
 
         public bool sqlOpenDR(ref System.Data.SqlClient.SqlDataReader dr, string strTableName, string strFieldList, string strWhereCriteria)
         {
-            bool functionReturnValue = false;
-            functionReturnValue = this.sqlOpenDR(ref dr, strTableName, strFieldList, strWhereCriteria, "", 0);
-            return functionReturnValue;
+            return this.sqlOpenDR(ref dr, strTableName, strFieldList, strWhereCriteria, "", 0);
         }
 
         public bool sqlOpenDR(ref System.Data.SqlClient.SqlDataReader dr, string strTableName, string strFieldList, string strWhereCriteria, string strOrderBy, long lngTopRecords)
@@ -197,9 +187,7 @@ namespace Lifespan
         public bool sqlUpdate(string strTableName, string strFieldList, string strWhereCriteria)
         {
 
-            bool functionReturnValue = false;
-            functionReturnValue = this.sqlUpdate(strTableName, strFieldList, strWhereCriteria, "");
-            return functionReturnValue;
+            return this.sqlUpdate(strTableName, strFieldList, strWhereCriteria, "");
         }
 
         public bool sqlUpdate(string strTableName, string strFieldList, string strWhereCriteria, string strFromCriteria)
@@ -225,8 +213,7 @@ namespace Lifespan
             }
 
             //execute the sql
-            bool functionReturnValue = this.sqlExecuteCommand(strSQL);
-            return functionReturnValue;
+            return this.sqlExecuteCommand(strSQL);
         }
 
         public void sqlCloseDR(ref System.Data.SqlClient.SqlDataReader dr)
@@ -396,21 +383,16 @@ namespace Lifespan
         public bool sqlAppend(string strTableName, string strFieldList, string strValueList)
         {
             string strSQL = "";
-            bool functionReturnValue;
 
             strSQL = strSQL + "INSERT INTO [" + strTableName + "] (" + strFieldList + ") ";
             strSQL = strSQL + "VALUES (" + strValueList + ")";
 
-            functionReturnValue = this.sqlExecuteCommand(strSQL);
-
-            return functionReturnValue;
+            return this.sqlExecuteCommand(strSQL);
         }
 
         public bool sqlDelete(string strTableName)
         {
-            bool functionReturnValue = false;
-            functionReturnValue = this.sqlDelete(strTableName, "");
-            return functionReturnValue;
+            return this.sqlDelete(strTableName, "");
         }
 
         public bool sqlDelete(string strTableName, string strWhereCriteria)
@@ -421,9 +403,7 @@ namespace Lifespan
             if (strWhereCriteria != "")
                 strSQL = strSQL + " WHERE " + strWhereCriteria;
 
-            bool functionReturnValue = this.sqlExecuteCommand(strSQL);
-
-            return functionReturnValue;
+            return this.sqlExecuteCommand(strSQL);
         }
         #endregion
     }

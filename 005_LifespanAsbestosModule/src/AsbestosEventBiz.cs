@@ -56,9 +56,7 @@ namespace Lifespan.AsbestosModule
             validator.AddRule(new ValidationRule(asbestosEventIn.ReviewDate, true, InputType.TextBox, GetHumanFieldDescription("ReviewDate"), 19));
             validator.AddRule(new ValidationRule(asbestosEventIn.SurveyorName, true, InputType.TextBox, GetHumanFieldDescription("SurveyorName"), 50));
 
-            bool isValid = validator.Validate();
-
-            return isValid;
+            return validator.Validate();
         }
 
         public string ValidationMessage

@@ -56,8 +56,7 @@ namespace Lifespan.Business_Objects {
             // Case-sensitive. Throws ArgumentException for unknown text, and ArgumentNullException
             // for null. Numeric strings such as "3" also parse, even if they do not match a
             // member.
-            ReportType type = (ReportType)Enum.Parse(typeof(ReportType), reporttype);
-            return type;
+            return (ReportType)Enum.Parse(typeof(ReportType), reporttype);
         }
 
         /// <summary>

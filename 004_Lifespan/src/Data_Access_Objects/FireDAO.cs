@@ -1074,8 +1074,7 @@ namespace Lifespan.Data_Access_Objects
                 DataRow myRow = server.GetDataRow(SQL);
                 if (myRow == null)
                     return 0;
-                int MyReturnCode = ConvertAdapter.ToInt32(myRow["AssessmentTypeCode"]);
-                return MyReturnCode;
+                return ConvertAdapter.ToInt32(myRow["AssessmentTypeCode"]);
             }
             catch (Exception ex)
             {
@@ -1434,8 +1433,7 @@ namespace Lifespan.Data_Access_Objects
                 DataRow myRow = server.GetDataRow(SQL);
                 if (myRow == null)
                     return 0;
-                int MyReturnCode = ConvertAdapter.ToInt32(myRow["FireDescriptionCode"]);
-                return MyReturnCode;
+                return ConvertAdapter.ToInt32(myRow["FireDescriptionCode"]);
             }
             catch (Exception ex)
             {
@@ -1456,8 +1454,7 @@ namespace Lifespan.Data_Access_Objects
                 if (myRow == null)
                     throw new Exception("Fire Description not found!");
 
-                int MyReturnCode = ConvertAdapter.ToInt32(myRow["FireDescriptionCode"]);
-                return MyReturnCode;
+                return ConvertAdapter.ToInt32(myRow["FireDescriptionCode"]);
             }
             catch (Exception ex)
             {

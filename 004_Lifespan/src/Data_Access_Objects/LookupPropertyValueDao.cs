@@ -95,8 +95,7 @@ namespace Lifespan.Data_Access_Objects
 			try
 			{
 				sql = "Select * from " + LookupPropertyValues_TableName;
-				DataTable table = server.GetDataTable(sql);
-                return table;
+				return server.GetDataTable(sql);
 			}
 			catch (Exception ex)
 			{
@@ -113,8 +112,7 @@ namespace Lifespan.Data_Access_Objects
                 // AttributeCode is an int, so joining it into the SQL text can only add digits and
                 // a sign, never quotes.
                 sql = sql + " where AttributeCode = " + AttributeCode;
-                DataTable table = server.GetDataTable(sql);
-                return table;                
+                return server.GetDataTable(sql);
             }
             catch (Exception ex)
             {

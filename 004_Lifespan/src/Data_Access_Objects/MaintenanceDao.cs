@@ -579,8 +579,7 @@ namespace Lifespan.Data_Access_Objects
                 // When no header matches, myRow is null. The resulting exception is caught below
                 // and rethrown as DataAccessException, so this method never returns a missing-code
                 // value.
-                int MaintenanceHeaderCode = Convert.ToInt32(myRow[0]);
-                return MaintenanceHeaderCode;
+                return Convert.ToInt32(myRow[0]);
             }
             catch (Exception exc)
             {
