@@ -58,493 +58,493 @@ namespace Lifespan
             if (Address1.Text == "")
             {
                 con = Address1;
-                MainPanelIndex = 0;
+                MainPanelIndex = intSurveyDetailsIndex;
                 Msg = "Invalid House Number";
             }
             else if (Postcode.Text == "")
             {
-                MainPanelIndex = 0;
+                MainPanelIndex = intSurveyDetailsIndex;
                 con = Postcode;
                 Msg = "Invalid Postcode.  Please Edit the Address and Correct the Postcode.";
             }
             else if (TransactionType.Text == "")
             {
-                MainPanelIndex = 0;
+                MainPanelIndex = intSurveyDetailsIndex;
                 con = TransactionType;
                 Msg = "Invalid Transaction Type";
             }
             else if (RPD.Text == "")
             {
-                MainPanelIndex = 0;
+                MainPanelIndex = intSurveyDetailsIndex;
                 con = RPD;
                 Msg = "Invalid Related Party Disclosure";
             }
 
             else if (RegionTextBox.Text == "" || Region2.Text == string.Empty)
             {
-                MainPanelIndex = 1;
+                MainPanelIndex = intGeneralDetailsIndex;
                 con = RegionTextBox;
                 Msg = "Invalid Postcode.  Regional Data Not Found.  Please Edit the Address and Correct the Postcode.";
             }
             else if (DwellingType1.Text == "")
             {
-                MainPanelIndex = 1;
+                MainPanelIndex = intGeneralDetailsIndex;
                 con = DwellingType1;
                 Msg = "Invalid Dwelling Type";
             }
             else if (DwellingType2.Text == "")
             {
-                MainPanelIndex = 1;
+                MainPanelIndex = intGeneralDetailsIndex;
                 con = DwellingType2;
                 Msg = "Invalid Detachment";
             }
             else if (DwellingType3.Text == "")
             {
-                MainPanelIndex = 1;
+                MainPanelIndex = intGeneralDetailsIndex;
                 con = DwellingType3;
                 Msg = "Invalid Flat or Maisonette Position";
             }
             else if (VentilationType.Text == "")
             {
-                MainPanelIndex = 1;
+                MainPanelIndex = intGeneralDetailsIndex;
                 con = VentilationType;
                 Msg = "Invalid Ventilation Type";
             }
             else if (TerrainType.Text == "")
             {
-                MainPanelIndex = 1;
+                MainPanelIndex = intGeneralDetailsIndex;
                 con = TerrainType;
                 Msg = "Invalid Terrain Type";
             }
             else if (!SAP2005General.IsValidNumber(NoOfRooms.Text))
             {
-                MainPanelIndex = 1;
+                MainPanelIndex = intGeneralDetailsIndex;
                 con = NoOfRooms;
                 Msg = "Invalid No of Habitable Rooms";
             }
             else if (!SAP2005General.IsValidNumber(NoOfHeatedRooms.Text, true))
             {
-                MainPanelIndex = 1;
+                MainPanelIndex = intGeneralDetailsIndex;
                 con = NoOfHeatedRooms;
                 Msg = "Invalid No of Heated Habitable Rooms";
             }
             else if (AgeBandMain.Text == "")
             {
-                MainPanelIndex = 2;
-                PropertyTypeMainIndex = 0;
+                MainPanelIndex = intPropertyDetailsMainIndex;
+                PropertyTypeMainIndex = intPropertyDetails_GeneralIndex;
                 con = AgeBandMain;
                 Msg = "Invalid Age Band";
             }
             else if (!int.TryParse(NoOfStoreys.Text, out _))
             {
-                MainPanelIndex = 2;
-                PropertyTypeMainIndex = 0;
+                MainPanelIndex = intPropertyDetailsMainIndex;
+                PropertyTypeMainIndex = intPropertyDetails_GeneralIndex;
                 con = NoOfStoreys;
                 Msg = "Invalid No of Floors";
             }
             else if (WallConstructionMain.Text == "")
             {
-                MainPanelIndex = 2;
-                PropertyTypeMainIndex = 1;
+                MainPanelIndex = intPropertyDetailsMainIndex;
+                PropertyTypeMainIndex = intPropertyDetails_WallsIndex;
                 con = WallConstructionMain;
                 Msg = "Invalid Wall Construction";
             }
             else if (WallInsulationMain.Text == "")
             {
-                MainPanelIndex = 2;
-                PropertyTypeMainIndex = 1;
+                MainPanelIndex = intPropertyDetailsMainIndex;
+                PropertyTypeMainIndex = intPropertyDetails_WallsIndex;
                 con = WallInsulationMain;
                 Msg = "Invalid Wall Insulation";
             }
             else if (WallInsulationEvidenceMain.Text == "")
             {
-                MainPanelIndex = 2;
-                PropertyTypeMainIndex = 1;
+                MainPanelIndex = intPropertyDetailsMainIndex;
+                PropertyTypeMainIndex = intPropertyDetails_WallsIndex;
                 con = WallInsulationEvidenceMain;
                 Msg = "Invalid Wall Insulation Evidence";
             }
             else if (WallLocationAlt.Text == "")
             {
-                MainPanelIndex = 2;
-                PropertyTypeMainIndex = 1;
+                MainPanelIndex = intPropertyDetailsMainIndex;
+                PropertyTypeMainIndex = intPropertyDetails_WallsIndex;
                 con = WallLocationAlt;
                 Msg = "Invalid Alternative Wall Location";
             }
             else if (WallConstructionAlt.Text == "")
             {
-                MainPanelIndex = 2;
-                PropertyTypeMainIndex = 1;
+                MainPanelIndex = intPropertyDetailsMainIndex;
+                PropertyTypeMainIndex = intPropertyDetails_WallsIndex;
                 con = WallConstructionAlt;
                 Msg = "Invalid Alternative Wall Construction";
             }
             else if (WallInsulationAlt.Text == "")
             {
-                MainPanelIndex = 2;
-                PropertyTypeMainIndex = 1;
+                MainPanelIndex = intPropertyDetailsMainIndex;
+                PropertyTypeMainIndex = intPropertyDetails_WallsIndex;
                 con = WallInsulationAlt;
                 Msg = "Invalid Alternative Wall Insulation";
             }
             else if (WallInsulationEvidenceAlt.Text == "")
             {
-                MainPanelIndex = 2;
-                PropertyTypeMainIndex = 1;
+                MainPanelIndex = intPropertyDetailsMainIndex;
+                PropertyTypeMainIndex = intPropertyDetails_WallsIndex;
                 con = WallInsulationEvidenceAlt;
                 Msg = "Invalid Alternative Wall Insulation Evidence";
             }
             else if (WallLocationAlt.Text != "Not Applicable" && !SAP2005General.IsValidNumber(WallAreaAlt.Text))
             {
-                MainPanelIndex = 2;
-                PropertyTypeMainIndex = 1;
+                MainPanelIndex = intPropertyDetailsMainIndex;
+                PropertyTypeMainIndex = intPropertyDetails_WallsIndex;
                 con = WallAreaAlt;
                 Msg = "Invalid Alternative Wall Area (m²)";
             }
             else if (GroundFloorType.Text == "")
             {
-                MainPanelIndex = 2;
-                PropertyTypeMainIndex = 2;
+                MainPanelIndex = intPropertyDetailsMainIndex;
+                PropertyTypeMainIndex = intPropertyDetails_FloorsIndex;
                 con = GroundFloorType;
                 Msg = "Invalid Ground Floor Type";
             }
             else if (GroundFloorConstruction.Text == "")
             {
-                MainPanelIndex = 2;
-                PropertyTypeMainIndex = 2;
+                MainPanelIndex = intPropertyDetailsMainIndex;
+                PropertyTypeMainIndex = intPropertyDetails_FloorsIndex;
                 con = GroundFloorConstruction;
                 Msg = "Invalid Ground Floor Construction";
             }
             else if (GroundFloorInsulation.Text == "")
             {
-                MainPanelIndex = 2;
-                PropertyTypeMainIndex = 2;
+                MainPanelIndex = intPropertyDetailsMainIndex;
+                PropertyTypeMainIndex = intPropertyDetails_FloorsIndex;
                 con = GroundFloorInsulation;
                 Msg = "Invalid Ground Floor Insulation";
             }
             else if (GroundFloorInsulationEvidence.Text == "")
             {
-                MainPanelIndex = 2;
-                PropertyTypeMainIndex = 2;
+                MainPanelIndex = intPropertyDetailsMainIndex;
+                PropertyTypeMainIndex = intPropertyDetails_FloorsIndex;
                 con = GroundFloorInsulationEvidence;
                 Msg = "Invalid Ground Floor Insulation Evidence";
             }
             else if (FirstFloorType.Text == "")
             {
-                MainPanelIndex = 2;
-                PropertyTypeMainIndex = 2;
+                MainPanelIndex = intPropertyDetailsMainIndex;
+                PropertyTypeMainIndex = intPropertyDetails_FloorsIndex;
                 con = FirstFloorType;
                 Msg = "Invalid First Floor Type";
             }
             else if (RoofConstructionMain.Text == "")
             {
-                MainPanelIndex = 2;
-                PropertyTypeMainIndex = 3;
+                MainPanelIndex = intPropertyDetailsMainIndex;
+                PropertyTypeMainIndex = intPropertyDetails_RoofIndex;
                 con = RoofConstructionMain;
                 Msg = "Invalid Roof Construction";
             }
             else if (RoofInsulationTypeMain.Text == "")
             {
-                MainPanelIndex = 2;
-                PropertyTypeMainIndex = 3;
+                MainPanelIndex = intPropertyDetailsMainIndex;
+                PropertyTypeMainIndex = intPropertyDetails_RoofIndex;
                 con = RoofInsulationTypeMain;
                 Msg = "Invalid Roof Insulation Type";
             }
             else if (RoofInsulationThicknessMain.Text == "")
             {
-                MainPanelIndex = 2;
-                PropertyTypeMainIndex = 3;
+                MainPanelIndex = intPropertyDetailsMainIndex;
+                PropertyTypeMainIndex = intPropertyDetails_RoofIndex;
                 con = RoofInsulationThicknessMain;
                 Msg = "Invalid Roof Insulation Thickness";
             }
             else if (RoofInsulationEvidenceMain.Text == "")
             {
-                MainPanelIndex = 2;
-                PropertyTypeMainIndex = 3;
+                MainPanelIndex = intPropertyDetailsMainIndex;
+                PropertyTypeMainIndex = intPropertyDetails_RoofIndex;
                 con = RoofInsulationEvidenceMain;
                 Msg = "Invalid Roof Insulation Evidence";
             }
             else if (AgeBandRoof.Text == "")
             {
-                MainPanelIndex = 2;
-                PropertyTypeMainIndex = 4;
+                MainPanelIndex = intPropertyDetailsMainIndex;
+                PropertyTypeMainIndex = intPropertyDetails_RoomsInRoofIndex;
                 con = AgeBandRoof;
                 Msg = "Invalid Rooms-in-Roof Age Band";
             }
             else if (RoomsInRoofInsulationTypeMain.SelectedItem.ToString() == "")
             {
-                MainPanelIndex = 2;
-                PropertyTypeMainIndex = 4;
+                MainPanelIndex = intPropertyDetailsMainIndex;
+                PropertyTypeMainIndex = intPropertyDetails_RoomsInRoofIndex;
                 con = RoomsInRoofInsulationTypeMain;
                 Msg = "Invalid Rooms-in-Roof Insulation Type";
             }
             else if (RoomsInRoofInsulationThicknessMain.SelectedItem.ToString() == "")
             {
-                MainPanelIndex = 2;
-                PropertyTypeMainIndex = 4;
+                MainPanelIndex = intPropertyDetailsMainIndex;
+                PropertyTypeMainIndex = intPropertyDetails_RoomsInRoofIndex;
                 con = RoomsInRoofInsulationThicknessMain;
                 Msg = "Invalid Rooms-in-Roof Ceiling Insulation Thickness";
             }
             else if (RoomsInRoofWallInsulationThicknessMain.Text == "")
             {
-                MainPanelIndex = 2;
-                PropertyTypeMainIndex = 4;
+                MainPanelIndex = intPropertyDetailsMainIndex;
+                PropertyTypeMainIndex = intPropertyDetails_RoomsInRoofIndex;
                 con = RoomsInRoofWallInsulationThicknessMain;
                 Msg = "Invalid Rooms-in-Roof Wall Insulation Thickness";
             }
             else if (RoomsInRoofInsulationEvidenceMain.SelectedItem.ToString() == "")
             {
-                MainPanelIndex = 2;
-                PropertyTypeMainIndex = 4;
+                MainPanelIndex = intPropertyDetailsMainIndex;
+                PropertyTypeMainIndex = intPropertyDetails_RoomsInRoofIndex;
                 con = RoomsInRoofInsulationEvidenceMain;
                 Msg = "Invalid Rooms-in-Roof Insulation Evidence";
             }
             else if (AgeBandExtension.Text == "")
             {
-                MainPanelIndex = 3;
-                PropertyTypeExtension1Index = 0;
+                MainPanelIndex = intPropertyDetailsExtension1Index;
+                PropertyTypeExtension1Index = intPropertyDetails_GeneralIndex;
                 con = AgeBandExtension;
                 Msg = "Invalid Age Band";
             }
             else if (!int.TryParse(NoOfStoreysExtension.Text, out _))
             {
-                MainPanelIndex = 3;
-                PropertyTypeExtension1Index = 0;
+                MainPanelIndex = intPropertyDetailsExtension1Index;
+                PropertyTypeExtension1Index = intPropertyDetails_GeneralIndex;
                 con = NoOfStoreysExtension;
                 Msg = "Invalid No of Floors";
             }
             else if (WallConstructionExtension.Text == "")
             {
-                MainPanelIndex = 3;
-                PropertyTypeExtension1Index = 1;
+                MainPanelIndex = intPropertyDetailsExtension1Index;
+                PropertyTypeExtension1Index = intPropertyDetails_WallsIndex;
                 con = WallConstructionExtension;
                 Msg = "Invalid Wall Construction";
             }
             else if (WallInsulationExtension.Text == "")
             {
-                MainPanelIndex = 3;
-                PropertyTypeExtension1Index = 1;
+                MainPanelIndex = intPropertyDetailsExtension1Index;
+                PropertyTypeExtension1Index = intPropertyDetails_WallsIndex;
                 con = WallInsulationExtension;
                 Msg = "Invalid Wall Insulation";
             }
             else if (WallInsulationEvidenceExtension.Text == "")
             {
-                MainPanelIndex = 3;
-                PropertyTypeExtension1Index = 1;
+                MainPanelIndex = intPropertyDetailsExtension1Index;
+                PropertyTypeExtension1Index = intPropertyDetails_WallsIndex;
                 con = WallInsulationEvidenceExtension;
                 Msg = "Invalid Wall Insulation Evidence";
             }
             else if (GroundFloorTypeExtension.Text == "")
             {
-                MainPanelIndex = 3;
-                PropertyTypeExtension1Index = 2;
+                MainPanelIndex = intPropertyDetailsExtension1Index;
+                PropertyTypeExtension1Index = intPropertyDetails_FloorsIndex;
                 con = GroundFloorTypeExtension;
                 Msg = "Invalid Ground Floor Type";
             }
             else if (GroundFloorConstructionExtension.Text == "")
             {
-                MainPanelIndex = 3;
-                PropertyTypeExtension1Index = 2;
+                MainPanelIndex = intPropertyDetailsExtension1Index;
+                PropertyTypeExtension1Index = intPropertyDetails_FloorsIndex;
                 con = GroundFloorConstructionExtension;
                 Msg = "Invalid Ground Floor Construction";
             }
             else if (GroundFloorInsulationExtension.Text == "")
             {
-                MainPanelIndex = 3;
-                PropertyTypeExtension1Index = 2;
+                MainPanelIndex = intPropertyDetailsExtension1Index;
+                PropertyTypeExtension1Index = intPropertyDetails_FloorsIndex;
                 con = GroundFloorInsulationExtension;
                 Msg = "Invalid Ground Floor Insulation";
             }
             else if (GroundFloorInsulationEvidenceExtension.Text == "")
             {
-                MainPanelIndex = 3;
-                PropertyTypeExtension1Index = 2;
+                MainPanelIndex = intPropertyDetailsExtension1Index;
+                PropertyTypeExtension1Index = intPropertyDetails_FloorsIndex;
                 con = GroundFloorInsulationEvidenceExtension;
                 Msg = "Invalid Ground Floor Insulation Evidence";
             }
             else if (RoofConstructionExtension.Text == "")
             {
-                MainPanelIndex = 3;
-                PropertyTypeExtension1Index = 3;
+                MainPanelIndex = intPropertyDetailsExtension1Index;
+                PropertyTypeExtension1Index = intPropertyDetails_RoofIndex;
                 con = RoofConstructionExtension;
                 Msg = "Invalid Roof Construction";
             }
             else if (RoofInsulationTypeExtension.Text == "")
             {
-                MainPanelIndex = 3;
-                PropertyTypeExtension1Index = 3;
+                MainPanelIndex = intPropertyDetailsExtension1Index;
+                PropertyTypeExtension1Index = intPropertyDetails_RoofIndex;
                 con = RoofInsulationTypeExtension;
                 Msg = "Invalid Roof Insulation Type";
             }
             else if (RoofInsulationThicknessExtension.Text == "")
             {
-                MainPanelIndex = 3;
-                PropertyTypeExtension1Index = 3;
+                MainPanelIndex = intPropertyDetailsExtension1Index;
+                PropertyTypeExtension1Index = intPropertyDetails_RoofIndex;
                 con = RoofInsulationThicknessExtension;
                 Msg = "Invalid Roof Insulation Thickness";
             }
             else if (RoofInsulationEvidenceExtension.Text == "")
             {
-                MainPanelIndex = 3;
-                PropertyTypeExtension1Index = 3;
+                MainPanelIndex = intPropertyDetailsExtension1Index;
+                PropertyTypeExtension1Index = intPropertyDetails_RoofIndex;
                 con = RoofInsulationEvidenceExtension;
                 Msg = "Invalid Roof Insulation Evidence";
             }
             else if (AgeBandRoofExtension.Text == "")
             {
-                MainPanelIndex = 3;
-                PropertyTypeExtension1Index = 4;
+                MainPanelIndex = intPropertyDetailsExtension1Index;
+                PropertyTypeExtension1Index = intPropertyDetails_RoomsInRoofIndex;
                 con = AgeBandRoofExtension;
                 Msg = "Invalid Rooms-in-Roof Age Band";
             }
             else if (RoomsInRoofInsulationTypeExtension.SelectedItem.ToString() == "")
             {
-                MainPanelIndex = 3;
-                PropertyTypeExtension1Index = 4;
+                MainPanelIndex = intPropertyDetailsExtension1Index;
+                PropertyTypeExtension1Index = intPropertyDetails_RoomsInRoofIndex;
                 con = RoomsInRoofInsulationTypeExtension;
                 Msg = "Invalid Rooms-in-Roof Insulation Type";
             }
             else if (RoomsInRoofInsulationThicknessExtension.SelectedItem.ToString() == "")
             {
-                MainPanelIndex = 3;
-                PropertyTypeExtension1Index = 4;
+                MainPanelIndex = intPropertyDetailsExtension1Index;
+                PropertyTypeExtension1Index = intPropertyDetails_RoomsInRoofIndex;
                 con = RoomsInRoofInsulationThicknessExtension;
                 Msg = "Invalid Rooms-in-Roof Ceiling Insulation Thickness";
             }
             else if (RoomsInRoofWallInsulationThicknessExtension.Text == "")
             {
-                MainPanelIndex = 3;
-                PropertyTypeExtension1Index = 4;
+                MainPanelIndex = intPropertyDetailsExtension1Index;
+                PropertyTypeExtension1Index = intPropertyDetails_RoomsInRoofIndex;
                 con = RoomsInRoofWallInsulationThicknessExtension;
                 Msg = "Invalid Rooms-in-Roof Wall Insulation Thickness";
             }
             else if (RoomsInRoofInsulationEvidenceExtension.SelectedItem.ToString() == "")
             {
-                MainPanelIndex = 3;
-                PropertyTypeExtension1Index = 4;
+                MainPanelIndex = intPropertyDetailsExtension1Index;
+                PropertyTypeExtension1Index = intPropertyDetails_RoomsInRoofIndex;
                 con = RoomsInRoofInsulationEvidenceExtension;
                 Msg = "Invalid Rooms-in-Roof Insulation Evidence";
             }
             else if (AgeBandExtension2.Text == "")
             {
-                MainPanelIndex = 4;
-                PropertyTypeExtension2Index = 0;
+                MainPanelIndex = intPropertyDetailsExtension2Index;
+                PropertyTypeExtension2Index = intPropertyDetails_GeneralIndex;
                 con = AgeBandExtension2;
                 Msg = "Invalid Age Band";
             }
             else if (!int.TryParse(NoOfStoreysExtension2.Text, out _))
             {
-                MainPanelIndex = 4;
-                PropertyTypeExtension2Index = 0;
+                MainPanelIndex = intPropertyDetailsExtension2Index;
+                PropertyTypeExtension2Index = intPropertyDetails_GeneralIndex;
                 con = NoOfStoreysExtension2;
                 Msg = "Invalid No of Floors";
             }
             else if (WallConstructionExtension2.Text == "")
             {
-                MainPanelIndex = 4;
-                PropertyTypeExtension2Index = 1;
+                MainPanelIndex = intPropertyDetailsExtension2Index;
+                PropertyTypeExtension2Index = intPropertyDetails_WallsIndex;
                 con = WallConstructionExtension2;
                 Msg = "Invalid Wall Construction";
             }
             else if (WallInsulationExtension2.Text == "")
             {
-                MainPanelIndex = 4;
-                PropertyTypeExtension2Index = 1;
+                MainPanelIndex = intPropertyDetailsExtension2Index;
+                PropertyTypeExtension2Index = intPropertyDetails_WallsIndex;
                 con = WallInsulationExtension2;
                 Msg = "Invalid Wall Insulation";
             }
             else if (WallInsulationEvidenceExtension2.Text == "")
             {
-                MainPanelIndex = 4;
-                PropertyTypeExtension2Index = 1;
+                MainPanelIndex = intPropertyDetailsExtension2Index;
+                PropertyTypeExtension2Index = intPropertyDetails_WallsIndex;
                 con = WallInsulationEvidenceExtension2;
                 Msg = "Invalid Wall Insulation Evidence";
             }
             else if (GroundFloorTypeExtension2.Text == "")
             {
-                MainPanelIndex = 4;
-                PropertyTypeExtension2Index = 2;
+                MainPanelIndex = intPropertyDetailsExtension2Index;
+                PropertyTypeExtension2Index = intPropertyDetails_FloorsIndex;
                 con = GroundFloorTypeExtension2;
                 Msg = "Invalid Ground Floor Type";
             }
             else if (GroundFloorConstructionExtension2.Text == "")
             {
-                MainPanelIndex = 4;
-                PropertyTypeExtension2Index = 2;
+                MainPanelIndex = intPropertyDetailsExtension2Index;
+                PropertyTypeExtension2Index = intPropertyDetails_FloorsIndex;
                 con = GroundFloorConstructionExtension2;
                 Msg = "Invalid Ground Floor Construction";
             }
             else if (GroundFloorInsulationExtension2.Text == "")
             {
-                MainPanelIndex = 4;
-                PropertyTypeExtension2Index = 2;
+                MainPanelIndex = intPropertyDetailsExtension2Index;
+                PropertyTypeExtension2Index = intPropertyDetails_FloorsIndex;
                 con = GroundFloorInsulationExtension2;
                 Msg = "Invalid Ground Floor Insulation";
             }
             else if (GroundFloorInsulationEvidenceExtension2.Text == "")
             {
-                MainPanelIndex = 4;
-                PropertyTypeExtension2Index = 2;
+                MainPanelIndex = intPropertyDetailsExtension2Index;
+                PropertyTypeExtension2Index = intPropertyDetails_FloorsIndex;
                 con = GroundFloorInsulationEvidenceExtension2;
                 Msg = "Invalid Ground Floor Insulation Evidence";
             }
             else if (RoofConstructionExtension2.Text == "")
             {
-                MainPanelIndex = 4;
-                PropertyTypeExtension2Index = 3;
+                MainPanelIndex = intPropertyDetailsExtension2Index;
+                PropertyTypeExtension2Index = intPropertyDetails_RoofIndex;
                 con = RoofConstructionExtension2;
                 Msg = "Invalid Roof Construction";
             }
             else if (RoofInsulationTypeExtension2.Text == "")
             {
-                MainPanelIndex = 4;
-                PropertyTypeExtension2Index = 3;
+                MainPanelIndex = intPropertyDetailsExtension2Index;
+                PropertyTypeExtension2Index = intPropertyDetails_RoofIndex;
                 con = RoofInsulationTypeExtension2;
                 Msg = "Invalid Roof Insulation Type";
             }
             else if (RoofInsulationThicknessExtension2.Text == "")
             {
-                MainPanelIndex = 4;
-                PropertyTypeExtension2Index = 3;
+                MainPanelIndex = intPropertyDetailsExtension2Index;
+                PropertyTypeExtension2Index = intPropertyDetails_RoofIndex;
                 con = RoofInsulationThicknessExtension2;
                 Msg = "Invalid Roof Insulation Thickness";
             }
             else if (RoofInsulationEvidenceExtension2.Text == "")
             {
-                MainPanelIndex = 4;
-                PropertyTypeExtension2Index = 3;
+                MainPanelIndex = intPropertyDetailsExtension2Index;
+                PropertyTypeExtension2Index = intPropertyDetails_RoofIndex;
                 con = RoofInsulationEvidenceExtension2;
                 Msg = "Invalid Roof Insulation Evidence";
             }
             else if (AgeBandRoofExtension2.Text == "")
             {
-                MainPanelIndex = 4;
-                PropertyTypeExtension2Index = 4;
+                MainPanelIndex = intPropertyDetailsExtension2Index;
+                PropertyTypeExtension2Index = intPropertyDetails_RoomsInRoofIndex;
                 con = AgeBandRoofExtension2;
                 Msg = "Invalid Rooms-in-Roof Age Band";
             }
             else if (RoomsInRoofInsulationTypeExtension2.SelectedItem.ToString() == "")
             {
-                MainPanelIndex = 4;
-                PropertyTypeExtension2Index = 4;
+                MainPanelIndex = intPropertyDetailsExtension2Index;
+                PropertyTypeExtension2Index = intPropertyDetails_RoomsInRoofIndex;
                 con = RoomsInRoofInsulationTypeExtension2;
                 Msg = "Invalid Rooms-in-Roof Insulation Type";
             }
             else if (RoomsInRoofInsulationThicknessExtension2.SelectedItem.ToString() == "")
             {
-                MainPanelIndex = 4;
-                PropertyTypeExtension2Index = 4;
+                MainPanelIndex = intPropertyDetailsExtension2Index;
+                PropertyTypeExtension2Index = intPropertyDetails_RoomsInRoofIndex;
                 con = RoomsInRoofInsulationThicknessExtension2;
                 Msg = "Invalid Rooms-in-Roof Ceiling Insulation Thickness";
             }
             else if (RoomsInRoofWallInsulationThicknessExtension2.Text == "")
             {
-                MainPanelIndex = 4;
-                PropertyTypeExtension2Index = 4;
+                MainPanelIndex = intPropertyDetailsExtension2Index;
+                PropertyTypeExtension2Index = intPropertyDetails_RoomsInRoofIndex;
                 con = RoomsInRoofWallInsulationThicknessExtension2;
                 Msg = "Invalid Rooms-in-Roof Wall Insulation Thickness";
             }
             else if (RoomsInRoofInsulationEvidenceExtension2.SelectedItem.ToString() == "")
             {
-                MainPanelIndex = 4;
-                PropertyTypeExtension2Index = 4;
+                MainPanelIndex = intPropertyDetailsExtension2Index;
+                PropertyTypeExtension2Index = intPropertyDetails_RoomsInRoofIndex;
                 con = RoomsInRoofInsulationEvidenceExtension2;
                 Msg = "Invalid Rooms-in-Roof Insulation Evidence";
             }
@@ -552,281 +552,281 @@ namespace Lifespan
 
             else if (AgeBandExtension3.Text == "")
             {
-                MainPanelIndex = 5;
-                PropertyTypeExtension3Index = 0;
+                MainPanelIndex = intPropertyDetailsExtension3Index;
+                PropertyTypeExtension3Index = intPropertyDetails_GeneralIndex;
                 con = AgeBandExtension3;
                 Msg = "Invalid Age Band";
             }
             else if (!int.TryParse(NoOfStoreysExtension3.Text, out _))
             {
-                MainPanelIndex = 5;
-                PropertyTypeExtension3Index = 0;
+                MainPanelIndex = intPropertyDetailsExtension3Index;
+                PropertyTypeExtension3Index = intPropertyDetails_GeneralIndex;
                 con = NoOfStoreysExtension3;
                 Msg = "Invalid No of Floors";
             }
             else if (WallConstructionExtension3.Text == "")
             {
-                MainPanelIndex = 5;
-                PropertyTypeExtension3Index = 1;
+                MainPanelIndex = intPropertyDetailsExtension3Index;
+                PropertyTypeExtension3Index = intPropertyDetails_WallsIndex;
                 con = WallConstructionExtension3;
                 Msg = "Invalid Wall Construction";
             }
             else if (WallInsulationExtension3.Text == "")
             {
-                MainPanelIndex = 5;
-                PropertyTypeExtension3Index = 1;
+                MainPanelIndex = intPropertyDetailsExtension3Index;
+                PropertyTypeExtension3Index = intPropertyDetails_WallsIndex;
                 con = WallInsulationExtension3;
                 Msg = "Invalid Wall Insulation";
             }
             else if (WallInsulationEvidenceExtension3.Text == "")
             {
-                MainPanelIndex = 5;
-                PropertyTypeExtension3Index = 1;
+                MainPanelIndex = intPropertyDetailsExtension3Index;
+                PropertyTypeExtension3Index = intPropertyDetails_WallsIndex;
                 con = WallInsulationEvidenceExtension3;
                 Msg = "Invalid Wall Insulation Evidence";
             }
             else if (GroundFloorTypeExtension3.Text == "")
             {
-                MainPanelIndex = 5;
-                PropertyTypeExtension3Index = 2;
+                MainPanelIndex = intPropertyDetailsExtension3Index;
+                PropertyTypeExtension3Index = intPropertyDetails_FloorsIndex;
                 con = GroundFloorTypeExtension3;
                 Msg = "Invalid Ground Floor Type";
             }
             else if (GroundFloorConstructionExtension3.Text == "")
             {
-                MainPanelIndex = 5;
-                PropertyTypeExtension3Index = 2;
+                MainPanelIndex = intPropertyDetailsExtension3Index;
+                PropertyTypeExtension3Index = intPropertyDetails_FloorsIndex;
                 con = GroundFloorConstructionExtension3;
                 Msg = "Invalid Ground Floor Construction";
             }
             else if (GroundFloorInsulationExtension3.Text == "")
             {
-                MainPanelIndex = 5;
-                PropertyTypeExtension3Index = 2;
+                MainPanelIndex = intPropertyDetailsExtension3Index;
+                PropertyTypeExtension3Index = intPropertyDetails_FloorsIndex;
                 con = GroundFloorInsulationExtension3;
                 Msg = "Invalid Ground Floor Insulation";
             }
             else if (GroundFloorInsulationEvidenceExtension3.Text == "")
             {
-                MainPanelIndex = 5;
-                PropertyTypeExtension3Index = 2;
+                MainPanelIndex = intPropertyDetailsExtension3Index;
+                PropertyTypeExtension3Index = intPropertyDetails_FloorsIndex;
                 con = GroundFloorInsulationEvidenceExtension3;
                 Msg = "Invalid Ground Floor Insulation Evidence";
             }
             else if (RoofConstructionExtension3.Text == "")
             {
-                MainPanelIndex = 5;
-                PropertyTypeExtension3Index = 3;
+                MainPanelIndex = intPropertyDetailsExtension3Index;
+                PropertyTypeExtension3Index = intPropertyDetails_RoofIndex;
                 con = RoofConstructionExtension3;
                 Msg = "Invalid Roof Construction";
             }
             else if (RoofInsulationTypeExtension3.Text == "")
             {
-                MainPanelIndex = 5;
-                PropertyTypeExtension3Index = 3;
+                MainPanelIndex = intPropertyDetailsExtension3Index;
+                PropertyTypeExtension3Index = intPropertyDetails_RoofIndex;
                 con = RoofInsulationTypeExtension3;
                 Msg = "Invalid Roof Insulation Type";
             }
             else if (RoofInsulationThicknessExtension3.Text == "")
             {
-                MainPanelIndex = 5;
-                PropertyTypeExtension3Index = 3;
+                MainPanelIndex = intPropertyDetailsExtension3Index;
+                PropertyTypeExtension3Index = intPropertyDetails_RoofIndex;
                 con = RoofInsulationThicknessExtension3;
                 Msg = "Invalid Roof Insulation Thickness";
             }
             else if (RoofInsulationEvidenceExtension3.Text == "")
             {
-                MainPanelIndex = 5;
-                PropertyTypeExtension3Index = 3;
+                MainPanelIndex = intPropertyDetailsExtension3Index;
+                PropertyTypeExtension3Index = intPropertyDetails_RoofIndex;
                 con = RoofInsulationEvidenceExtension3;
                 Msg = "Invalid Roof Insulation Evidence";
             }
             else if (AgeBandRoofExtension3.Text == "")
             {
-                MainPanelIndex = 5;
-                PropertyTypeExtension3Index = 4;
+                MainPanelIndex = intPropertyDetailsExtension3Index;
+                PropertyTypeExtension3Index = intPropertyDetails_RoomsInRoofIndex;
                 con = AgeBandRoofExtension3;
                 Msg = "Invalid Rooms-in-Roof Age Band";
             }
             else if (RoomsInRoofInsulationTypeExtension3.SelectedItem.ToString() == "")
             {
-                MainPanelIndex = 5;
-                PropertyTypeExtension3Index = 4;
+                MainPanelIndex = intPropertyDetailsExtension3Index;
+                PropertyTypeExtension3Index = intPropertyDetails_RoomsInRoofIndex;
                 con = RoomsInRoofInsulationTypeExtension3;
                 Msg = "Invalid Rooms-in-Roof Insulation Type";
             }
             else if (RoomsInRoofInsulationThicknessExtension3.SelectedItem.ToString() == "")
             {
-                MainPanelIndex = 5;
-                PropertyTypeExtension3Index = 4;
+                MainPanelIndex = intPropertyDetailsExtension3Index;
+                PropertyTypeExtension3Index = intPropertyDetails_RoomsInRoofIndex;
                 con = RoomsInRoofInsulationThicknessExtension3;
                 Msg = "Invalid Rooms-in-Roof Ceiling Insulation Thickness";
             }
             else if (RoomsInRoofWallInsulationThicknessExtension3.Text == "")
             {
-                MainPanelIndex = 5;
-                PropertyTypeExtension3Index = 4;
+                MainPanelIndex = intPropertyDetailsExtension3Index;
+                PropertyTypeExtension3Index = intPropertyDetails_RoomsInRoofIndex;
                 con = RoomsInRoofWallInsulationThicknessExtension3;
                 Msg = "Invalid Rooms-in-Roof Wall Insulation Thickness";
             }
             else if (RoomsInRoofInsulationEvidenceExtension3.SelectedItem.ToString() == "")
             {
-                MainPanelIndex = 5;
-                PropertyTypeExtension3Index = 4;
+                MainPanelIndex = intPropertyDetailsExtension3Index;
+                PropertyTypeExtension3Index = intPropertyDetails_RoomsInRoofIndex;
                 con = RoomsInRoofInsulationEvidenceExtension3;
                 Msg = "Invalid Rooms-in-Roof Insulation Evidence";
             }
 
             else if (AgeBandExtension4.Text == "")
             {
-                MainPanelIndex = 6;
-                PropertyTypeExtension4Index = 0;
+                MainPanelIndex = intPropertyDetailsExtension4Index;
+                PropertyTypeExtension4Index = intPropertyDetails_GeneralIndex;
                 con = AgeBandExtension4;
                 Msg = "Invalid Age Band";
             }
             else if (!int.TryParse(NoOfStoreysExtension4.Text, out _))
             {
-                MainPanelIndex = 6;
-                PropertyTypeExtension4Index = 0;
+                MainPanelIndex = intPropertyDetailsExtension4Index;
+                PropertyTypeExtension4Index = intPropertyDetails_GeneralIndex;
                 con = NoOfStoreysExtension4;
                 Msg = "Invalid No of Floors";
             }
             else if (WallConstructionExtension4.Text == "")
             {
-                MainPanelIndex = 6;
-                PropertyTypeExtension4Index = 1;
+                MainPanelIndex = intPropertyDetailsExtension4Index;
+                PropertyTypeExtension4Index = intPropertyDetails_WallsIndex;
                 con = WallConstructionExtension4;
                 Msg = "Invalid Wall Construction";
             }
             else if (WallInsulationExtension4.Text == "")
             {
-                MainPanelIndex = 6;
-                PropertyTypeExtension4Index = 1;
+                MainPanelIndex = intPropertyDetailsExtension4Index;
+                PropertyTypeExtension4Index = intPropertyDetails_WallsIndex;
                 con = WallInsulationExtension4;
                 Msg = "Invalid Wall Insulation";
             }
             else if (WallInsulationEvidenceExtension4.Text == "")
             {
-                MainPanelIndex = 6;
-                PropertyTypeExtension4Index = 1;
+                MainPanelIndex = intPropertyDetailsExtension4Index;
+                PropertyTypeExtension4Index = intPropertyDetails_WallsIndex;
                 con = WallInsulationEvidenceExtension4;
                 Msg = "Invalid Wall Insulation Evidence";
             }
             else if (GroundFloorTypeExtension4.Text == "")
             {
-                MainPanelIndex = 6;
-                PropertyTypeExtension4Index = 2;
+                MainPanelIndex = intPropertyDetailsExtension4Index;
+                PropertyTypeExtension4Index = intPropertyDetails_FloorsIndex;
                 con = GroundFloorTypeExtension4;
                 Msg = "Invalid Ground Floor Type";
             }
             else if (GroundFloorConstructionExtension4.Text == "")
             {
-                MainPanelIndex = 6;
-                PropertyTypeExtension4Index = 2;
+                MainPanelIndex = intPropertyDetailsExtension4Index;
+                PropertyTypeExtension4Index = intPropertyDetails_FloorsIndex;
                 con = GroundFloorConstructionExtension4;
                 Msg = "Invalid Ground Floor Construction";
             }
             else if (GroundFloorInsulationExtension4.Text == "")
             {
-                MainPanelIndex = 6;
-                PropertyTypeExtension4Index = 2;
+                MainPanelIndex = intPropertyDetailsExtension4Index;
+                PropertyTypeExtension4Index = intPropertyDetails_FloorsIndex;
                 con = GroundFloorInsulationExtension4;
                 Msg = "Invalid Ground Floor Insulation";
             }
             else if (GroundFloorInsulationEvidenceExtension4.Text == "")
             {
-                MainPanelIndex = 6;
-                PropertyTypeExtension4Index = 2;
+                MainPanelIndex = intPropertyDetailsExtension4Index;
+                PropertyTypeExtension4Index = intPropertyDetails_FloorsIndex;
                 con = GroundFloorInsulationEvidenceExtension4;
                 Msg = "Invalid Ground Floor Insulation Evidence";
             }
             else if (RoofConstructionExtension4.Text == "")
             {
-                MainPanelIndex = 6;
-                PropertyTypeExtension4Index = 3;
+                MainPanelIndex = intPropertyDetailsExtension4Index;
+                PropertyTypeExtension4Index = intPropertyDetails_RoofIndex;
                 con = RoofConstructionExtension4;
                 Msg = "Invalid Roof Construction";
             }
             else if (RoofInsulationTypeExtension4.Text == "")
             {
-                MainPanelIndex = 6;
-                PropertyTypeExtension4Index = 3;
+                MainPanelIndex = intPropertyDetailsExtension4Index;
+                PropertyTypeExtension4Index = intPropertyDetails_RoofIndex;
                 con = RoofInsulationTypeExtension4;
                 Msg = "Invalid Roof Insulation Type";
             }
             else if (RoofInsulationThicknessExtension4.Text == "")
             {
-                MainPanelIndex = 6;
-                PropertyTypeExtension4Index = 3;
+                MainPanelIndex = intPropertyDetailsExtension4Index;
+                PropertyTypeExtension4Index = intPropertyDetails_RoofIndex;
                 con = RoofInsulationThicknessExtension4;
                 Msg = "Invalid Roof Insulation Thickness";
             }
             else if (RoofInsulationEvidenceExtension4.Text == "")
             {
-                MainPanelIndex = 6;
-                PropertyTypeExtension4Index = 3;
+                MainPanelIndex = intPropertyDetailsExtension4Index;
+                PropertyTypeExtension4Index = intPropertyDetails_RoofIndex;
                 con = RoofInsulationEvidenceExtension4;
                 Msg = "Invalid Roof Insulation Evidence";
             }
             else if (AgeBandRoofExtension4.Text == "")
             {
-                MainPanelIndex = 6;
-                PropertyTypeExtension4Index = 4;
+                MainPanelIndex = intPropertyDetailsExtension4Index;
+                PropertyTypeExtension4Index = intPropertyDetails_RoomsInRoofIndex;
                 con = AgeBandRoofExtension4;
                 Msg = "Invalid Rooms-in-Roof Age Band";
             }
             else if (RoomsInRoofInsulationTypeExtension4.SelectedItem.ToString() == "")
             {
-                MainPanelIndex = 6;
-                PropertyTypeExtension4Index = 4;
+                MainPanelIndex = intPropertyDetailsExtension4Index;
+                PropertyTypeExtension4Index = intPropertyDetails_RoomsInRoofIndex;
                 con = RoomsInRoofInsulationTypeExtension4;
                 Msg = "Invalid Rooms-in-Roof Insulation Type";
             }
             else if (RoomsInRoofInsulationThicknessExtension4.SelectedItem.ToString() == "")
             {
-                MainPanelIndex = 6;
-                PropertyTypeExtension4Index = 4;
+                MainPanelIndex = intPropertyDetailsExtension4Index;
+                PropertyTypeExtension4Index = intPropertyDetails_RoomsInRoofIndex;
                 con = RoomsInRoofInsulationThicknessExtension4;
                 Msg = "Invalid Rooms-in-Roof Ceiling Insulation Thickness";
             }
             else if (RoomsInRoofWallInsulationThicknessExtension4.Text == "")
             {
-                MainPanelIndex = 6;
-                PropertyTypeExtension4Index = 4;
+                MainPanelIndex = intPropertyDetailsExtension4Index;
+                PropertyTypeExtension4Index = intPropertyDetails_RoomsInRoofIndex;
                 con = RoomsInRoofWallInsulationThicknessExtension4;
                 Msg = "Invalid Rooms-in-Roof Wall Insulation Thickness";
             }
             else if (RoomsInRoofInsulationEvidenceExtension4.SelectedItem.ToString() == "")
             {
-                MainPanelIndex = 6;
-                PropertyTypeExtension4Index = 4;
+                MainPanelIndex = intPropertyDetailsExtension4Index;
+                PropertyTypeExtension4Index = intPropertyDetails_RoomsInRoofIndex;
                 con = RoomsInRoofInsulationEvidenceExtension4;
                 Msg = "Invalid Rooms-in-Roof Insulation Evidence";
             }
 
             else if (WindowAreaMain.Text == "")
             {
-                MainPanelIndex = 7;
+                MainPanelIndex = intWindowsIndex;
                 con = WindowAreaMain;
                 Msg = "Invalid Window Area Type";
             }
 
             else if (!SAP2005General.IsValidNumber(DoubleGlazingPercentageMain.Text, "0", "100"))
             {
-                MainPanelIndex = 7;
+                MainPanelIndex = intWindowsIndex;
                 con = DoubleGlazingPercentageMain;
                 Msg = "Percent Multiple Glazed MUST be between 0 and 100";
             }
 
             else if (DoubleGlazingPercentageMain.Text != "0" && DoubleGlazingTypeMain.Text == "")
             {
-                MainPanelIndex = 7;
+                MainPanelIndex = intWindowsIndex;
                 con = DoubleGlazingTypeMain;
                 Msg = "Invalid Multiple Glazing Type";
             }
             else if (DoubleGlazingPercentageMain.Text != "0" && DoubleGlazingTypeMain.Text == "Double" && DoubleGlazingInstalledMain.Text == "")
             {
-                MainPanelIndex = 7;
+                MainPanelIndex = intWindowsIndex;
                 con = DoubleGlazingInstalledMain;
                 Msg = "Invalid Multiple Glazing Installed";
             }
@@ -835,228 +835,228 @@ namespace Lifespan
 
             else if (booDGLCalc && WindowLocation1.Text == "")
             {
-                MainPanelIndex = 7;
+                MainPanelIndex = intWindowsIndex;
                 con = WindowLocation1;
                 Msg = "Invalid Glazing Location (1)";
             }
             else if (booDGLCalc && WindowLocation1.Text != "Not Applicable" && WindowType1.Text == "")
             {
-                MainPanelIndex = 7;
+                MainPanelIndex = intWindowsIndex;
                 con = WindowType1;
                 Msg = "Invalid Glazing Type (1)";
             }
             else if (booDGLCalc && WindowLocation1.Text != "Not Applicable" && !SAP2005General.IsValidNumber(WindowArea1.Text))
             {
-                MainPanelIndex = 7;
+                MainPanelIndex = intWindowsIndex;
                 con = WindowArea1;
                 Msg = "Invalid Glazed Area (1)";
             }
 
             else if (booDGLCalc && WindowLocation2.Text == "")
             {
-                MainPanelIndex = 7;
+                MainPanelIndex = intWindowsIndex;
                 con = WindowLocation2;
                 Msg = "Invalid Glazing Location (2)";
             }
             else if (booDGLCalc && WindowLocation2.Text != "Not Applicable" && WindowType2.Text == "")
             {
-                MainPanelIndex = 7;
+                MainPanelIndex = intWindowsIndex;
                 con = WindowType2;
                 Msg = "Invalid Glazing Type (2)";
             }
             else if (booDGLCalc && WindowLocation2.Text != "Not Applicable" && !SAP2005General.IsValidNumber(WindowArea2.Text))
             {
-                MainPanelIndex = 7;
+                MainPanelIndex = intWindowsIndex;
                 con = WindowArea2;
                 Msg = "Invalid Glazed Area (2)";
             }
 
             else if (booDGLCalc && WindowLocation3.Text == "")
             {
-                MainPanelIndex = 7;
+                MainPanelIndex = intWindowsIndex;
                 con = WindowLocation3;
                 Msg = "Invalid Glazing Location (3)";
             }
             else if (booDGLCalc && WindowLocation3.Text != "Not Applicable" && WindowType3.Text == "")
             {
-                MainPanelIndex = 7;
+                MainPanelIndex = intWindowsIndex;
                 con = WindowType3;
                 Msg = "Invalid Glazing Type (3)";
             }
             else if (booDGLCalc && WindowLocation3.Text != "Not Applicable" && !SAP2005General.IsValidNumber(WindowArea3.Text))
             {
-                MainPanelIndex = 7;
+                MainPanelIndex = intWindowsIndex;
                 con = WindowArea3;
                 Msg = "Invalid Glazed Area (3)";
             }
 
             else if (booDGLCalc && WindowLocation4.Text == "")
             {
-                MainPanelIndex = 7;
+                MainPanelIndex = intWindowsIndex;
                 con = WindowLocation4;
                 Msg = "Invalid Glazing Location (4)";
             }
             else if (booDGLCalc && WindowLocation4.Text != "Not Applicable" && WindowType4.Text == "")
             {
-                MainPanelIndex = 7;
+                MainPanelIndex = intWindowsIndex;
                 con = WindowType4;
                 Msg = "Invalid Glazing Type (4)";
             }
             else if (booDGLCalc && WindowLocation4.Text != "Not Applicable" && !SAP2005General.IsValidNumber(WindowArea4.Text))
             {
-                MainPanelIndex = 7;
+                MainPanelIndex = intWindowsIndex;
                 con = WindowArea4;
                 Msg = "Invalid Glazed Area (4)";
             }
 
             else if (booDGLCalc && WindowLocation5.Text == "")
             {
-                MainPanelIndex = 7;
+                MainPanelIndex = intWindowsIndex;
                 con = WindowLocation5;
                 Msg = "Invalid Glazing Location (5)";
             }
             else if (booDGLCalc && WindowLocation5.Text != "Not Applicable" && WindowType5.Text == "")
             {
-                MainPanelIndex = 7;
+                MainPanelIndex = intWindowsIndex;
                 con = WindowType5;
                 Msg = "Invalid Glazing Type (5)";
             }
             else if (booDGLCalc && WindowLocation5.Text != "Not Applicable" && !SAP2005General.IsValidNumber(WindowArea5.Text))
             {
-                MainPanelIndex = 7;
+                MainPanelIndex = intWindowsIndex;
                 con = WindowArea5;
                 Msg = "Invalid Glazed Area (5)";
             }
 
             else if (booDGLCalc && WindowLocation6.Text == "")
             {
-                MainPanelIndex = 7;
+                MainPanelIndex = intWindowsIndex;
                 con = WindowLocation6;
                 Msg = "Invalid Glazing Location (6)";
             }
             else if (booDGLCalc && WindowLocation6.Text != "Not Applicable" && WindowType6.Text == "")
             {
-                MainPanelIndex = 7;
+                MainPanelIndex = intWindowsIndex;
                 con = WindowType6;
                 Msg = "Invalid Glazing Type (6)";
             }
             else if (booDGLCalc && WindowLocation6.Text != "Not Applicable" && !SAP2005General.IsValidNumber(WindowArea6.Text))
             {
-                MainPanelIndex = 7;
+                MainPanelIndex = intWindowsIndex;
                 con = WindowArea6;
                 Msg = "Invalid Glazed Area (6)";
             }
 
             else if (booDGLCalc && WindowLocation7.Text == "")
             {
-                MainPanelIndex = 7;
+                MainPanelIndex = intWindowsIndex;
                 con = WindowLocation7;
                 Msg = "Invalid Glazing Location (7)";
             }
             else if (booDGLCalc && WindowLocation7.Text != "Not Applicable" && WindowType7.Text == "")
             {
-                MainPanelIndex = 7;
+                MainPanelIndex = intWindowsIndex;
                 con = WindowType7;
                 Msg = "Invalid Glazing Type (7)";
             }
             else if (booDGLCalc && WindowLocation7.Text != "Not Applicable" && !SAP2005General.IsValidNumber(WindowArea7.Text))
             {
-                MainPanelIndex = 7;
+                MainPanelIndex = intWindowsIndex;
                 con = WindowArea7;
                 Msg = "Invalid Glazed Area (7)";
             }
 
             else if (booDGLCalc && WindowLocation8.Text == "")
             {
-                MainPanelIndex = 7;
+                MainPanelIndex = intWindowsIndex;
                 con = WindowLocation8;
                 Msg = "Invalid Glazing Location (8)";
             }
             else if (booDGLCalc && WindowLocation8.Text != "Not Applicable" && WindowType8.Text == "")
             {
-                MainPanelIndex = 7;
+                MainPanelIndex = intWindowsIndex;
                 con = WindowType8;
                 Msg = "Invalid Glazing Type (8)";
             }
             else if (booDGLCalc && WindowLocation8.Text != "Not Applicable" && !SAP2005General.IsValidNumber(WindowArea8.Text))
             {
-                MainPanelIndex = 7;
+                MainPanelIndex = intWindowsIndex;
                 con = WindowArea8;
                 Msg = "Invalid Glazed Area (8)";
             }
 
             else if (booDGLCalc && WindowLocation9.Text == "")
             {
-                MainPanelIndex = 7;
+                MainPanelIndex = intWindowsIndex;
                 con = WindowLocation9;
                 Msg = "Invalid Glazing Location (9)";
             }
             else if (booDGLCalc && WindowLocation9.Text != "Not Applicable" && WindowType9.Text == "")
             {
-                MainPanelIndex = 7;
+                MainPanelIndex = intWindowsIndex;
                 con = WindowType9;
                 Msg = "Invalid Glazing Type (9)";
             }
             else if (booDGLCalc && WindowLocation9.Text != "Not Applicable" && !SAP2005General.IsValidNumber(WindowArea9.Text))
             {
-                MainPanelIndex = 7;
+                MainPanelIndex = intWindowsIndex;
                 con = WindowArea9;
                 Msg = "Invalid Glazed Area (9)";
             }
 
             else if (booDGLCalc && WindowLocation10.Text == "")
             {
-                MainPanelIndex = 7;
+                MainPanelIndex = intWindowsIndex;
                 con = WindowLocation10;
                 Msg = "Invalid Glazing Location (10)";
             }
             else if (booDGLCalc && WindowLocation10.Text != "Not Applicable" && WindowType10.Text == "")
             {
-                MainPanelIndex = 7;
+                MainPanelIndex = intWindowsIndex;
                 con = WindowType10;
                 Msg = "Invalid Glazing Type (10)";
             }
             else if (booDGLCalc && WindowLocation10.Text != "Not Applicable" && !SAP2005General.IsValidNumber(WindowArea10.Text))
             {
-                MainPanelIndex = 7;
+                MainPanelIndex = intWindowsIndex;
                 con = WindowArea10;
                 Msg = "Invalid Glazed Area (10)";
             }
 
             else if (booDGLCalc && WindowLocation11.Text == "")
             {
-                MainPanelIndex = 7;
+                MainPanelIndex = intWindowsIndex;
                 con = WindowLocation11;
                 Msg = "Invalid Glazing Location (11)";
             }
             else if (booDGLCalc && WindowLocation11.Text != "Not Applicable" && WindowType11.Text == "")
             {
-                MainPanelIndex = 7;
+                MainPanelIndex = intWindowsIndex;
                 con = WindowType11;
                 Msg = "Invalid Glazing Type (11)";
             }
             else if (booDGLCalc && WindowLocation11.Text != "Not Applicable" && !SAP2005General.IsValidNumber(WindowArea11.Text))
             {
-                MainPanelIndex = 7;
+                MainPanelIndex = intWindowsIndex;
                 con = WindowArea11;
                 Msg = "Invalid Glazed Area (11)";
             }
 
             else if (booDGLCalc && WindowLocation12.Text == "")
             {
-                MainPanelIndex = 7;
+                MainPanelIndex = intWindowsIndex;
                 con = WindowLocation12;
                 Msg = "Invalid Glazing Location (12)";
             }
             else if (booDGLCalc && WindowLocation12.Text != "Not Applicable" && WindowType12.Text == "")
             {
-                MainPanelIndex = 7;
+                MainPanelIndex = intWindowsIndex;
                 con = WindowType12;
                 Msg = "Invalid Glazing Type (12)";
             }
             else if (booDGLCalc && WindowLocation12.Text != "Not Applicable" && !SAP2005General.IsValidNumber(WindowArea12.Text))
             {
-                MainPanelIndex = 7;
+                MainPanelIndex = intWindowsIndex;
                 con = WindowArea12;
                 Msg = "Invalid Glazed Area (12)";
             }
@@ -1064,321 +1064,321 @@ namespace Lifespan
 
             else if (DimensionType.Text == "")
             {
-                MainPanelIndex = 8;
+                MainPanelIndex = intDimensionsMainIndex;
                 con = DimensionType;
                 Msg = "Invalid Dimension Type";
             }
             else if (Convert.ToInt32(NoOfStoreys.Text) >= 1 && !SAP2005General.IsValidNumber(GroundFloorArea.Text))
             {
-                MainPanelIndex = 8;
+                MainPanelIndex = intDimensionsMainIndex;
                 con = GroundFloorArea;
                 Msg = "Invalid Ground Floor Area (m²)";
             }
             else if (Convert.ToInt32(NoOfStoreys.Text) >= 1 && !SAP2005General.IsValidNumber(GroundFloorHeight.Text))
             {
-                MainPanelIndex = 8;
+                MainPanelIndex = intDimensionsMainIndex;
                 con = GroundFloorHeight;
                 Msg = "Invalid Ground Floor Height (m)";
             }
             else if (Convert.ToInt32(NoOfStoreys.Text) >= 1 && !SAP2005General.IsValidNumber(GroundFloorPerimeter.Text))
             {
-                MainPanelIndex = 8;
+                MainPanelIndex = intDimensionsMainIndex;
                 con = GroundFloorPerimeter;
                 Msg = "Invalid Ground Floor Perimeter (m)";
             }
 
             else if (Convert.ToInt32(NoOfStoreys.Text) >= 2 && !SAP2005General.IsValidNumber(FirstFloorArea.Text))
             {
-                MainPanelIndex = 8;
+                MainPanelIndex = intDimensionsMainIndex;
                 con = FirstFloorArea;
                 Msg = "Invalid First Floor Area (m²)";
             }
             else if (Convert.ToInt32(NoOfStoreys.Text) >= 2 && !SAP2005General.IsValidNumber(FirstFloorHeight.Text))
             {
-                MainPanelIndex = 8;
+                MainPanelIndex = intDimensionsMainIndex;
                 con = FirstFloorHeight;
                 Msg = "Invalid First Floor Height (m)";
             }
             else if (Convert.ToInt32(NoOfStoreys.Text) >= 2 && !SAP2005General.IsValidNumber(FirstFloorPerimeter.Text))
             {
-                MainPanelIndex = 8;
+                MainPanelIndex = intDimensionsMainIndex;
                 con = FirstFloorPerimeter;
                 Msg = "Invalid First Floor Perimeter (m)";
             }
 
             else if (Convert.ToInt32(NoOfStoreys.Text) >= 3 && !SAP2005General.IsValidNumber(SecondFloorArea.Text))
             {
-                MainPanelIndex = 8;
+                MainPanelIndex = intDimensionsMainIndex;
                 con = SecondFloorArea;
                 Msg = "Invalid Second Floor Area (m²)";
             }
             else if (Convert.ToInt32(NoOfStoreys.Text) >= 3 && !SAP2005General.IsValidNumber(SecondFloorHeight.Text))
             {
-                MainPanelIndex = 8;
+                MainPanelIndex = intDimensionsMainIndex;
                 con = SecondFloorHeight;
                 Msg = "Invalid Second Floor Height (m)";
             }
             else if (Convert.ToInt32(NoOfStoreys.Text) >= 3 && !SAP2005General.IsValidNumber(SecondFloorPerimeter.Text))
             {
-                MainPanelIndex = 8;
+                MainPanelIndex = intDimensionsMainIndex;
                 con = SecondFloorPerimeter;
                 Msg = "Invalid Second Floor Perimeter (m)";
             }
 
             else if (Convert.ToInt32(NoOfStoreys.Text) >= 4 && !SAP2005General.IsValidNumber(ThirdFloorArea.Text))
             {
-                MainPanelIndex = 8;
+                MainPanelIndex = intDimensionsMainIndex;
                 con = ThirdFloorArea;
                 Msg = "Invalid Third Floor Area (m²)";
             }
             else if (Convert.ToInt32(NoOfStoreys.Text) >= 4 && !SAP2005General.IsValidNumber(ThirdFloorHeight.Text))
             {
-                MainPanelIndex = 8;
+                MainPanelIndex = intDimensionsMainIndex;
                 con = ThirdFloorHeight;
                 Msg = "Invalid Third Floor Height (m)";
             }
             else if (Convert.ToInt32(NoOfStoreys.Text) >= 4 && !SAP2005General.IsValidNumber(ThirdFloorPerimeter.Text))
             {
-                MainPanelIndex = 8;
+                MainPanelIndex = intDimensionsMainIndex;
                 con = ThirdFloorPerimeter;
                 Msg = "Invalid Third Floor Perimeter (m)";
             }
 
             else if (Convert.ToInt32(NoOfStoreys.Text) >= 5 && !SAP2005General.IsValidNumber(FourthFloorArea.Text))
             {
-                MainPanelIndex = 8;
+                MainPanelIndex = intDimensionsMainIndex;
                 con = FourthFloorArea;
                 Msg = "Invalid Fourth Floor Area (m²)";
             }
             else if (Convert.ToInt32(NoOfStoreys.Text) >= 5 && !SAP2005General.IsValidNumber(FourthFloorHeight.Text))
             {
-                MainPanelIndex = 8;
+                MainPanelIndex = intDimensionsMainIndex;
                 con = FourthFloorHeight;
                 Msg = "Invalid Fourth Floor Height (m)";
             }
             else if (Convert.ToInt32(NoOfStoreys.Text) >= 5 && !SAP2005General.IsValidNumber(FourthFloorPerimeter.Text))
             {
-                MainPanelIndex = 8;
+                MainPanelIndex = intDimensionsMainIndex;
                 con = FourthFloorPerimeter;
                 Msg = "Invalid Fourth Floor Perimeter (m)";
             }
 
             else if (Convert.ToInt32(NoOfStoreys.Text) >= 6 && !SAP2005General.IsValidNumber(FifthFloorArea.Text))
             {
-                MainPanelIndex = 8;
+                MainPanelIndex = intDimensionsMainIndex;
                 con = FifthFloorArea;
                 Msg = "Invalid Fifth Floor Area (m²)";
             }
             else if (Convert.ToInt32(NoOfStoreys.Text) >= 6 && !SAP2005General.IsValidNumber(FifthFloorHeight.Text))
             {
-                MainPanelIndex = 8;
+                MainPanelIndex = intDimensionsMainIndex;
                 con = FifthFloorHeight;
                 Msg = "Invalid Fifth Floor Height (m)";
             }
             else if (Convert.ToInt32(NoOfStoreys.Text) >= 6 && !SAP2005General.IsValidNumber(FifthFloorPerimeter.Text))
             {
-                MainPanelIndex = 8;
+                MainPanelIndex = intDimensionsMainIndex;
                 con = FifthFloorPerimeter;
                 Msg = "Invalid Fifth Floor Perimeter (m)";
             }
 
             else if (Convert.ToInt32(NoOfStoreys.Text) >= 7 && !SAP2005General.IsValidNumber(SixthFloorArea.Text))
             {
-                MainPanelIndex = 8;
+                MainPanelIndex = intDimensionsMainIndex;
                 con = SixthFloorArea;
                 Msg = "Invalid Sixth Floor Area (m²)";
             }
             else if (Convert.ToInt32(NoOfStoreys.Text) >= 7 && !SAP2005General.IsValidNumber(SixthFloorHeight.Text))
             {
-                MainPanelIndex = 8;
+                MainPanelIndex = intDimensionsMainIndex;
                 con = SixthFloorHeight;
                 Msg = "Invalid Sixth Floor Height (m)";
             }
             else if (Convert.ToInt32(NoOfStoreys.Text) >= 7 && !SAP2005General.IsValidNumber(SixthFloorPerimeter.Text))
             {
-                MainPanelIndex = 8;
+                MainPanelIndex = intDimensionsMainIndex;
                 con = SixthFloorPerimeter;
                 Msg = "Invalid Sixth Floor Perimeter (m)";
             }
 
             else if (Convert.ToInt32(NoOfStoreys.Text) >= 8 && !SAP2005General.IsValidNumber(SeventhFloorArea.Text))
             {
-                MainPanelIndex = 8;
+                MainPanelIndex = intDimensionsMainIndex;
                 con = SeventhFloorArea;
                 Msg = "Invalid Seventh Floor Area (m²)";
             }
             else if (Convert.ToInt32(NoOfStoreys.Text) >= 8 && !SAP2005General.IsValidNumber(SeventhFloorHeight.Text))
             {
-                MainPanelIndex = 8;
+                MainPanelIndex = intDimensionsMainIndex;
                 con = SeventhFloorHeight;
                 Msg = "Invalid Seventh Floor Height (m)";
             }
             else if (Convert.ToInt32(NoOfStoreys.Text) >= 8 && !SAP2005General.IsValidNumber(SeventhFloorPerimeter.Text))
             {
-                MainPanelIndex = 8;
+                MainPanelIndex = intDimensionsMainIndex;
                 con = SeventhFloorPerimeter;
                 Msg = "Invalid Seventh Floor Perimeter (m)";
             }
 
             else if (AgeBandRoof.Text != "Not Applicable" && !SAP2005General.IsValidNumber(RoofFloorArea.Text))
             {
-                MainPanelIndex = 8;
+                MainPanelIndex = intDimensionsMainIndex;
                 con = RoofFloorArea;
                 Msg = "Invalid Rooms-in-Roof Floor Area (m²)";
             }
 
             else if (AgeBandExtension.Text != "Not Applicable" && Convert.ToInt32(NoOfStoreysExtension.Text) >= 1 && !SAP2005General.IsValidNumber(GroundFloorAreaExtension.Text))
             {
-                MainPanelIndex = 9;
+                MainPanelIndex = intDimensionsExtension1Index;
                 con = GroundFloorAreaExtension;
                 Msg = "Invalid Ground Floor Area (m²)";
             }
             else if (AgeBandExtension.Text != "Not Applicable" && Convert.ToInt32(NoOfStoreysExtension.Text) >= 1 && !SAP2005General.IsValidNumber(GroundFloorHeightExtension.Text))
             {
-                MainPanelIndex = 9;
+                MainPanelIndex = intDimensionsExtension1Index;
                 con = GroundFloorHeightExtension;
                 Msg = "Invalid Ground Floor Height (m)";
             }
             else if (AgeBandExtension.Text != "Not Applicable" && Convert.ToInt32(NoOfStoreysExtension.Text) >= 1 && !SAP2005General.IsValidNumber(GroundFloorPerimeterExtension.Text))
             {
-                MainPanelIndex = 9;
+                MainPanelIndex = intDimensionsExtension1Index;
                 con = GroundFloorPerimeterExtension;
                 Msg = "Invalid Ground Floor Perimeter (m)";
             }
 
             else if (AgeBandExtension.Text != "Not Applicable" && Convert.ToInt32(NoOfStoreysExtension.Text) >= 2 && !SAP2005General.IsValidNumber(FirstFloorAreaExtension.Text))
             {
-                MainPanelIndex = 9;
+                MainPanelIndex = intDimensionsExtension1Index;
                 con = FirstFloorAreaExtension;
                 Msg = "Invalid First Floor Area (m²)";
             }
             else if (AgeBandExtension.Text != "Not Applicable" && Convert.ToInt32(NoOfStoreysExtension.Text) >= 2 && !SAP2005General.IsValidNumber(FirstFloorHeightExtension.Text))
             {
-                MainPanelIndex = 9;
+                MainPanelIndex = intDimensionsExtension1Index;
                 con = FirstFloorHeightExtension;
                 Msg = "Invalid First Floor Height (m)";
             }
             else if (AgeBandExtension.Text != "Not Applicable" && Convert.ToInt32(NoOfStoreysExtension.Text) >= 2 && !SAP2005General.IsValidNumber(FirstFloorPerimeterExtension.Text))
             {
-                MainPanelIndex = 9;
+                MainPanelIndex = intDimensionsExtension1Index;
                 con = FirstFloorPerimeterExtension;
                 Msg = "Invalid First Floor Perimeter (m)";
             }
 
             else if (AgeBandExtension.Text != "Not Applicable" && Convert.ToInt32(NoOfStoreysExtension.Text) >= 3 && !SAP2005General.IsValidNumber(SecondFloorAreaExtension.Text))
             {
-                MainPanelIndex = 9;
+                MainPanelIndex = intDimensionsExtension1Index;
                 con = SecondFloorAreaExtension;
                 Msg = "Invalid Second Floor Area (m²)";
             }
             else if (AgeBandExtension.Text != "Not Applicable" && Convert.ToInt32(NoOfStoreysExtension.Text) >= 3 && !SAP2005General.IsValidNumber(SecondFloorHeightExtension.Text))
             {
-                MainPanelIndex = 9;
+                MainPanelIndex = intDimensionsExtension1Index;
                 con = SecondFloorHeightExtension;
                 Msg = "Invalid Second Floor Height (m)";
             }
             else if (AgeBandExtension.Text != "Not Applicable" && Convert.ToInt32(NoOfStoreysExtension.Text) >= 3 && !SAP2005General.IsValidNumber(SecondFloorPerimeterExtension.Text))
             {
-                MainPanelIndex = 9;
+                MainPanelIndex = intDimensionsExtension1Index;
                 con = SecondFloorPerimeterExtension;
                 Msg = "Invalid Second Floor Perimeter (m)";
             }
 
             else if (AgeBandExtension.Text != "Not Applicable" && Convert.ToInt32(NoOfStoreysExtension.Text) >= 4 && !SAP2005General.IsValidNumber(ThirdFloorAreaExtension.Text))
             {
-                MainPanelIndex = 9;
+                MainPanelIndex = intDimensionsExtension1Index;
                 con = ThirdFloorAreaExtension;
                 Msg = "Invalid Third Floor Area (m²)";
             }
             else if (AgeBandExtension.Text != "Not Applicable" && Convert.ToInt32(NoOfStoreysExtension.Text) >= 4 && !SAP2005General.IsValidNumber(ThirdFloorHeightExtension.Text))
             {
-                MainPanelIndex = 9;
+                MainPanelIndex = intDimensionsExtension1Index;
                 con = ThirdFloorHeightExtension;
                 Msg = "Invalid Third Floor Height (m)";
             }
             else if (AgeBandExtension.Text != "Not Applicable" && Convert.ToInt32(NoOfStoreysExtension.Text) >= 4 && !SAP2005General.IsValidNumber(ThirdFloorPerimeterExtension.Text))
             {
-                MainPanelIndex = 9;
+                MainPanelIndex = intDimensionsExtension1Index;
                 con = ThirdFloorPerimeterExtension;
                 Msg = "Invalid Third Floor Perimeter (m)";
             }
 
             else if (AgeBandExtension.Text != "Not Applicable" && Convert.ToInt32(NoOfStoreysExtension.Text) >= 5 && !SAP2005General.IsValidNumber(FourthFloorAreaExtension.Text))
             {
-                MainPanelIndex = 9;
+                MainPanelIndex = intDimensionsExtension1Index;
                 con = FourthFloorAreaExtension;
                 Msg = "Invalid Fourth Floor Area (m²)";
             }
             else if (AgeBandExtension.Text != "Not Applicable" && Convert.ToInt32(NoOfStoreysExtension.Text) >= 5 && !SAP2005General.IsValidNumber(FourthFloorHeightExtension.Text))
             {
-                MainPanelIndex = 9;
+                MainPanelIndex = intDimensionsExtension1Index;
                 con = FourthFloorHeightExtension;
                 Msg = "Invalid Fourth Floor Height (m)";
             }
             else if (AgeBandExtension.Text != "Not Applicable" && Convert.ToInt32(NoOfStoreysExtension.Text) >= 5 && !SAP2005General.IsValidNumber(FourthFloorPerimeterExtension.Text))
             {
-                MainPanelIndex = 9;
+                MainPanelIndex = intDimensionsExtension1Index;
                 con = FourthFloorPerimeterExtension;
                 Msg = "Invalid Fourth Floor Perimeter (m)";
             }
             else if (AgeBandExtension.Text != "Not Applicable" && Convert.ToInt32(NoOfStoreysExtension.Text) >= 6 && !SAP2005General.IsValidNumber(FifthFloorAreaExtension.Text))
             {
-                MainPanelIndex = 9;
+                MainPanelIndex = intDimensionsExtension1Index;
                 con = FifthFloorAreaExtension;
                 Msg = "Invalid Fifth Floor Area (m²)";
             }
             else if (AgeBandExtension.Text != "Not Applicable" && Convert.ToInt32(NoOfStoreysExtension.Text) >= 6 && !SAP2005General.IsValidNumber(FifthFloorHeightExtension.Text))
             {
-                MainPanelIndex = 9;
+                MainPanelIndex = intDimensionsExtension1Index;
                 con = FifthFloorHeightExtension;
                 Msg = "Invalid Fifth Floor Height (m)";
             }
             else if (AgeBandExtension.Text != "Not Applicable" && Convert.ToInt32(NoOfStoreysExtension.Text) >= 6 && !SAP2005General.IsValidNumber(FifthFloorPerimeterExtension.Text))
             {
-                MainPanelIndex = 9;
+                MainPanelIndex = intDimensionsExtension1Index;
                 con = FifthFloorPerimeterExtension;
                 Msg = "Invalid Fifth Floor Perimeter (m)";
             }
             else if (AgeBandExtension.Text != "Not Applicable" && Convert.ToInt32(NoOfStoreysExtension.Text) >= 7 && !SAP2005General.IsValidNumber(SixthFloorAreaExtension.Text))
             {
-                MainPanelIndex = 9;
+                MainPanelIndex = intDimensionsExtension1Index;
                 con = SixthFloorAreaExtension;
                 Msg = "Invalid Sixth Floor Area (m²)";
             }
             else if (AgeBandExtension.Text != "Not Applicable" && Convert.ToInt32(NoOfStoreysExtension.Text) >= 7 && !SAP2005General.IsValidNumber(SixthFloorHeightExtension.Text))
             {
-                MainPanelIndex = 9;
+                MainPanelIndex = intDimensionsExtension1Index;
                 con = SixthFloorHeightExtension;
                 Msg = "Invalid Sixth Floor Height (m)";
             }
             else if (AgeBandExtension.Text != "Not Applicable" && Convert.ToInt32(NoOfStoreysExtension.Text) >= 7 && !SAP2005General.IsValidNumber(SixthFloorPerimeterExtension.Text))
             {
-                MainPanelIndex = 9;
+                MainPanelIndex = intDimensionsExtension1Index;
                 con = SixthFloorPerimeterExtension;
                 Msg = "Invalid Sixth Floor Perimeter (m)";
             }
             else if (AgeBandExtension.Text != "Not Applicable" && Convert.ToInt32(NoOfStoreysExtension.Text) >= 8 && !SAP2005General.IsValidNumber(SeventhFloorAreaExtension.Text))
             {
-                MainPanelIndex = 9;
+                MainPanelIndex = intDimensionsExtension1Index;
                 con = SeventhFloorAreaExtension;
                 Msg = "Invalid Seventh Floor Area (m²)";
             }
             else if (AgeBandExtension.Text != "Not Applicable" && Convert.ToInt32(NoOfStoreysExtension.Text) >= 8 && !SAP2005General.IsValidNumber(SeventhFloorHeightExtension.Text))
             {
-                MainPanelIndex = 9;
+                MainPanelIndex = intDimensionsExtension1Index;
                 con = SeventhFloorHeightExtension;
                 Msg = "Invalid Seventh Floor Height (m)";
             }
             else if (AgeBandExtension.Text != "Not Applicable" && Convert.ToInt32(NoOfStoreysExtension.Text) >= 8 && !SAP2005General.IsValidNumber(SeventhFloorPerimeterExtension.Text))
             {
-                MainPanelIndex = 9;
+                MainPanelIndex = intDimensionsExtension1Index;
                 con = SeventhFloorPerimeterExtension;
                 Msg = "Invalid Seventh Floor Perimeter (m)";
             }
 
             else if (AgeBandRoofExtension.Text != "Not Applicable" && !SAP2005General.IsValidNumber(RoofFloorAreaExtension.Text))
             {
-                MainPanelIndex = 9;
+                MainPanelIndex = intDimensionsExtension1Index;
                 con = RoofFloorAreaExtension;
                 Msg = "Invalid Rooms-in-Roof Floor Area (m²)";
             }
@@ -2037,13 +2037,13 @@ namespace Lifespan
 
             else if (SecondaryHeatingType1.Text == "")
             {
-                MainPanelIndex = 16;
+                MainPanelIndex = intSecondaryHeatingIndex;
                 con = SecondaryHeatingType1;
                 Msg = "Invalid Secondary Heating Fuel";
             }
             else if (SecondaryHeatingType1.Text != "None" && SecondaryHeatingType2.Text == "")
             {
-                MainPanelIndex = 16;
+                MainPanelIndex = intSecondaryHeatingIndex;
                 con = SecondaryHeatingType2;
                 Msg = "Invalid Secondary Heating Type";
             }
