@@ -69,51 +69,50 @@ namespace Lifespan
 			int intTemp;
 
             // Picks the main tab (intIndex2) and the property-details sub tab (intTemp). Normal
-            // mode always opens tab 0, sub tab 0. Batch mode opens the tab for the item being
-            // batch-applied. Any mode not listed below keeps tab 0, sub tab 0.
+            // mode always opens the survey details tab on the general sub tab. Batch mode opens
+            // the tab for the item being batch-applied. Any mode not listed below keeps the
+            // survey details tab and the general sub tab.
             if (fModeNormal) // Normal Mode
             {
-                intIndex2 = 0; // TabControl - Tab 0
-                intTemp = 0; // Sub Tabs
+                intIndex2 = intSurveyDetailsIndex;
+                intTemp = intPropertyDetails_GeneralIndex; // Sub Tabs
             }
             else
             {
                 // Default tab
-                intIndex2 = 0;
-                intTemp = 0;
+                intIndex2 = intSurveyDetailsIndex;
+                intTemp = intPropertyDetails_GeneralIndex;
 
-                // Walls, ground floor and roof all share main tab 2 and differ only in the sub
-                // tab. Walls is 1, ground floor is 2 and roof is 3.
+                // Walls, ground floor and roof all share the main property details tab and differ
+                // only in the sub tab.
                 if ((intBatchApplyMode == RdSAP2005BusObj.BatchApplyMode.Walls) | (intBatchApplyMode == RdSAP2005BusObj.BatchApplyMode.GroundFloor) | (intBatchApplyMode == RdSAP2005BusObj.BatchApplyMode.Roof))
                 {
-                    intIndex2 = 2; // TabControl - Tab 2
+                    intIndex2 = intPropertyDetailsMainIndex;
                     if (intBatchApplyMode == RdSAP2005BusObj.BatchApplyMode.Walls)
                     {
-                        intTemp = 1; // Sub Tabs
+                        intTemp = intPropertyDetails_WallsIndex; // Sub Tabs
                     } 
                     else if (intBatchApplyMode == RdSAP2005BusObj.BatchApplyMode.GroundFloor) 
                     {
-                        intTemp = 2; // Sub Tabs
+                        intTemp = intPropertyDetails_FloorsIndex; // Sub Tabs
                     } 
                     else if (intBatchApplyMode == RdSAP2005BusObj.BatchApplyMode.Roof) 
                     {
-                        intTemp = 3; // Sub Tabs
+                        intTemp = intPropertyDetails_RoofIndex; // Sub Tabs
                     }
                 } 
                 else if (intBatchApplyMode == RdSAP2005BusObj.BatchApplyMode.Windows) 
                 {
-                    intIndex2 = 7; // TabControl - Tab 7
+                    intIndex2 = intWindowsIndex;
                 } 
                 else if (intBatchApplyMode == RdSAP2005BusObj.BatchApplyMode.MainHeating) 
                 {
-                    // Main heating has no fixed tab number and uses the stored
-                    // intMainHeating1Index. Improvement measures G and H below resolve to the same
-                    // tab.
+                    // Improvement measures G and H below resolve to the same tab.
                     intIndex2 = intMainHeating1Index;
                 }
                 else if (intBatchApplyMode == RdSAP2005BusObj.BatchApplyMode.SecondaryHeating)
                 {
-                    intIndex2 = 16; // TabControl - Tab 16
+                    intIndex2 = intSecondaryHeatingIndex;
                 }
                 else if ((intBatchApplyMode == RdSAP2005BusObj.BatchApplyMode.ImprovementMeasureC) | (intBatchApplyMode == RdSAP2005BusObj.BatchApplyMode.ImprovementMeasureF)) 
                 {
@@ -160,17 +159,17 @@ namespace Lifespan
 
             if (fModeNormal) // Normal Mode
             {
-                // Items[0] must exist. Every index used in this chain has to be within
+                // The first item must exist. Every index used in this chain has to be within
                 // lvMain.Items, or an ArgumentOutOfRangeException is thrown.
-                lvMain.Items[0].Selected = true;
+                lvMain.Items[intSurveyDetailsIndex].Selected = true;
             }
             else if ((intBatchApplyMode == RdSAP2005BusObj.BatchApplyMode.Walls) | (intBatchApplyMode == RdSAP2005BusObj.BatchApplyMode.GroundFloor) | (intBatchApplyMode == RdSAP2005BusObj.BatchApplyMode.Roof)) 
             {
-                lvMain.Items[2].Selected = true;
+                lvMain.Items[intPropertyDetailsMainIndex].Selected = true;
             } 
             else if (intBatchApplyMode == RdSAP2005BusObj.BatchApplyMode.Windows) 
             {
-                lvMain.Items[7].Selected = true;
+                lvMain.Items[intWindowsIndex].Selected = true;
             } 
             else if (intBatchApplyMode == RdSAP2005BusObj.BatchApplyMode.MainHeating) 
             {
@@ -178,8 +177,7 @@ namespace Lifespan
             }
             else if (intBatchApplyMode == RdSAP2005BusObj.BatchApplyMode.SecondaryHeating)
             {
-                // Fixed index 16, the same value used for the secondary heating tab above.
-                lvMain.Items[16].Selected = true;
+                lvMain.Items[intSecondaryHeatingIndex].Selected = true;
             }
             else if ((intBatchApplyMode == RdSAP2005BusObj.BatchApplyMode.ImprovementMeasureC) | (intBatchApplyMode == RdSAP2005BusObj.BatchApplyMode.ImprovementMeasureF)) 
             {

@@ -237,15 +237,13 @@ namespace Lifespan
 
         tlpImprovementMeasures.Visible = fImprovementsFound;
 
-        // Index 9 is the first dimensions-extension entry, which is hard-coded. The later
-        // extensions use named index fields.
         if (!AgeBandExtension.Text.Equals("Not Applicable"))
         {
-          lvMain.Items[9].ForeColor = System.Drawing.Color.FromName("WindowText");
+          lvMain.Items[intDimensionsExtension1Index].ForeColor = System.Drawing.Color.FromName("WindowText");
         }
         else
         {
-          lvMain.Items[9].ForeColor = System.Drawing.Color.FromName("ControlDark");
+          lvMain.Items[intDimensionsExtension1Index].ForeColor = System.Drawing.Color.FromName("ControlDark");
         }
 
         if (!AgeBandExtension2.Text.Equals("Not Applicable"))
@@ -319,18 +317,18 @@ namespace Lifespan
           j.ForeColor = System.Drawing.Color.FromName("ControlDark");
         }
 
-        // Wall, floor and roof batch edits all point to the construction entry at index 2. Window
-        // edits point to index 7.
+        // Wall, floor and roof batch edits all point to the main construction entry. Window
+        // edits point to the windows entry.
         switch (intBatchApplyMode)
         {
           case RdSAP2005BusObj.BatchApplyMode.Walls:
           case RdSAP2005BusObj.BatchApplyMode.GroundFloor:
           case RdSAP2005BusObj.BatchApplyMode.Roof:
-            lvMain.Items[2].ForeColor = System.Drawing.Color.FromName("WindowText");
+            lvMain.Items[intPropertyDetailsMainIndex].ForeColor = System.Drawing.Color.FromName("WindowText");
             break;
 
           case RdSAP2005BusObj.BatchApplyMode.Windows:
-            lvMain.Items[7].ForeColor = System.Drawing.Color.FromName("WindowText");
+            lvMain.Items[intWindowsIndex].ForeColor = System.Drawing.Color.FromName("WindowText");
             break;
 
           case RdSAP2005BusObj.BatchApplyMode.MainHeating:
@@ -345,9 +343,8 @@ namespace Lifespan
             {
               lvMain.Items[intCommunityHeatingIndex].ForeColor = System.Drawing.Color.FromName("WindowText");
             }
-            // Index 16 is the secondary/other heating entry, which stays available during a
-            // main-heating batch edit.
-            lvMain.Items[16].ForeColor = System.Drawing.Color.FromName("WindowText"); 
+            // The secondary/other heating entry stays available during a main-heating batch edit.
+            lvMain.Items[intSecondaryHeatingIndex].ForeColor = System.Drawing.Color.FromName("WindowText"); 
             lvMain.Items[intWaterHeatingIndex].ForeColor = System.Drawing.Color.FromName("WindowText"); 
             break;
 
@@ -532,7 +529,7 @@ namespace Lifespan
           // Dimensions extensions 1 to 4 sit in a row. If extension 1 does not apply, all four are
           // skipped: 9 + 4 = 13, the main heating tab. This assumes that when one extension is
           // "Not Applicable", every later one is too.
-          if ((intSelectedIndex == 9) && (AgeBandExtension.Text.Equals("Not Applicable")))
+          if ((intSelectedIndex == intDimensionsExtension1Index) && (AgeBandExtension.Text.Equals("Not Applicable")))
           {
             intSelectedIndex = intSelectedIndex + 4;
           }
@@ -626,7 +623,7 @@ namespace Lifespan
         else
         {
           // Going back from the first tab stays on the first tab.
-          intSelectedIndex = 0;
+          intSelectedIndex = intSurveyDetailsIndex;
         }
       }
 
@@ -655,80 +652,80 @@ namespace Lifespan
 
       switch (intSelectedIndex)
       {
-     case 0: //basic
+     case intSurveyDetailsIndex: //basic
       SurveyDate.Focus();
       break;
-	 case 1: //geometric
+	 case intGeneralDetailsIndex: //geometric
       DwellingType1.Focus();
       break;
-	 case 2: //construction
+	 case intPropertyDetailsMainIndex: //construction
       AgeBandMain.Focus();
       break;
-	 case 3: //construction ext1
+	 case intPropertyDetailsExtension1Index: //construction ext1
       AgeBandExtension.Focus();
       break;
-	 case 4: //construction ext2
+	 case intPropertyDetailsExtension2Index: //construction ext2
       AgeBandExtension2.Focus();
       break;
-	 case 5: //construction ext3
+	 case intPropertyDetailsExtension3Index: //construction ext3
       AgeBandExtension3.Focus();
       break;
-	 case 6: //construction ext4
+	 case intPropertyDetailsExtension4Index: //construction ext4
       AgeBandExtension4.Focus();
       break;
-	 case 7: //windows
+	 case intWindowsIndex: //windows
       WindowAreaMain.Focus();
       break;
-	 case 8: //dimensions main
+	 case intDimensionsMainIndex: //dimensions main
       DimensionType.Focus();
       break;
-	 case 9: //dimensions ext1
+	 case intDimensionsExtension1Index: //dimensions ext1
       GroundFloorAreaExtension.Focus();
       break;
-	 case 10: //dimensions ext2
+	 case intDimensionsExtension2Index: //dimensions ext2
       GroundFloorAreaExtension2.Focus();
       break;
-	 case 11: //dimensions ext3
+	 case intDimensionsExtension3Index: //dimensions ext3
       GroundFloorAreaExtension3.Focus();
       break;
-	 case 12: //dimensions ext4
+	 case intDimensionsExtension4Index: //dimensions ext4
       GroundFloorAreaExtension4.Focus();
       break;
-	 case 13: //main heating
+	 case intMainHeating1Index: //main heating
       PrimaryHeatingType1.Focus();
       break;
-	 case 14: //main heating 2
+	 case intMainHeating2Index: //main heating 2
       PrimaryHeatingType1_2.Focus();
       break;
-	 case 15: //community heating
+	 case intCommunityHeatingIndex: //community heating
       MainsDistributionType.Focus();
       break;
-	 case 16: //secondary/other heating
+	 case intSecondaryHeatingIndex: //secondary/other heating
       SecondaryHeatingType1.Focus();
       break;
-	 case 17: //water heating
+	 case intWaterHeatingIndex: //water heating
       WaterHeatingType.Focus();
       break;
-	 case 18: //lighting
+	 case intLightingIndex: //lighting
       NoOfLights.Focus();
       break;
-	 case 19: //conservatory
+	 case intConservatoryIndex: //conservatory
       ConservatoryType.Focus();
       break;
-	 case 20: //flats
+	 case intFlatsIndex: //flats
       BlockCorridorType.Focus();
       break;
-	 case 21: //notes
+	 case intNotesIndex: //notes
       Comments.Focus();
       break;
-	 // Tab 22 has no focus target, since the improvements list is picked from directly.
-	 case 22:
+	 // The improvements tab has no focus target, since the improvements list is picked from directly.
+	 case intImprovementsIndex:
       break;
       }
 
       if (fModeNormal)
       {
-        if (intSelectedIndex == 0)
+        if (intSelectedIndex == intSurveyDetailsIndex)
         {
           btnNext.Enabled = true;
           btnPrevious.Enabled = false;

@@ -37,7 +37,7 @@ namespace Lifespan {
 
                     //Normal mode, we lose the visibility features, so we need to manually control
                     //the index behaviour
-                    if (intOldIndex == 9 && AgeBandExtension.Text == "Not Applicable") {
+                    if (intOldIndex == intDimensionsExtension1Index && AgeBandExtension.Text == "Not Applicable") {
                         fValidIndex = false;
                     } else if (intOldIndex == intDimensionsExtension2Index && AgeBandExtension2.Text == "Not Applicable") {
                         fValidIndex = false;
@@ -61,20 +61,20 @@ namespace Lifespan {
 
                     //Batch mode, only display valid options
 
-                    //Walls, Ground Floor, and Roof all map to tab 1
-                    if (intOldIndex == 2 && (intBatchApplyMode == BatchApplyMode.Walls || intBatchApplyMode == BatchApplyMode.GroundFloor || intBatchApplyMode == BatchApplyMode.Roof)) {
+                    //Walls, Ground Floor, and Roof all map to the main property details tab
+                    if (intOldIndex == intPropertyDetailsMainIndex && (intBatchApplyMode == BatchApplyMode.Walls || intBatchApplyMode == BatchApplyMode.GroundFloor || intBatchApplyMode == BatchApplyMode.Roof)) {
 
                         fValidIndex = true;
                         if (intBatchApplyMode == BatchApplyMode.Walls) {
-                            intNewIndex = 1;
+                            intNewIndex = intPropertyDetails_WallsIndex;
                         } else if (intBatchApplyMode == BatchApplyMode.GroundFloor) {
-                            intNewIndex = 2;
+                            intNewIndex = intPropertyDetails_FloorsIndex;
                         } else {
-                            intNewIndex = 3;
+                            intNewIndex = intPropertyDetails_RoofIndex;
                         }
                         tcPropertyDetailsMain.SelectedIndex = intNewIndex;
 
-                    } else if (intOldIndex == 7 && intBatchApplyMode == BatchApplyMode.Windows) {
+                    } else if (intOldIndex == intWindowsIndex && intBatchApplyMode == BatchApplyMode.Windows) {
                         fValidIndex = true;
                     } else if (intOldIndex == intMainHeating1Index && intBatchApplyMode == BatchApplyMode.MainHeating) {
                         fValidIndex = true;
@@ -82,7 +82,7 @@ namespace Lifespan {
                         fValidIndex = true;
                     } else if (intOldIndex == intCommunityHeatingIndex && SAP2009.IsMH_Community(PrimaryHeatingType1.Text) & intBatchApplyMode == BatchApplyMode.MainHeating) {
                         fValidIndex = true;
-                    } else if (intOldIndex == 16 && (intBatchApplyMode == BatchApplyMode.MainHeating || intBatchApplyMode == BatchApplyMode.SecondaryHeating)) {
+                    } else if (intOldIndex == intSecondaryHeatingIndex && (intBatchApplyMode == BatchApplyMode.MainHeating || intBatchApplyMode == BatchApplyMode.SecondaryHeating)) {
                         fValidIndex = true;
                     } else if (intOldIndex == intWaterHeatingIndex && intBatchApplyMode == BatchApplyMode.MainHeating) {
                         fValidIndex = true;
