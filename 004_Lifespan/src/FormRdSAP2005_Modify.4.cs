@@ -513,7 +513,7 @@ namespace Lifespan
 								MenuItem1_10.Checked = true;
 								PrimaryHeatingType1.Focus();
 								break;
-							case 10:
+							case intCommunityIndex:
 								MenuItem1_11.Checked = true;
 								MainsDistributionType.Focus();
 								break;
@@ -533,7 +533,7 @@ namespace Lifespan
 								MenuItem1_15.Checked = true;
 								ConservatoryArea.Focus();
 								break;
-							case 15:
+							case intFlatsIndex:
 								MenuItem1_16.Checked = true;
 								BlockCorridorType.Focus();
 								break;
