@@ -102,7 +102,7 @@ Partial Public Class RdSAP2009Calculations
         objWindow.OrientationCode = lngOrientationUnknown
         objWindow.SourceCode = 3
         objWindow.FrameFactorKnown = True
-        objWindow.FrameFactor = 0.7
+        objWindow.FrameFactor = dblFrameFactorAll
         objWindow.Width = 1.0
         ' Width 1.0 with height equal to the area keeps width times height equal to the area.
         objWindow.Height = dblArea
@@ -179,7 +179,7 @@ Partial Public Class RdSAP2009Calculations
         objWindow.UValue = dblUValue
         objWindow.GValue = dblGValue
         objWindow.FrameFactorKnown = True
-        objWindow.FrameFactor = 0.7
+        objWindow.FrameFactor = dblFrameFactorAll
         objWindow.Width = 1.0
         objWindow.Height = dblArea
         ' Width is 1.0, so the area equals dblArea.
@@ -215,7 +215,7 @@ Partial Public Class RdSAP2009Calculations
         objWindow.UValue = dblUValue
         objWindow.GValue = dblGValue
         objWindow.FrameFactorKnown = True
-        objWindow.FrameFactor = 0.7
+        objWindow.FrameFactor = dblFrameFactorAll
         objWindow.Width = 1.0
         objWindow.Height = dblArea
         objWindow.Area = objWindow.Width * objWindow.Height
