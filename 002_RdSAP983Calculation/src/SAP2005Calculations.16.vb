@@ -334,14 +334,14 @@ Partial Public Class SAP2005Calculations
                 If (Energy.BoilerSelect = BOILER_SOURCE_DATABASE_COOKER) Then
                     ' The cooker database source is checked before BoilerType, so it gives 75
                     ' whatever the boiler type.
-                    Return 75
+                    Return TARGET_BOILER_EFFICIENCY_GAS_RANGE_COOKER
                 Else
                     If (Energy.BoilerType = "Gas range cooker boilers") Then
-                        Return 75
+                        Return TARGET_BOILER_EFFICIENCY_GAS_RANGE_COOKER
                     ElseIf (Energy.BoilerType = "Gas fired room htrs") Then
                         ' Gas room heaters target 58. A heat pump keeps its own efficiency, and
                         ' all other gas boilers target 86.
-                        Return 58
+                        Return TARGET_BOILER_EFFICIENCY_GAS_ROOM_HEATER
                     ElseIf (Energy.BoilerType = "Heat pump") Then
                         Return Energy.BoilerEfficiency
                     Else
@@ -352,27 +352,27 @@ Partial Public Class SAP2005Calculations
                 ' Local Oil Boilers
                 If (Energy.BoilerType = "Oil room htrs") Then
                     ' Oil room heaters are caught before the cooker checks.
-                    Return 60
+                    Return TARGET_BOILER_EFFICIENCY_OIL_ROOM_HEATER
                 ElseIf (Energy.BoilerSelect = BOILER_SOURCE_DATABASE_COOKER) Then
                     ' Oil cooker - fake customer efficiency
-                    Return 75
+                    Return TARGET_BOILER_EFFICIENCY_OIL_RANGE_COOKER
                 ElseIf (Energy.BoilerType = "Oil range cooker boilers") Then
                     ' RdSAP Enhanced default to an oil cooker boiler over 20 years old
-                    Return 75
+                    Return TARGET_BOILER_EFFICIENCY_OIL_RANGE_COOKER
                 ElseIf (Today() > DateValue(OIL_BOILER_INCREASED_EFFICIENCY_DATE)) Then
                     ' SAP2005 Oct07
                     Return 86
                 ElseIf (Energy.BRegsRegion = "Northern Ireland") Then
                     ' SAP2005 Mar07 - NI boilers
-                    Return 82
+                    Return TARGET_BOILER_EFFICIENCY_OIL_NI
                 ElseIf (Energy.BRegsRegion = "England and Wales") Then
                     ' Before that date England and Wales oil combis target 82 and other oil
                     ' boilers 85. A region other than these two falls out of the If without a
                     ' Return, giving 0.
                     If (Energy.BoilerType = "Oil boilers" And Contains(Energy.BoilerOptions, "combi")) Then
-                        Return 82
+                        Return TARGET_BOILER_EFFICIENCY_OIL_COMBI
                     ElseIf (Energy.BoilerType = "Oil boilers" And Not Contains(Energy.BoilerOptions, "combi")) Then
-                        Return 85
+                        Return TARGET_BOILER_EFFICIENCY_OIL_REGULAR
                     ElseIf (Energy.BoilerSelect = BOILER_SOURCE_DATABASE_GAS And Energy.BoilerMainType = "Combi") Then
                         Return 82
                     ElseIf (Energy.BoilerSelect = BOILER_SOURCE_DATABASE_GAS And Energy.BoilerMainType <> "Combi") Then
@@ -416,7 +416,7 @@ Partial Public Class SAP2005Calculations
             ElseIf (Energy.PrimaryHeatingType = "Local boiler/heat source" And Contains(Energy.BoilerType, "warm air")) Then
                 ' Only reached for fuels not handled by the gas, oil and solid fuel branches
                 ' above.
-                Return 76
+                Return TARGET_BOILER_EFFICIENCY_WARM_AIR
             ElseIf (IsCommunity(Energy.PrimaryHeatingType)) Then
                 Return -1
             Else
