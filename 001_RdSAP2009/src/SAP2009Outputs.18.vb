@@ -116,7 +116,7 @@ Partial Public Class SAP2009Outputs
 
             ' Reads the 22 column groups A_ to V_ in turn. SelectedIndex is assigned first in each
             ' pass, before that letter's values are read.
-            For iIndex = 0 To 21
+            For iIndex = 0 To sCarbonInHomes_Results.NoOfImprovements
 
                 .SelectedIndex = iIndex
                 .AffectedCount = Convert.ToInt16(dr(strAlpha(iIndex) & "_AffectedCount"))

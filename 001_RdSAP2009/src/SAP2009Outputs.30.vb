@@ -154,7 +154,7 @@ Partial Public Class SAP2009Outputs
             ' the loop finishes SelectedIndex holds 22, which matches no Case. Until a caller sets
             ' it back to 0 to 21, the indexed getters return 0 or Nothing and the setters store
             ' nothing.
-            For SelectedIndex = 0 To 21
+            For SelectedIndex = 0 To NoOfImprovements
                 ' Only clears the selection data when the caller is not keeping the existing
                 ' dwelling selections. Totals and results are cleared either way.
                 If Not fUseTotalDwellingsSelected Then

@@ -157,7 +157,7 @@ namespace Lifespan
                     // codes, split from altazo.SelectedPropertyCodes. Otherwise each measure gets a
                     // one-element array holding an empty string. Either way every slot is non-null
                     // before it is passed by ref below.
-                    for (iMC = 0; iMC <= 21; iMC++)
+                    for (iMC = 0; iMC <= sCarbonInHomes_Results.NoOfImprovements; iMC++)
                     {
                         altazo.SelectedIndex = iMC;
 
@@ -211,7 +211,7 @@ namespace Lifespan
                         //  Now for the improvementns...
                         if (fDwellingValid == true)
                         {
-                            for (iMC = 0; iMC <= 21; iMC++)
+                            for (iMC = 0; iMC <= sCarbonInHomes_Results.NoOfImprovements; iMC++)
                             {
                                 objSAP2009Improvements.SelectedIndex = iMC;
                                 // Each measure is flagged for this dwelling before
@@ -288,7 +288,7 @@ namespace Lifespan
                             // Each pass points altazo, altazoIC and the improvements object at the same
                             // measure index, so the properties read and written below all refer to
                             // measure iMC.
-                            for (iMC = 0; iMC <= 21; iMC++)
+                            for (iMC = 0; iMC <= sCarbonInHomes_Results.NoOfImprovements; iMC++)
                             {
                                 objSAP2009Improvements.SelectedIndex = iMC;
                                 altazoIC.SelectedIndex = iMC;
@@ -533,7 +533,7 @@ namespace Lifespan
                         Enhanced_EIchange.Text = altazo.Enhanced_EIchange.ToString("N2");
                         Enhanced_PrimaryEnergy.Text = altazo.Enhanced_PrimaryEnergy.ToString("N0");
 
-                        for (iMC = 0; iMC <= 21; iMC++)
+                        for (iMC = 0; iMC <= sCarbonInHomes_Results.NoOfImprovements; iMC++)
                         {
                             altazo.SelectedIndex = iMC;
 

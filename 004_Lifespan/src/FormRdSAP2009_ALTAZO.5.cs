@@ -220,7 +220,7 @@ namespace Lifespan
                             // This covers all 22 measures, from prefix A to V. The same checkbox
                             // state is copied into both improvement sets, so the actual and
                             // reference calculations use one selection.
-                            for (int ind = 0; ind <= 21; ind++)
+                            for (int ind = 0; ind <= RdSAP2009.SAP2009Outputs.sCarbonInHomes_Results.NoOfImprovements; ind++)
                             {
                                 ckb = (EnhancedCheckBox)tlpImprovements.Controls[aPrefix[ind] + "_Selected"];
 
@@ -285,7 +285,7 @@ namespace Lifespan
                             altazo.Current_PrimaryEnergyD += sap_improvements_mix.Current_PrimaryEnergy;
 
                             // Individual Improvements
-                            for (int ind = 0; ind <= 21; ind++)
+                            for (int ind = 0; ind <= RdSAP2009.SAP2009Outputs.sCarbonInHomes_Results.NoOfImprovements; ind++)
                             {
                                 // SelectedIndex points each object at measure ind. The Status,
                                 // value and change properties below then refer to that measure.
@@ -342,7 +342,7 @@ namespace Lifespan
                         // Each measure is averaged. Rating changes and D figures are divided by
                         // the valid count, and M2 figures by the summed field. For example, SAP
                         // changes totalling 12 over 4 homes give 3.
-                        for (int ind = 0; ind <= 21; ind++)
+                        for (int ind = 0; ind <= RdSAP2009.SAP2009Outputs.sCarbonInHomes_Results.NoOfImprovements; ind++)
                         {
                             altazo.SelectedIndex = ind;
 
@@ -560,7 +560,7 @@ namespace Lifespan
                         Enhanced_PrimaryEnergy.Text = altazo.Enhanced_PrimaryEnergy.ToString("N0");
 
                         // Improvement Subrecords
-                        for (int ind = 0; ind <= 21; ind++)
+                        for (int ind = 0; ind <= RdSAP2009.SAP2009Outputs.sCarbonInHomes_Results.NoOfImprovements; ind++)
                         {
                             // Each measure builds on the Previous values that altazo provides for it,
                             // so results accumulate from one measure to the next.

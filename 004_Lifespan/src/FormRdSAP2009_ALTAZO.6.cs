@@ -192,7 +192,7 @@ namespace Lifespan
 
             string strSelected;
 
-            for (int i = 0; i <= 21; i++)
+            for (int i = 0; i <= RdSAP2009.SAP2009Outputs.sCarbonInHomes_Results.NoOfImprovements; i++)
             {
                 // Controls are found by name, prefix plus suffix, in tlpImprovements. A missing
                 // name makes the cast result null and the .Checked or .Text read below throws.
@@ -279,7 +279,7 @@ namespace Lifespan
             CheckBox objCB;
             Label objLetter, objMeasure;
 
-            for (int i = 0; i <= 21; i++)
+            for (int i = 0; i <= RdSAP2009.SAP2009Outputs.sCarbonInHomes_Results.NoOfImprovements; i++)
             {
                 objCB = (Custom_Controls.EnhancedCheckBox)this.tlpImprovements.Controls[this.aPrefix[i] + "_Selected"];
                 objLetter = (Label)this.tlpImprovements.Controls[this.aPrefix[i] + "_Letter"];
@@ -348,7 +348,7 @@ namespace Lifespan
             CheckBox objCB;
             Label objLetter, objMeasure;
 
-            for (int i = 0; i <= 21; i++)
+            for (int i = 0; i <= RdSAP2009.SAP2009Outputs.sCarbonInHomes_Results.NoOfImprovements; i++)
             {
                 objCB = (Custom_Controls.EnhancedCheckBox)this.tlpImprovements.Controls[this.aPrefix[i] + "_Selected"];
                 objLetter = (Label)this.tlpImprovements.Controls[this.aPrefix[i] + "_Letter"];
@@ -410,7 +410,7 @@ namespace Lifespan
             CheckBox objCB;
             Label objLetter, objMeasure;
 
-            for (int i = 0; i <= 21; i++)
+            for (int i = 0; i <= RdSAP2009.SAP2009Outputs.sCarbonInHomes_Results.NoOfImprovements; i++)
             {
                 objCB = (Custom_Controls.EnhancedCheckBox)this.tlpImprovements.Controls[this.aPrefix[i] + "_Selected"];
                 objLetter = (Label)this.tlpImprovements.Controls[this.aPrefix[i] + "_Letter"];
@@ -643,7 +643,7 @@ namespace Lifespan
 
             // Individual Improvement Measures ...
             // -----------------------------------
-            for (int i = 0; i <= 21; i++)
+            for (int i = 0; i <= RdSAP2009.SAP2009Outputs.sCarbonInHomes_Results.NoOfImprovements; i++)
             {
                 // altazo.SelectedIndex selects which improvement measure the unindexed properties
                 // below read from, so it must be set before any of them are read in each pass.

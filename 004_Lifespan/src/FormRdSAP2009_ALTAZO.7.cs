@@ -258,7 +258,7 @@ namespace Lifespan
                     // entries, and tlpImprovements must hold a control named prefix plus
                     // "_Selected" for each one, or the cast result is null and reading Checked
                     // throws.
-                    for (intLoop = 0; intLoop <= 21; intLoop++)
+                    for (intLoop = 0; intLoop <= SAP2009Outputs.sCarbonInHomes_Results.NoOfImprovements; intLoop++)
                     {
                         chkSelected = (EnhancedCheckBox)(tlpImprovements.Controls[aPrefix[intLoop] + "_Selected"]);
 
@@ -280,7 +280,7 @@ namespace Lifespan
 
                     // Same 22 improvements as the append branch. Here each name and value pair is
                     // written as one "column = value" term.
-                    for (intLoop = 0; intLoop <= 21; intLoop++)
+                    for (intLoop = 0; intLoop <= SAP2009Outputs.sCarbonInHomes_Results.NoOfImprovements; intLoop++)
                     {
                         chkSelected = (EnhancedCheckBox)tlpImprovements.Controls[aPrefix[intLoop] + "_Selected"];
 
@@ -523,7 +523,7 @@ namespace Lifespan
             strFieldNames += ", Enhanced_PEreductionD";
 
             // 32 columns per improvement for 22 improvements, which gives 704 of the 815 columns.
-            for (int intLoop = 0; intLoop <= 21; intLoop++)
+            for (int intLoop = 0; intLoop <= SAP2009Outputs.sCarbonInHomes_Results.NoOfImprovements; intLoop++)
             {
                 strFieldNames += ", " + aPrefix[intLoop] + "_AffectedCount";
                 strFieldNames += ", " + aPrefix[intLoop] + "_SelectedCount";
@@ -694,7 +694,7 @@ namespace Lifespan
             strFieldValues += ", " + altazo.Enhanced_CostSavingD;
             strFieldValues += ", " + altazo.Enhanced_PEreductionD;
 
-            for (int intLoop = 0; intLoop <= 21; intLoop++)
+            for (int intLoop = 0; intLoop <= SAP2009Outputs.sCarbonInHomes_Results.NoOfImprovements; intLoop++)
             {
                 // The per-improvement members read below are taken after SelectedIndex is set to
                 // intLoop. That keeps each block of 32 values in step with the aPrefix[intLoop]

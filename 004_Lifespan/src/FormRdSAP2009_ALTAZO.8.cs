@@ -59,7 +59,7 @@ namespace Lifespan
 					// Indices 0 to 21 cover the 22 measures A to V. aPrefix must hold exactly 22
 					// prefixes, and each one needs a matching "_Selected" control in
 					// tlpImprovements. Otherwise the cast or the Checked assignment fails.
-					for (int i = 0; i <= 21; i++)
+					for (int i = 0; i <= RdSAP2009.SAP2009Outputs.sCarbonInHomes_Results.NoOfImprovements; i++)
 					{
 						EnhancedCheckBox Selected = (EnhancedCheckBox)tlpImprovements.Controls[aPrefix[i] + "_Selected"];
 						Selected.Checked = Convert.ToBoolean(dr[aPrefix[i] + "_Selected"]);
@@ -174,7 +174,7 @@ namespace Lifespan
 
 						// altazo.SelectedIndex picks which measure the per-measure properties below
 						// refer to. It must be set before any of them is read.
-						for (int i = 0; i <= 21; i++)
+						for (int i = 0; i <= RdSAP2009.SAP2009Outputs.sCarbonInHomes_Results.NoOfImprovements; i++)
 						{
 							altazo.SelectedIndex = i;
 							// A measure that affects no dwellings is skipped, so its row keeps the
@@ -293,7 +293,7 @@ namespace Lifespan
 				SelectFurtherCostMeasures.Checked = true;
 			}
 
-			for (int i = 0; i <= 21; i++)
+			for (int i = 0; i <= RdSAP2009.SAP2009Outputs.sCarbonInHomes_Results.NoOfImprovements; i++)
 			{
 				EnhancedCheckBox Selected = (EnhancedCheckBox)tlpImprovements.Controls[aPrefix[i] + "_Selected"];
 				Selected.Enabled = boolNotional;

@@ -186,7 +186,7 @@ namespace Lifespan
 			// The loop bound 21 matches the 22 entries of aPrefix; adding a measure means growing
 			// aPrefix and every loop that runs 0..21 together. SelectedIndex is set first so the
 			// following per-measure assignments land on measure i, so it must stay ahead of them.
-			for (int i = 0; i <= 21; i++)
+			for (int i = 0; i <= sCarbonInHomes_Results.NoOfImprovements; i++)
 			{
 				this.altazo.SelectedIndex = i;
 
@@ -245,7 +245,7 @@ namespace Lifespan
             // close.
             if (objSql.sqlOpenDR(ref dr, "ALTAZO_IndicativeCosts"))
 			{
-                for (int i = 0; i <= 21; i++)
+                for (int i = 0; i <= sCarbonInHomes_IndicativeCosts.NoOfImprovements; i++)
 				{
 					// SelectedIndex picks the measure slot the next two assignments write into, so
 					// it must be set before them.
@@ -259,7 +259,7 @@ namespace Lifespan
 			}
 			else
 			{
-                for (int i = 0; i <= 21; i++)
+                for (int i = 0; i <= sCarbonInHomes_IndicativeCosts.NoOfImprovements; i++)
 				{
 					this.altazoIC.SelectedIndex = i;
 
@@ -403,7 +403,7 @@ namespace Lifespan
 
             // **_**
             Label lbl;
-            for (int i = 0; i <= 21; i++)
+            for (int i = 0; i <= sCarbonInHomes_Results.NoOfImprovements; i++)
 			{
 				// A.. V.. _AffectedCount
 				lbl = (Label)this.tlpImprovements.Controls[this.aPrefix[i] + "_AffectedCount"];
