@@ -2930,7 +2930,7 @@ namespace Lifespan
 			flp_tpNotes.AutoScroll = true;
 			this.tpNotes.Controls.Add(flp_tpNotes);
 			this.Comments.Name = "Comments";
-			// The comments box takes the standard phrases from its menu (handlers in FormRdSAP2009_Modify.7.cs).
+			// The comments box takes the standard phrases from its menu (handlers in FormRdSAP2009_Modify.FormEventsAndSaving.cs).
 			this.Comments.Multiline = true;
 			this.Comments.Size = new System.Drawing.Size(600, 200);
 			this.Comments.ScrollBars = System.Windows.Forms.ScrollBars.Vertical;

@@ -4,8 +4,8 @@ using Lifespan.Core;
 
 namespace Lifespan
 {
-	// Part 1 of the designer code (Parts 2-5 are in UserControlRdSAP2009_991.Designer.cs, .5.cs,
-	// .2.Designer.cs and .6.cs): the controls, their creation and the cells Parts 2-5 leave unplaced.
+	// Part 1 of the designer code (Parts 2-5 are in UserControlRdSAP2009_991.Designer.cs, .Part3.Designer.cs,
+	// .Part4.Designer.cs and .Part5.Designer.cs): the controls, their creation and the cells Parts 2-5 leave unplaced.
 	public partial class UserControlRdSAP2009_991
 	{
 		private int intPropertyCode;

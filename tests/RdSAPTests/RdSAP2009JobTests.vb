@@ -1,7 +1,7 @@
 Imports System.Data.SqlClient
 
 ' 001's public calls not reached by RdSAP2009DatabaseTests, each as the RdSAP 2009 form makes
-' them (FormRdSAP2009_Modify.7.cs) on the shipped schema (ShippedDatabase).
+' them (FormRdSAP2009_Modify.FormEventsAndSaving.cs) on the shipped schema (ShippedDatabase).
 Public Class RdSAP2009JobTests
     Implements IClassFixture(Of ShippedDatabase)
 

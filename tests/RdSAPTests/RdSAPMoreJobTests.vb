@@ -1,7 +1,7 @@
 Imports RdSAP983Calculation
 
 ' 001's Carbon in Homes report (SaveALTAZO), as the CiHA form's View PDF makes it
-' (FormRdSAP2009_ALTAZO.6.cs, btnViewPDF_Click), on the shipped schema (ShippedDatabase).
+' (FormRdSAP2009_ALTAZO.CalculateAndOutputs.cs, btnViewPDF_Click), on the shipped schema (ShippedDatabase).
 Public Class RdSAP2009AltazoJobTests
     Implements IClassFixture(Of ShippedDatabase)
 

@@ -18,7 +18,7 @@ Public Class RdSAPUtilityJobTests
     End Sub
 
     ' Jobs 1 and 6: the saved measures are read back and, once the survey is rated again, updated
-    ' with the SET list (FormRdSAP2009_Modify.7, FormRdSAP2009Calculate).
+    ' with the SET list (FormRdSAP2009_Modify.FormEventsAndSaving, FormRdSAP2009Calculate).
     <Fact>
     Public Sub SavedMeasuresAreReadAndUpdatedWithTheSetList()
         Dim calc As New RdSAP2009Calculations

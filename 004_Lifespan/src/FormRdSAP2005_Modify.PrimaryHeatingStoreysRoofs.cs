@@ -5,7 +5,7 @@ using Lifespan.Core;
 
 namespace Lifespan
 {
-	// Heating/boiler handlers adapted from FormRdSAP2005_BatchApply.2.cs; storey, roof, basement and PV handlers
+	// Heating/boiler handlers adapted from FormRdSAP2005_BatchApply.FabricAndPrimaryHeating.cs; storey, roof, basement and PV handlers
 	// written from the form's defaults (Form_Shown) and its validation (ValidateData).
 	public partial class FormRdSAP2005_Modify : System.Windows.Forms.Form
 	{
