@@ -42,7 +42,7 @@ namespace LifespanTests
             }
         }
 
-        // Business 48: arcHouse property import (properties.csv) adds a new property and updates a known one (a blank field keeps
+        // arcHouse property import (properties.csv) adds a new property and updates a known one (a blank field keeps
         // its stored value), each with its mapped locations and attributes.
         [Fact]
         public void ArchousePropertyImportAddsEachPropertyWithItsLocationsAndAttributes()
@@ -68,7 +68,7 @@ namespace LifespanTests
                 new[] { Imported("AP-1"), Imported("AP-2") });
         }
 
-        // Business 50: arcHouse maintenance export (dataout.csv) gives each outstanding item's material and renewal year.
+        // arcHouse maintenance export (dataout.csv) gives each outstanding item's material and renewal year.
         [Fact]
         public void ArchouseMaintenanceExportWritesEachItemsMaterialAndRenewalYear()
         {
@@ -90,7 +90,7 @@ namespace LifespanTests
                 File.ReadAllLines(Path.Combine(folder, "dataout.csv")));
         }
 
-        // Business 52: Properties > Attached Surveys lists the chosen properties, marking the surveys each has.
+        // Properties > Attached Surveys lists the chosen properties, marking the surveys each has.
         [Fact]
         public void AttachedSurveysReportMarksTheSurveysEachPropertyHas()
         {

@@ -43,7 +43,7 @@ namespace LifespanTests
                 return process.StandardOutput.ReadToEnd();
         }
 
-        // Energy 1e: Copy Ground Floor copies the ground floor's area, height and perimeter into each upper storey of the dwelling.
+        // Copy Ground Floor copies the ground floor's area, height and perimeter into each upper storey of the dwelling.
         [Fact]
         public void RdSAP2009GroundFloorIsCopiedToTheUpperStoreys()
         {
@@ -93,7 +93,7 @@ namespace LifespanTests
             }
         }
 
-        // Energy 1h: Calculate Actual counts the dwellings where a chosen measure recommended by their first survey is now installed, and saves the actual dataset.
+        // Calculate Actual counts the dwellings where a chosen measure recommended by their first survey is now installed, and saves the actual dataset.
         [Fact]
         public void CiHAActualAssessmentCountsTheMeasuresSinceInstalled()
         {
@@ -128,7 +128,7 @@ namespace LifespanTests
             }
         }
 
-        // Energy 1h: Reports > CO2 Reduction writes the assessment's carbon tracker (PDF) with its measures and which were chosen.
+        // Reports > CO2 Reduction writes the assessment's carbon tracker (PDF) with its measures and which were chosen.
         [Fact]
         public void CiHACarbonTrackerIsWritten()
         {
@@ -141,7 +141,7 @@ namespace LifespanTests
             }
         }
 
-        // Energy 1h: the count of a measure's dwellings writes the list of those dwellings (PDF).
+        // The count of a measure's dwellings writes the list of those dwellings (PDF).
         [Fact]
         public void CiHADwellingsAffectedAreListed()
         {
@@ -177,7 +177,7 @@ namespace LifespanTests
             }
         }
 
-        // Energy 1i: clicking the SAP chart marks it and shows the SAP change and SAP value pages only.
+        // Clicking the SAP chart marks it and shows the SAP change and SAP value pages only.
         [Fact]
         public void CiHAChartsSwitchToTheClickedFigure()
         {
@@ -191,7 +191,7 @@ namespace LifespanTests
             Assert.Equal(new object[] { 2, true, false }, seen);
         }
 
-        // Energy 1i: the bright palette and colouring by payback recolour the measures' bars and their legend.
+        // The bright palette and colouring by payback recolour the measures' bars and their legend.
         [Fact]
         public void CiHAChartOptionsRecolourTheBars()
         {
@@ -206,7 +206,7 @@ namespace LifespanTests
             Assert.Equal(new object[] { "Short (less than 3 years)", Color.LimeGreen, Color.LimeGreen }, seen);
         }
 
-        // Energy 1i: the SAP and EI pies each show the assessment's current, potential and enhanced figures, a slice each, sized by its share of the three,
+        // The SAP and EI pies each show the assessment's current, potential and enhanced figures, a slice each, sized by its share of the three,
         // and each slice's label whole: the first crosses the pie's top edge, where the last slice ends (1 if a dark pixel lies just left of that edge above the centre).
         [Fact]
         public void CiHAPiesShowCurrentPotentialAndEnhanced()
@@ -238,7 +238,7 @@ namespace LifespanTests
             }
         }
 
-        // Energy 1k: the RdSAP 9.91 custom report lists the rated properties' current and potential ratings by group, their averages first.
+        // The RdSAP 9.91 custom report lists the rated properties' current and potential ratings by group, their averages first.
         [Fact]
         public void RdSAP991CustomReportAveragesTheRatings()
         {

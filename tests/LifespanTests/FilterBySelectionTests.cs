@@ -65,7 +65,7 @@ namespace LifespanTests
             }
         }
 
-        // Energy 1d: RdSAP 2009 > Filter By Selection on the main wall keeps the properties whose walls match.
+        // RdSAP 2009 > Filter By Selection on the main wall keeps the properties whose walls match.
         [Fact]
         public void RdSAP2009FilterBySelectionKeepsThePropertiesWithTheClickedValue()
         {
@@ -86,7 +86,7 @@ namespace LifespanTests
             }
         }
 
-        // Energy 1g: RdSAP 9.91 > Filter By Selection on a measure's status keeps the properties whose measure has that status.
+        // RdSAP 9.91 > Filter By Selection on a measure's status keeps the properties whose measure has that status.
         [Fact]
         public void RdSAP991FilterBySelectionKeepsThePropertiesWithTheClickedValue()
         {

@@ -194,7 +194,7 @@ namespace LifespanTests
                 server.Execute("insert into [991 RdSAP2009-P_Data_RDSAP_991_" + segment + "] (" + calc.FormatReducedEnergyFieldNames(segment) + ") values (" + calc.FormatReducedEnergyFieldValues(survey, segment) + ")");
         }
 
-        // Energy 1d: View Last Lodged EPC downloads the lodged certificate of the RdSAP 2009 survey from the register into the temporary folder.
+        // View Last Lodged EPC downloads the lodged certificate of the RdSAP 2009 survey from the register into the temporary folder.
         [Fact]
         public void RdSAP2009LastLodgedEpcIsDownloaded()
         {
@@ -217,7 +217,7 @@ namespace LifespanTests
             }
         }
 
-        // Energy 1g: Copy writes the RdSAP 9.91 survey to the ticked properties of the filter.
+        // Copy writes the RdSAP 9.91 survey to the ticked properties of the filter.
         [Fact]
         public void RdSAP991SurveyIsCopiedToTheTickedProperties()
         {
@@ -239,7 +239,7 @@ namespace LifespanTests
             }
         }
 
-        // Energy 1g: Manually Assign RRN records the lodgement of a property without a 9.91 survey with the ratings entered, and the panel shows it.
+        // Manually Assign RRN records the lodgement of a property without a 9.91 survey with the ratings entered, and the panel shows it.
         [Fact]
         public void RdSAP991ManualRrnIsRecordedWithItsRatings()
         {
@@ -255,7 +255,7 @@ namespace LifespanTests
             }
         }
 
-        // Energy 1g: Calculate Outstanding rates the chosen properties' RdSAP 9.91 surveys that have no rating yet and saves their measures.
+        // Calculate Outstanding rates the chosen properties' RdSAP 9.91 surveys that have no rating yet and saves their measures.
         [Fact]
         public void RdSAP991CalculateOutstandingRatesTheUnratedSurvey()
         {
@@ -300,7 +300,7 @@ namespace LifespanTests
             RdSAP2009.SAP2009sqlInterface.sqlSetConnectionString(null);
         }
 
-        // Energy 1h: Calculate Reference rates the surveys of the chosen district with the chosen measure and saves the assessment and its reference results.
+        // Calculate Reference rates the surveys of the chosen district with the chosen measure and saves the assessment and its reference results.
         [Fact]
         public void CiHAReferenceAssessmentIsCalculatedAndSaved()
         {
@@ -313,7 +313,7 @@ namespace LifespanTests
             }
         }
 
-        // Energy 1h: choosing a saved assessment by its name loads its subset, measures and results.
+        // Choosing a saved assessment by its name loads its subset, measures and results.
         [Fact]
         public void CiHASavedAssessmentIsOpenedWithItsResults()
         {
@@ -332,7 +332,7 @@ namespace LifespanTests
             }
         }
 
-        // Energy 1i: View Chart draws the assessment's charts: its dwellings and a bar of CO2 saved for the chosen measure.
+        // View Chart draws the assessment's charts: its dwellings and a bar of CO2 saved for the chosen measure.
         [Fact]
         public void CiHAChartsShowTheAssessmentsMeasures()
         {
@@ -359,7 +359,7 @@ namespace LifespanTests
                 Assert.Equal(new object[] { "Total No of Dwellings = 1", true }, new object[] { dwellings, bars > 0 });
             }
         }
-        // Energy 1a: Bulk Address Matching looks each chosen property up in the address gazetteer and saves the chosen match's UPRN.
+        // Bulk Address Matching looks each chosen property up in the address gazetteer and saves the chosen match's UPRN.
         [Fact]
         public void BulkAddressMatchingSavesTheChosenGovernmentUprn()
         {
@@ -409,7 +409,7 @@ namespace LifespanTests
             return form;
         }
 
-        // Energy 1e: Calculate on a survey without its postcode stops at the check, on the postcode's page, and rates nothing.
+        // Calculate on a survey without its postcode stops at the check, on the postcode's page, and rates nothing.
         [Fact]
         public void RdSAP2009CheckStopsTheCalculationAtTheMissingPostcode()
         {
@@ -426,7 +426,7 @@ namespace LifespanTests
             }
         }
 
-        // Energy 1e: View Boiler Details writes the details report of the survey's main boiler, chosen from the product database, into the survey's output folder.
+        // View Boiler Details writes the details report of the survey's main boiler, chosen from the product database, into the survey's output folder.
         [Fact]
         public void RdSAP2009BoilerDetailsReportIsWritten()
         {
@@ -516,7 +516,7 @@ namespace LifespanTests
                 Assert.Equal(0, ConvertAdapter.ToInt32(server.ExecuteScalar("select count(*) from [Surveys - Maintenance - Data] where [PropertyCode] = @code", new SqlParameter("@code", code))));
             }
         }
-        // Energy 1b: Save on an RdSAP 2005 survey without its number of rooms stops at the check, on the dwelling's page, and sends nothing to be rated.
+        // Save on an RdSAP 2005 survey without its number of rooms stops at the check, on the dwelling's page, and sends nothing to be rated.
         [Fact]
         public void RdSAP2005CheckStopsTheSaveAtTheMissingNumberOfRooms()
         {

@@ -46,7 +46,7 @@ Public Class RdSAP2009JobTests
                      {eb.RdWallsDescription(0), eb.RdRoofDescription(0), eb.RdFloorDescription(0)})
     End Sub
 
-    ' Jobs 1 and 6: a rated survey saved with the field lists, as the form appends it to
+    ' A rated survey saved with the field lists, as the form appends it to
     ' P_Data_RDSAP_Actual, reads back the same.
     <Fact>
     Public Sub RatedSurveySavedWithTheFieldListsReadsBack()

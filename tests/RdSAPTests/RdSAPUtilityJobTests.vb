@@ -17,7 +17,7 @@ Public Class RdSAPUtilityJobTests
         Assert.Equal({" (25.00%)", " (12.50%)", "3"}, {general.GetCO2Percentage(4, 1), general.GetCostPercentage(800, 100), CStr(general.Percentage(30, 1000))})
     End Sub
 
-    ' Jobs 1 and 6: the saved measures are read back and, once the survey is rated again, updated
+    ' The saved measures are read back and, once the survey is rated again, updated
     ' with the SET list (FormRdSAP2009_Modify.FormEventsAndSaving, FormRdSAP2009Calculate).
     <Fact>
     Public Sub SavedMeasuresAreReadAndUpdatedWithTheSetList()
