@@ -51,7 +51,8 @@ namespace Lifespan.Data_Access_Objects
         public ArrayList SelectMaintenanceHeaderIn(string PropertyCodes, SQLServer server)
         {
             ArrayList maintenanceheaderin = new ArrayList();
-            if (string.IsNullOrEmpty(SanitizeCodeList(PropertyCodes)))
+            string safePropertyCodes = SanitizeCodeList(PropertyCodes);
+            if (string.IsNullOrEmpty(safePropertyCodes))
                 return maintenanceheaderin;
             // The property codes go through SanitizeCodeList before being placed in the IN list.
             // The sort puts rates type menu order first and ActionType last, so entries for the
@@ -90,7 +91,7 @@ namespace Lifespan.Data_Access_Objects
                           + "ON [Surveys - Maintenance - Header].RatesItemCode = [Lookup - Rates Items].RatesItemCode "
                           + "INNER JOIN [Lookup - Rates Header] "
                           + "ON [Surveys - Maintenance - Header].RatesHeaderCode = [Lookup - Rates Header].RatesHeaderCode "
-                          + "where [Surveys - Maintenance - Header].[PropertyCode] in ("+SanitizeCodeList(PropertyCodes)+") "
+                          + "where [Surveys - Maintenance - Header].[PropertyCode] in ("+safePropertyCodes+") "
                           + "ORDER BY [Lookup - Rates Types].MenuOrder, [Lookup - Maintenance Groups].MaintenanceGroup, [Lookup - Rates Items].Item, [Lookup - Rates Header].Material , [Surveys - Maintenance - Header].ActionType";
             try
             {
