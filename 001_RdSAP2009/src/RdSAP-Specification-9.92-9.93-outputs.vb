@@ -16,8 +16,8 @@ Partial Public Class RdSAP2009Calculations
     Private Function GetRoofDescription(ByVal strConstruction As String, ByVal strInsulationType As String, ByVal strInsulationThickness As String, ByVal dblUValue As Double, ByVal strRoofConstructionForRoofRooms As String) As String
         Dim strRoofDescription As String = Nothing
 
-        'Next space is required for line word wrap - dont delete
-        strInsulationThickness = Replace(strInsulationThickness, "300mm", "300+ mm")
+        'The space added before the unit by the next replacement is required for line word wrap - dont delete
+        strInsulationThickness = Replace(strInsulationThickness, "300mm", "300+mm")
         ' Adds a space before the unit, so "150mm" becomes "150 mm". This runs after the 300mm
         ' replacement and also acts on its result.
         strInsulationThickness = Replace(strInsulationThickness, "mm", " mm")
