@@ -257,6 +257,7 @@ Partial Public Class RdSAP2009Calculations
         And Not IsBoilerEfficiencySourceDatabase(RE_Normal.BoilerSelect) _
         And RE_Normal.MainsGasAvailable Then
             'T5
+            fRetVal = True
 
         ElseIf (RE_Normal.PrimaryHeatingGroup = 6) _
         And IsMH_Fuel_Solid(RE_Normal.PrimaryHeatingType2) _
@@ -378,7 +379,7 @@ Partial Public Class RdSAP2009Calculations
                 ' Must read HeatingCodeSecondary before the saved primary code is written back
                 ' into it further down.
                 .HeatingCodePrimary = .HeatingCodeSecondary
-                .FuelCodePrimary = .HeatingCodePrimary
+                .FuelCodePrimary = .FuelCodeSecondary
 
                 .PrimaryHeatingControlType = "No thermostatic control of room temperature"
                 .HeatingCodeControls = 2601
@@ -452,7 +453,7 @@ Partial Public Class RdSAP2009Calculations
 
                 .BoilerEfficiency = 100
                 .HeatingCodePrimary = .HeatingCodeSecondary
-                .FuelCodePrimary = .HeatingCodePrimary
+                .FuelCodePrimary = .FuelCodeSecondary
 
                 .PrimaryHeatingControlType = "No thermostatic control of room temperature"
                 .HeatingCodeControls = 2601
