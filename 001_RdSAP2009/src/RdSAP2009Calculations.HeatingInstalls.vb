@@ -329,8 +329,8 @@ Partial Public Class RdSAP2009Calculations
         RE_Enhanced.FlueType = "Room Sealed"
         RE_Enhanced.FanAssistedPresent = True
         RE_Enhanced.PrimaryHeatingEmitterType = "Radiators"
-        ' Mains gas is marked available only when the fuel is changed to gas.
-        RE_Enhanced.MainsGasAvailable = fChangeFuelToGas
+        ' Mains gas is marked available when the fuel is changed to gas or is already gas.
+        RE_Enhanced.MainsGasAvailable = fChangeFuelToGas OrElse (RE_Enhanced.PrimaryHeatingType2 = "Gas")
         RE_Enhanced.BoilerCode = 0
 
         Dim strSql As String = Nothing
