@@ -97,7 +97,7 @@ Public Class RdSAP2009EPCHelper
         value = value.Replace("?", String.Empty)
         value = value.Replace("`", String.Empty)
         value = value.Replace("¬", String.Empty)
-        value = value.Replace("/", String.Empty)
+        value = value.Replace("\", String.Empty)
         value = value.Replace("""", String.Empty)
 
         Return value
