@@ -10,6 +10,9 @@ Partial Public Module SAP2009
     ''' depends on position.
     ''' </summary>
     Public Function FormatReducedEnergyFields(ByVal Energy As RdSAP2009Data) As String
+        Dim savedCulture As System.Globalization.CultureInfo = System.Threading.Thread.CurrentThread.CurrentCulture
+        System.Threading.Thread.CurrentThread.CurrentCulture = System.Globalization.CultureInfo.InvariantCulture
+        Try
         ' Starting from Nothing works because & treats Nothing as an empty string. After the next
         ' line, s holds just "SAPValue = ..." with no separator in front of it.
         Dim s As String = Nothing
@@ -17,9 +20,9 @@ Partial Public Module SAP2009
         ' " or the list ends up with a missing or doubled comma. If another column is moved to the
         ' top, drop its comma and add one to this line.
         s &= "SAPValue = " & Energy.SAPValue
-        ' Bare numbers are turned into text by &, which follows the current culture. The list only
-        ' reads correctly where the decimal separator is a point, because a value like 65,4 would
-        ' split into two items.
+        ' Bare numbers are turned into text by &, which follows the current culture. The function
+        ' runs under the invariant culture so the decimal separator is always a point; a value
+        ' like 65,4 would split into two items.
         s &= ", SAPRating = " & Energy.SAPrating
         ' Text columns go through sqlText and numeric ones are appended bare. A new column must
         ' follow this split by its column type, not by its name.
@@ -541,6 +544,9 @@ Partial Public Module SAP2009
         ' The result has no leading or trailing comma and names no key column. It can follow SET
         ' directly, but the row to update has to be selected elsewhere.
         Return s
+        Finally
+            System.Threading.Thread.CurrentThread.CurrentCulture = savedCulture
+        End Try
     End Function
 
 End Module
