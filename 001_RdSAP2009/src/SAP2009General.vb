@@ -306,17 +306,17 @@ Public Class SAP2009General
 				usrDetails.FirstName = obj("FirstName")
 				usrDetails.LastName = obj("LastName")
 				usrDetails.Address1 = obj("Address1")
-				usrDetails.Address2 = obj("Address2")
-				usrDetails.Address3 = obj("Address3")
-				usrDetails.Town = obj("Town")
-				usrDetails.Postcode = obj("Postcode")
-				usrDetails.Website = obj("Website")
-				usrDetails.Email = obj("Email")
-				usrDetails.Fax = obj("Fax")
-				usrDetails.Telephone = obj("Telephone")
-				usrDetails.Qualifications = obj("Qualifications")
-				usrDetails.Specialisms = obj("Specialisms")
-				usrDetails.CompanyName = obj("CompanyName")
+				usrDetails.Address2 = NullToZLS(obj("Address2"))
+				usrDetails.Address3 = NullToZLS(obj("Address3"))
+				usrDetails.Town = NullToZLS(obj("Town"))
+				usrDetails.Postcode = NullToZLS(obj("Postcode"))
+				usrDetails.Website = NullToZLS(obj("Website"))
+				usrDetails.Email = NullToZLS(obj("Email"))
+				usrDetails.Fax = NullToZLS(obj("Fax"))
+				usrDetails.Telephone = NullToZLS(obj("Telephone"))
+				usrDetails.Qualifications = NullToZLS(obj("Qualifications"))
+				usrDetails.Specialisms = NullToZLS(obj("Specialisms"))
+				usrDetails.CompanyName = NullToZLS(obj("CompanyName"))
 				' ReportType1 is set only for InspectorType "1" and ReportType2 only for "2"; the
 				' other two types are always False from this load.
 				usrDetails.ReportType1 = (obj("InspectorType").ToString = "1")
@@ -721,7 +721,7 @@ Public Class SAP2009General
 	Public Function NullToDate(ByVal objValue As Object) As Object
 		If Not (IsDBNull(objValue)) Then
 			NullToDate = objValue
-		ElseIf Not (IsNull(objValue)) Then 
+		ElseIf IsNull(objValue) Then 
 			NullToDate = objValue
 		Else
 			NullToDate = 0
@@ -864,12 +864,12 @@ Public Class SAP2009General
 		Dim intUBound As Integer
 		
 		intUBound = UBound((aValues))
-		' The first value seeds the minimum without the zero test, so (0, 5, 3) gives 0 while (5,
-		' 0, 3) gives 3.
+		' A zero seed is replaced by the first non-zero value, so (0, 5, 3) gives 3 as (5,
+		' 0, 3) does.
 		dblMin = aValues(0)
 		
 		For idx = 1 To intUBound
-			If CDbl(aValues(idx)) < dblMin And CDbl(aValues(idx)) <> 0 Then
+			If CDbl(aValues(idx)) <> 0 And (dblMin = 0 Or CDbl(aValues(idx)) < dblMin) Then
 				dblMin = aValues(idx)
 			End If
 		Next idx
