@@ -425,6 +425,7 @@ Partial Public Class SAP2009Outputs
             DrawStringY("Fuel = " & objData.SecondaryHeatingType, aCol(2), -1, 8, False)
 
             'get Secondary Minimum Heating Efficiency
+            dblCH_CombiEff_Min = -2
             If IsMH_Fuel_Electric(objData.SecondaryHeatingType) Then
                 dblCH_CombiEff_Min = -2
             ElseIf IsMH_Fuel_Gas(objData.SecondaryHeatingType) Then
@@ -472,7 +473,7 @@ Partial Public Class SAP2009Outputs
                 'Secondary Boiler : Gas Fire : add manufacturer specific data
                 If (IsBoilerEfficiencySourceManufacturer(objData.GasFireSelect)) Then
 
-                    If (objData.BoilerSelect = "Manufacturers Data - SEDBUK 2005") Then
+                    If (objData.GasFireSelect = "Manufacturers Data - SEDBUK 2005") Then
                         strCH_EvidenceCertEff = "Data from Manufacturer (SEDBUK 2005)"
                     Else
                         strCH_EvidenceCertEff = "Data from Manufacturer (SEDBUK 2009)"
@@ -481,6 +482,7 @@ Partial Public Class SAP2009Outputs
                     strCH_EvidenceBoilerEff2 = objData.GasFireManufacturer & ", " & objData.GasFireModel
 
                 Else
+                    strCH_EvidenceCertEff = Nothing
                     strCH_EvidenceBoilerEff2 = objData.SecondaryHeatingSubType
                 End If
 
