@@ -237,35 +237,38 @@ Partial Public Class SAP2009Outputs
             strFilterList = "PropertyCode = " & CStr(lPropertyCode)
 
             If fValidCode AndAlso sqlOpenDR(drPC, strTableList, , strFilterList, , 0, 1) Then
-                strUPRN = CStr(drPC("UPRN"))
-                strAddress = CStr(drPC("Address1"))
-                ' Only the address parts that are present are appended, each joined with ", ", so
-                ' missing parts leave no empty separators.
-                If drPC("Address2") <> Nothing Then
-                    strAddress &= ", " & drPC("Address2")
-                End If
-                If drPC("Town") <> Nothing Then
-                    strAddress &= ", " & drPC("Town")
-                End If
-                If drPC("County") <> Nothing Then
-                    strAddress &= ", " & drPC("County")
-                End If
-                If drPC("PostCode") <> Nothing Then
-                    strAddress &= ", " & drPC("PostCode")
-                End If
+                Try
+                    strUPRN = CStr(drPC("UPRN"))
+                    strAddress = CStr(drPC("Address1"))
+                    ' Only the address parts that are present are appended, each joined with ", ", so
+                    ' missing parts leave no empty separators.
+                    If Not IsDBNull(drPC("Address2")) AndAlso drPC("Address2") <> Nothing Then
+                        strAddress &= ", " & drPC("Address2")
+                    End If
+                    If Not IsDBNull(drPC("Town")) AndAlso drPC("Town") <> Nothing Then
+                        strAddress &= ", " & drPC("Town")
+                    End If
+                    If Not IsDBNull(drPC("County")) AndAlso drPC("County") <> Nothing Then
+                        strAddress &= ", " & drPC("County")
+                    End If
+                    If Not IsDBNull(drPC("PostCode")) AndAlso drPC("PostCode") <> Nothing Then
+                        strAddress &= ", " & drPC("PostCode")
+                    End If
 
-                ' This is the same test as above, so FindPropertyCodeIndex is never given the
-                ' unset array.
-                If strSelectedPropertyCodes <> Nothing Then
-                    ' Codes are matched as text rather than as numbers, and case-insensitively
-                    ' because of Option Compare Text. So "012" does not match "12".
-                    fSelected = (FindPropertyCodeIndex(aSelectedPropertyCodes, strPropertyCode) >= 0)
-                Else
-                    fSelected = False
-                End If
-                ' The reader is closed before drawing starts. Only the copied UPRN and address
-                ' strings are used after this point.
-                sqlCloseDR(drPC)
+                    ' This is the same test as above, so FindPropertyCodeIndex is never given the
+                    ' unset array.
+                    If strSelectedPropertyCodes <> Nothing Then
+                        ' Codes are matched as text rather than as numbers, and case-insensitively
+                        ' because of Option Compare Text. So "012" does not match "12".
+                        fSelected = (FindPropertyCodeIndex(aSelectedPropertyCodes, strPropertyCode) >= 0)
+                    Else
+                        fSelected = False
+                    End If
+                    ' The reader is closed before drawing starts. Only the copied UPRN and address
+                    ' strings are used after this point.
+                Finally
+                    sqlCloseDR(drPC)
+                End Try
 
                 'CarbonInHomes
                 DrawString(strUPRN, aCol(1), CType(-1, XFontStyle), 8, False)
