@@ -33,14 +33,17 @@ Partial Public Class SAP2009Outputs
       ' fits. On a page 842 points high this gives 812.
       intBottom = objPage.Height.Value - 20 - 10
       '
-      objBitmap = Bitmap.FromStream(GetManifestResourceStream("LifespanFdSAP.png"))
-      ' Bitmap pixel counts are used as points, so the logo is drawn at one pixel per point.
-      objForm = New XForm(objDoc, XUnit.FromPoint(objBitmap.Width), XUnit.FromPoint(objBitmap.Height))
-      objFormGFX = XGraphics.FromForm(objForm)
-      objFormGFX.DrawImage(XImage.FromStream(Function() GetManifestResourceStream("LifespanFdSAP.png")), 0, 0)
-      ' The form's graphics are disposed before the form is drawn onto the page, which closes
-      ' the form's content.
-      objFormGFX.Dispose()
+      Using objLogoStream As System.IO.Stream = GetManifestResourceStream("LifespanFdSAP.png")
+        objBitmap = Bitmap.FromStream(objLogoStream)
+        ' Bitmap pixel counts are used as points, so the logo is drawn at one pixel per point.
+        objForm = New XForm(objDoc, XUnit.FromPoint(objBitmap.Width), XUnit.FromPoint(objBitmap.Height))
+        objFormGFX = XGraphics.FromForm(objForm)
+        objFormGFX.DrawImage(XImage.FromStream(Function() GetManifestResourceStream("LifespanFdSAP.png")), 0, 0)
+        ' The form's graphics are disposed before the form is drawn onto the page, which closes
+        ' the form's content.
+        objFormGFX.Dispose()
+        objBitmap.Dispose()
+      End Using
       ' This forces the sFAP logo on a page
       objGFX.DrawImage(objForm, objPage.Width.Value - 20 - 100, 20)
       '
