@@ -5,7 +5,7 @@ Partial Public Class SAP2009Outputs
 
 #Region "Format value for displaying"
     ''' <summary>
-    ''' The decimal part is taken from the unrounded input, while the text comes from RoundUp to two
+    ''' The decimal part is taken from the rounded text, which comes from RoundUp to two
     ''' places.
     ''' </summary>
     Private Function FormatUValue(ByVal dblUValue As Double) As String
@@ -15,7 +15,7 @@ Partial Public Class SAP2009Outputs
 
         strFormattedUValue = RoundUp(dblUValue, 2)
 
-        dblDecimalPart = DecimalPart(dblUValue)
+        dblDecimalPart = DecimalPart(CDbl(strFormattedUValue))
 
         'If there are no decimals then append .00  otherwise if
         'only 1 decimal place append 0 to make it consistent format
