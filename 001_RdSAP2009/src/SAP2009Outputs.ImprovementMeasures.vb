@@ -228,8 +228,6 @@ Partial Public Class SAP2009Outputs
 
             sqlCloseConnection()
 
-            hasGasCombiBoiler = False
-
             Energy_Type1_Before = Energy_Enhanced
             Energy_Type1_After = Energy_Normal2
             Calculations_Type1 = Calculations_Enhanced
