@@ -178,9 +178,9 @@ Partial Public Class SAP2009Outputs
     End Function
 
     Private Function FormatCurrentTimeXML() As String
-        Dim objDate As Date = Now
+        Dim objDate As Date = Date.UtcNow
         ' T and Z are not format specifiers here and are copied literally. f keeps only one digit
-        ' of the fractional second. The value comes from Now, which is the local clock.
+        ' of the fractional second. The value comes from UtcNow, so it matches the Z marker.
         Return Format(objDate, "yyyy-MM-ddTHH:mm:ss.fZ")
     End Function
 
