@@ -84,9 +84,9 @@ Partial Public Class SAP2009Outputs
             WriteStartElementString(objWriter, strPrefix, strNS, "Main-Fuel-Type", HeatingFuelTypeCode(objRdData.PrimaryHeatingType2_2, False, False))
             WriteStartElementString(objWriter, strPrefix, strNS, "Main-Heating-Control", objRdData.HeatingCodeControls_2)
 
-            ' Unlike system 1, "None" is not excluded here. A hot-water-only boiler gets no flue
+            ' As with system 1, "None" is excluded here. A hot-water-only boiler gets no flue
             ' elements.
-            If (objRdData.FlueType_2 <> s_NA And objRdData.BoilerDHWOnly_2 = False) Then
+            If (objRdData.FlueType_2 <> s_NA And objRdData.FlueType_2 <> "None" And objRdData.BoilerDHWOnly_2 = False) Then
                 WriteStartElementString(objWriter, strPrefix, strNS, "Boiler-Flue-Type", BoilerFlueTypeCode(objRdData.FlueType_2))
                 WriteStartElementString(objWriter, strPrefix, strNS, "Fan-Flue-Present", BooleanToYN(objRdData.FanAssistedPresent_2))
             End If
