@@ -489,7 +489,7 @@ Partial Public Class SAP2009Outputs
                 intCurrentFloor += 1
             End If
 
-            If objRdData.NoOfStoreysExtension > 5 Then
+            If objRdData.NoOfStoreysExtension > 6 Then
 
                 ' As in the main dwelling, the floor number written for the upper roof-room floors
                 ' is capped at 6.
@@ -506,7 +506,7 @@ Partial Public Class SAP2009Outputs
                 intCurrentFloor += 1
             End If
 
-            If objRdData.NoOfStoreysExtension > 5 Then
+            If objRdData.NoOfStoreysExtension > 7 Then
 
                 If (intCurrentFloor > 6) Then intCurrentFloor = 6
 
@@ -704,7 +704,7 @@ Partial Public Class SAP2009Outputs
                 intCurrentFloor += 1
             End If
 
-            If objRdData.NoOfStoreysExtension2 > 5 Then
+            If objRdData.NoOfStoreysExtension2 > 6 Then
 
                 If (intCurrentFloor > 6) Then intCurrentFloor = 6
 
@@ -719,7 +719,7 @@ Partial Public Class SAP2009Outputs
                 intCurrentFloor += 1
             End If
 
-            If objRdData.NoOfStoreysExtension2 > 5 Then
+            If objRdData.NoOfStoreysExtension2 > 7 Then
 
                 If (intCurrentFloor > 6) Then intCurrentFloor = 6
 
@@ -909,7 +909,7 @@ Partial Public Class SAP2009Outputs
                 intCurrentFloor += 1
             End If
 
-            If objRdData.NoOfStoreysExtension3 > 5 Then
+            If objRdData.NoOfStoreysExtension3 > 6 Then
 
                 If (intCurrentFloor > 6) Then intCurrentFloor = 6
 
@@ -924,7 +924,7 @@ Partial Public Class SAP2009Outputs
                 intCurrentFloor += 1
             End If
 
-            If objRdData.NoOfStoreysExtension3 > 5 Then
+            If objRdData.NoOfStoreysExtension3 > 7 Then
 
                 If (intCurrentFloor > 6) Then intCurrentFloor = 6
 
@@ -1113,7 +1113,7 @@ Partial Public Class SAP2009Outputs
                 intCurrentFloor += 1
             End If
 
-            If objRdData.NoOfStoreysExtension4 > 5 Then
+            If objRdData.NoOfStoreysExtension4 > 6 Then
 
                 If (intCurrentFloor > 6) Then intCurrentFloor = 6
 
@@ -1128,7 +1128,7 @@ Partial Public Class SAP2009Outputs
                 intCurrentFloor += 1
             End If
 
-            If objRdData.NoOfStoreysExtension4 > 5 Then
+            If objRdData.NoOfStoreysExtension4 > 7 Then
 
                 If (intCurrentFloor > 6) Then intCurrentFloor = 6
 
