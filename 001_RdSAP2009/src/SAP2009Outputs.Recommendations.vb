@@ -278,6 +278,7 @@ Partial Public Class SAP2009Outputs
                 "J", "K", "L", "M", "N", "O", "P", "Q", "R", "S", "T", "U", "V"}
             sql = New SAP2009sqlInterface
             sql.sqlOpenConnection()
+            Try
             ' Counter numbers only the "Recommended" measures, starting at 1 in letter order. For
             ' example, if A and C are recommended and B is not, A gets 1 and C gets 2, while B
             ' keeps 0.
@@ -344,7 +345,9 @@ Partial Public Class SAP2009Outputs
                     intRows = intRows + 1
                 End If
             Next strOpt
+            Finally
             sql.sqlCloseConnection()
+            End Try
         End Sub
 
         ''' <summary>
