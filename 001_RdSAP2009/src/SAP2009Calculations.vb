@@ -46,7 +46,7 @@ Partial Public Class SAP2009Calculations
     Public Const VENTILATION_SOURCE_MANUFACTURER As String = "Manufacturers Declared Values"
     Public Const SAP_TMP As String = "SAP 2009 Table 1e"
 
-    ' Worksheet box labels printed next to product-database values.
+    ' Labels of the product-database sources; the worksheet rows are tagged with their field numbers.
     Public Const TypeGasOilBoiler As String = "PCDF"
     Public Const TypeManufacturer1 As String = "Mfr"
     Public Const TypeManufacturer2 As String = "Mfr"

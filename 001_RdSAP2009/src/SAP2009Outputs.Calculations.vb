@@ -606,7 +606,7 @@ Partial Public Class SAP2009Outputs
 
                 DrawMonthlyValues("Heat Loss Rate", objCalc.aField100, "100")
                 DrawMonthlyValues("Utilisation Factor for Loss", objCalc.aField101, "101")
-                DrawMonthlyValues("Useful Loss", objCalc.aField102, TypeManufacturer1)
+                DrawMonthlyValues("Useful Loss", objCalc.aField102, "102")
 
                 If True Then
                     objXPen = New XPen(XColor.FromKnownColor(XKnownColor.Gainsboro), 0.5)
@@ -641,7 +641,7 @@ Partial Public Class SAP2009Outputs
                     intY = intY + 10 / 3
                 End If
 
-                DrawMonthlyValues("Space Cooling Requirement (Whole Dwelling)", objCalc.aField104, TypeGasOilBoiler, objCalc.dblField104)
+                DrawMonthlyValues("Space Cooling Requirement (Whole Dwelling)", objCalc.aField104, "104", objCalc.dblField104)
                 DrawValueC2("Cooled Fraction", objCalc.dblField105, "105")
                 DrawMonthlyValues("Intermittency Factor", objCalc.aField106, "106", objCalc.dblField106)
                 DrawMonthlyValues("Space Cooling Requirement", objCalc.aField107, "107", objCalc.dblField107)
