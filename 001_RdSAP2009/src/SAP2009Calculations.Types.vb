@@ -822,6 +822,16 @@ Partial Public Class SAP2009Calculations
         Public dblField270gPrimaryEnergy As Double
         Public dblField271b As Double
         Public dblField271bPrimaryEnergy As Double
+        Public dblField271c As Double
+        Public dblField271cPrimaryEnergy As Double
+        Public dblField271d As Double
+        Public dblField271dPrimaryEnergy As Double
+        Public dblField271e As Double
+        Public dblField271ePrimaryEnergy As Double
+        Public dblField271f As Double
+        Public dblField271fPrimaryEnergy As Double
+        Public dblField271g As Double
+        Public dblField271gPrimaryEnergy As Double
         Public dblField272 As Double
         Public dblField273 As Double
         Public dblField274 As Double

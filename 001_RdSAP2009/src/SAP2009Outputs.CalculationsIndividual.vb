@@ -1155,8 +1155,8 @@ Partial Public Class SAP2009Outputs
                 DrawString("   Energy Used", aCol(1), , , False)
                 DrawString(CStr(RoundSAP(objCalc.dblField237c)), aCol(2), , , False)
                 DrawString(CStr(RoundSAP(objCalc.dblUsedEmissionsNT2)), aCol(3), , , False)
-                DrawString(CStr(RoundSAP(objCalc.dblField270c)), aCol(4), , , False)
-                DrawStringYBlue("(270c)", aCol(5), , , False)
+                DrawString(CStr(RoundSAP(objCalc.dblField271c)), aCol(4), , , False)
+                DrawStringYBlue("(271c)", aCol(5), , , False)
 
             End If
             If (objData.NTPresent3) Then
@@ -1169,8 +1169,8 @@ Partial Public Class SAP2009Outputs
                 DrawString("   Energy Used", aCol(1), , , False)
                 DrawString(CStr(RoundSAP(objCalc.dblField237d)), aCol(2), , , False)
                 DrawString(CStr(RoundSAP(objCalc.dblUsedEmissionsNT3)), aCol(3), , , False)
-                DrawString(CStr(RoundSAP(objCalc.dblField270d)), aCol(4), , , False)
-                DrawStringYBlue("(270d)", aCol(5), , , False)
+                DrawString(CStr(RoundSAP(objCalc.dblField271d)), aCol(4), , , False)
+                DrawStringYBlue("(271d)", aCol(5), , , False)
 
             End If
 
@@ -1185,8 +1185,8 @@ Partial Public Class SAP2009Outputs
                 DrawString("   Energy Used", aCol(1), , , False)
                 DrawString(CStr(RoundSAP(objCalc.dblField237e)), aCol(2), , , False)
                 DrawString(CStr(RoundSAP(objCalc.dblUsedEmissionsNT4)), aCol(3), , , False)
-                DrawString(CStr(RoundSAP(objCalc.dblField270e)), aCol(4), , , False)
-                DrawStringYBlue("(270e)", aCol(5), , , False)
+                DrawString(CStr(RoundSAP(objCalc.dblField271e)), aCol(4), , , False)
+                DrawStringYBlue("(271e)", aCol(5), , , False)
 
             End If
             If (objData.NTPresent5) Then
@@ -1200,8 +1200,8 @@ Partial Public Class SAP2009Outputs
                 DrawString("   Energy Used", aCol(1), , , False)
                 DrawString(CStr(RoundSAP(objCalc.dblField237f)), aCol(2), , , False)
                 DrawString(CStr(RoundSAP(objCalc.dblUsedEmissionsNT5)), aCol(3), , , False)
-                DrawString(CStr(RoundSAP(objCalc.dblField270f)), aCol(4), , , False)
-                DrawStringYBlue("(270f)", aCol(5), , , False)
+                DrawString(CStr(RoundSAP(objCalc.dblField271f)), aCol(4), , , False)
+                DrawStringYBlue("(271f)", aCol(5), , , False)
 
             End If
             If (objData.NTPresent6) Then
@@ -1215,8 +1215,8 @@ Partial Public Class SAP2009Outputs
                 DrawString("   Energy Used", aCol(1), , , False)
                 DrawString(CStr(RoundSAP(objCalc.dblField237g)), aCol(2), , , False)
                 DrawString(CStr(RoundSAP(objCalc.dblUsedEmissionsNT6)), aCol(3), , , False)
-                DrawString(CStr(RoundSAP(objCalc.dblField270g)), aCol(4), , , False)
-                DrawStringYBlue("(270g)", aCol(5), , , False)
+                DrawString(CStr(RoundSAP(objCalc.dblField271g)), aCol(4), , , False)
+                DrawStringYBlue("(271g)", aCol(5), , , False)
 
             End If
 
@@ -1549,8 +1549,8 @@ Partial Public Class SAP2009Outputs
                     DrawString(CStr(RoundSAP(objCalc.dblField237c)), aCol(2), , , False)
                     DrawString(CStr(RoundSAP(objCalc.dblUsedPrimaryEnergyNT2)), aCol(3), , , False)
 
-                    DrawString(CStr(RoundSAP(objCalc.dblField270cPrimaryEnergy)), aCol(4), , , False)
-                    DrawStringYBlue("(270c)", aCol(5), , , False)
+                    DrawString(CStr(RoundSAP(objCalc.dblField271cPrimaryEnergy)), aCol(4), , , False)
+                    DrawStringYBlue("(271c)", aCol(5), , , False)
 
                 End If
                 If (objData.NTPresent3) Then
@@ -1564,8 +1564,8 @@ Partial Public Class SAP2009Outputs
                     DrawString("   Energy Used", aCol(1), , , False)
                     DrawString(CStr(RoundSAP(objCalc.dblField237d)), aCol(2), , , False)
                     DrawString(CStr(RoundSAP(objCalc.dblUsedPrimaryEnergyNT3)), aCol(3), , , False)
-                    DrawString(CStr(RoundSAP(objCalc.dblField270dPrimaryEnergy)), aCol(4), , , False)
-                    DrawStringYBlue("(270d)", aCol(5), , , False)
+                    DrawString(CStr(RoundSAP(objCalc.dblField271dPrimaryEnergy)), aCol(4), , , False)
+                    DrawStringYBlue("(271d)", aCol(5), , , False)
 
                 End If
 
@@ -1580,8 +1580,8 @@ Partial Public Class SAP2009Outputs
                     DrawString("   Energy Used", aCol(1), , , False)
                     DrawString(CStr(RoundSAP(objCalc.dblField237e)), aCol(2), , , False)
                     DrawString(CStr(RoundSAP(objCalc.dblUsedPrimaryEnergyNT4)), aCol(3), , , False)
-                    DrawString(CStr(RoundSAP(objCalc.dblField270ePrimaryEnergy)), aCol(4), , , False)
-                    DrawStringYBlue("(270e)", aCol(5), , , False)
+                    DrawString(CStr(RoundSAP(objCalc.dblField271ePrimaryEnergy)), aCol(4), , , False)
+                    DrawStringYBlue("(271e)", aCol(5), , , False)
 
                 End If
 
@@ -1596,8 +1596,8 @@ Partial Public Class SAP2009Outputs
                     DrawString("   Energy Used", aCol(1), , , False)
                     DrawString(CStr(RoundSAP(objCalc.dblField237f)), aCol(2), , , False)
                     DrawString(CStr(RoundSAP(objCalc.dblUsedPrimaryEnergyNT5)), aCol(3), , , False)
-                    DrawString(CStr(RoundSAP(objCalc.dblField270fPrimaryEnergy)), aCol(4), , , False)
-                    DrawStringYBlue("(270f)", aCol(5), , , False)
+                    DrawString(CStr(RoundSAP(objCalc.dblField271fPrimaryEnergy)), aCol(4), , , False)
+                    DrawStringYBlue("(271f)", aCol(5), , , False)
 
                 End If
 
@@ -1612,8 +1612,8 @@ Partial Public Class SAP2009Outputs
                     DrawString("   Energy Used", aCol(1), , , False)
                     DrawString(CStr(RoundSAP(objCalc.dblField237g)), aCol(2), , , False)
                     DrawString(CStr(RoundSAP(objCalc.dblUsedPrimaryEnergyNT6)), aCol(3), , , False)
-                    DrawString(CStr(RoundSAP(objCalc.dblField270gPrimaryEnergy)), aCol(4), , , False)
-                    DrawStringYBlue("(270g)", aCol(5), , , False)
+                    DrawString(CStr(RoundSAP(objCalc.dblField271gPrimaryEnergy)), aCol(4), , , False)
+                    DrawStringYBlue("(271g)", aCol(5), , , False)
 
                 End If
 
