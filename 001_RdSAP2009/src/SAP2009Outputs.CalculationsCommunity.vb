@@ -991,7 +991,7 @@ Partial Public Class SAP2009Outputs
                     DrawString("       Less Credit Emissions for Electricity", aCol(1), CType(-1, XFontStyle), 8, False)
                     DrawString(RoundSAP(-objCalc.dblField310a * objCalc.dblField361 / objCalc.dblField362), aCol(2), CType(-1, XFontStyle), 8, False)
                     DrawString(RoundSAP(objCalc.dblField366PrimaryFactor), aCol(3), CType(-1, XFontStyle), 8, False)
-                    DrawString(RoundSAP(objCalc.dblField365PrimaryEnergy), aCol(4), CType(-1, XFontStyle), 8, False)
+                    DrawString(RoundSAP(objCalc.dblField366PrimaryEnergy), aCol(4), CType(-1, XFontStyle), 8, False)
                     DrawStringYBlue("(366)", aCol(5), CType(-1, XFontStyle), 8, False)
                 End If
                 NewLine()
