@@ -163,6 +163,7 @@ Partial Public Class SAP2009Outputs
 
         'Open Database.
         sqlOpenConnection()
+        Try
 
         'Find the revision number of the version of the reference data used by this code.
         strRevisionNumber = GetCurrentProductDatabaseVersion()
@@ -281,7 +282,7 @@ Partial Public Class SAP2009Outputs
         End If
 
         'CHP
-        If objData.CommunityHeatingSource1 = HeatSource_CHP Or objData.DHWonlySource = HeatSource_CHP Then
+        If objData.CommunityHeatingSource1 = HeatSource_CHP Or objData.CommunityHeatingSource2 = HeatSource_CHP Or objData.CommunityHeatingSource3 = HeatSource_CHP Or objData.CommunityHeatingSource4 = HeatSource_CHP Or objData.CommunityHeatingSource5 = HeatSource_CHP Or objData.DHWonlySource = HeatSource_CHP Or objData.DHWonlySource2 = HeatSource_CHP Then
             iLZCIndex = iLZCIndex + 1
             ReDim Preserve LZCSources(iLZCIndex)
             LZCSources(iLZCIndex) = 6
@@ -1462,8 +1463,11 @@ Partial Public Class SAP2009Outputs
             End If
         End If
 
-        'Close Database.
-        sqlCloseConnection()
+        Finally
+            If dr IsNot Nothing AndAlso Not dr.IsClosed Then sqlCloseDR(dr)
+            'Close Database.
+            sqlCloseConnection()
+        End Try
 
         '----------------------------------------------------------------------------------------------------
         ' Section 1 - Common Group 
@@ -1480,6 +1484,7 @@ Partial Public Class SAP2009Outputs
         ' The file was deleted earlier, so this creates it fresh. From here on, every
         ' WriteStartElement must be matched by a WriteEndElement before Close.
         objXmlWriter = Xml.XmlWriter.Create(strFileName, objXmlWriterSettings)
+        Try
         ' XML allows a comment before the root element. The UPRN is placed there, ahead of the
         ' root.
         objXmlWriter.WriteComment(objProject.UPRN)
@@ -2335,6 +2340,11 @@ Partial Public Class SAP2009Outputs
         ' above must already be closed by this point.
         objXmlWriter.Flush()
         objXmlWriter.Close()
+        Catch
+            objXmlWriter.Close()
+            DeleteFile(strFileName)
+            Throw
+        End Try
 
     End Sub
 
