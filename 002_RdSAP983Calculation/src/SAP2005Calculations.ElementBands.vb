@@ -485,7 +485,7 @@ Partial Public Class SAP2005Calculations
             If Reduced._RoofCeilingUValueExtension = Reduced._RoofWallUValueExtension Then
                 U = Reduced._RoofCeilingUValueExtension
             Else
-                Dim Number As Double = Reduced._RoofUValueExtension * Reduced._RoofWallAreaExtension + Reduced.RoofFloorAreaExtension * Reduced._RoofCeilingUValueExtension
+                Dim Number As Double = Reduced._RoofWallUValueExtension * Reduced._RoofWallAreaExtension + Reduced.RoofFloorAreaExtension * Reduced._RoofCeilingUValueExtension
                 Dim Denom As Double = Reduced._RoofWallAreaExtension + Reduced.RoofFloorAreaExtension
                 U = Number / Denom
             End If
@@ -593,7 +593,7 @@ Partial Public Class SAP2005Calculations
             If Reduced._RoofCeilingUValueExtension2 = Reduced._RoofWallUValueExtension2 Then
                 U = Reduced._RoofCeilingUValueExtension2
             Else
-                Dim Number As Double = Reduced._RoofUValueExtension2 * Reduced._RoofWallAreaExtension2 + Reduced.RoofFloorAreaExtension2 * Reduced._RoofCeilingUValueExtension2
+                Dim Number As Double = Reduced._RoofWallUValueExtension2 * Reduced._RoofWallAreaExtension2 + Reduced.RoofFloorAreaExtension2 * Reduced._RoofCeilingUValueExtension2
                 Dim Denom As Double = Reduced._RoofWallAreaExtension2 + Reduced.RoofFloorAreaExtension2
                 U = Number / Denom
             End If
@@ -1287,7 +1287,11 @@ Partial Public Class SAP2005Calculations
                 strDescription = "Electric Immersion, Standard Tariff"
             End If
         ElseIf Reduced.WaterHeatingType = "Elec immersion (24-hour)" Then
-            strDescription = "Electric Immersion, 24-Hour Tariff"
+            If fWelshEPC Then
+                strDescription = "Twymwr tanddwr, tarriff 24 awr"
+            Else
+                strDescription = "Electric Immersion, 24-Hour Tariff"
+            End If
         ElseIf IsElectricImmersionOffPeak(Reduced.WaterHeatingType) Then
             If fWelshEPC Then
                 strDescription = "Twymwr tanddwr, an-frig"
