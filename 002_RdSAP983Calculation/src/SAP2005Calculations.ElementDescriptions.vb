@@ -259,7 +259,7 @@ Partial Public Class SAP2005Calculations
         ' These replacements must stay in this order, with the "300mm" case first. A plain
         ' thickness such as "250mm" becomes "250 mm". "Unknown" contains no "mm", so the test
         ' below still matches it.
-        strInsulationThickness = Replace(strInsulationThickness, "300mm", "300+ mm")
+        strInsulationThickness = Replace(strInsulationThickness, "300mm", "300+mm")
         strInsulationThickness = Replace(strInsulationThickness, "mm", " mm")
 
         ' A construction not matched below leaves strDescription as Nothing when it reaches
