@@ -165,6 +165,7 @@ Partial Public Class SAP2005Calculations
         ElseIf _
             (RE_Normal.PrimaryHeatingGroup = 5 And RE_Normal.PrimaryHeatingType2 = "Oil" And RE_Normal.PrimaryHeatingType3 = "Oil fired warm air" And IsBoilerEfficiencySourceDatabase(RE_Normal.BoilerSelect) = False And RE_Normal.MainsGasAvailable) _
         Then
+            fBoiler = True
 
             '(4) If
             '. The Recorded Heating System is traditional solid fuel based room heating (Group 6, any solid fuel type).
@@ -271,9 +272,9 @@ Partial Public Class SAP2005Calculations
             pReducedData.PrimaryHeatingType3 = "Electric Room htrs"
             pReducedData.PrimaryHeatingType4 = pData.SecondaryHeatingSubType
 
-            ' Efficiency is taken from the recorded gas fire value, not the fixed 100 that
+            ' Efficiency is the fixed 100 of direct electric heaters, as
             ' SwitchHeatingSystemsElements uses.
-            pReducedData.BoilerEfficiency = pData.GasFireEfficiency
+            pReducedData.BoilerEfficiency = 100
             pReducedData.PrimaryHeatingControlType = "No thermo ctl"
             pReducedData.FlueType = s_NA
             pReducedData.FanAssistedPresent = False
