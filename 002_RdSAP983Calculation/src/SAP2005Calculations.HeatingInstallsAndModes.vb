@@ -203,9 +203,9 @@ Partial Public Class SAP2005Calculations
         RE_Enhanced.FlueType = "Room Sealed"
         RE_Enhanced.FanAssistedPresent = True
         RE_Enhanced.PrimaryHeatingEmitterType = "Radiators"
-        ' This follows the flag, so a call without fChangeFuelToGas clears any mains gas setting
-        ' already held.
-        RE_Enhanced.MainsGasAvailable = fChangeFuelToGas
+        ' Set only when changing fuel to gas, so a call without fChangeFuelToGas keeps any mains
+        ' gas setting already held.
+        If fChangeFuelToGas Then RE_Enhanced.MainsGasAvailable = True
         RE_Enhanced.BoilerDatabaseVersion = s_NA
         RE_Enhanced.BoilerDatabaseDate = Nothing
         RE_Enhanced.BoilerCode = 0
