@@ -293,7 +293,7 @@ Partial Public Class SAP2005Calculations
         Energy.Rooflight2Area = drEnergy("Rooflight2Area")
         Energy.Rooflight2Source = drEnergy("Rooflight2Source")
         Energy.Rooflight2UValue = drEnergy("Rooflight2UValue")
-        Energy.Rooflight2UValue = drEnergy("Rooflight2UValue")
+        Energy.Rooflight2SolarTransmittanceFactor = drEnergy("Rooflight2SolarTransmittanceFactor")
 
         Energy.Shading = drEnergy("Shading")                  ' 1=Heavily shaded, 2=Present Shaded  3=not shaded. <==== screen 1 - Property description
         Energy.GroundFloorArea = drEnergy("GroundFloorArea")
