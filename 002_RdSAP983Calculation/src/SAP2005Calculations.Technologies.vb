@@ -37,7 +37,7 @@ Partial Public Class SAP2005Calculations
                 If Energy.SolarHeatingCollectorType = "Evacuated tube" Then
                     'Collector inclusion factor
                     Calculations.dblH1 *= REFERENCE_WINDOW_GVALUE
-                ElseIf Energy.SolarHeatingCollectorType = "Flat plate, glazed" Then
+                ElseIf Energy.SolarHeatingCollectorType = "Flat plate - glazed" Then
                     Calculations.dblH1 *= 0.9
                 ElseIf Energy.SolarHeatingCollectorType = "Unglazed" Then
                     'Collector inclusion factor
