@@ -221,7 +221,7 @@ Partial Public Class SAP2005Calculations
                     ' (0.72), so changing that constant changes this factor too. Any other area
                     ' type is used as entered.
                     Calculations.dblH1 = Calculations.dblH1 * REFERENCE_WINDOW_GVALUE
-                ElseIf Energy.SolarHeatingCollectorType = "Flat plate, glazed" Then
+                ElseIf Energy.SolarHeatingCollectorType = "Flat plate - glazed" Then
                     Calculations.dblH1 = Calculations.dblH1 * 0.9
                 ElseIf Energy.SolarHeatingCollectorType = "Unglazed" Then
                     Calculations.dblH1 = Calculations.dblH1 * 1
