@@ -13,6 +13,9 @@ Partial Public Class SAP2005Calculations
         ' Starting from Nothing does no harm, because VB treats Nothing as an empty string in &
         ' concatenation. After the first append the text begins with "SAPValue = ".
         Dim tmpText As String = Nothing
+        Dim savedCulture As System.Globalization.CultureInfo = System.Threading.Thread.CurrentThread.CurrentCulture
+        System.Threading.Thread.CurrentThread.CurrentCulture = System.Globalization.CultureInfo.InvariantCulture
+        Try
 
         ' The first pair has no leading comma and every later pair starts with ", ". A new column
         ' must follow that pattern, and this line must stay first, or the text would begin or end
@@ -762,6 +765,9 @@ Partial Public Class SAP2005Calculations
         ' The returned text ends with the last value and has no trailing comma. The caller can
         ' append a WHERE clause directly after it once the SET keyword has been placed in front.
         Return tmpText
+        Finally
+            System.Threading.Thread.CurrentThread.CurrentCulture = savedCulture
+        End Try
     End Function
 
 End Class
