@@ -517,7 +517,7 @@ Partial Public Class SAP2005Calculations
             Calculations.DERValue = Calculations.dblField113
             Calculations.DERrating = Math.Round(Calculations.DERValue, 2)
             'EIValue
-            If Energy.HotWaterHeatingType = "Community DHW only - CHP" Then
+            If Energy.DHWonlyPresent And Energy.DHWonlyType = "Community DHW only - CHP" Then
                 Del_Rcup = Calculations.dblField112 / (Calculations.dblField5 + 45)
             ElseIf Energy.PrimaryHeatingType = "Local boiler/heat source" Then
                 ' The local-boiler rating uses dblConventionalField85 and 85a with the main and
