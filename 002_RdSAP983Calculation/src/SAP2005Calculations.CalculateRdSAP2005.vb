@@ -2125,10 +2125,9 @@ Partial Public Class SAP2005Calculations
             dblTotalJointsAndGaps = dblTotalJointsAndGaps - pReducedData.WallAreaAlt
 
         End If
-        ' And binds tighter than Or, so this reads (not much less and not much greater) or
-        ' multiple glazing. It is true on the typical-area window path and also whenever
-        ' DoubleGlazingMultipleMain is set.
-        If Not (pReducedData.WindowAreaMain = "Much Less than Typical") And Not (pReducedData.WindowAreaMain = "Much Greater than Typical") Or pReducedData.DoubleGlazingMultipleMain Then
+        ' This reads not much less, not much greater and no multiple glazing. It is true only
+        ' on the typical-area window path.
+        If Not (pReducedData.WindowAreaMain = "Much Less than Typical") And Not (pReducedData.WindowAreaMain = "Much Greater than Typical") And Not pReducedData.DoubleGlazingMultipleMain Then
             If pReducedData.DoubleGlazingPercentageMain > 0 And pReducedData.DoubleGlazingPercentageMain < MAXIMUM_SAP Then
                 RDAdjustWindowArea(dblSpaceArea, dblLievingArea, pReducedData.DoubleGlazingPercentageMain, pData.WindowType1Area, pData.WindowType2Area)
             Else
@@ -2267,7 +2266,7 @@ Partial Public Class SAP2005Calculations
                 dblTotalJointsAndGaps = dblTotalJointsAndGaps - pReducedData.WallAreaAlt
 
             End If
-            If Not (pReducedData.WindowAreaMain = "Much Less than Typical") And Not (pReducedData.WindowAreaMain = "Much Greater than Typical") Or pReducedData.DoubleGlazingMultipleMain Then
+            If Not (pReducedData.WindowAreaMain = "Much Less than Typical") And Not (pReducedData.WindowAreaMain = "Much Greater than Typical") And Not pReducedData.DoubleGlazingMultipleMain Then
                 If pReducedData.DoubleGlazingPercentageMain > 0 And pReducedData.DoubleGlazingPercentageMain < MAXIMUM_SAP Then
                     RDAdjustWindowArea(dblSpaceArea, dblLievingArea, pReducedData.DoubleGlazingPercentageMain, pData.WindowType3Area, pData.WindowType4Area)
                 Else
@@ -2394,7 +2393,7 @@ Partial Public Class SAP2005Calculations
                 dblTotalJointsAndGaps = dblTotalJointsAndGaps - pReducedData.WallAreaAlt
             End If
 
-            If Not (pReducedData.WindowAreaMain = "Much Less than Typical") And Not (pReducedData.WindowAreaMain = "Much Greater than Typical") Or pReducedData.DoubleGlazingMultipleMain Then
+            If Not (pReducedData.WindowAreaMain = "Much Less than Typical") And Not (pReducedData.WindowAreaMain = "Much Greater than Typical") And Not pReducedData.DoubleGlazingMultipleMain Then
                 If pReducedData.DoubleGlazingPercentageMain > 0 And pReducedData.DoubleGlazingPercentageMain < MAXIMUM_SAP Then
                     RDAdjustWindowArea(dblSpaceArea, dblLievingArea, pReducedData.DoubleGlazingPercentageMain, pData.WindowType5Area, pData.WindowType6Area)
                 Else
@@ -3524,7 +3523,7 @@ Partial Public Class SAP2005Calculations
             If pReducedData.ConservatoryType = "Not Separated" Then
                 dblJointsAndGaps = dblJointsAndGaps + pData.ConservatoryWallArea + pData.ConservatoryRoofArea
             End If
-            ' Same precedence as before. On the typical path, or with multiple glazing, the glazed
+            ' And binds tighter than Or here. On the typical path, or with multiple glazing, the glazed
             ' split is recomputed from the percentage.
             If Not (pReducedData.WindowAreaMain = "Much Less than Typical") And Not (pReducedData.WindowAreaMain = "Much Greater than Typical") Or pReducedData.DoubleGlazingMultipleMain Then
                 If pReducedData.DoubleGlazingPercentageMain > 0 Then dblDoubleGlazedArea = (pReducedData.DoubleGlazingPercentageMain / 100) * dblTotalWindowArea
@@ -3822,7 +3821,7 @@ Partial Public Class SAP2005Calculations
 
                     Else
                         If pReducedData.GroundFloorConstruction = "Solid" Then
-                            If Contains("ABCDE", pReducedData.AgeBandMain) Then
+                            If Contains("ABCDE", strFirstChar) Then
                                 pData.UnderfloorHeatingType = "Pipes in concrete slab"
                             Else
                                 pData.UnderfloorHeatingType = "Pipes in screed above insulation"
@@ -3839,10 +3838,10 @@ Partial Public Class SAP2005Calculations
                                         ' With unknown floor construction, the pipe type falls
                                         ' back on the main age band, tested from the oldest bands
                                         ' down.
-                                        If Contains("AB", pReducedData.AgeBandMain) Then
+                                        If Contains("AB", strFirstChar) Then
                                             pData.UnderfloorHeatingType = "Pipes in insulated timber floor"
                                         Else
-                                            If Contains("ABCDE", pReducedData.AgeBandMain) Then
+                                            If Contains("ABCDE", strFirstChar) Then
                                                 pData.UnderfloorHeatingType = "Pipes in concrete slab"
                                             Else
                                                 pData.UnderfloorHeatingType = "Pipes in screed above insulation"
@@ -4376,10 +4375,9 @@ Partial Public Class SAP2005Calculations
                 Else
                     If pReducedData.WaterHeatingType = "From main heating system" Or pReducedData.WaterHeatingType = "From secondary heating system" Or IsElectricImmersion(pReducedData.WaterHeatingType) Or IsHeatExchanger(pReducedData.WaterHeatingType) Or pReducedData.WaterHeatingType = "Gas Back Boiler" Then
                         ' A solar volume from the caller is used only when a water heating fuel is
-                        ' also passed. The fuel argument only gates this branch; the fuel stored
-                        ' is always "Gas".
+                        ' also passed. The supplied fuel is stored with it.
                         If dblSolarVolume > 0 And strWaterHeatingFuel <> Nothing Then
-                            pData._WaterHeatingFuel = "Gas"
+                            pData._WaterHeatingFuel = strWaterHeatingFuel
                             pData.SolarHeatingStorageVolumeType = "Combined cylinder"
                             pData.SolarHeatingStorageVolume = dblSolarVolume
                         Else
