@@ -98,7 +98,7 @@ Partial Public Class SAP2005Calculations
         If EnergyNew.PVPresent <> EnergyOld.PVPresent Then _
             tempValue &= "U] Photovoltaics - New = " & EnergyNew.PVPresent & ", Old =" & EnergyOld.PVPresent & vbNewLine
 
-        If tempValue <> Nothing Then InfoMessage(tempValue)
+        If tempValue.Trim() <> "" Then InfoMessage(tempValue)
 
     End Sub
 
