@@ -144,7 +144,7 @@ Partial Public Class SAP2005Calculations
                 Calculations.dblZ1 = 0
             End If
 
-            If Energy.ITOrientation = "Unknown" Then
+            If Contains(Energy.ITOrientation, "Unknown") Then
                 strFrontOrientations(1) = "North"
                 strFrontOrientations(2) = "North east"
                 strFrontOrientations(3) = "East"
@@ -211,10 +211,10 @@ Partial Public Class SAP2005Calculations
 
             strSQL = "983 RdSAP2005-SAP - IT High Internal Temperature"
             strField = "Band"
-            ' Both bounds are inclusive. CStr follows the current culture, so P6 must format with
-            ' a "." decimal separator for this filter. If no row matches, ITBand is set to Nothing
+            ' Both bounds are inclusive. P6 is formatted with the invariant culture so the filter
+            ' always uses a "." decimal separator. If no row matches, ITBand is set to Nothing
             ' rather than an empty string.
-            strFilter = "MinimumTemperature <= " & CStr(Calculations.dblP6) & " AND MaximumTemperature >= " & CStr(Calculations.dblP6)
+            strFilter = "MinimumTemperature <= " & Calculations.dblP6.ToString(System.Globalization.CultureInfo.InvariantCulture) & " AND MaximumTemperature >= " & Calculations.dblP6.ToString(System.Globalization.CultureInfo.InvariantCulture)
             If sqlFindField(strSQL, strField, varLookup, strFilter, Nothing) Then
                 Calculations.ITBand = NullToZLS(varLookup)
             Else
@@ -239,13 +239,14 @@ Partial Public Class SAP2005Calculations
 
 
         Dim dblTMass As Double
+        Dim dblZ2R As Double
         Dim blnResult As Boolean
         Dim varLookup As Object = Nothing
         Dim strTable As String, strField As String, strFilter As String
         ' With a known orientation, every window uses its own recorded orientation. With
         ' "Unknown", window type 2 uses the back orientation and all other types use the front
         ' one.
-        If Energy.ITOrientation <> "Unknown" Then strFrontOrientation = Energy.WindowType1Orientation
+        If Not Contains(Energy.ITOrientation, "Unknown") Then strFrontOrientation = Energy.WindowType1Orientation
         ' blnResult is overwritten by every call, so the returned value reflects only the last
         ' lookup or calculation made.
         blnResult = GetSolarShadingSummer(strFrontOrientation, Energy.ITOverhangWidth1, Energy.ITOverhangDepth1, Calculations.dblZ1, Calculations.dblZBlinds, Calculations.dblZOverhangs1, Calculations.dblZSummer1)
@@ -255,63 +256,50 @@ Partial Public Class SAP2005Calculations
         ' A window whose orientation is "N/A" is skipped. Its dblGSummerSolar field keeps whatever
         ' it last held, and that value is still summed into P3.
         If Energy.WindowType2Orientation <> "N/A" Then
-            If Energy.ITOrientation <> "Unknown" Then strBackOrientation = Energy.WindowType2Orientation
+            If Not Contains(Energy.ITOrientation, "Unknown") Then strBackOrientation = Energy.WindowType2Orientation
             blnResult = GetSolarShadingSummer(strBackOrientation, Energy.ITOverhangWidth2, Energy.ITOverhangDepth2, Calculations.dblZ1, Calculations.dblZBlinds, Calculations.dblZOverhangs2, Calculations.dblZSummer2)
             blnResult = GetSolarFluxSummer(strBackOrientation, Energy.WindowType2Construction, Energy.WindowType2Frame, Energy.WindowType2Coating, Energy.WindowType2SolarTransmittanceFactor, Energy.WindowType2Area, Energy.WindowType2Source, Calculations.dblZSummer2, Calculations.dblS2, Calculations.dblG2, Calculations.dblFF2, Calculations.dblGSummerSolar2)
         End If
 
         If Energy.WindowType3Orientation <> "N/A" Then
-            If Energy.ITOrientation <> "Unknown" Then strFrontOrientation = Energy.WindowType3Orientation
+            If Not Contains(Energy.ITOrientation, "Unknown") Then strFrontOrientation = Energy.WindowType3Orientation
             blnResult = GetSolarShadingSummer(strFrontOrientation, Energy.ITOverhangWidth3, Energy.ITOverhangDepth3, Calculations.dblZ1, Calculations.dblZBlinds, Calculations.dblZOverhangs3, Calculations.dblZSummer3)
             blnResult = GetSolarFluxSummer(strFrontOrientation, Energy.WindowType3Construction, Energy.WindowType3Frame, Energy.WindowType3Coating, Energy.WindowType3SolarTransmittanceFactor, Energy.WindowType3Area, Energy.WindowType3Source, Calculations.dblZSummer3, Calculations.dblS3, Calculations.dblG3, Calculations.dblFF3, Calculations.dblGSummerSolar3)
         End If
 
         If Energy.WindowType4Orientation <> "N/A" Then
-            If Energy.ITOrientation <> "Unknown" Then strFrontOrientation = Energy.WindowType4Orientation
+            If Not Contains(Energy.ITOrientation, "Unknown") Then strFrontOrientation = Energy.WindowType4Orientation
             blnResult = GetSolarShadingSummer(strFrontOrientation, Energy.ITOverhangWidth4, Energy.ITOverhangDepth4, Calculations.dblZ1, Calculations.dblZBlinds, Calculations.dblZOverhangs4, Calculations.dblZSummer4)
             blnResult = GetSolarFluxSummer(strFrontOrientation, Energy.WindowType4Construction, Energy.WindowType4Frame, Energy.WindowType4Coating, Energy.WindowType4SolarTransmittanceFactor, Energy.WindowType4Area, Energy.WindowType4Source, Calculations.dblZSummer4, Calculations.dblS4, Calculations.dblG4, Calculations.dblFF4, Calculations.dblGSummerSolar4)
         End If
 
         If Energy.WindowType5Orientation <> "N/A" Then
-            If Energy.ITOrientation <> "Unknown" Then strFrontOrientation = Energy.WindowType5Orientation
+            If Not Contains(Energy.ITOrientation, "Unknown") Then strFrontOrientation = Energy.WindowType5Orientation
             blnResult = GetSolarShadingSummer(strFrontOrientation, Energy.ITOverhangWidth5, Energy.ITOverhangDepth5, Calculations.dblZ1, Calculations.dblZBlinds, Calculations.dblZOverhangs5, Calculations.dblZSummer5)
             blnResult = GetSolarFluxSummer(strFrontOrientation, Energy.WindowType5Construction, Energy.WindowType5Frame, Energy.WindowType5Coating, Energy.WindowType5SolarTransmittanceFactor, Energy.WindowType5Area, Energy.WindowType5Source, Calculations.dblZSummer5, Calculations.dblS5, Calculations.dblG5, Calculations.dblFF5, Calculations.dblGSummerSolar5)
         End If
 
         If Energy.WindowType6Orientation <> "N/A" Then
-            If Energy.ITOrientation <> "Unknown" Then strFrontOrientation = Energy.WindowType6Orientation
+            If Not Contains(Energy.ITOrientation, "Unknown") Then strFrontOrientation = Energy.WindowType6Orientation
             blnResult = GetSolarShadingSummer(strFrontOrientation, Energy.ITOverhangWidth6, Energy.ITOverhangDepth6, Calculations.dblZ1, Calculations.dblZBlinds, Calculations.dblZOverhangs6, Calculations.dblZSummer6)
             blnResult = GetSolarFluxSummer(strFrontOrientation, Energy.WindowType6Construction, Energy.WindowType6Frame, Energy.WindowType6Coating, Energy.WindowType6SolarTransmittanceFactor, Energy.WindowType6Area, Energy.WindowType6Source, Calculations.dblZSummer6, Calculations.dblS6, Calculations.dblG6, Calculations.dblFF6, Calculations.dblGSummerSolar6)
         End If
 
         If Energy.WindowType7Orientation <> "N/A" Then
-            If Energy.ITOrientation <> "Unknown" Then strFrontOrientation = Energy.WindowType7Orientation
+            If Not Contains(Energy.ITOrientation, "Unknown") Then strFrontOrientation = Energy.WindowType7Orientation
             blnResult = GetSolarShadingSummer(strFrontOrientation, Energy.ITOverhangWidth7, Energy.ITOverhangDepth7, Calculations.dblZ1, Calculations.dblZBlinds, Calculations.dblZOverhangs7, Calculations.dblZSummer7)
             blnResult = GetSolarFluxSummer(strFrontOrientation, Energy.WindowType7Construction, Energy.WindowType7Frame, Energy.WindowType7Coating, Energy.WindowType7SolarTransmittanceFactor, Energy.WindowType7Area, Energy.WindowType7Source, Calculations.dblZSummer7, Calculations.dblS7, Calculations.dblG7, Calculations.dblFF7, Calculations.dblGSummerSolar7)
         End If
 
         If Energy.WindowType8Orientation <> "N/A" Then
-            If Energy.ITOrientation <> "Unknown" Then strFrontOrientation = Energy.WindowType8Orientation
+            If Not Contains(Energy.ITOrientation, "Unknown") Then strFrontOrientation = Energy.WindowType8Orientation
             blnResult = GetSolarShadingSummer(strFrontOrientation, Energy.ITOverhangWidth8, Energy.ITOverhangDepth8, Calculations.dblZ1, Calculations.dblZBlinds, Calculations.dblZOverhangs8, Calculations.dblZSummer8)
             blnResult = GetSolarFluxSummer(strFrontOrientation, Energy.WindowType8Construction, Energy.WindowType8Frame, Energy.WindowType8Coating, Energy.WindowType8SolarTransmittanceFactor, Energy.WindowType8Area, Energy.WindowType8Source, Calculations.dblZSummer8, Calculations.dblS8, Calculations.dblG8, Calculations.dblFF8, Calculations.dblGSummerSolar8)
         End If
 
-        ' Rooflights at 70 degrees or steeper use the dwelling's shading. Shallower ones always
-        ' use the "Very little" row. Z2 is set only here, so the second rooflight reuses whatever
-        ' Z2 this block left.
+        ' Each rooflight takes the solar access factor of its own angle (GetRooflightSummerFactor).
         If Energy.RooflightAngle <> "N/A" Then
-            strTable = "983 RdSAP2005-SAP - Solar Access Factors"
-            strField = "SummerFactor"
-            If Energy.RooflightAngle = "70 degrees or greater" Then
-                strFilter = "Shading = " & sqlText(Energy.Shading)
-            Else
-                strFilter = "Shading = " & sqlText("Very little")
-            End If
-            If sqlFindField(strTable, strField, varLookup, strFilter, Nothing) Then
-                Calculations.dblZ2 = NullToDouble(varLookup)
-            Else
-                Calculations.dblZ2 = 0
-            End If
+            Calculations.dblZ2 = GetRooflightSummerFactor(Energy.RooflightAngle, Energy.Shading)
 
             ' An external shutter gives rooflights a blind factor of 1 instead of the window blind
             ' factor.
@@ -326,13 +314,15 @@ Partial Public Class SAP2005Calculations
         End If
 
         If Energy.Rooflight2Angle <> "N/A" Then
+            dblZ2R = GetRooflightSummerFactor(Energy.Rooflight2Angle, Energy.Shading)
+
             If Contains(strITCurtains, "external shutter") Then
                 Calculations.dblZBlindsR = 1
             Else
                 Calculations.dblZBlindsR = Calculations.dblZBlinds
             End If
 
-            blnResult = GetSolarShadingSummer(Energy.Rooflight2Orientation, Energy.ITOverhangWidth2R, Energy.ITOverhangDepth2R, Calculations.dblZ2, Calculations.dblZBlindsR, Calculations.dblZOverhangs2R, Calculations.dblZSummer2R)
+            blnResult = GetSolarShadingSummer(Energy.Rooflight2Orientation, Energy.ITOverhangWidth2R, Energy.ITOverhangDepth2R, dblZ2R, Calculations.dblZBlindsR, Calculations.dblZOverhangs2R, Calculations.dblZSummer2R)
             blnResult = GetSolarFluxSummer(Energy.Rooflight2Orientation, Energy.Rooflight2Construction, Energy.Rooflight2Frame, Energy.Rooflight2Coating, Energy.Rooflight2SolarTransmittanceFactor, Energy.Rooflight2Area, Energy.Rooflight2Source, Calculations.dblZSummer2R, Calculations.dblS2R, Calculations.dblG2R, Calculations.dblFF2R, Calculations.dblGSummerSolar2R)
         End If
 
@@ -376,6 +366,27 @@ Partial Public Class SAP2005Calculations
         Return blnResult
 
         ' end of function CalculateP6
+    End Function
+    ''' <summary>
+    ''' Summer solar access factor of a rooflight. Rooflights at 70 degrees or steeper use the
+    ''' dwelling's shading; shallower ones always use the "Very little" row. No row gives 0.
+    ''' </summary>
+    Private Function GetRooflightSummerFactor(ByVal strAngle As String, ByVal strShading As String) As Double
+        Dim varLookup As Object = Nothing
+        Dim strTable As String, strField As String, strFilter As String
+
+        strTable = "983 RdSAP2005-SAP - Solar Access Factors"
+        strField = "SummerFactor"
+        If strAngle = "70 degrees or greater" Then
+            strFilter = "Shading = " & sqlText(strShading)
+        Else
+            strFilter = "Shading = " & sqlText("Very little")
+        End If
+        If sqlFindField(strTable, strField, varLookup, strFilter, Nothing) Then
+            Return NullToDouble(varLookup)
+        Else
+            Return 0
+        End If
     End Function
 #End Region
     ''' <summary>
