@@ -866,7 +866,7 @@ Partial Public Class SAP2005Calculations
             dblValue = 0.0#
 
             strErrorMessage = "Invalid Combination of Window " & CStr(intInstance) & " Glazing, Frame, Air Gap and Coating"
-            strErrorFieldName = "WindowType1Construction"
+            strErrorFieldName = "WindowType" & CStr(intInstance) & "Construction"
             strErrorValue = strErrorMessage
             lngErrorPageIndex = lngPage
             fOkToContinue = False
@@ -908,6 +908,7 @@ Partial Public Class SAP2005Calculations
             End If
         End If
 
+        ShowHourglass(False)
         GetWindowUValue = dblValue
 
     End Function
