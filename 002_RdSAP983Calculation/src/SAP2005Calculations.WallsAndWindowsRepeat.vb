@@ -25,7 +25,8 @@ Partial Public Class SAP2005Calculations
             strWallInsulation = "Filled Cavity"
         End If
 
-        If strWallInsulation = "Unknown" Then
+        ' A timber frame wall is saved with "Not Applicable" insulation; it takes the As Built row.
+        If strWallInsulation = "Unknown" Or strWallInsulation = s_NA Then
             strWallInsulation = "As Built"
         End If
 
