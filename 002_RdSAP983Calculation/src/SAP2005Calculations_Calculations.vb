@@ -270,8 +270,8 @@ Partial Public Class SAP2005Calculations
             Reduced.FuelCodeWater = 0
 
         ElseIf strWaterHeatingType <> vbNullString Then
-            strSecondaryFuel = GetSecondaryFuelType(Reduced.PrimaryHeatingType2, Reduced.SecondaryHeatingType1)
             strPrimaryFuel = GetPrimaryFuelType(Reduced.PrimaryHeatingType2)
+            strSecondaryFuel = GetSecondaryFuelType(strPrimaryFuel, Reduced.SecondaryHeatingType1)
             ' s_NA is passed as the DHW-only fuel, so a DHW-only type yields "Not Applicable" as
             ' the fuel. The Fuel Prices lookup below then decides the code.
             strWaterFuel = GetWaterFuelType(strPrimaryFuel, s_NA, strSecondaryFuel, strWaterHeatingType)
