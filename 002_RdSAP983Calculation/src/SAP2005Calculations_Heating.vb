@@ -292,8 +292,8 @@ Partial Public Class SAP2005Calculations
             Reduced.WaterHeatingFuel = ("None")
             Reduced.FuelCodeWater = 0
         ElseIf strHotWaterType <> Nothing Then
-            strSecondaryFuelType = GetSecondaryFuelType(Reduced.PrimaryHeatingType2, Reduced.SecondaryHeatingType1)
             strPrimaryFuelType = GetPrimaryFuelType(Reduced.PrimaryHeatingType2)
+            strSecondaryFuelType = GetSecondaryFuelType(strPrimaryFuelType, Reduced.SecondaryHeatingType1)
             ' s_NA is passed as the DHW-only fuel. A DHW-only water type therefore yields "Not
             ' Applicable", and its fuel code depends on that text being a FuelType row.
             strWaterFuelType = GetWaterFuelType(strPrimaryFuelType, s_NA, strSecondaryFuelType, strHotWaterType)
