@@ -688,11 +688,9 @@ Public Class SQLInterface
 		' specify the name with a parameter.  As a result of this whenever this function was called, the
 		' PREVIOUS transaction was being rolled back - not the current one.  This has now been altered.
 		'
-		' This function now checks the transaction count via sqlCountTrans and appends the number onto the
-		' specified name (or on to a defined name if not specified).
-		' See sqlCountTrans for information in why this has been done.
-		' This allows transactions to be nested and for transaction specified to be rolled back.
-		' E.g. Transaction name of 'Transaction4'.
+		' If no name is given, the outermost name that sqlBeginTrans gave is used ('lsTransaction1'),
+		' as SQL Server accepts only the outermost name when rolling back nested transactions; this
+		' rolls back every nested level.  See sqlCountTrans for the transaction count.
 
 		Dim blnReturn As Boolean
 		Dim lngTransCount As Long
@@ -703,7 +701,7 @@ Public Class SQLInterface
 			' therefore this GUID could be added to the name and checked within the database.
 
 			lngTransCount = sqlCountTrans()
-			strTransactionName = lsTransactionName & lngTransCount
+			strTransactionName = lsTransactionName & Math.Min(lngTransCount, 1)
 		End If
 
 		Dim strSQL As String = "ROLLBACK TRANSACTION " & strTransactionName
