@@ -16,6 +16,12 @@ Partial Public Class RdSAP2009Calculations
     ''' first member access below would throw a NullReferenceException before anything is returned.
     ''' </summary>
     Function FormatReducedEnergyFields(ByVal Energy As RdSAP2009Data) As String
+        ' Bare numbers are turned into text by &, which follows the current culture. The list is
+        ' built under the invariant culture so the decimal separator is always a point; a value
+        ' like 65,4 would split into two items.
+        Dim savedCulture As System.Globalization.CultureInfo = System.Threading.Thread.CurrentThread.CurrentCulture
+        System.Threading.Thread.CurrentThread.CurrentCulture = System.Globalization.CultureInfo.InvariantCulture
+        Try
         ' Starting from Nothing works because & treats Nothing as an empty string, so the first
         ' append produces "SAPValue = ..." with nothing in front of it.
         Dim SQLCommand As String = Nothing
@@ -565,6 +571,9 @@ Partial Public Class RdSAP2009Calculations
         ' returned text directly.
         SQLCommand = SQLCommand & ", Updated = " & BooleanToInt(Energy.Updated)
         Return SQLCommand
+        Finally
+            System.Threading.Thread.CurrentThread.CurrentCulture = savedCulture
+        End Try
     End Function
 
 End Class
