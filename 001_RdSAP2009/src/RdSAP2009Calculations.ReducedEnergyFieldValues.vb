@@ -23,6 +23,11 @@ Partial Public Class RdSAP2009Calculations
                                              ByVal Energy As RdSAP2009Data, _
                                              Optional ByVal intSegment As Integer = 0 _
                                              ) As String
+        ' Numbers are built under the invariant culture so the decimal separator is always a
+        ' point; a value like 65,4 would split into two values.
+        Dim savedCulture As System.Globalization.CultureInfo = System.Threading.Thread.CurrentThread.CurrentCulture
+        System.Threading.Thread.CurrentThread.CurrentCulture = System.Globalization.CultureInfo.InvariantCulture
+        Try
 
         ' Starting from Nothing is harmless, because VB's & treats Nothing as an empty string. The
         ' first concatenation therefore yields just the property code.
@@ -600,6 +605,9 @@ Partial Public Class RdSAP2009Calculations
         ' supplies both.
         If intSegment > 0 Then Return SelectSegment(s, intSegment)
         Return s
+        Finally
+            System.Threading.Thread.CurrentThread.CurrentCulture = savedCulture
+        End Try
 
     End Function
 #End Region
