@@ -18,6 +18,11 @@ Partial Public Class RdSAP2009Calculations
     ''' first member read throws a NullReferenceException.
     ''' </summary>
     Public Function FormatReducedImprovementFields(ByVal IM As SAP2009Calculations.SAP2009Improvements) As String
+        ' Numbers are built under the invariant culture so the decimal separator is always a
+        ' point; a value like 65,4 would split into two items.
+        Dim savedCulture As System.Globalization.CultureInfo = System.Threading.Thread.CurrentThread.CurrentCulture
+        System.Threading.Thread.CurrentThread.CurrentCulture = System.Globalization.CultureInfo.InvariantCulture
+        Try
         ' The accumulator starts as Nothing, and the & operator treats Nothing as an empty string,
         ' so the first append gives plain "A_RecNumber = ..." with no separator in front. Only
         ' this pair is written without a leading ", ". A pair moved ahead of it must drop its
@@ -457,6 +462,9 @@ Partial Public Class RdSAP2009Calculations
         strReturn &= ", Enhanced_EnergyCost = " & IM.Enhanced_EnergyCost
         ' The result always holds text, since the first append is unconditional.
         Return strReturn
+        Finally
+            System.Threading.Thread.CurrentThread.CurrentCulture = savedCulture
+        End Try
     End Function
 
 #End Region
