@@ -17,6 +17,11 @@ Partial Public Class RdSAP2009Calculations
     ''' Enhanced results.
     ''' </summary>
     Public Function FormatReducedImprovementFieldValues(ByVal IM As SAP2009Calculations.SAP2009Improvements) As String
+        ' Numbers are built under the invariant culture so the decimal separator is always a
+        ' point; a value like 65,4 would split into two values.
+        Dim savedCulture As System.Globalization.CultureInfo = System.Threading.Thread.CurrentThread.CurrentCulture
+        System.Threading.Thread.CurrentThread.CurrentCulture = System.Globalization.CultureInfo.InvariantCulture
+        Try
         ' Reply starts as Nothing, and VB's & treats Nothing as an empty string. The first value
         ' therefore gets no leading separator, and every later line adds exactly one ", " before
         ' its value.
@@ -492,6 +497,9 @@ Partial Public Class RdSAP2009Calculations
 
         ' The result has no trailing separator: 410 values joined by 409 ", " pairs.
         Return Reply
+        Finally
+            System.Threading.Thread.CurrentThread.CurrentCulture = savedCulture
+        End Try
 
     End Function
 
