@@ -66,6 +66,32 @@ Public Class RdSAP2009JobTests
                      {back.DwellingType2, back.WallConstructionMain, back.PrimaryHeatingType4, CStr(back.GroundFloorArea), CStr(back.SAPrating), CStr(back.CylinderStatPresent)})
     End Sub
 
+    ' Where the culture writes decimals with a comma, the field lists still save the survey, and
+    ' update it, with a point: it reads back the same.
+    <Fact>
+    Public Sub SurveySavedUnderACommaDecimalCultureReadsBack()
+        Dim calc As New RdSAP2009Calculations
+        Dim re As RdSAP2009Data = Nothing, fe As SAP2009Calculations.SAP2009Data = Nothing, c As SAP2009Calculations.SAP2009Calc = Nothing
+        Assert.True(Rated(calc, re, fe, c), calc.ErrorMessage)
+        re.PropertyCode = 2009002
+        Dim saved As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
+        calc.sqlOpenConnection()
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("de-DE")
+        Try
+            Assert.True(calc.sqlExecuteCommand("insert into [P_Data_RDSAP_Actual] (" & calc.FormatReducedEnergyFieldNames() & ") values (" & calc.FormatReducedEnergyFieldValues(re) & ")"))
+            re.GroundFloorArea = 42.5
+            Assert.True(calc.sqlExecuteCommand("update [P_Data_RDSAP_Actual] set " & calc.FormatReducedEnergyFields(re) & " where PropertyCode = 2009002"))
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = saved
+        End Try
+        Dim back As New RdSAP2009Data, dr As SqlDataReader = Nothing
+        Assert.True(calc.sqlOpenDR(dr, "P_Data_RDSAP_Actual", Nothing, "PropertyCode = 2009002"))
+        calc.ReadReducedEnergyData(dr, back)
+        calc.sqlCloseDR(dr)
+        calc.sqlCloseConnection()
+        Assert.Equal({CStr(42.5), CStr(re.SAPValue), CStr(re.CO2Emissions)}, {CStr(back.GroundFloorArea), CStr(back.SAPValue), CStr(back.CO2Emissions)})
+    End Sub
+
     ' The SAP worksheet report of the rated house.
     <Fact>
     Public Sub WorksheetReportShowsTheHousesRating()
