@@ -28,6 +28,21 @@ Public Class RdSAP2009AltazoJobTests
         Assert.Contains("Assessment Name : Estate P", strText)
         Assert.Contains("(Y) A. Loft insulation" & vbLf & "(N) B. Measure B", strText)
     End Sub
+
+    ' A measure's list of affected dwellings (the form's View list) shows a property whose address
+    ' leaves some parts empty (NULL) with the parts it has.
+    <Fact>
+    Public Sub PropertyListShowsAnAddressWithEmptyParts()
+        Dim objOutputs As New SAP2009Outputs
+        Assert.True(objOutputs.sqlOpenConnection() AndAlso objOutputs.sqlExecuteCommand("insert into [Surveys - Properties] ([PropertyCode], [UPRN], [Address1], [Town]) values (907301, 'CIH-1', '4 Mill Lane', 'York')"))
+        objOutputs.sqlCloseConnection()
+        Dim strFile As String = IO.Path.Combine(IO.Path.GetTempPath(), "ciha-" & Guid.NewGuid().ToString("N") & ".pdf")
+        objOutputs.SaveALTAZO(strFile, SAP2009Outputs.sapOutputType.altazoOutputType_PropertyList, "Improvement Measure A (Loft insulation)", "907301|", "")
+        Dim strText As String = RdSAP2009JobTests.Text(strFile)
+        IO.File.Delete(strFile)
+        Assert.Contains("4 Mill Lane, York" & vbLf, strText)
+        Assert.Contains("CIH-1", strText)
+    End Sub
 End Class
 
 ' 002's SQL Server helper base (SQLInterface), through the calculation object that the services
