@@ -112,6 +112,28 @@ Public Class RdSAP2009LodgementTests
         Assert.Equal({im.Potential_SAPrating.ToString(), im.Potential_EIrating.ToString(), "15"}, {"Energy-Rating-Potential", "Environmental-Impact-Potential", "Region-Code"}.Select(Function(n) Text.RegularExpressions.Regex.Match(strXml, n & ">(\d+)<").Groups(1).Value).ToArray())
     End Sub
 
+    ' The lodgement XML lists only the floors and flues the dwelling has: its extension of six storeys has
+    ' six floor rows, and its second main system, an air source heat pump (whose flue list the edit form
+    ' locks at "None"), has no flue rows beside the gas boiler's room-sealed flue.
+    <Fact>
+    Public Sub LodgementXmlListsOnlyTheFloorsAndFluesTheDwellingHas()
+        Dim re = SavedDwelling(), fe As SAP2009Calculations.SAP2009Data = Nothing, c As SAP2009Calculations.SAP2009Calc = Nothing
+        Dim im As SAP2009Calculations.SAP2009Improvements = Nothing, eu As SAP2009Calculations.SAP2009EnergyUse = Nothing
+        re.AgeBandExtension = "C" : re.WallConstructionExtension = "Cavity" : re.WallInsulationExtension = "As Built" : re.RoofConstructionExtension = "Pitched (Slates or Tiles)"
+        re.RoofInsulationTypeExtension = "Between Joists" : re.RoofInsulationThicknessExtension = "100mm" : re.GroundFloorConstructionExtension = "Suspended Timber" : re.GroundFloorInsulationExtension = "As Built"
+        re.GroundFloorTypeExtension = "Ground Floor" : re.NoOfStoreysExtension = 6
+        re.GroundFloorAreaExtension = 6 : re.FirstFloorAreaExtension = 6 : re.SecondFloorAreaExtension = 6 : re.ThirdFloorAreaExtension = 6 : re.FourthFloorAreaExtension = 6 : re.FifthFloorAreaExtension = 6
+        re.GroundFloorPerimeterExtension = 7 : re.FirstFloorPerimeterExtension = 7 : re.SecondFloorPerimeterExtension = 7 : re.ThirdFloorPerimeterExtension = 7 : re.FourthFloorPerimeterExtension = 7 : re.FifthFloorPerimeterExtension = 7
+        re.GroundFloorHeightExtension = 2.4 : re.FirstFloorHeightExtension = 2.4 : re.SecondFloorHeightExtension = 2.4 : re.ThirdFloorHeightExtension = 2.4 : re.FourthFloorHeightExtension = 2.4 : re.FifthFloorHeightExtension = 2.4
+        re.FlueType = "Room Sealed"
+        re.PrimaryHeatingType1_2 = "Individual heating system" : re.PrimaryHeatingType2_2 = "Electricity" : re.PrimaryHeatingType3_2 = "Heat Pump" : re.PrimaryHeatingType4_2 = "Air source"
+        re.HeatingCodePrimary_2 = 204 : re.PrimaryHeatingGroup_2 = 2 : re.BoilerSelect_2 = BOILER_SOURCE_LIST : re.PrimaryHeatingEmitterType_2 = "Radiators" : re.FlueType_2 = "None" : re.BoilerFraction_2 = 0.2
+        Dim strXml As String = LodgementXml(Rate(re, fe, c, im, eu), re, fe, c, im, eu)
+        Dim strExtension As String = strXml.Substring(strXml.IndexOf("Extension<"))
+        Assert.Equal(6, Text.RegularExpressions.Regex.Matches(strExtension, "<[^/>]*SAP-Floor-Dimension>").Count)
+        Assert.Equal({"2"}, Text.RegularExpressions.Regex.Matches(strXml, "Boiler-Flue-Type>(\d)<").Cast(Of Text.RegularExpressions.Match).Select(Function(m) m.Groups(1).Value).ToArray())
+    End Sub
+
     ' The certificate's addenda come from ED_Addenda in the certificate's language.
     <Fact>
     Public Sub AddendaTextsComeInTheCertificatesLanguage()
