@@ -238,8 +238,8 @@ Partial Public Class SAP2009Outputs
 
             If fValidCode AndAlso sqlOpenDR(drPC, strTableList, , strFilterList, , 0, 1) Then
                 Try
-                    strUPRN = CStr(drPC("UPRN"))
-                    strAddress = CStr(drPC("Address1"))
+                    strUPRN = NullToZLS(drPC("UPRN"), "")
+                    strAddress = NullToZLS(drPC("Address1"), "")
                     ' Only the address parts that are present are appended, each joined with ", ", so
                     ' missing parts leave no empty separators.
                     If Not IsDBNull(drPC("Address2")) AndAlso drPC("Address2") <> Nothing Then
