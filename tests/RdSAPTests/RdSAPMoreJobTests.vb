@@ -30,18 +30,19 @@ Public Class RdSAP2009AltazoJobTests
     End Sub
 
     ' A measure's list of affected dwellings (the form's View list) shows a property whose address
-    ' leaves some parts empty (NULL) with the parts it has.
+    ' leaves some parts empty (NULL) with the parts it has, and one with no address by its UPRN.
     <Fact>
     Public Sub PropertyListShowsAnAddressWithEmptyParts()
         Dim objOutputs As New SAP2009Outputs
-        Assert.True(objOutputs.sqlOpenConnection() AndAlso objOutputs.sqlExecuteCommand("insert into [Surveys - Properties] ([PropertyCode], [UPRN], [Address1], [Town]) values (907301, 'CIH-1', '4 Mill Lane', 'York')"))
+        Assert.True(objOutputs.sqlOpenConnection() AndAlso objOutputs.sqlExecuteCommand("insert into [Surveys - Properties] ([PropertyCode], [UPRN], [Address1], [Town]) values (907301, 'CIH-1', '4 Mill Lane', 'York'), (907302, 'CIH-2', NULL, NULL)"))
         objOutputs.sqlCloseConnection()
         Dim strFile As String = IO.Path.Combine(IO.Path.GetTempPath(), "ciha-" & Guid.NewGuid().ToString("N") & ".pdf")
-        objOutputs.SaveALTAZO(strFile, SAP2009Outputs.sapOutputType.altazoOutputType_PropertyList, "Improvement Measure A (Loft insulation)", "907301|", "")
+        objOutputs.SaveALTAZO(strFile, SAP2009Outputs.sapOutputType.altazoOutputType_PropertyList, "Improvement Measure A (Loft insulation)", "907301|907302|", "")
         Dim strText As String = RdSAP2009JobTests.Text(strFile)
         IO.File.Delete(strFile)
         Assert.Contains("4 Mill Lane, York" & vbLf, strText)
         Assert.Contains("CIH-1", strText)
+        Assert.Contains("CIH-2", strText)
     End Sub
 End Class
 
