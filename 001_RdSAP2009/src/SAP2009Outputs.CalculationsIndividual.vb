@@ -76,7 +76,7 @@ Partial Public Class SAP2009Outputs
             ' This row tests only the secondary type, not the package condition. A package boiler
             ' with no secondary type therefore shows fraction 201 and fuel 215 without an
             ' efficiency row.
-            DrawValueC2("Efficiency of Secondary Heating System (%)", objCalc.intField208, FormatGasOilBoiler)
+            DrawValueC2("Efficiency of Secondary Heating System (%)", objCalc.intField208, "208")
         End If
         If objData.FixedAirConditioningPresent Then
             ' All cooling rows depend on FixedAirConditioningPresent: 209, 221, 248, 266 and
@@ -325,7 +325,7 @@ Partial Public Class SAP2009Outputs
         End If
 
         'Lighting
-        DrawValueC2("Electricity for Lighting", objCalc.dblField232, FormatCookerBoiler)
+        DrawValueC2("Electricity for Lighting", objCalc.dblField232, "232")
         NewLine()
 
         '233 - PV in Table 20
@@ -969,7 +969,7 @@ Partial Public Class SAP2009Outputs
             DrawStringY("Community Water Heating", aCol(1), XFontStyle.Underline)
 
             If objData.DHWonlySource = HeatSource_CHP Then
-                DrawValueC2("    Electrical Efficiency of CHP Unit", objCalc.dblField361_DHW, TypeHeatPump)
+                DrawValueC2("    Electrical Efficiency of CHP Unit", objCalc.dblField361_DHW, "361")
                 DrawValueC2("    Heat Efficiency of CHP Unit", objCalc.dblField362_DHW, "362")
 
                 DrawString("    Water Heated by CHP", aCol(1), , , False)
@@ -1363,7 +1363,7 @@ Partial Public Class SAP2009Outputs
                 DrawStringY("Community Water Heating", aCol(1), XFontStyle.Underline)
 
                 If objData.DHWonlySource = HeatSource_CHP Then
-                    DrawValueC2("    Electrical Efficiency of CHP Unit", objCalc.dblField361_DHW, TypeHeatPump)
+                    DrawValueC2("    Electrical Efficiency of CHP Unit", objCalc.dblField361_DHW, "361")
                     DrawValueC2("    Heat Efficiency of CHP Unit", objCalc.dblField362_DHW, "362")
 
                     DrawString("    Water Heated by CHP", aCol(1), , , False)
