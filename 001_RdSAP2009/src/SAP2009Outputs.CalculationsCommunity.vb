@@ -21,7 +21,7 @@ Partial Public Class SAP2009Outputs
         objDoc.Outlines.Add("9b. Energy Requirements - Community Heating Scheme", objPage, True)
         ' Option Compare Text is set for this file, so every test against "None" ignores letter
         ' case: "none" or "NONE" also hides the row.
-        If objData.SecondaryHeatingType <> "None" Then DrawValueC2("Fraction of Space Heat from Secondary System", objCalc.dblField301, TypeManufacturer2)
+        If objData.SecondaryHeatingType <> "None" Then DrawValueC2("Fraction of Space Heat from Secondary System", objCalc.dblField301, "301")
         DrawValueC2("Fraction of Space Heat from Community System", objCalc.dblField302, "302")
         ' Community source 1 is never tested against "None" and always gets a row. Sources 2 to 5
         ' print only when they are set, and their field suffixes b to e follow the source number.
@@ -101,7 +101,7 @@ Partial Public Class SAP2009Outputs
                 DrawValueC2("   Electricity Used for Heat Distribution (Water)", objCalc.dblField313_DHW, "313")
             ElseIf IsWH_ElectricImmersion(objData.HotWaterHeatingType) Or IsWH_Instantaneous(objData.HotWaterHeatingType) Then
                 DrawValueC2("Efficiency of Immersion or Instantaneous Water Heater (%)", objCalc.dblField311, "311")
-                DrawValueC2("Water Heated by Immersion or Instantaneous Heater", objCalc.dblField312, TypeFGHRS)
+                DrawValueC2("Water Heated by Immersion or Instantaneous Heater", objCalc.dblField312, "312")
             End If
         End If
 
@@ -608,7 +608,7 @@ Partial Public Class SAP2009Outputs
         ' sources below and uses efficiency 367a.
         If objData.CommunityHeatingSource1 = HeatSource_CHP Then
             DrawStringY("CO2 from CHP (Space and Water Heating)", aCol(1), XFontStyle.Underline, 8, False)
-            DrawValueC2("   Electrical Efficiency of CHP Unit", objCalc.dblField361, TypeHeatPump)
+            DrawValueC2("   Electrical Efficiency of CHP Unit", objCalc.dblField361, "361")
             DrawValueC2("   Heat Efficiency of CHP Unit", objCalc.dblField362, "362")
             DrawString("   Space Heating from CHP", aCol(1), XFontStyle.Regular, 8, False)
             ' Fuel input is the heat delivered divided by the heat efficiency, taken as a
@@ -701,7 +701,7 @@ Partial Public Class SAP2009Outputs
             NewLine()
             DrawStringY("Community Water Heating", aCol(1), XFontStyle.Underline, 8, False)
             If objData.DHWonlySource = HeatSource_CHP Then
-                DrawValueC2("    Electrical Efficiency of CHP Unit", objCalc.dblField361_DHW, TypeHeatPump)
+                DrawValueC2("    Electrical Efficiency of CHP Unit", objCalc.dblField361_DHW, "361")
                 DrawValueC2("    Heat Efficiency of CHP Unit", objCalc.dblField362_DHW, "362")
                 DrawString("    Water Heated by CHP", aCol(1), CType(-1, XFontStyle), 8, False)
                 ' This is the same arithmetic as the space heating CHP rows, applied to the _DHW
@@ -968,7 +968,7 @@ Partial Public Class SAP2009Outputs
             ' place of emission factors. Keep the two blocks in step.
             If objData.CommunityHeatingSource1 = HeatSource_CHP Then
                 DrawStringY("Primary Energy for CHP (Space and Water Heating)", aCol(1), XFontStyle.Underline, 8, False)
-                DrawValueC2("   Electrical Efficiency of CHP Unit", objCalc.dblField361, TypeHeatPump)
+                DrawValueC2("   Electrical Efficiency of CHP Unit", objCalc.dblField361, "361")
                 DrawValueC2("   Heat Efficiency of CHP Unit", objCalc.dblField362, "362")
                 DrawString("   Space Heating from CHP", aCol(1), XFontStyle.Regular, 8, False)
                 ' This is the same fuel input as in section 12b: 307a times 100 over 362. 362 must
@@ -1051,7 +1051,7 @@ Partial Public Class SAP2009Outputs
                 NewLine()
                 DrawStringY("Community Water Heating", aCol(1), XFontStyle.Underline, 8, False)
                 If objData.DHWonlySource = HeatSource_CHP Then
-                    DrawValueC2("    Electrical Efficiency of CHP Unit", objCalc.dblField361_DHW, TypeHeatPump)
+                    DrawValueC2("    Electrical Efficiency of CHP Unit", objCalc.dblField361_DHW, "361")
                     DrawValueC2("    Heat Efficiency of CHP Unit", objCalc.dblField362_DHW, "362")
                     DrawString("    Water Heated by CHP", aCol(1), CType(-1, XFontStyle), 8, False)
                     DrawString(RoundSAP(objCalc.dblField310a_DHW * 100 / objCalc.dblField362_DHW), aCol(2), CType(-1, XFontStyle), 8, False)
