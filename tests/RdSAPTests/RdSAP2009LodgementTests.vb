@@ -76,14 +76,14 @@ Public Class RdSAP2009LodgementTests
     End Sub
 
     ' The lodgement XML of the rated dwelling with disclosure code 3, as the program writes it.
-    Private Shared Function LodgementXml(calc As RdSAP2009Calculations, ByRef re As RdSAP2009Data, ByRef fe As SAP2009Calculations.SAP2009Data, ByRef c As SAP2009Calculations.SAP2009Calc, ByRef im As SAP2009Calculations.SAP2009Improvements, ByRef eu As SAP2009Calculations.SAP2009EnergyUse) As String
+    Private Shared Function LodgementXml(calc As RdSAP2009Calculations, ByRef re As RdSAP2009Data, ByRef fe As SAP2009Calculations.SAP2009Data, ByRef c As SAP2009Calculations.SAP2009Calc, ByRef im As SAP2009Calculations.SAP2009Improvements, ByRef eu As SAP2009Calculations.SAP2009EnergyUse, Optional strFile As String = Nothing) As String
         Dim eb As New SAP2009Calculations.SAP2009EnergyBanding
         calc.RDCalculateEnergyBanding(re, fe, c, eb)
         re.RPD = 3 : fe.RPD = re.RPD : fe.SurveyDate = "01/03/2010"
         Dim project As New SAP2009Calculations.SAP2009Project
         project.UPRN = "1000000001" : project.Address1 = "3 Mill Lane" : project.CertificateDate = #3/2/2010#
         Dim general As New SAP2009General, ud = general.GetUserDetails()
-        Dim strFile As String = IO.Path.GetTempFileName()
+        If strFile Is Nothing Then strFile = IO.Path.GetTempFileName()
         Call New SAP2009Outputs().SaveXMLRDSAP(strFile, project, fe, c, eb, eu, im, New SAP2009Calculations.SAP2009HeatDemand, re, New SAP2009Outputs.SAP2009Recommendations(im, re),
                                                general.GetSchemeDetails(ud.CertificateNumber), ud, RdSAP2009EPCHelper.LoadRelatedPartyDisclosure(re), RdSAP2009EPCHelper.LoadAddendaItemText(re))
         LodgementXml = IO.File.ReadAllText(strFile)
@@ -132,6 +132,18 @@ Public Class RdSAP2009LodgementTests
         Dim strExtension As String = strXml.Substring(strXml.IndexOf("Extension<"))
         Assert.Equal(6, Text.RegularExpressions.Regex.Matches(strExtension, "<[^/>]*SAP-Floor-Dimension>").Count)
         Assert.Equal({"2"}, Text.RegularExpressions.Regex.Matches(strXml, "Boiler-Flue-Type>(\d)<").Cast(Of Text.RegularExpressions.Match).Select(Function(m) m.Groups(1).Value).ToArray())
+    End Sub
+
+    ' A survey whose transaction type was left unset cannot be lodged: the XML stops at that element
+    ' and leaves no part-written file behind.
+    <Fact>
+    Public Sub LodgementXmlThatFailsLeavesNoFile()
+        Dim re = SavedDwelling(), fe As SAP2009Calculations.SAP2009Data = Nothing, c As SAP2009Calculations.SAP2009Calc = Nothing
+        Dim im As SAP2009Calculations.SAP2009Improvements = Nothing, eu As SAP2009Calculations.SAP2009EnergyUse = Nothing
+        re.TransactionType = SAP2009Calculations.s_NA
+        Dim calc = Rate(re, fe, c, im, eu), strFile As String = IO.Path.GetTempFileName()
+        Assert.Contains("transactiontype", Assert.ThrowsAny(Of Exception)(Function() LodgementXml(calc, re, fe, c, im, eu, strFile)).Message)
+        Assert.False(IO.File.Exists(strFile))
     End Sub
 
     ' The certificate's addenda come from ED_Addenda in the certificate's language.
