@@ -369,6 +369,11 @@ Partial Public Class SAP2005Calculations
         Dim strSource As String
         Dim strFind As String
         Dim fSuccess As Boolean
+        ' The lookups and the Format* lists below append numbers with &, which follows the current
+        ' culture; the invariant culture keeps 45.2 from becoming 45,2 and breaking the SQL.
+        Dim savedCulture As System.Globalization.CultureInfo = System.Threading.Thread.CurrentThread.CurrentCulture
+        System.Threading.Thread.CurrentThread.CurrentCulture = System.Globalization.CultureInfo.InvariantCulture
+        Try
 
 
         strSource = "Surveys - Energy Survey - Data Reduced"
@@ -517,6 +522,9 @@ Partial Public Class SAP2005Calculations
 
         End If
         Call sqlCloseConnection()
+        Finally
+            System.Threading.Thread.CurrentThread.CurrentCulture = savedCulture
+        End Try
 
         ' The result reflects reading and calculating only. The outcome of the appends and updates
         ' is not checked.
