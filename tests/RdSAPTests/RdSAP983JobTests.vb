@@ -42,6 +42,22 @@ Public Class RdSAP983JobTests
         Assert.Equal({"Walls", "Cavity wall, as built, no insulation (assumed)", "Poor", "Poor"}, {eb.Element1_1, eb.Description1_1, eb.CostBand1_1, eb.CO2Band1_1})
     End Sub
 
+    ' An extension's room in roof is banded on its own walls and ceiling: uninsulated walls
+    ' (U 2.3) beside a 250 mm ceiling (U 0.16) average Poor; its plain roof (U 1.5) plays no part.
+    <Fact>
+    Public Sub ExtensionRoomInRoofIsBandedOnItsOwnWalls()
+        Dim calc As New SAP2005Calculations(objDatabase.ConnectionString)
+        Dim re As SAP2005Calculations.SAP2005DataReduced = RdSAP983DatabaseTests.House(), rd As New SAP2005Calculations.SAP2005Data, ri As New SAP2005Calculations.PhaseOutputs
+        re.AgeBandExtension = "C" : re.NoOfStoreysExtension = 1 : re.GroundFloorAreaExtension = 30 : re.GroundFloorHeightExtension = 2.4 : re.GroundFloorPerimeterExtension = 16
+        re.WallConstructionExtension = "Cavity" : re.WallInsulationExtension = "As Built" : re.GroundFloorConstructionExtension = "Solid" : re.GroundFloorInsulationExtension = "As Built"
+        re.RoofConstructionExtension = "Pitched (Slates or Tiles)" : re.RoofInsulationTypeExtension = "Between Joists" : re.RoofInsulationThicknessExtension = "12mm"
+        re.AgeBandRoofExtension = "C" : re.RoofFloorAreaExtension = 25 : re.RoomsInRoofInsulationTypeExtension = "Flat Ceiling Only" : re.RoomsInRoofInsulationThicknessExtension = "250mm"
+        Assert.True(calc.CalculateRDSAP2005(re, rd, ri), calc.ErrorMessage)
+        Dim eb As New SAP2005Calculations.SAP2005Elements
+        Assert.True(calc.CreateElementBands(re, rd, ri, eb), calc.ErrorMessage)
+        Assert.Equal({"Roof room(s), ceiling insulated", "Poor"}, {eb.Description2_2, eb.CostBand2_2})
+    End Sub
+
     ' The EPC's estimates in the units it shows them.
     <Fact>
     Public Sub EstimatesGiveTonnesAndYearlyCosts()
