@@ -47,6 +47,32 @@ Public Class RdSAP983FlatTests
         Assert.True(CInt(objReduced) > CInt(objSAP))
     End Sub
 
+    ' Under a comma-decimal culture the batch still rates and saves: the first run appends the
+    ' calculation row, the second updates it, and both store the point-decimal rating.
+    <Fact>
+    Public Sub BatchByPropertyCodeSavesUnderACommaCulture()
+        Dim calc As New SAP2005Calculations(objDatabase.ConnectionString)
+        Dim re As SAP2005Calculations.SAP2005DataReduced = RdSAP983DatabaseTests.House(), rd As New SAP2005Calculations.SAP2005Data, ri As New SAP2005Calculations.PhaseOutputs
+        Assert.True(calc.CalculateRDSAP2005(re, rd, ri), calc.ErrorMessage)
+        re = RdSAP983DatabaseTests.House() : re.PropertyCode = 900102
+        calc.sqlOpenConnection()
+        calc.sqlAppend("Surveys - Energy Survey - Data Reduced", calc.FormatReducedEnergyFieldNames(), calc.FormatReducedEnergyFieldValues(re))
+        calc.sqlCloseConnection()
+        Dim objCulture As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("de-DE")
+        Try
+            Assert.True(calc.CalculateRDSAP2005_PropertyCode(900102), calc.ErrorMessage)
+            Assert.True(calc.CalculateRDSAP2005_PropertyCode(900102), calc.ErrorMessage)
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = objCulture
+        End Try
+        Dim objSAP As Object = Nothing
+        calc.sqlOpenConnection()
+        calc.sqlFindField("Surveys - Energy Survey - Calculations", "SAPValue", objSAP, "PropertyCode = 900102")
+        calc.sqlCloseConnection()
+        Assert.Equal(rd.SAPValue, CDbl(objSAP), 6)
+    End Sub
+
     ' A dwelling that passes the zero-carbon test reaches Code for Sustainable Homes level 6.
     <Fact>
     Public Sub ZeroCarbonDwellingReachesLevelSix()
