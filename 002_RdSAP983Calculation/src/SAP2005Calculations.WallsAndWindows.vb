@@ -116,10 +116,10 @@ Partial Public Class SAP2005Calculations
         Dim strCriteria As String
 
         ' Cavity walls with internal or external insulation are looked up as Filled Cavity, and
-        ' Unknown insulation is looked up as As Built. RDCalculateWallUValue applies the same
-        ' mapping, so change both together.
+        ' Unknown insulation, or the "Not Applicable" a timber frame wall is saved with, is looked
+        ' up as As Built. RDCalculateWallUValue applies the same mapping, so change both together.
         If strWallConstruction = "Cavity" And (strWallInsulation = "Internal" Or strWallInsulation = "External") Then strWallInsulation = "Filled Cavity"
-        If strWallInsulation = "Unknown" Then strWallInsulation = "As Built"
+        If strWallInsulation = "Unknown" Or strWallInsulation = s_NA Then strWallInsulation = "As Built"
 
         strTable = "983 RdSAP2005-RDSAP - Wall Thickness"
         ' The column is chosen by age band letter, so the band must match a column name in the
@@ -161,7 +161,7 @@ Partial Public Class SAP2005Calculations
         Dim strCriteria As String
 
         If strWallConstruction = "Cavity" And (strWallInsulation = "Internal" Or strWallInsulation = "External") Then strWallInsulation = "Filled Cavity"
-        If strWallInsulation = "Unknown" Then strWallInsulation = "As Built"
+        If strWallInsulation = "Unknown" Or strWallInsulation = s_NA Then strWallInsulation = "As Built"
 
         strTable = "983 RdSAP2005-RDSAP - Wall U-Values"
         strColumn = "AgeBand" & strAgeBand
