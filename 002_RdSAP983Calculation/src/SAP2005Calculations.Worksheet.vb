@@ -16,6 +16,11 @@ Partial Public Class SAP2005Calculations
         Dim CO2 As New CO2Record
         Dim fOK As Boolean = True
         Dim dblTFA, dblVolume As Double
+        ' The lookups put numbers into their filters as text; the invariant culture gives them a
+        ' "." decimal separator whatever the machine's regional settings.
+        Dim savedCulture As System.Globalization.CultureInfo = System.Threading.Thread.CurrentThread.CurrentCulture
+        System.Threading.Thread.CurrentThread.CurrentCulture = System.Globalization.CultureInfo.InvariantCulture
+        Try
 
         C.PropertyCode = pCalculations.PropertyCode
         C.EnergyCode = pCalculations.EnergyCode
@@ -272,6 +277,9 @@ Partial Public Class SAP2005Calculations
         If fOK Then fOK = CalculateSAP_Overheating(pData, C)
 
         Return FinishSAP2005(pCalculations, C, fOK, fShowErrorMessage)
+        Finally
+            System.Threading.Thread.CurrentThread.CurrentCulture = savedCulture
+        End Try
     End Function
 
     ''' <summary>
