@@ -114,4 +114,15 @@ Public Class RdSAP983DatabaseTests
         Assert.Equal({0.6, 0.45, 0.45}, wallU.ToArray())
         Assert.NotEqual(sap(0), sap(1))
     End Sub
+
+    ' The form saves the whole age band text ("C] 1930-1949"): a 1930s solid floor has its
+    ' underfloor heating pipes in the concrete slab (RdSAP 9.83's rule by the band's letter).
+    <Fact>
+    Public Sub UnderfloorPipesFollowTheSavedAgeBand()
+        Dim calc As New SAP2005Calculations(objDatabase.ConnectionString)
+        Dim re As SAP2005Calculations.SAP2005DataReduced = House(), rd As New SAP2005Calculations.SAP2005Data, ri As New SAP2005Calculations.PhaseOutputs
+        re.AgeBandMain = "C] 1930-1949" : re.PrimaryHeatingEmitterType = "Underfloor" : re.GroundFloorConstruction = "Solid"
+        Assert.True(calc.CalculateRDSAP2005(re, rd, ri), calc.ErrorMessage)
+        Assert.Equal("Pipes in concrete slab", rd.UnderfloorHeatingType)
+    End Sub
 End Class
