@@ -125,4 +125,15 @@ Public Class RdSAP983DatabaseTests
         Assert.True(calc.CalculateRDSAP2005(re, rd, ri), calc.ErrorMessage)
         Assert.Equal("Pipes in concrete slab", rd.UnderfloorHeatingType)
     End Sub
+
+    ' A timber frame wall is saved with insulation "Not Applicable" (the form offers no other);
+    ' it takes the table's As Built U-value, not 0.
+    <Fact>
+    Public Sub TimberFrameWallTakesItsAsBuiltUValue()
+        Dim calc As New SAP2005Calculations(objDatabase.ConnectionString)
+        Dim re As SAP2005Calculations.SAP2005DataReduced = House(), rd As New SAP2005Calculations.SAP2005Data, ri As New SAP2005Calculations.PhaseOutputs
+        re.WallConstructionMain = "Timber Frame" : re.WallInsulationMain = "Not Applicable"
+        Assert.True(calc.CalculateRDSAP2005(re, rd, ri), calc.ErrorMessage)
+        Assert.Equal(1.9, rd.WallType1UValue)
+    End Sub
 End Class
