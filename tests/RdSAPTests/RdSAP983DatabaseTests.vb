@@ -136,4 +136,23 @@ Public Class RdSAP983DatabaseTests
         Assert.True(calc.CalculateRDSAP2005(re, rd, ri), calc.ErrorMessage)
         Assert.Equal(1.9, rd.WallType1UValue)
     End Sub
+
+    ' A machine whose culture writes "2,5" rates the house as a British one does.
+    <Fact>
+    Public Sub CommaDecimalCultureRatesAsTheBritishOne()
+        Dim sap As New List(Of Double)
+        Dim savedCulture As System.Globalization.CultureInfo = System.Threading.Thread.CurrentThread.CurrentCulture
+        Try
+            For Each strCulture As String In {"en-GB", "de-DE"}
+                System.Threading.Thread.CurrentThread.CurrentCulture = New System.Globalization.CultureInfo(strCulture)
+                Dim calc As New SAP2005Calculations(objDatabase.ConnectionString)
+                Dim re As SAP2005Calculations.SAP2005DataReduced = House(), rd As New SAP2005Calculations.SAP2005Data, ri As New SAP2005Calculations.PhaseOutputs
+                Assert.True(calc.CalculateRDSAP2005(re, rd, ri), calc.ErrorMessage)
+                sap.Add(ri.SAPValue)
+            Next
+        Finally
+            System.Threading.Thread.CurrentThread.CurrentCulture = savedCulture
+        End Try
+        Assert.Equal(sap(0), sap(1))
+    End Sub
 End Class
