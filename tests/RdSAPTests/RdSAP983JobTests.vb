@@ -86,6 +86,19 @@ Public Class RdSAP983JobTests
         End Using
     End Sub
 
+    ' Hot water from electric secondary heaters on a 24-hour main tariff is charged as the
+    ' secondary heating is: at the 24-hour heating tariff.
+    <Fact>
+    Public Sub WaterFromSecondaryHeatersTakesTheSecondaryFuel()
+        Dim calc As New SAP2005Calculations(objDatabase.ConnectionString)
+        Dim re As SAP2005Calculations.SAP2005DataReduced = RdSAP983DatabaseTests.House()
+        re.PrimaryHeatingType2 = "Electricity (24-hour)" : re.SecondaryHeatingType1 = "Electricity" : re.WaterHeatingType = "From secondary heating system"
+        calc.sqlOpenConnection()
+        calc.InsertHeatingCodes(re)
+        calc.sqlCloseConnection()
+        Assert.Equal({"Electricity (24 hour heating tariff)", "35"}, {re.WaterHeatingFuel, CStr(re.FuelCodeWater)})
+    End Sub
+
     ' TER, DER and the Code for Sustainable Homes reduction for the rated house.
     <Fact>
     Public Sub TargetAndDwellingEmissionRatesGiveTheCodeReduction()
