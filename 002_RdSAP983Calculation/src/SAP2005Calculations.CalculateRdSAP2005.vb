@@ -3523,9 +3523,9 @@ Partial Public Class SAP2005Calculations
             If pReducedData.ConservatoryType = "Not Separated" Then
                 dblJointsAndGaps = dblJointsAndGaps + pData.ConservatoryWallArea + pData.ConservatoryRoofArea
             End If
-            ' And binds tighter than Or here. On the typical path, or with multiple glazing, the glazed
-            ' split is recomputed from the percentage.
-            If Not (pReducedData.WindowAreaMain = "Much Less than Typical") And Not (pReducedData.WindowAreaMain = "Much Greater than Typical") Or pReducedData.DoubleGlazingMultipleMain Then
+            ' Only on the typical-area window path is the glazed split computed from the percentage;
+            ' itemised windows keep the split summed from their types above.
+            If Not (pReducedData.WindowAreaMain = "Much Less than Typical") And Not (pReducedData.WindowAreaMain = "Much Greater than Typical") And Not pReducedData.DoubleGlazingMultipleMain Then
                 If pReducedData.DoubleGlazingPercentageMain > 0 Then dblDoubleGlazedArea = (pReducedData.DoubleGlazingPercentageMain / 100) * dblTotalWindowArea
                 If pReducedData.DoubleGlazingPercentageMain < MAXIMUM_SAP Then dblSingleGlazedArea = (MAXIMUM_SAP - pReducedData.DoubleGlazingPercentageMain) / 100 * dblTotalWindowArea
             End If
