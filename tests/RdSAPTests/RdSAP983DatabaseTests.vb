@@ -137,6 +137,19 @@ Public Class RdSAP983DatabaseTests
         Assert.Equal(1.9, rd.WallType1UValue)
     End Sub
 
+    ' With multiple glazing types the windows are itemised (the form holds the glazed percentage
+    ' at 0): two double-glazed windows make the house 100% double and 0% single glazed.
+    <Fact>
+    Public Sub ItemisedMultipleGlazingKeepsItsGlazedSplit()
+        Dim calc As New SAP2005Calculations(objDatabase.ConnectionString)
+        Dim re As SAP2005Calculations.SAP2005DataReduced = House(), rd As New SAP2005Calculations.SAP2005Data, ri As New SAP2005Calculations.PhaseOutputs
+        re.DoubleGlazingMultipleMain = True : re.DoubleGlazingPercentageMain = 0 : re.DoubleGlazingInstalledMain = "Not Applicable"
+        re.WindowLocation1 = "Main Property" : re.WindowType1 = "B] Double, 2002 or Later" : re.WindowArea1 = 10
+        re.WindowLocation2 = "Main Property" : re.WindowType2 = "C] Double, Unknown Date" : re.WindowArea2 = 5
+        Assert.True(calc.CalculateRDSAP2005(re, rd, ri), calc.ErrorMessage)
+        Assert.Equal({100.0, 0.0}, {re._DGPercentage, re._SGPercentage})
+    End Sub
+
     ' A machine whose culture writes "2,5" rates the house as a British one does.
     <Fact>
     Public Sub CommaDecimalCultureRatesAsTheBritishOne()
