@@ -10,12 +10,11 @@ Partial Public Class SAP2005Calculations
     ''' dbl or int prefix; the database columns must carry exactly these names.
     ''' </summary>
     Public Function FormatCalculationFields(ByVal Calculations As SAP2005Calculations.PhaseOutputs) As String
+        ' Numbers are appended with &, in the current culture; the only caller,
+        ' CalculateRDSAP2005_PropertyCode, runs under the invariant culture, so they keep a ".".
         ' Starting from Nothing does no harm, because VB treats Nothing as an empty string in &
         ' concatenation. After the first append the text begins with "SAPValue = ".
         Dim tmpText As String = Nothing
-        Dim savedCulture As System.Globalization.CultureInfo = System.Threading.Thread.CurrentThread.CurrentCulture
-        System.Threading.Thread.CurrentThread.CurrentCulture = System.Globalization.CultureInfo.InvariantCulture
-        Try
 
         ' The first pair has no leading comma and every later pair starts with ", ". A new column
         ' must follow that pattern, and this line must stay first, or the text would begin or end
@@ -765,9 +764,6 @@ Partial Public Class SAP2005Calculations
         ' The returned text ends with the last value and has no trailing comma. The caller can
         ' append a WHERE clause directly after it once the SET keyword has been placed in front.
         Return tmpText
-        Finally
-            System.Threading.Thread.CurrentThread.CurrentCulture = savedCulture
-        End Try
     End Function
 
 End Class

@@ -211,10 +211,10 @@ Partial Public Class SAP2005Calculations
 
             strSQL = "983 RdSAP2005-SAP - IT High Internal Temperature"
             strField = "Band"
-            ' Both bounds are inclusive. P6 is formatted with the invariant culture so the filter
-            ' always uses a "." decimal separator. If no row matches, ITBand is set to Nothing
-            ' rather than an empty string.
-            strFilter = "MinimumTemperature <= " & Calculations.dblP6.ToString(System.Globalization.CultureInfo.InvariantCulture) & " AND MaximumTemperature >= " & Calculations.dblP6.ToString(System.Globalization.CultureInfo.InvariantCulture)
+            ' Both bounds are inclusive. CStr follows the current culture, which CalculateSAP2005
+            ' sets to the invariant one, so P6 is written with a "." decimal separator. If no row
+            ' matches, ITBand is set to Nothing rather than an empty string.
+            strFilter = "MinimumTemperature <= " & CStr(Calculations.dblP6) & " AND MaximumTemperature >= " & CStr(Calculations.dblP6)
             If sqlFindField(strSQL, strField, varLookup, strFilter, Nothing) Then
                 Calculations.ITBand = NullToZLS(varLookup)
             Else
