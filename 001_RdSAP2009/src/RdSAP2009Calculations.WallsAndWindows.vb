@@ -136,7 +136,7 @@ Partial Public Class RdSAP2009Calculations
 
         ElseIf strWindowType = "F" Then
             objWindow.ConstructionCode = lngGlazingCodeTripleGlazedUPVC
-            objWindow.UValue = CDbl(IIf(fRooflight, 2.0, SAP_MINIMUM_FLOOR_HEIGHT))
+            objWindow.UValue = CDbl(IIf(fRooflight, 2.0, 1.8))
             objWindow.GValue = 0.68
             fTripleGlazed = True
         End If
