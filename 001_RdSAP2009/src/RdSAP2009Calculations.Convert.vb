@@ -195,7 +195,7 @@ Partial Public Class RdSAP2009Calculations
             Dim aRoof() As Boolean = {r.Rooflight1, r.Rooflight2, r.Rooflight3, r.Rooflight4, r.Rooflight5, r.Rooflight6, r.Rooflight7, r.Rooflight8, r.Rooflight9, r.Rooflight10, r.Rooflight11, r.Rooflight12}
             For w As Integer = 0 To 11
                 If aAreas(w) <= 0 Then Continue For
-                RDAddWindowNonTypical(objData, intIndex, "Window " & (w + 1), aTypes(w), aRoof(w), aAreas(w), fTriple, fDouble, fSecondary, dblDGArea, dblSGArea, dblAU)
+                RDAddWindowNonTypical(objData, intIndex, "Window " & (w + 1), Left(aTypes(w), 1), aRoof(w), aAreas(w), fTriple, fDouble, fSecondary, dblDGArea, dblSGArea, dblAU)
                 ' RDAdjustRoofArea finds each roof light through its window index.
                 Select Case w
                     Case 0 : intWindow1Index = intIndex

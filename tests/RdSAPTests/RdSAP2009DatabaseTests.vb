@@ -73,6 +73,20 @@ Public Class RdSAP2009DatabaseTests
         Assert.Equal(rLetter.SAPrating, rText.SAPrating)
     End Sub
 
+    ' The edit form stores a window's glazing type as its list text ("F] Triple"); the window loses
+    ' heat as glazing type F, at triple glazing's U-value of 1.8.
+    <Fact>
+    Public Sub WindowGlazingListTextRatesAsItsLetter()
+        Dim calc As New RdSAP2009Calculations
+        Dim r = Dwelling(True)
+        r.WindowAreaMain = "Much Less than Typical" : r.WindowLocation1 = "Main Property" : r.WindowType1 = "F] Triple" : r.WindowArea1 = 10
+        Dim fe As SAP2009Calculations.SAP2009Data = Nothing, c As SAP2009Calculations.SAP2009Calc = Nothing
+        calc.CalculateRDSAP2009_Initialise2()
+        Assert.True(calc.CalculateRDSAP2009(r, fe, c, SAP2009Calculations.sapCalculationType.sapCalculationType_SAP, False), calc.ErrorMessage)
+        Dim w = fe.Openings.Single(Function(o) o.Name = "Window 1")
+        Assert.Equal({1.8, 10 * 1.8}, {w.UValue, w.Area * w.UValue})
+    End Sub
+
     ' Each dwelling is rated with the prices, boiler flags and wall tables of the shipped database,
     ' and its improvement measures follow its own walls and heating.
     <Fact>
