@@ -62,4 +62,18 @@ Public Class RdSAP2009MeasureTests
         Assert.Equal({SAP2009Calculations.s_NA, SAP2009Calculations.s_NA}, {im.C_Status, im.F_Status})
     End Sub
 
+    ' Gas room heaters in one room of five, with no secondary system recorded: portable electric
+    ' heaters are assumed and, heating most of the dwelling, become the main system, fuel and all;
+    ' the gas heaters become the secondary system.
+    <Fact>
+    Public Sub SwitchedHeatingTakesTheSecondaryFuel()
+        Dim r As New RdSAP2009Data
+        r.NoOfRooms = 5 : r.NoOfHeatedRooms = 1 : r.PrimaryHeatingType1 = "Individual heating system" : r.PrimaryHeatingType2 = "Gas"
+        r.PrimaryHeatingType3 = "Gas fired room htrs" : r.PrimaryHeatingGroup = 6 : r.HeatingCodePrimary = 602 : r.FuelCodePrimary = 1 : r.SecondaryHeatingType1 = "None"
+        Dim fMain As Boolean = False, fSecondary As Boolean = False
+        Dim calc As New RdSAP2009Calculations
+        calc.SwitchHeatingSystemsElements(r, Nothing, Nothing, fMain, fSecondary)
+        Assert.Equal({693L, 30L, 602L, 1L}, {r.HeatingCodePrimary, r.FuelCodePrimary, r.HeatingCodeSecondary, r.FuelCodeSecondary})
+    End Sub
+
 End Class
