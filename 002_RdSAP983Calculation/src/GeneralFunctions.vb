@@ -354,8 +354,8 @@ Public Class GeneralFunctions
 
     End Function
     ''' <summary>
-    ''' The first value seeds the minimum even when it is zero: (5, 0, 3) gives 3 but (0, 5, 3)
-    ''' gives 0.
+    ''' A zero seed is replaced by the first non-zero value, so (0, 5, 3) gives 3 as (5, 0, 3)
+    ''' does; only all zeros give 0.
     ''' </summary>
     Public Function MinimumExcludeZero(ByVal ParamArray aValues() As Object) As Double
         Dim intItem As Integer
@@ -365,7 +365,7 @@ Public Class GeneralFunctions
         intSize = UBound(aValues)
         dblMinimum = aValues(0)
         For intItem = 1 To intSize
-            If aValues(intItem) < dblMinimum And aValues(intItem) <> 0 Then dblMinimum = aValues(intItem)
+            If aValues(intItem) <> 0 And (dblMinimum = 0 Or aValues(intItem) < dblMinimum) Then dblMinimum = aValues(intItem)
         Next
         Return dblMinimum
 

@@ -12,4 +12,11 @@ Public Class RdSAP983Tests
         Assert.Equal(2000.0, objSAP.InterPolate(14.0, 15.0, 13.0, 2000, 2200), 6)
     End Sub
 
+    ' Zeros are passed over wherever they stand, the first value included.
+    <Fact>
+    Public Sub MinimumExcludeZeroSkipsALeadingZero()
+        Assert.Equal(3.0, New GeneralFunctions().MinimumExcludeZero(0, 5, 3))
+        Assert.Equal(3.0, New GeneralFunctions().MinimumExcludeZero(5, 0, 3))
+    End Sub
+
 End Class
