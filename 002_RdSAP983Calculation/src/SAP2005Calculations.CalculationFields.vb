@@ -11,7 +11,7 @@ Partial Public Class SAP2005Calculations
     ''' </summary>
     Public Function FormatCalculationFields(ByVal Calculations As SAP2005Calculations.PhaseOutputs) As String
         ' Numbers are appended with &, in the current culture; the only caller,
-        ' CalculateRDSAP2005_PropertyCode, runs under the invariant culture, so they keep a ".".
+        ' CalculateRDSAP2005_PropertyCode, sets the invariant number format, so they keep a ".".
         ' Starting from Nothing does no harm, because VB treats Nothing as an empty string in &
         ' concatenation. After the first append the text begins with "SAPValue = ".
         Dim tmpText As String = Nothing

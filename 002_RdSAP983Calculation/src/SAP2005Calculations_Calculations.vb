@@ -307,6 +307,13 @@ Partial Public Class SAP2005Calculations
 
         fSuccessTest = True
         lngCount = 0
+        ' FormatReducedEnergyFields appends numbers with &; as in CalculateRDSAP2005_PropertyCode,
+        ' the invariant number format keeps 2.5 from becoming 2,5 and breaking the UPDATE.
+        Dim savedCulture As System.Globalization.CultureInfo = System.Threading.Thread.CurrentThread.CurrentCulture
+        Dim objCulture As System.Globalization.CultureInfo = CType(savedCulture.Clone(), System.Globalization.CultureInfo)
+        objCulture.NumberFormat = System.Globalization.CultureInfo.InvariantCulture.NumberFormat
+        System.Threading.Thread.CurrentThread.CurrentCulture = objCulture
+        Try
 
         fSuccess = sqlOpenConnection()
         ' Both connections must open before anything runs, because rows are updated while the
@@ -345,6 +352,9 @@ Partial Public Class SAP2005Calculations
         End If
         Call sqlCloseConnection2()
         Call sqlCloseConnection()
+        Finally
+            System.Threading.Thread.CurrentThread.CurrentCulture = savedCulture
+        End Try
 
         If fSuccess And fUpdateImprovements Then
             ' The count includes every row processed, whether or not its update succeeded. The
@@ -370,9 +380,12 @@ Partial Public Class SAP2005Calculations
         Dim strFind As String
         Dim fSuccess As Boolean
         ' The lookups and the Format* lists below append numbers with &, which follows the current
-        ' culture; the invariant culture keeps 45.2 from becoming 45,2 and breaking the SQL.
+        ' culture; the invariant number format keeps 45.2 from becoming 45,2 and breaking the SQL.
+        ' Dates keep the caller's culture, day first as sqlTime's style 103 reads them.
         Dim savedCulture As System.Globalization.CultureInfo = System.Threading.Thread.CurrentThread.CurrentCulture
-        System.Threading.Thread.CurrentThread.CurrentCulture = System.Globalization.CultureInfo.InvariantCulture
+        Dim objCulture As System.Globalization.CultureInfo = CType(savedCulture.Clone(), System.Globalization.CultureInfo)
+        objCulture.NumberFormat = System.Globalization.CultureInfo.InvariantCulture.NumberFormat
+        System.Threading.Thread.CurrentThread.CurrentCulture = objCulture
         Try
 
 

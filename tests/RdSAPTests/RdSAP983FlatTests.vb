@@ -73,6 +73,34 @@ Public Class RdSAP983FlatTests
         Assert.Equal(rd.SAPValue, CDbl(objSAP), 6)
     End Sub
 
+    ' Under a comma-decimal culture the heating codes of every saved survey are filled, and the
+    ' batch keeps the survey date (12 March) that its field lists write day first.
+    <Fact>
+    Public Sub BatchSavesUnderACommaCultureKeepTheSurveyDate()
+        Dim calc As New SAP2005Calculations(objDatabase.ConnectionString)
+        Dim re As SAP2005Calculations.SAP2005DataReduced = RdSAP983DatabaseTests.House()
+        re.PropertyCode = 900103 : re.SurveyDate = #3/12/2009#
+        Dim objCulture As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
+        Try
+            ' Saved as the program saves it, under the British culture.
+            Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("en-GB")
+            calc.sqlOpenConnection()
+            calc.sqlAppend("Surveys - Energy Survey - Data Reduced", calc.FormatReducedEnergyFieldNames(), calc.FormatReducedEnergyFieldValues(re))
+            calc.sqlCloseConnection()
+            Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("de-DE")
+            Assert.True(calc.InsertHeatingCodes_All(False), calc.ErrorMessage)
+            Assert.True(calc.CalculateRDSAP2005_PropertyCode(900103), calc.ErrorMessage)
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = objCulture
+        End Try
+        Dim objDate As Object = Nothing, objCode As Object = Nothing
+        calc.sqlOpenConnection()
+        calc.sqlFindField("Surveys - Energy Survey - Data Reduced", "SurveyDate", objDate, "PropertyCode = 900103")
+        calc.sqlFindField("Surveys - Energy Survey - Data Reduced", "HeatingCodePrimary", objCode, "PropertyCode = 900103")
+        calc.sqlCloseConnection()
+        Assert.Equal({"2009-03-12", "101"}, {CDate(objDate).ToString("yyyy-MM-dd"), CStr(objCode)})
+    End Sub
+
     ' A dwelling that passes the zero-carbon test reaches Code for Sustainable Homes level 6.
     <Fact>
     Public Sub ZeroCarbonDwellingReachesLevelSix()
