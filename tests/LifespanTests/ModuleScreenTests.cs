@@ -330,6 +330,18 @@ namespace LifespanTests
             }
         }
 
+        // A new visit gives back the key of the row it wrote.
+        [Fact]
+        public void NewCyclicalVisitGivesTheKeyOfItsRow()
+        {
+            using (var server = new SQLServer(database.ConnectionString))
+            {
+                int code = Property("M-31", server);
+                int key = new CyclicalDataDao().CreateCyclicalData(new CyclicalData { PropertyCode = code, Cost = 42, AttachedDocument = "", AttachedPhotograph = "" }, server);
+                Assert.Equal(code, new CyclicalDataDao().SelectCyclicalData(key, server)?.PropertyCode);
+            }
+        }
+
         // Copy a Property writes the property under the new UPRN with its surveys.
     }
 }

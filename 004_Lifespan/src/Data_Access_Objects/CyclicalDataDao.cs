@@ -144,15 +144,13 @@ namespace Lifespan.Data_Access_Objects
 		}
 		
 		/// <summary>
-		/// The insert statement selects no identity, so the value returned depends on what
-		/// ExecuteScalar gives back for a bare INSERT. It is not guaranteed to be the new row's
-		/// key.
+		/// Returns the new row's key, selected with @@IDENTITY after the insert.
 		/// </summary>
 		public int CreateCyclicalData(CyclicalData cyclicaldataIn, SQLServer server)
 		{
 		// Cost is concatenated with the current culture's number format. A culture that uses a
 		// decimal comma would change the SQL that gets built.
-		string csql = "insert into [Surveys - Maintenance - Cyclical Data] ([MaintenanceHeaderCode],[PropertyCode],[Cost],[IsCostOverridden],[ScheduledDate],[IsCompleted],[CompletedDate],[ContractorID],[AttachedDocument],[AttachedPhotograph]) values (" + cyclicaldataIn.MaintenanceHeaderCode + ", " + cyclicaldataIn.PropertyCode + ", " + cyclicaldataIn.Cost + ", " + SqlHelpers.ConvertBooleanToBit(cyclicaldataIn.IsCostOverridden) + ", " + SqlHelpers.ConvertDateSqlString(cyclicaldataIn.ScheduledDate) + ", " + SqlHelpers.ConvertBooleanToBit(cyclicaldataIn.IsCompleted) + ", " + SqlHelpers.ConvertDateSqlString(cyclicaldataIn.CompletedDate) + ", " + cyclicaldataIn.ContractorID + ", '" + SqlHelpers.SafeSqlLiteral(cyclicaldataIn.AttachedDocument) + "' , " + "'" + SqlHelpers.SafeSqlLiteral(cyclicaldataIn.AttachedPhotograph) + "' )";
+		string csql = "insert into [Surveys - Maintenance - Cyclical Data] ([MaintenanceHeaderCode],[PropertyCode],[Cost],[IsCostOverridden],[ScheduledDate],[IsCompleted],[CompletedDate],[ContractorID],[AttachedDocument],[AttachedPhotograph]) values (" + cyclicaldataIn.MaintenanceHeaderCode + ", " + cyclicaldataIn.PropertyCode + ", " + cyclicaldataIn.Cost + ", " + SqlHelpers.ConvertBooleanToBit(cyclicaldataIn.IsCostOverridden) + ", " + SqlHelpers.ConvertDateSqlString(cyclicaldataIn.ScheduledDate) + ", " + SqlHelpers.ConvertBooleanToBit(cyclicaldataIn.IsCompleted) + ", " + SqlHelpers.ConvertDateSqlString(cyclicaldataIn.CompletedDate) + ", " + cyclicaldataIn.ContractorID + ", '" + SqlHelpers.SafeSqlLiteral(cyclicaldataIn.AttachedDocument) + "' , " + "'" + SqlHelpers.SafeSqlLiteral(cyclicaldataIn.AttachedPhotograph) + "' ); SELECT @@IDENTITY;";
 			try
 			{
 				return System.Convert.ToInt32(server.ExecuteScalar(csql));
