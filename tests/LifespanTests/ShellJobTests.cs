@@ -141,6 +141,18 @@ namespace LifespanTests
             }
         }
 
+        // Editing one history entry of a property leaves its other entries as they were.
+        [Fact]
+        public void EditingOneHistoryEntryKeepsThePropertysOthers()
+        {
+            server.Execute("insert into [History Data] ([UPRN], [Date], [DataAfterChange]) values ('HE-1', convert(datetime, '01/02/2020 10:00:00', 103), 'Cost: 10')");
+            server.Execute("insert into [History Data] ([UPRN], [Date], [DataAfterChange]) values ('HE-1', convert(datetime, '02/02/2020 10:00:00', 103), 'Cost: 20')");
+            History first = new HistoryDao().SelectMultipleHistory("HE-1", server).Cast<History>().First(h => h.NewData == "Cost: 10");
+            first.NewData = "Cost: 15";
+            new HistoryDao().UpdateHistory(first, server);
+            Assert.Equal(new[] { "Cost: 15", "Cost: 20" }, new HistoryDao().SelectMultipleHistory("HE-1", server).Cast<History>().Select(h => h.NewData).OrderBy(d => d));
+        }
+
         [Fact]
         public void RatesUpliftRaisesTheCostsOfTheChosenSurveyType()
         {

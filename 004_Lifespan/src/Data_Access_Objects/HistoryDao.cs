@@ -130,8 +130,8 @@ namespace Lifespan.Data_Access_Objects
         #region Update Functions
 
         /// <summary>
-        /// The WHERE clause matches on UPRN alone, so every history row for that property is
-        /// overwritten with the same values.
+        /// The table has no key: the entry is found by its UPRN and the Date it was logged with
+        /// (historyIn.Date as read), so the property's other history rows are left as they are.
         /// </summary>
         public void UpdateHistory(History historyIn, SQLServer server)
         {
@@ -144,11 +144,11 @@ namespace Lifespan.Data_Access_Objects
             "' , [Date] = " + SqlHelpers.ConvertDateSqlString(System.DateTime.Now) + ", [LifespanUserName] = '" + SqlHelpers.SafeSqlLiteral(SystemSettings.SQLUsername) +
             "' , [NetworkUserName] = '" + SqlHelpers.SafeSqlLiteral(System.Environment.UserName) + "' , [NetworkComputerName] = '" + SqlHelpers.SafeSqlLiteral(System.Environment.MachineName) +
             "' , [Action] = '" + SqlHelpers.SafeSqlLiteral(historyIn.Action) + "' , [ProcedureName] = '" + SqlHelpers.SafeSqlLiteral(historyIn.ProcedureName) +
-            "' , [DataBeforeChange] = '" + SqlHelpers.SafeSqlLiteral(historyIn.OldData) + "' , [DataAfterChange] = '" + SqlHelpers.SafeSqlLiteral(historyIn.NewData) + "'  where [UPRN] = '" + SqlHelpers.SafeSqlLiteral(historyIn.UPRN) + "';";
+            "' , [DataBeforeChange] = '" + SqlHelpers.SafeSqlLiteral(historyIn.OldData) + "' , [DataAfterChange] = '" + SqlHelpers.SafeSqlLiteral(historyIn.NewData) + "'  where [UPRN] = '" + SqlHelpers.SafeSqlLiteral(historyIn.UPRN) + "' and [Date] = @Date;";
             // Try to update History data
             try
             {
-                server.Execute(sqlString);
+                server.Execute(sqlString, new System.Data.SqlClient.SqlParameter("@Date", (object)historyIn.Date ?? System.DBNull.Value));
             }
             catch (System.Exception e)
             {
