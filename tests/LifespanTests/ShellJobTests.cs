@@ -439,6 +439,18 @@ namespace LifespanTests
             Assert.Equal(new[] { 6, 4 }, new[] { Saved().FinancialDay, Saved().FinancialMonth });
         }
 
+        // A financial year day that cannot be written (the connection lost) fails the save and is not kept as if saved.
+        [Fact]
+        public void FinancialYearThatCannotBeWrittenIsNotKept()
+        {
+            var settings = Saved();
+            int day = settings.FinancialDay == 6 ? 7 : 6;
+            typeof(SystemOrganisationSettings).GetField("server", BindingFlags.NonPublic | BindingFlags.Instance)
+                .SetValue(settings, new SQLServer("Data Source=127.0.0.1,1;user=lifespan;pwd=x;Initial Catalog=lsTest;Pooling=false;Connect Timeout=1;"));
+            Assert.ThrowsAny<Exception>(() => settings.FinancialDay = day);
+            Assert.NotEqual(day, settings.FinancialDay);
+        }
+
         [Fact]
         public void TimeFrameIsKeptForTheOrganisation()
         {

@@ -1125,9 +1125,8 @@ namespace Lifespan.Core
                 SetSystemSettingValue("ExpiredProperty2Prompt", "(Undefined)");
             else
                 SetSystemSettingValue("ExpiredProperty2Prompt", checkvalue);
-            // The done flag is written last, and only when the copy ran through.
-            // SetSystemSettingValue drops its own errors, so this line is reached even if some of
-            // the writes above did not persist. Only the table row is set here; the
+            // The done flag is written last, and only when the copy ran through: a write that
+            // fails above throws before this line. Only the table row is set here; the
             // _AlreadySetOrganisationSettingsToDatabase field keeps the value it was loaded with.
             SetSystemSettingValue("AlreadySetOrganisationSettingsToDatabase", "true");
 
@@ -1153,9 +1152,8 @@ namespace Lifespan.Core
         }
         /// <summary>
         /// Inserts the setting if no row with this name exists, otherwise updates it, so each name
-        /// is meant to have at most one row. Errors are swallowed, and the setters still update
-        /// their fields afterwards. After a failed write, the in-memory value can therefore differ
-        /// from the table until the next load.
+        /// is meant to have at most one row. A failed write is thrown to the caller, so the setters
+        /// do not go on to update their fields.
         /// </summary>
         public void SetSystemSettingValue(string Name, string Value)
         {
@@ -1172,8 +1170,9 @@ namespace Lifespan.Core
                     server.Execute("update [System Settings] set [Value] = '" + SqlHelpers.SafeSqlLiteral(Value) + "' where [Name] = '" + SqlHelpers.SafeSqlLiteral(Name) + "'");
                 }
             }
-            catch
+            catch (Exception ex)
             {
+                throw new Exception("Unable to save the setting " + Name + ".", ex);
             }
         }
         #endregion
