@@ -1,10 +1,17 @@
 using System.Data.SqlClient;
+using System.Globalization;
+using System.Threading;
 using Lifespan.Common;
 
 namespace Lifespan {
 	public partial class RdSap2009LhDao {
 		public int CreateRdSap2009Lh(RdSap2009Lh rdsap2009lhIn, SQLServer server) {
-			string sql = "insert into [P_Data_RdSAP] (" +
+			// Numbers are written under the invariant culture, so 42.5 stays 42.5 on any host.
+			CultureInfo previousCulture = Thread.CurrentThread.CurrentCulture;
+			Thread.CurrentThread.CurrentCulture = CultureInfo.InvariantCulture;
+			string sql;
+			try {
+			sql = "insert into [P_Data_RdSAP] (" +
 				"[PropertyCode]" +
 				",[AgeBandExtension]" +
 				",[AgeBandMain]" +
@@ -999,6 +1006,9 @@ namespace Lifespan {
 				"'" + SqlHelpers.SafeSqlLiteral(rdsap2009lhIn.FirstFloorType) + "' , " +
 				rdsap2009lhIn.CloneType + ", " +
 				"'" + SqlHelpers.SafeSqlLiteral(rdsap2009lhIn.Comments) + "' ); SELECT @@IDENTITY;";
+			} finally {
+				Thread.CurrentThread.CurrentCulture = previousCulture;
+			}
 
 			try {
 				return ConvertAdapter.ToInt32(server.ExecuteScalar(sql));

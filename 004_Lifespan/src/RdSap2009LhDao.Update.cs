@@ -4,7 +4,13 @@ namespace Lifespan
     {
         public void UpdateRdSap2009Lh(RdSap2009Lh rdsap2009lhIn, Common.SQLServer server)
         {
-            string sql = "update [P_Data_RdSAP] set [AgeBandExtension] = '" + Common.SqlHelpers.SafeSqlLiteral(rdsap2009lhIn.AgeBandExtension) + "' ";
+            // Numbers are written under the invariant culture, so 42.5 stays 42.5 on any host.
+            System.Globalization.CultureInfo previousCulture = System.Threading.Thread.CurrentThread.CurrentCulture;
+            System.Threading.Thread.CurrentThread.CurrentCulture = System.Globalization.CultureInfo.InvariantCulture;
+            string sql;
+            try
+            {
+            sql = "update [P_Data_RdSAP] set [AgeBandExtension] = '" + Common.SqlHelpers.SafeSqlLiteral(rdsap2009lhIn.AgeBandExtension) + "' ";
             sql += ", [AgeBandMain] = '" + Common.SqlHelpers.SafeSqlLiteral(rdsap2009lhIn.AgeBandMain) + "' ";
             sql += ", [AgeBandRoof] = '" + Common.SqlHelpers.SafeSqlLiteral(rdsap2009lhIn.AgeBandRoof) + "' ";
             sql += ", [BasementFloorArea] = " + rdsap2009lhIn.BasementFloorArea + "";
@@ -502,6 +508,11 @@ namespace Lifespan
             sql += ", [CloneType] = " + rdsap2009lhIn.CloneType + "";
             sql += ", [Comments] = '" + Common.SqlHelpers.SafeSqlLiteral(rdsap2009lhIn.Comments) + "' ";
             sql += " where [PropertyCode] = " + rdsap2009lhIn.PropertyCode + ";";
+            }
+            finally
+            {
+                System.Threading.Thread.CurrentThread.CurrentCulture = previousCulture;
+            }
             try
             {
                 server.Execute(sql);

@@ -145,5 +145,30 @@ namespace LifespanTests
             }
             finally { Thread.CurrentThread.CurrentCulture = culture; }
         }
+
+        // An RdSAP 2009 survey and its improvements, as a property copy writes them, keep their
+        // fractions on a host whose culture writes a decimal comma.
+        [Fact]
+        public void RdSAP2009SurveyAndImprovementsSavedUnderADecimalCommaCultureKeepTheirFractions()
+        {
+            var culture = Thread.CurrentThread.CurrentCulture;
+            Thread.CurrentThread.CurrentCulture = new System.Globalization.CultureInfo("de-DE");
+            try
+            {
+                using (var server = new SQLServer(database.ConnectionString))
+                {
+                    var survey = new RdSap2009LhDao();
+                    survey.CreateRdSap2009Lh(new RdSap2009Lh { PropertyCode = 20091, GroundFloorArea = 42.5 }, server);
+                    survey.UpdateRdSap2009Lh(new RdSap2009Lh { PropertyCode = 20091, GroundFloorArea = 42.5, GroundFloorHeight = 2.6 }, server);
+                    var improvements = new RdSap2009ImprovementsLhDao();
+                    improvements.CreateRdSap2009ImprovementsLh(new RdSap2009ImprovementsLh { PropertyCode = 20091, A_SAPvalue = 12.5 }, server);
+                    improvements.UpdateRdSap2009ImprovementsLh(new RdSap2009ImprovementsLh { PropertyCode = 20091, A_SAPvalue = 12.5, B_SAPvalue = 7.25 }, server);
+                    var saved = server.GetDataRow("select [GroundFloorArea], [GroundFloorHeight] from [P_Data_RDSAP] where [PropertyCode] = 20091");
+                    var measures = server.GetDataRow("select [A_SAPvalue], [B_SAPvalue] from [P_Improvements_RDSAP] where [PropertyCode] = 20091");
+                    Assert.Equal(new[] { 42.5, 2.6, 12.5, 7.25 }, new[] { Convert.ToDouble(saved["GroundFloorArea"]), Convert.ToDouble(saved["GroundFloorHeight"]), Convert.ToDouble(measures["A_SAPvalue"]), Convert.ToDouble(measures["B_SAPvalue"]) });
+                }
+            }
+            finally { Thread.CurrentThread.CurrentCulture = culture; }
+        }
     }
 }
