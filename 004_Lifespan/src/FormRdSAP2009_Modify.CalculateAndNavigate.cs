@@ -80,9 +80,8 @@ namespace Lifespan
 
       if (fErrorFree)
       {
-        // This copies the reference, not the object. The RHI calculation below works through the
-        // same object as reNormal, so anything it changes is also seen by the base results shown
-        // further down.
+        // RdSAP2009Data is a structure, so this copies every field: the RHI calculation below
+        // changes the copy, and the base results shown further down keep reNormal's values.
         reNormalRHI = reNormal;
         fErrorFree = objSAP.CalculateRDSAP2009(ref reNormalRHI, ref feNormalRHI, ref calcNormalRHI, sapCalculationType.WithChangedRHIHotWaterTypes, false);
       }
