@@ -545,9 +545,9 @@ Partial Public Class SAP2005Calculations
         Dim intCSH As Integer = 0
         Dim intSHcredits As Integer = 0
 
-        ' Only the exact text "England" is graded, with case ignored. Any other region leaves
+        ' Only the region "England and Wales" is graded, with case ignored. Any other region leaves
         ' level, credits and reduction at 0.
-        If Energy.BRegsRegion = "England" Then
+        If Energy.BRegsRegion = "England and Wales" Then
 
             If Energy.DERValue <> 0 And Energy.TERValue <> 0 Then
                 ' When DER or TER is zero the reduction stays 0. A zero DER therefore does not

@@ -106,7 +106,7 @@ Public Class RdSAP983FlatTests
     Public Sub ZeroCarbonDwellingReachesLevelSix()
         Dim calc As New SAP2005Calculations(objDatabase.ConnectionString)
         Dim energy As New SAP2005Calculations.SAP2005Data, c As New SAP2005Calculations.PhaseOutputs, cDER As New SAP2005Calculations.PhaseOutputs
-        energy.ZCpresent = True : energy.ZCelectricity = 30 : energy.DERValue = -2 : energy.TERValue = 25 : energy.BRegsRegion = "England"
+        energy.ZCpresent = True : energy.ZCelectricity = 30 : energy.DERValue = -2 : energy.TERValue = 25 : energy.BRegsRegion = "England and Wales"
         energy.PrimaryHeatingType = "Individual heating system"
         c.dblField5 = 90 : c.dblField38 = 0.7 : c.DERValue = -2 : cDER.DERValue = -2
         calc.sqlOpenConnection()

@@ -108,7 +108,6 @@ Public Class RdSAP983JobTests
         Assert.True(calc.CalculateTER2005(rd, ri), calc.ErrorMessage)
         Assert.True(calc.CalculateDER2005(rd, ri), calc.ErrorMessage)
         Dim dblTER As Double = rd.TERValue
-        rd.BRegsRegion = "England"
         Assert.True(calc.CalculateCSH(rd, ri), calc.ErrorMessage)
         ' The 1930s house emits more than the new-build target: a negative reduction, no Code level.
         Assert.True(dblTER > 0 AndAlso rd.DERValue > dblTER)
