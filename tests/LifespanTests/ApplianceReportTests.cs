@@ -38,5 +38,19 @@ namespace LifespanTests
             Assert.Equal(new object[] { "AR1", "1", "0", "0", "0", "0", "0" }, report.ReportTable.Rows[1].ItemArray);
             Assert.Equal(new object[] { "AR2", "0", "1", "0", "0", "0", "1" }, report.ReportTable.Rows[2].ItemArray);
         }
+
+        // A saved report comes back with "Default" in its own values; an older file's Default save format still reads.
+        [Fact]
+        public void SavedReportKeepsTheWordDefaultOutsideItsSaveFormat()
+        {
+            var report = new ApplianceReport { ReportName = "Default appliances", Purpose = "Default" };
+            string xml = report.SerialiseCustomReport(report).Replace("<SaveFormat>Excel97To2003</SaveFormat>", "<SaveFormat>Default</SaveFormat>");
+            Assert.Contains("<SaveFormat>Default</SaveFormat>", xml);
+            AbstractReport loaded = report.DeserialiseCustomReport(xml);
+
+            Assert.Equal("Default appliances", loaded.ReportName);
+            Assert.Equal("Default", loaded.Purpose);
+            Assert.Equal(Aspose.Cells.SaveFormat.Excel97To2003, loaded.SaveFormat);
+        }
     }
 }

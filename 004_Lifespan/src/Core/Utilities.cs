@@ -263,14 +263,11 @@ namespace Lifespan.Core
         public static string FixAsposeSaveFormatXml(string xml)
         {
             // Change from enumerator names as serialized in rev 2.0.5.5 to allow compatibility with current serialization.
-            // Note the order of the statements makes a difference
             xml = xml.Replace("AsposePdf", "Pdf");
             xml = xml.Replace("Excel2007Xlsx", "Xlsx");
-            // Runs last because "Default" could also occur inside names that the two earlier
-            // replacements have already rewritten. Every remaining "Default" anywhere in the XML
-            // becomes Excel97To2003, including any that appear in values unrelated to the save
-            // format.
-            xml = xml.Replace("Default", "Excel97To2003"); // <---- !!!!!! This needs to be last for this to work
+            // Only the save format's own value is renamed, so "Default" in a report name, title or
+            // filter value is kept as it was.
+            xml = xml.Replace("<SaveFormat>Default</SaveFormat>", "<SaveFormat>Excel97To2003</SaveFormat>");
             return xml;
         }
 
