@@ -83,5 +83,12 @@ namespace LifespanTests
             }
             Directory.Delete(folder, true);
         }
+
+        // A received photograph is named from its UPRN and description with the original's extension, which it may lack.
+        [Fact]
+        public void ReceivedPhotographWithoutAnExtensionKeepsItsName()
+        {
+            Assert.Equal("1001-Front_door", Utilities.RemoveIllegalFilenameCharacters("1001-Front door" + Path.GetExtension("IMG0001")));
+        }
     }
 }

@@ -551,7 +551,7 @@ namespace Lifespan.Core
         public static string RemoveIllegalFilenameCharacters(string FilenameIn)
         {
             // The extension and directory are removed before cleaning, so the '.' and path
-            // characters in them survive. A name without a '.' returns an empty base name.
+            // characters in them survive.
             string strFilename = SafeGetFileNameWithoutExtension(FilenameIn);
             // Spaces become underscores. The other listed characters are removed entirely.
             strFilename = strFilename.Replace(@" ", @"_");
@@ -609,8 +609,8 @@ namespace Lifespan.Core
             int i = str.LastIndexOf(".");
             if (i == -1 || i == str.Length)
             {
-                // With no extension, this returns an empty string, not the name itself.
-                return "";
+                // With no extension, the name itself is the base name.
+                return str;
             }
             return str.Remove(i);
         }
