@@ -41,7 +41,7 @@ namespace Lifespan
             return functionReturnValue;
         }
 
-        public bool sqlFindField2(string strTableName, string strFieldName, object objFieldValue, string strWhereCriteria, string strOrderBy)
+        public bool sqlFindField2(string strTableName, string strFieldName, ref object objFieldValue, string strWhereCriteria, string strOrderBy)
         {
 
             System.Data.SqlClient.SqlDataReader rstRecord = null;

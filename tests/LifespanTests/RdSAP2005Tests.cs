@@ -77,6 +77,18 @@ namespace LifespanTests
             }
         }
 
+        // The field read from the found record reaches the caller.
+        [Fact]
+        public void FindFieldGivesBackTheValueOfTheFoundRecord()
+        {
+            database.LogOn();
+            using (var server = new Lifespan.Common.SQLServer(database.ConnectionString))
+                server.Execute("insert into [983 RdSAP2005-Surveys - Energy Survey - Data Reduced] ([PropertyCode], [NoOfRooms]) values (900002, 4)");
+            object rooms = null;
+            Assert.True(new SAP2005SqlInterface().sqlFindField2("983 RdSAP2005-Surveys - Energy Survey - Data Reduced", "[NoOfRooms]", ref rooms, "PropertyCode = 900002", ""));
+            Assert.Equal(4, Lifespan.Common.ConvertAdapter.ToInt32(rooms));
+        }
+
         // RdSAP 2005 > Edit (the form as the panel opens it): floors past a storey count of 1 are 0 and locked, a flat extension roof loses
         // its access and offers flat-roof insulation, and a roof age band of Not Applicable makes the room-in-roof area 0.
         [Fact]
