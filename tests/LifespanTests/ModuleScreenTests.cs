@@ -342,6 +342,27 @@ namespace LifespanTests
             }
         }
 
+        // A visit saved and changed on a host whose culture writes a decimal comma keeps its cost.
+        [Fact]
+        public void CyclicalVisitSavedUnderADecimalCommaCultureKeepsItsCost()
+        {
+            var culture = System.Threading.Thread.CurrentThread.CurrentCulture;
+            System.Threading.Thread.CurrentThread.CurrentCulture = new System.Globalization.CultureInfo("de-DE");
+            try
+            {
+                using (var server = new SQLServer(database.ConnectionString))
+                {
+                    var visit = new CyclicalData { PropertyCode = Property("M-31C", server), Cost = 42.5, AttachedDocument = "", AttachedPhotograph = "" };
+                    visit.CyclicalDataCode = new CyclicalDataDao().CreateCyclicalData(visit, server);
+                    double created = new CyclicalDataDao().SelectCyclicalData(visit.CyclicalDataCode, server).Cost;
+                    visit.Cost = 7.25;
+                    new CyclicalDataDao().UpdateCyclicalData(visit, server);
+                    Assert.Equal(new[] { 42.5, 7.25 }, new[] { created, new CyclicalDataDao().SelectCyclicalData(visit.CyclicalDataCode, server).Cost });
+                }
+            }
+            finally { System.Threading.Thread.CurrentThread.CurrentCulture = culture; }
+        }
+
         // Copy a Property writes the property under the new UPRN with its surveys.
     }
 }
