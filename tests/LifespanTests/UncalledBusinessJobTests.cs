@@ -107,6 +107,20 @@ namespace LifespanTests
                 XDocument.Load(Path.Combine(folder, "PMUDate.XML")).Root.Elements("Update").Select(e => (string)e.Element("PKey")).Concat(new[] { imported.Address1, imported.Postcode }));
         }
 
+        // A survey's works saved through the procedure keep their costs, a row of no quantity costing nothing.
+        [Fact]
+        public void SurveyMaintenanceDataKeepsItsCostsWithAnyQuantity()
+        {
+            int property = Property(server, "SM-1");
+            int mh = ConvertAdapter.ToInt32(server.ExecuteScalar("insert into [Surveys - Maintenance - Header] ([PropertyCode]) values (" + property + "); select @@IDENTITY"));
+            var works = new DataTable();
+            foreach (string column in new[] { "MaintenanceHeaderCode", "RatesDataCode", "ConditionCode", "PriorityCode", "RemainingLife", "Completed", "CostOverride", "ScaffoldQuantity" }) works.Columns.Add(column, typeof(int));
+            foreach (string column in new[] { "Quantity", "Cost", "ScaffoldCost" }) works.Columns.Add(column, typeof(double));
+            works.Columns.Add("ScaffoldCode", typeof(string));
+            var codes = new[] { 0.0, 4.0 }.Select(quantity => new MaintenanceDao().CreateSurveyMaintenanceData(works.Rows.Add(mh, 0, 0, 0, 5, 0, 0, 0, quantity, 10.0, 6.0, ""), server)).ToList();
+            Assert.Equal(new object[] { 0.0, 0.0, 10.0, 6.0 }, codes.SelectMany(code => server.GetDataRow("select [Cost], [ScaffoldCost] from [Surveys - Maintenance - Data] where [MaintenanceDataCode] = " + code).ItemArray));
+        }
+
         // The appliance servicing report lists the properties' appliances by next service date.
         [Fact]
         public void ApplianceServicingReportListsTheAppliancesByNextServiceDate()

@@ -63,6 +63,8 @@ ORDER BY
 
         public int CreateSurveyMaintenanceData(System.Data.DataRow values, SQLServer server)
         {
+            // The procedure multiplies the unit costs by the quantity again; a row of no quantity has no unit cost.
+            double quantity = Convert.ToDouble(values["Quantity"]);
             string query = @"EXEC p_create_surveys_maintenance_data
 @maintenanceHeaderCode = " + values["MaintenanceHeaderCode"] + @",
 @ratesDataCode = " + values["RatesDataCode"] + @",
@@ -71,9 +73,9 @@ ORDER BY
 @remainingLife = " + values["RemainingLife"] + @",
 @quantity = " + values["Quantity"] + @",
 @completed = " + values["Completed"] + @",
-@cost = " + values["Cost"] + @" / " + values["Quantity"] + @",
+@cost = " + (quantity == 0 ? 0 : Convert.ToDouble(values["Cost"]) / quantity).ToString("R", System.Globalization.CultureInfo.InvariantCulture) + @",
 @costOverride = " + values["CostOverride"] + @",
-@scaffoldCost = " + values["ScaffoldCost"] + @" / " + values["Quantity"] + @",
+@scaffoldCost = " + (quantity == 0 ? 0 : Convert.ToDouble(values["ScaffoldCost"]) / quantity).ToString("R", System.Globalization.CultureInfo.InvariantCulture) + @",
 @scaffoldCode = N'" + values["ScaffoldCode"].ToString().SafeSqlLiteral() + @"',
 @scaffoldQuantity = " + values["ScaffoldQuantity"] + @",
 @financialYear = " + SurveyBusObj.FinancialYearStart();
