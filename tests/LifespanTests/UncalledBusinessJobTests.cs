@@ -107,6 +107,21 @@ namespace LifespanTests
                 XDocument.Load(Path.Combine(folder, "PMUDate.XML")).Root.Elements("Update").Select(e => (string)e.Element("PKey")).Concat(new[] { imported.Address1, imported.Postcode }));
         }
 
+        // A property node that leaves out the elements it has no value for is still imported.
+        [Fact]
+        public void OmniledgerImportTakesAPropertyWithoutSomeAddressElements()
+        {
+            foreach (Utilities.LocationDescription level in Enum.GetValues(typeof(Utilities.LocationDescription)).Cast<Utilities.LocationDescription>().Take(8))
+                new AddressDao().CreateLocationCategory(level, new LocationCategory { Name = "Undefined" }, server);
+            File.WriteAllText(Path.Combine(folder, "260102prop.xml"), "<Props><Prop><UPRN>OI-1</UPRN><Addr1>2 Ledger Row</Addr1><Addr3>Leeds</Addr3><PCode>LS1 2AA</PCode></Prop></Props>");
+            SystemSettings.OmniledgerImportFolder = folder;
+
+            new Lifespan.OmniledgerInterface.OmniledgerLink().ImportProperties();
+
+            Address imported = new AddressDao().SelectAddress("OI-1", server);
+            Assert.Equal("2 Ledger Row, Leeds, LS1 2AA", imported?.FormattedAddress);
+        }
+
         // A survey's works saved through the procedure keep their costs, a row of no quantity costing nothing.
         [Fact]
         public void SurveyMaintenanceDataKeepsItsCostsWithAnyQuantity()

@@ -532,10 +532,11 @@ ORDER BY
         /// <summary>
         /// StartIndex is not part of the length check. When Length exceeds the text, the whole
         /// string comes back unchanged; for example, "AB1 2CD" with length 10 stays "AB1 2CD".
+        /// A node's missing element (null) comes back as null.
         /// </summary>
         private string SafeSubString(string str, int StartIndex, int Length)
         {
-            if (Length > str.Length)
+            if (str == null || Length > str.Length)
             {
                 return str;
             }
