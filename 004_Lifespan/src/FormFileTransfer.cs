@@ -862,6 +862,10 @@ namespace Lifespan
                         {
                             // Read the bytes from the input file.
                             recieved = stream.Read(buffer, 0, 10000);
+                            // The stream ends early when the server closes before the declared
+                            // length has come; that is an error, not a whole file.
+                            if (recieved == 0 && length > 0)
+                                throw new IOException("The server closed the connection " + length + " bytes before the end of the file.");
                             if (recieved == 0)
                                 break;
                             fs.Write(buffer, 0, recieved);

@@ -211,6 +211,37 @@ namespace LifespanTests
             Assert.Equal(certificate, File.ReadAllBytes(saved));
         }
 
+        // The download window reports a certificate the register cuts short of its length as an error, not as done.
+        [Fact]
+        public void DownloadCutShortOfItsLengthIsReportedAsAnError()
+        {
+            var register = new TcpListener(IPAddress.Loopback, 0);
+            register.Start();
+            register.BeginAcceptTcpClient(r =>
+            {
+                using (TcpClient client = register.EndAcceptTcpClient(r))
+                {
+                    NetworkStream stream = client.GetStream();
+                    stream.Read(new byte[4096], 0, 4096);
+                    byte[] reply = System.Text.Encoding.ASCII.GetBytes("HTTP/1.1 200 OK\r\nContent-Type: application/pdf\r\nContent-Length: 1000\r\nConnection: close\r\n\r\n%PDF-1.4 lodged certif");
+                    stream.Write(reply, 0, reply.Length);
+                }
+            }, null);
+            var queue = new FormFileTransfer.FileTransfer();
+            queue.AppendDownload("http://localhost:" + ((IPEndPoint)register.LocalEndpoint).Port + "/RetrieveReport.aspx?rrn=0920-0040-0000-0000-0004", Path.Combine(SystemSettings.TempPath, "0920-0040-0000-0000-0004.pdf"), null);
+            using (var window = new FormFileTransfer())
+            {
+                window.LoadFormData("Lodged certificate", queue, true);
+                Answer(() =>
+                {
+                    window.Show();
+                    for (int i = 0; i < 200 && !queue[0].Completed; i++) { Application.DoEvents(); Thread.Sleep(50); }
+                }, "OK");
+            }
+            register.Stop();
+            Assert.True(queue[0].TransferError);
+        }
+
         // 1a: Copy writes the survey to the ticked properties of the filter.
         [Fact]
         public void RdSAP2005SurveyIsCopiedToTheTickedProperties()
