@@ -383,6 +383,10 @@ namespace Lifespan
         /// </summary>
         private void btnDelete_Click(object sender, EventArgs e)
         {
+            if(lstActiveProtectors.SelectedItems.Count == 0)
+            {
+                return;
+            }
             FireDescription fd = (FireDescription) protectors[lstActiveProtectors.SelectedIndex];
             string question = getNumberOfAssessmentsAffected(fd.FireDescriptionCode) + " Fire Protector Description will be deleted(s).\n\nDo you wish to continue?";
             if(DialogResult.No == MessageBox.Show(question, "Please confirm", MessageBoxButtons.YesNo,
@@ -391,10 +395,6 @@ namespace Lifespan
                 return;
             }
             Lifespan.Data_Access_Objects.FireDAO fireDAO = new Lifespan.Data_Access_Objects.FireDAO();
-            if(lstActiveProtectors.SelectedItems.Count == 0)
-            {
-                return;
-            }
             FireType ft = (FireType) types[cboTypes.SelectedIndex];
             int fireAssessmentCode = getFireAssessmentCode(ft.AssessmentTypeCode);
             bool assessmentsExist = fireDAO.FireAssessmentExists(ft.AssessmentTypeCode, Utilities.CreateSqlServer());

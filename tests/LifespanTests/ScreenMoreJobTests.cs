@@ -470,6 +470,27 @@ namespace LifespanTests
                 }
             }
         }
+        // Delete on the risk protectors after the type is changed, which leaves no entry chosen, deletes nothing.
+        [Fact]
+        public void FireRiskProtectorDeleteWithNoEntryChosenDeletesNothing()
+        {
+            using (var server = new SQLServer(database.ConnectionString))
+            {
+                int type = ConvertAdapter.ToInt32(server.ExecuteScalar("insert into [Lookup - Fire - Types] ([MenuOrder],[Type]) values (92, 'S-22D Depot'); select @@IDENTITY"));
+                server.Execute("insert into [Lookup - Fire - Types] ([MenuOrder],[Type]) values (93, 'S-22D Stores')");
+                server.Execute("insert into [Lookup - Fire Descriptions] ([AssessmentTypeCode],[Description],[DescriptionGroup],[OrderAppearsOnForm],[Type]) values (@type, 'Fire doors', 'Doors', 1, 'Risk Protection')", new SqlParameter("@type", type));
+                using (var form = new FormFire_Protectors())
+                {
+                    form.Show();
+                    ComboBox types = Field<ComboBox>(form, "cboTypes");
+                    types.SelectedIndex = types.Items.IndexOf("S-22D Depot");
+                    Field<ListBox>(form, "lstActiveProtectors").SelectedIndex = 0;
+                    types.SelectedIndex = types.Items.IndexOf("S-22D Stores");
+                    Field<Button>(form, "btnDelete").PerformClick();
+                    Assert.Equal(1, ConvertAdapter.ToInt32(server.ExecuteScalar("select count(*) from [Lookup - Fire Descriptions] where [AssessmentTypeCode] = @type", new SqlParameter("@type", type))));
+                }
+            }
+        }
         // New on the planned maintenance panel saves the component chosen from the schedule of rates, priced at the rate, and lists it.
         [Fact]
         public void PlannedMaintenanceComponentIsSavedFromThePanelAndListed()
