@@ -59,16 +59,16 @@ namespace Lifespan
 
         private void ReplaceScaffoldQuantity_TextChanged(object sender, System.EventArgs e)
         {
-            // The total is left alone while either quantity or unit cost is empty, avoiding a
-            // conversion of an empty string.
-            if (string.IsNullOrEmpty(this.ReplaceScaffoldQuantity.Text) || string.IsNullOrEmpty(this.ReplaceScaffoldUnitCost.Text))
+            // The total is left alone while the quantity is not a whole number or the unit cost is
+            // empty.
+            int quantity;
+            if (!int.TryParse(this.ReplaceScaffoldQuantity.Text, out quantity) || string.IsNullOrEmpty(this.ReplaceScaffoldUnitCost.Text))
             {
             }
             else
             {
-                // Total scaffold cost is quantity times unit cost, e.g. 3 at 12.50 gives 37.50;
-                // the quantity must parse as a whole number or the conversion throws.
-                decimal du = System.Convert.ToInt32(this.ReplaceScaffoldQuantity.Text) * Convert.ToDecimal(this.ReplaceScaffoldUnitCost.Text);
+                // Total scaffold cost is quantity times unit cost, e.g. 3 at 12.50 gives 37.50.
+                decimal du = quantity * Convert.ToDecimal(this.ReplaceScaffoldUnitCost.Text);
                 this.ReplaceScaffoldCost.Text = du.ToString();
             }
         }

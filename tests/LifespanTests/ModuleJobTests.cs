@@ -98,6 +98,20 @@ namespace LifespanTests
             }
         }
 
+        // Planned maintenance: a scaffold quantity typed as 2.5 (not a whole number) leaves the scaffold cost as it was.
+        [Fact]
+        public void PlannedMaintenanceScaffoldQuantityNotWholeLeavesTheScaffoldCost()
+        {
+            using (var server = new SQLServer(database.ConnectionString))
+            using (var form = new FormPlannedMaintenance_Modify())
+            {
+                form.LoadFormData(NewProperty(server, "PM-2"));
+                form.Show();
+                ModuleScreenTests.Field<TextBox>(form, "ReplaceScaffoldQuantity").Text = "2.5";
+                Assert.Equal("0", ModuleScreenTests.Field<TextBox>(form, "ReplaceScaffoldCost").Text);
+            }
+        }
+
         [Fact]
         public void ScheduleOfRatesKeepsACyclicalFrequencyOfOne()
         {
