@@ -555,6 +555,8 @@ namespace Lifespan
         {
             getProtectorData();
             lstActiveProtectors.Items.Clear();
+            // Clearing the list drops its selection without raising SelectedIndexChanged.
+            lstActiveProtectors_SelectedIndexChanged(lstActiveProtectors, EventArgs.Empty);
 
             FireDAO objFireDAO = new FireDAO();
             FireType ft = (FireType) types[cboTypes.SelectedIndex];

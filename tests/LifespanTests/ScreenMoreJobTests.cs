@@ -491,6 +491,26 @@ namespace LifespanTests
                 }
             }
         }
+        // Edit on the risk protectors after the type is changed, which leaves no entry chosen, opens nothing.
+        [Fact]
+        public void FireRiskProtectorEditWithNoEntryChosenOpensNothing()
+        {
+            using (var server = new SQLServer(database.ConnectionString))
+            {
+                int type = ConvertAdapter.ToInt32(server.ExecuteScalar("insert into [Lookup - Fire - Types] ([MenuOrder],[Type]) values (94, 'S-22E Depot'); select @@IDENTITY"));
+                server.Execute("insert into [Lookup - Fire - Types] ([MenuOrder],[Type]) values (95, 'S-22E Stores')");
+                server.Execute("insert into [Lookup - Fire Descriptions] ([AssessmentTypeCode],[Description],[DescriptionGroup],[OrderAppearsOnForm],[Type]) values (@type, 'Fire doors', 'Doors', 1, 'Risk Protection')", new SqlParameter("@type", type));
+                using (var form = new FormFire_Protectors())
+                {
+                    form.Show();
+                    ComboBox types = Field<ComboBox>(form, "cboTypes");
+                    types.SelectedIndex = types.Items.IndexOf("S-22E Depot");
+                    Field<ListBox>(form, "lstActiveProtectors").SelectedIndex = 0;
+                    types.SelectedIndex = types.Items.IndexOf("S-22E Stores");
+                    Pressing("Cancel", () => Field<Button>(form, "btnEdit").PerformClick());
+                }
+            }
+        }
         // New on the planned maintenance panel saves the component chosen from the schedule of rates, priced at the rate, and lists it.
         [Fact]
         public void PlannedMaintenanceComponentIsSavedFromThePanelAndListed()
