@@ -694,16 +694,16 @@ namespace Lifespan
 					{
                         if (objHeatingValues.fStorageCombi[intInstance])
 						{
-							// Both branches lock the list to "From combi boiler", so a storage
-							// combi always ends up there.
+							// Both branches lock the list to "From storage combi boiler", so a
+							// storage combi always ends up there.
 							if (strWaterHeatingType != "From combi boiler" & strWaterHeatingType != "From storage combi boiler")
 							{
-								SAP2005General.MakeListNonSelectable(ref WaterHeatingType, "From combi boiler", ref lblWaterHeatingType);
+								SAP2005General.MakeListNonSelectable(ref WaterHeatingType, "From storage combi boiler", ref lblWaterHeatingType);
 							}
 							else 
 							{
 								// SAP 2009 Addition
-								SAP2005General.MakeListNonSelectable(ref WaterHeatingType, "From combi boiler", ref lblWaterHeatingType);
+								SAP2005General.MakeListNonSelectable(ref WaterHeatingType, "From storage combi boiler", ref lblWaterHeatingType);
 							}
 						}
 						else

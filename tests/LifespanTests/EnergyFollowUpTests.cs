@@ -67,5 +67,24 @@ namespace LifespanTests
                 Assert.Contains("Celect-type controls", form.PrimaryHeatingControlType.Items.Cast<object>().Select(i => i.ToString()));
             }
         }
+
+        // RdSAP 2009 form, new survey: a Table 4b boiler flagged as a storage combi heats the water as a storage combi.
+        [Fact]
+        public void RdSAP2009StorageCombiFromTheTableHeatsWaterAsAStorageCombi()
+        {
+            using (var server = new SQLServer(database.ConnectionString))
+            using (var form = new FormRdSAP2009_Modify())
+            {
+                server.Execute("insert into [SAP_HeatingSystems] ([PrimaryHeatingType],[PrimaryHeatingFuel],[BoilerType],[BoilerOptions],[HeatingCode],[Group],[EfficiencyWinter],[Condensing],[Combi],[AutoFanAssisted],[FanAssisted],[AutoCombi],[StorageCombi],[WarmAir],[Flue],[FlueType],[ExcludeRDSAP]) "
+                    + "values ('Individual heating system', 'Gas', 'Gas boilers post 1998', 'Storage combi, auto ignition', 104, 1, 82, 1, 1, 1, 1, 1, 1, 0, 1, 'Balanced', 0)");
+                new AddressDao().CreateAddress(new Address { UPRN = "E-SC", Address1 = "6 Heol Fawr", Town = "Aberystwyth", Postcode = "SY23 1AA" }, server);
+                form.SetMode_Normal();
+                form.LoadData(new AddressDao().SelectAddress("E-SC", server).PropertyCode, true);
+                form.Show();
+                foreach (var choice in new[] { "PrimaryHeatingType1=Individual heating system", "PrimaryHeatingType2=Gas", "BoilerSelect=SAP 2009 Table 4b", "PrimaryHeatingType3=Gas boilers post 1998", "PrimaryHeatingType4=Storage combi, auto ignition" })
+                    form.Controls.Find(choice.Split('=')[0], true)[0].Text = choice.Split('=')[1];
+                Assert.Equal("From storage combi boiler", form.WaterHeatingType.Text);
+            }
+        }
     }
 }
