@@ -106,11 +106,11 @@ namespace Lifespan
                 this.Cursor = Cursors.WaitCursor;
                 var eco = new EcohomesBusObj();
 
-                // The business object is handed the form's own list and tables. Further ticks made
-                // while the report is running act on the same objects the worker thread reads.
-                eco.SelectedImprovements = SelectedImprovements;
+                // The business object is handed copies of the ticks and the what-if table, so
+                // further ticks made while the report is running do not reach the worker thread.
+                eco.SelectedImprovements = new System.Collections.ArrayList(SelectedImprovements);
                 eco.CurrentEcohomesAssessments = CurrentEcohomesAssessments;
-                eco.WhatIfEcohomesAssessments = WhatIfEcohomesAssessments;
+                eco.WhatIfEcohomesAssessments = WhatIfEcohomesAssessments.Copy();
                 eco.TotalAwaitingImprovement = TotalAwaiting;
 
                 // The progress window has to be subscribed to every progress and cancel event
@@ -155,9 +155,9 @@ namespace Lifespan
                 this.Cursor = Cursors.WaitCursor;
                 var eco = new EcohomesBusObj();
 
-                eco.SelectedImprovements = SelectedImprovements;
+                eco.SelectedImprovements = new System.Collections.ArrayList(SelectedImprovements);
                 eco.CurrentEcohomesAssessments = CurrentEcohomesAssessments;
-                eco.WhatIfEcohomesAssessments = WhatIfEcohomesAssessments;
+                eco.WhatIfEcohomesAssessments = WhatIfEcohomesAssessments.Copy();
                 eco.TotalAwaitingImprovement = TotalAwaiting;
 
                 var progressForm = new PropertyAssetsProgressBar();

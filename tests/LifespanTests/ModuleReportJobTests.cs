@@ -289,5 +289,38 @@ namespace LifespanTests
             Assert.True(new[] { "Not Linked", "Linked Rates (Collection; Component; Material)", "EL-1", "EL-2", "Properties Awaiting Improvement", "1" }
                 .SequenceEqual(new[] { cell(2, 6), cell(3, 0), cell(4, 0), cell(5, 0), cell(8, 5), cell(8, 6) }), dialogs);
         }
+
+        static EcohomesBusObj begun;
+
+        static bool Begin(EcohomesBusObj __instance) { begun = __instance; return false; }
+
+        // Ecohomes analysis > Selected Improvements, the ticked credit cleared while the report runs: the report shows the tick it was asked with.
+        [Fact]
+        public void EcohomesSelectedImprovementsKeepsTheTickItWasAskedWith()
+        {
+            using (var server = new SQLServer(database.ConnectionString))
+            using (var form = new FormEcohomes_Analysis())
+            {
+                int first = ShellJobTests.Property(server, "EK-1");
+                new EcohomesDao().CreateEcohomes(new Ecohomes { PropertyCode = first, SiteReference = "", HouseType = "", AgeBand = "" }, server);
+                ModuleScreenJobTests.FilterTo("EK-", server);
+                form.LoadFormData();
+                Field<CheckBox>(form, "Wat1aCompliant").Checked = true;
+                // The report's thread is held at its start (its business object kept), as a long report is still running when the user ticks again.
+                var harmony = new HarmonyLib.Harmony("LifespanTests.Begin");
+                harmony.Patch(typeof(EcohomesBusObj).GetMethod("GenerateWhatIfImprovementsReport"), prefix: new HarmonyLib.HarmonyMethod(typeof(ModuleReportJobTests).GetMethod(nameof(Begin), BindingFlags.NonPublic | BindingFlags.Static)));
+                begun = null;
+                try
+                {
+                    BehindTheLicence.Run(() => Click(form, "selectedImprovementsToolStripMenuItem_Click"), typeof(EcohomesBusObj).GetProperty("cells").GetGetMethod());
+                    Assert.True(System.Threading.SpinWait.SpinUntil(() => begun != null, 10000));
+                }
+                finally { harmony.UnpatchAll("LifespanTests.Begin"); }
+                Field<CheckBox>(form, "Wat1aCompliant").Checked = false;
+                string dialogs = null;
+                var cell = NewWorkbook(() => dialogs = string.Join("\n", ModuleJobTests.Dialogs(() => begun.GenerateWhatIfImprovementsReport())));
+                Assert.True(new[] { "Toilet Flush no more than 6 Litres", "EK-1", "Improve" }.SequenceEqual(new[] { cell(2, 6), cell(4, 0), cell(4, 6) }), dialogs);
+            }
+        }
     }
 }
