@@ -470,9 +470,9 @@ namespace LifespanTests
                 }
             }
         }
-        // Delete on the risk protectors after the type is changed, which leaves no entry chosen, deletes nothing.
+        // Delete and Edit on the risk protectors after the type is changed, which leaves no entry chosen, delete and open nothing.
         [Fact]
-        public void FireRiskProtectorDeleteWithNoEntryChosenDeletesNothing()
+        public void FireRiskProtectorDeleteAndEditWithNoEntryChosenDoNothing()
         {
             using (var server = new SQLServer(database.ConnectionString))
             {
@@ -487,27 +487,8 @@ namespace LifespanTests
                     Field<ListBox>(form, "lstActiveProtectors").SelectedIndex = 0;
                     types.SelectedIndex = types.Items.IndexOf("S-22D Stores");
                     Field<Button>(form, "btnDelete").PerformClick();
-                    Assert.Equal(1, ConvertAdapter.ToInt32(server.ExecuteScalar("select count(*) from [Lookup - Fire Descriptions] where [AssessmentTypeCode] = @type", new SqlParameter("@type", type))));
-                }
-            }
-        }
-        // Edit on the risk protectors after the type is changed, which leaves no entry chosen, opens nothing.
-        [Fact]
-        public void FireRiskProtectorEditWithNoEntryChosenOpensNothing()
-        {
-            using (var server = new SQLServer(database.ConnectionString))
-            {
-                int type = ConvertAdapter.ToInt32(server.ExecuteScalar("insert into [Lookup - Fire - Types] ([MenuOrder],[Type]) values (94, 'S-22E Depot'); select @@IDENTITY"));
-                server.Execute("insert into [Lookup - Fire - Types] ([MenuOrder],[Type]) values (95, 'S-22E Stores')");
-                server.Execute("insert into [Lookup - Fire Descriptions] ([AssessmentTypeCode],[Description],[DescriptionGroup],[OrderAppearsOnForm],[Type]) values (@type, 'Fire doors', 'Doors', 1, 'Risk Protection')", new SqlParameter("@type", type));
-                using (var form = new FormFire_Protectors())
-                {
-                    form.Show();
-                    ComboBox types = Field<ComboBox>(form, "cboTypes");
-                    types.SelectedIndex = types.Items.IndexOf("S-22E Depot");
-                    Field<ListBox>(form, "lstActiveProtectors").SelectedIndex = 0;
-                    types.SelectedIndex = types.Items.IndexOf("S-22E Stores");
                     Pressing("Cancel", () => Field<Button>(form, "btnEdit").PerformClick());
+                    Assert.Equal(1, ConvertAdapter.ToInt32(server.ExecuteScalar("select count(*) from [Lookup - Fire Descriptions] where [AssessmentTypeCode] = @type", new SqlParameter("@type", type))));
                 }
             }
         }
